@@ -1,0 +1,252 @@
+Option Compare Text
+Imports System.IO
+Imports System.Windows
+
+Module GenTools
+
+   Public CRLF As String = Convert.ToChar(13) & Convert.ToChar(10)
+   '----------------------------------------------------------------
+   Public Function Copy_Rpt(ByVal from_fn As String, ByVal to_fn As String) As Integer
+      Return Copy_Rpt(from_fn, to_fn, True, True)
+   End Function
+   '-----------------------------------------------------------------------------------
+   Public Function Copy_Rpt(ByVal from_fn As String, ByVal to_fn As String, _
+                            ByVal verbose As Boolean) As Integer
+      Return Copy_Rpt(from_fn, to_fn, verbose, True)
+   End Function
+   '-----------------------------------------------------------------------------------
+   Public Function Copy_Rpt(ByVal from_fn As String, ByVal to_fn As String, _
+                            ByVal verbose As Boolean, ByVal CD_retry As Boolean) As Integer
+      Dim rtn As Integer = 0
+      Dim Uerr As String = ""
+      Try
+         Uerr = "Could not copy file '" & from_fn & "'" & CRLF & _
+                "    to '" & to_fn & "'." & CRLF & CRLF
+         '-----------------------------------------------------------------
+         Uerr &= "Error: XXX" & CRLF
+         Uerr &= CRLF & CRLF & "Task will not complete!"
+         '-----------------------------------------------------------------
+         File.Copy(from_fn, to_fn)
+      Catch ex As FileNotFoundException
+         rtn = 235462
+         Uerr = Uerr.Replace("XXX", "Source file not found")
+         If verbose Then MessageBox.Show(Uerr, "Error Copying File(s)", MessageBoxButton.OK, MessageBoxImage.Error, MessageBoxResult.OK)
+      Catch ex As DirectoryNotFoundException
+         rtn = 235463
+         Uerr = Uerr.Replace("XXX", "Directory not found")
+         If verbose Then MessageBox.Show(Uerr, "Error Copying File(s)", MessageBoxButton.OK, MessageBoxImage.Error, MessageBoxResult.OK)
+      Catch ex As DriveNotFoundException
+         If CD_retry AndAlso to_fn.Length > 3 Then
+            rtn = 235466
+            If to_fn.Substring(1, 1) = ":" AndAlso "CD" = SafeNativeMethods.DetermineDriveType(to_fn) Then
+               Dim cdp As String = SafeNativeMethods.GetFolderPath("Local AppData").Trim
+               If Not cdp.EndsWith("\") Then cdp &= "\"
+               cdp &= "Microsoft\CD Burning\"
+               Return Copy_Rpt(from_fn, cdp & to_fn.Substring(3), verbose, False)
+            End If
+            Uerr = Uerr.Replace("XXX", "Drive not found")
+            If verbose Then MessageBox.Show(Uerr, "Error Copying File(s)", MessageBoxButton.OK, MessageBoxImage.Error, MessageBoxResult.OK)
+         Else
+            rtn = 235464
+            Uerr = Uerr.Replace("XXX", "Drive not found")
+            If verbose Then MessageBox.Show(Uerr, "Error Copying File(s)", MessageBoxButton.OK, MessageBoxImage.Error, MessageBoxResult.OK)
+         End If
+      Catch ex As Exception
+         rtn = 235465
+         Uerr = Uerr.Replace("XXX", ex.Message)
+         If verbose Then MessageBox.Show(Uerr, "Error Copying File(s)", MessageBoxButton.OK, MessageBoxImage.Error, MessageBoxResult.OK)
+      End Try
+      Return rtn
+   End Function
+   '----------------------------------------------------------------
+   Public Function Delay(ByRef secs As Double) As Double
+      Dim StartTime As DateTime = DateTime.Now
+      StartTime = DateTime.Now
+      Dim millisecs As Integer = -CInt(secs * 1000)
+      Dim EndTime As DateTime
+      '-----------------------------------------------------------
+      Do
+         SafeNativeMethods.Do_Events()
+         EndTime = DateTime.Now
+      Loop While StartTime >= EndTime.AddMilliseconds(millisecs)
+      Return EndTime.Subtract(StartTime).TotalMilliseconds * 0.001
+   End Function
+   '----------------------------------------------------------------
+   Public Function EndDelim(ByVal txt As String, _
+                            Optional ByRef delim As String = "\") As String
+      txt = txt.Trim
+      If txt.Length = 0 Then Return txt
+      If Not txt.EndsWith(delim) Then txt &= delim
+      Return txt
+   End Function
+   '----------------------------------------------------------------
+   Public Function Get_Form_Index(ByVal frm_id As String) As Integer
+      Return Get_Form_Index(frm_id, 0)
+   End Function
+   '----------------------------------------------------------------
+   Public Function Get_Form_Index(ByVal frm_id As String, ByVal prop As Integer) As Integer
+      Dim rtn As Integer = -1
+      Dim name As String
+      Dim i2 As Integer = frm_id.Length
+      If i2 > 0 Then
+         For i As Integer = 0 To Application.Current.Windows.Count - 1
+            Select Case prop
+               Case 0
+                  name = Application.Current.Windows.Item(i).GetType.Name
+               Case 1
+                  name = Application.Current.Windows.Item(i).Title
+               Case Else
+                  name = Application.Current.Windows.Item(i).GetType.Name
+            End Select
+            If name.Length > i2 AndAlso prop = 1 Then name = name.Substring(0, i2)
+            If name = frm_id Then
+               rtn = i
+               Exit For
+            End If
+         Next
+      End If
+      '---------------------------------------------------
+      Return rtn
+   End Function
+   '----------------------------------------------------------------
+   Public Function Kill_Rpt(ByVal FN As String) As Integer
+      Return Kill_Rpt(FN, True)
+   End Function
+   '----------------------------------------------------------------
+   Public Function Kill_Rpt(ByVal FN As String, ByVal sup As Boolean) As Integer
+      Dim rtn As Integer = 0
+      Dim Uerr As String
+      Try
+         File.Delete(FN)
+      Catch ex As FileNotFoundException
+      Catch ex As DirectoryNotFoundException
+      Catch ex As Exception
+         If Not sup Then
+            Uerr = "Could not erase file(s) specified by '" & FN
+            Uerr &= "'." & CRLF & CRLF & "Program will continue."
+            ShowMsg(Uerr, "Error Deleting File")
+         End If
+         rtn = -1
+      End Try
+      Return rtn
+   End Function
+   '----------------------------------------------------------------
+   Public Function ReadFile(ByRef FN As String) As String()
+      Try
+         If Not File.Exists(FN) Then Return New String(0) {}
+         Return File.ReadAllLines(FN)
+      Catch ex As Exception
+         Return New String(0) {}
+      End Try
+   End Function
+   '----------------------------------------------------------------
+   Public Function Rename_Rpt(ByVal from_fn As String, ByVal to_fn As String) As Integer
+      Return Rename_Rpt(from_fn, to_fn, True)
+   End Function
+   '----------------------------------------------------------------
+   Public Function Rename_Rpt(ByVal from_fn As String, ByVal to_fn As String, ByVal verbose As Boolean) As Integer
+      Dim rtn As Integer = 0
+      Try
+         If File.Exists(to_fn) Then
+            File.Replace(from_fn, to_fn, to_fn & "_bu", True)
+         Else
+            File.Move(from_fn, to_fn)
+         End If
+      Catch ex As Exception
+         If verbose Then
+            Dim Uerr As String = "Could not rename file '" & from_fn & "'" & _
+                              CRLF & "    to '" & to_fn & "'." & CRLF & CRLF
+            Uerr &= "Error: " & ex.Message & CRLF & CRLF & "Program will abort."
+            ShowMsg(Uerr, "Error Renaming File")
+         End If
+         rtn = -1
+      End Try
+      Return rtn
+   End Function
+   '----------------------------------------------------------------
+   'replaces character in 'txt' at 'posn' (0-based) with 'rep'
+   Public Function RepChar(ByVal txt As String, ByVal posn As Integer, ByVal rep As Char) As String
+      Dim T2 As String
+      Dim i2 As Integer = txt.Length
+      If posn > -1 And posn < i2 Then
+         If posn = 0 Then
+            If i2 = 1 Then
+               T2 = rep
+            Else
+               T2 = rep & txt.Substring(1)
+            End If
+         ElseIf posn = txt.Length - 1 Then
+            T2 = txt.Substring(0, i2 - 1) & rep
+         Else
+            T2 = txt.Substring(0, posn) & rep & txt.Substring(posn + 1)
+         End If
+      Else
+         T2 = txt
+      End If
+      Return T2
+   End Function
+   '----------------------------------------------------------------
+   Public Function Replace_Rpt(ByVal old_fn As String, ByVal new_fn As String) As Integer
+      Return Replace_Rpt(old_fn, new_fn, True)
+   End Function
+   '----------------------------------------------------------------
+   Public Function Replace_Rpt(ByVal old_fn As String, ByVal new_fn As String, ByVal verbose As Boolean) As Integer
+      Dim rtn As Integer = 0
+      Dim newFN As String = ""
+      Try
+         If File.Exists(old_fn) Then
+            newFN = old_fn & "_old"
+            rtn = Rename_Rpt(old_fn, newFN, verbose)
+            If rtn = 0 Then
+               rtn = Copy_Rpt(new_fn, old_fn, verbose)
+               If rtn = 0 Then
+                  Kill_Rpt(newFN, verbose)
+               Else 'copy failed; rename back
+                  Rename_Rpt(newFN, old_fn, verbose)
+               End If
+            End If
+         End If
+      Catch ex As Exception
+         If verbose Then
+            Dim Uerr As String = "Could not replace file '" & old_fn & "'" & _
+                              CRLF & "    to '" & new_fn & "'." & CRLF & CRLF
+            Uerr &= "Error: " & ex.Message & CRLF & CRLF & "Program will abort."
+            ShowMsg(Uerr, "Error Replacing File")
+         End If
+         rtn = -1
+      End Try
+      Return rtn
+   End Function
+   '----------------------------------------------------------------
+   Public Sub ShowMsg(ByVal bodyTxt As String, ByVal titleTxt As String)
+      MessageBox.Show(bodyTxt, titleTxt, MessageBoxButton.OK, _
+                                                    MessageBoxImage.Information, MessageBoxResult.OK)
+   End Sub
+   '----------------------------------------------------------------
+   Public Sub Split_FnExt(ByVal fullfn As String, ByRef FN As String, ByRef ext As String)
+      fullfn = fullfn.Trim
+      ext = Path.GetExtension(fullfn)
+      ext = ext.Replace(".", "")
+      If ext.Length = 0 Then
+         If fullfn.EndsWith(".") Then
+            FN = fullfn.Substring(0, fullfn.Length - 1)
+         Else
+            FN = fullfn
+         End If
+      Else
+         FN = fullfn.Substring(0, fullfn.Length - ext.Length - 1)
+      End If
+   End Sub
+   '----------------------------------------------------------------
+   Public Sub Split_PthFn(ByVal fullp As String, ByRef pth As String, ByRef FN As String)
+      fullp = fullp.Trim
+      FN = Path.GetFileName(fullp)
+      If FN.Length = 0 Then
+         pth = fullp
+      Else
+         pth = fullp.Substring(0, fullp.Length - FN.Length)
+      End If
+      pth = pth.Replace("\bin", "").Replace("\Debug", "")
+   End Sub
+   '----------------------------------------------------------------
+End Module

@@ -1,0 +1,118 @@
+Module SafeNativeMethods
+
+    Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String,
+                                                                                                    ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer,
+                                                                                                    ByVal lpFileName As String) As Integer
+
+    'USE APICALLS ACROSS THE BOARD -- MORE RESPONSIVE
+    Public Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String,
+                                                                        ByVal lpString As String, ByVal lpFileName As String) As Integer
+
+    Public Declare Function GetDriveType Lib "kernel32" Alias "GetDriveTypeA" (ByVal nDrive As String) As Integer
+
+    ''' <summary>
+    ''' Returns "Invalid" when the first character is not a letter. An empty argument falls back to
+    ''' drive C, because "C" is appended before the first character is taken.
+    ''' </summary>
+    Public Function DetermineDriveType(drvLtr As String) As String
+
+        Dim rv As String = (drvLtr & "C").Substring(0, 1).ToUpper
+
+        If Not "ABCDEFGHIJKLMNOPQRSTUVWXYZ".Contains(rv) Then
+            rv = "Invalid"
+            Return rv
+        End If
+
+        Dim drv As String = rv & ":\"
+
+        ' Any result other than 2 to 6 maps to "Unrecognized".
+        Select Case GetDriveType(drv)
+            Case 2
+                rv = "Removable"
+            Case 3
+                rv = "Fixed"
+            Case 4
+                rv = "Remote"
+            Case 5
+                rv = "CD"
+            Case 6
+                rv = "RAM"
+            Case Else
+                rv = "Unrecognized"
+        End Select
+
+        Return rv
+    End Function
+
+    Public Sub Do_Events()
+    End Sub
+
+    Public Function Get_INI_Val(ByRef FileName As String, ByRef Section As String, ByRef Entry As String) As String
+        Return Get_INI_Val(FileName, Section, Entry, "")
+    End Function
+    ''' <summary>
+    ''' An empty FileName returns dflt without calling the API. The buffer holds 1024 characters, so
+    ''' longer values come back cut short.
+    ''' </summary>
+    Public Function Get_INI_Val(FileName As String, Section As String, Entry As String, dflt As String) As String
+        Dim rv As String = ""
+
+        If FileName.Length = 0 Then
+            Return dflt
+        End If
+
+        rv = Space(1024)
+
+        Dim SizeOfBuf As Integer = rv.Length
+
+        Dim RetVal As Integer = GetPrivateProfileString(Section, Entry, dflt, rv, SizeOfBuf, FileName)
+
+        ' RetVal is the count of characters copied, so the Substring drops the space padding.
+        ' PadRight only keeps Substring in range.
+        If RetVal > 0 Then
+            Return rv.PadRight(RetVal, " "c).Substring(0, RetVal)
+        End If
+
+        ' A zero count, from an empty value or a missing key with an empty default, returns dflt.
+        Return dflt
+    End Function
+
+    ''' <summary>
+    ''' Returns "" when the key or value is missing or the read fails. Only the exact text
+    ''' "%UserProfile%" is expanded; any other variable in the value is returned as stored.
+    ''' </summary>
+    Public Function GetFolderPath(typ As String) As String
+        Dim rv As String = ""
+        Try
+            Dim up As String = Environ("UserProfile")
+            Dim key As Microsoft.Win32.RegistryKey = _
+                Microsoft.Win32.Registry.CurrentUser.OpenSubKey( _
+                "Software\Microsoft\Windows\CurrentVersion\Explorer\User Shell Folders\", False)
+
+            If key IsNot Nothing Then
+                rv = key.GetValue(typ, "").ToString()
+                rv = rv.Replace("%UserProfile%", up)
+
+            End If
+
+        Catch ex As Exception
+            rv = ""
+        End Try
+
+        Return rv
+    End Function
+
+    ''' <summary>
+    ''' An empty FileName is replaced with a fixed path. Because the parameter is ByRef, the
+    ''' caller's variable changes too.
+    ''' </summary>
+    Public Function Set_INI_Val(ByRef FileName As String, ByRef Section As String, ByRef Entry As String, ByRef Value As String) As Integer
+        If FileName.Length = 0 Then
+            FileName = "C:\TempINI.INI"
+        End If
+
+        ' If profile file specified, write to the profile file 
+        Return WritePrivateProfileString(Section, Entry, Value, FileName)
+    End Function
+
+End Module

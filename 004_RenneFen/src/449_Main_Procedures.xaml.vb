@@ -1,0 +1,4 @@
+Partial Class a
+    Inherits System.Windows.Window
+
+End Class

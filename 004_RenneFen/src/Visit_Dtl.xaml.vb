@@ -1,0 +1,4 @@
+Partial Public Class VisitDtl
+    Inherits System.Windows.Window
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class a
+    Inherits System.Windows.Window
+
+End Class

@@ -1,0 +1,11 @@
+Imports System.Data.SqlClient
+Imports System.Windows
+Imports System.Windows.Controls
+Imports System.Windows.Threading
+Imports System.ComponentModel.Design
+Imports System.Windows.Annotations
+
+Partial Public Class a
+  Inherits Window
+
+End Class

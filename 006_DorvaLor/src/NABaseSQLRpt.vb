@@ -1,0 +1,165 @@
+Imports System.ComponentModel
+Imports NAV4_DBAcc
+
+
+''' <summary>
+''' Counts the query's rows first and opens a reader only when that count is above zero. The reader
+''' stays in drSub across every FetchData call until ReportEnd closes it.
+''' </summary>
+Public Class NABaseSQLRpt
+    Inherits GrapeCity.ActiveReports.SectionReport
+
+    'Required by the ActiveReports designer
+    Private ARcomponents As IContainer
+
+    Private RptParms As GenericReport = Nothing
+    Private lclTag As String = ""
+    Private SQLstmt As String = ""
+    Public drSub As SqlClient.SqlDataReader = Nothing
+
+    'NOTE: The following procedure is required by the ActiveReports designer
+    'It can be modified using the ActiveReports designer.
+    'Do not modify it using the code editor!
+    Protected Overloads Overrides Sub Dispose(disposing As Boolean)
+        If disposing AndAlso ARcomponents IsNot Nothing Then
+            ARcomponents.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'NOTE: The following procedure is required by the ActiveReports designer
+    'It can be modified using the ActiveReports designer.
+    'Do not modify it using the code editor!
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+    End Sub
+
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the ActiveReports designer.
+        InitializeComponent()
+
+    End Sub
+
+    Public Property ReportData() As GenericReport
+        Get
+            Return RptParms
+        End Get
+        Set(ByVal Value As GenericReport)
+            RptParms = Value
+        End Set
+    End Property
+
+    Public Property SQL_Statement() As String
+        Get
+            Return SQLstmt
+        End Get
+        Set(ByVal Value As String)
+            SQLstmt = Value.Trim()
+        End Set
+    End Property
+
+    Public Property Tag() As String
+        Get
+            Return lclTag
+        End Get
+        Set(ByVal Value As String)
+            lclTag = Value.Trim
+        End Set
+    End Property
+
+
+    Public Sub NABaseRpt_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.DataInitialize
+
+        Try
+            ' With no statement, no fields are added and drSub stays Nothing, so FetchData ends
+            ' the report at once.
+            If Not (SQLstmt.Length > 0) Then Exit Sub
+
+            'load SQL count to assure records exist
+            Dim sPos As Integer = SQLstmt.IndexOf("Order By")
+            Dim strCnt As String
+            ' The count wraps the statement in a derived table, so everything from the first exact
+            ' "Order By" on is dropped. For example, "Select a From t Order By a" becomes "Select
+            ' count(*) From (Select a From t ) as tmp".
+            If sPos > -1 Then
+                strCnt = SQLstmt.Substring(0, sPos)
+            Else
+                strCnt = SQLstmt
+            End If
+            strCnt = "Select count(*) From (" + strCnt + ") as tmp"
+            Dim nowis As String = "0"
+            Dim cntRslt As String = RptStuf.DB_Access.ScalarResult(RptStuf.NA_Globals.DBType, strCnt)
+            ' The leading "0" means an empty count result still gives the text "0" instead of an
+            ' empty string.
+            strCnt = nowis + cntRslt.Trim
+
+            Dim tmpCnt As Integer = SharedFns.ParseInt(strCnt)
+            ' A count of zero or less leaves drSub as Nothing, so the report gets no fields and no
+            ' rows.
+            If tmpCnt <= 0 Then Exit Sub
+
+            drSub = RptStuf.DB_Access.Run_SQL_Select(RptStuf.NA_Globals.DBType, SQLstmt)
+
+            ' then load the SQL fields collection
+            Dim z As Integer = drSub.FieldCount - 1
+            For sPos = 0 To z
+                ' FetchData finds each field by these same column names, so the two lists must
+                ' match.
+                Me.Fields.Add(drSub.GetName(sPos))
+            Next
+
+        Catch clsE As Exception
+            Call RptStuf.Err_Hndler(clsE, ReportData.UserCancelled, "NABaseSQLRpt:DataInitialize [" + ReportData.ReportName + "]")
+        End Try
+
+    End Sub
+
+    Public Sub NABaseRpt_FetchData(ByVal sender As Object, ByVal eArgs As GrapeCity.ActiveReports.SectionReport.FetchEventArgs) Handles Me.FetchData
+
+        Try
+            If (drSub Is Nothing) Then
+                eArgs.EOF = True
+            ElseIf drSub.IsClosed() Then
+                eArgs.EOF = True
+            ElseIf Not drSub.Read() Then
+                eArgs.EOF = True
+            Else
+                Dim i As Integer
+                Dim z As Integer = drSub.FieldCount - 1
+                For i = 0 To z
+                    ' Every value is stored as text, and a DBNull becomes an empty string.
+                    Fields(drSub.GetName(i)).Value = drSub(i).ToString
+                Next
+                eArgs.EOF = False
+            End If
+
+            ' Runs once per fetch so the form keeps responding during long reports.
+            Application.DoEvents()
+
+        Catch clsE As Exception
+            Call RptStuf.Err_Hndler(clsE, ReportData.UserCancelled, "NABaseSQLRpt:FetchData [" + ReportData.ReportName + "]")
+        End Try
+
+    End Sub
+
+    Public Sub NABaseRpt_ReportEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ReportEnd
+        Try
+            Application.DoEvents()
+
+            If Not (drSub Is Nothing) Then
+                RptStuf.DB_Access.CloseDataReader(drSub)
+                ' Clearing drSub makes any later FetchData report EOF instead of reading from a
+                ' closed reader.
+                drSub = Nothing
+            End If
+
+        Catch clsE As Exception
+            Call RptStuf.Err_Hndler(clsE, ReportData.UserCancelled, "NABaseSQLRpt:ReportEnd [" + ReportData.ReportName + "]")
+        End Try
+
+    End Sub
+
+
+End Class

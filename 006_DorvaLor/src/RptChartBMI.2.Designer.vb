@@ -1,0 +1,6 @@
+Imports GrapeCity
+
+Partial Public Class RptChartBMI
+    Inherits NABaseRpt
+
+End Class

@@ -1,0 +1,133 @@
+Option Compare Text
+
+Imports System.Collections.Generic
+
+Imports GrapeCity.ActiveReports
+Imports GrapeCity.ActiveReports.Document
+Imports GrapeCity.ActiveReports.Document.Section
+
+Imports NAV4_DBAcc
+
+Public Class RptContsAlrtz
+    Private unqs As List(Of Integer)
+    Private genAlrtz As AlertGenerals
+    Private ce As Integer
+
+    Private Sub RptContsAlrtz_ReportStart(sender As Object, e As EventArgs) Handles Me.ReportStart
+        unqs = New List(Of Integer)
+        genAlrtz = New AlertGenerals()
+    End Sub
+
+    Private Sub Detail_Format(sender As Object, e As EventArgs) Handles Detail.Format
+        Dim dx As Boolean = False
+        Dim ii As Integer = 0
+        Dim jj As Integer
+        Dim kk As Integer
+        Dim sss As String
+        Dim tmp As String = Nothing
+        Dim xx As String
+        Dim yy As String
+
+        Try
+            If dr Is Nothing Then Exit Sub
+
+            '-------- Check for duplicates
+            ce = drInt(dr, "Student_Key")
+            If unqs.Contains(ce) = True Then
+                'Duplicate, don't include in report
+                LayoutAction = LayoutAction.PrintSection
+                Exit Sub
+            Else
+                'Not a duplicate
+                unqs.Add(ce)
+            End If
+            '-----------------------------
+
+            CurrentRecord += 1
+            '------- Name ------
+            sss = drStr(dr, "Last_Name").Trim
+            yy = drStr(dr, "First_Name").Trim
+            xx = drStr(dr, "Middle_Initial").Trim
+            yy = SharedFns.Bld_Name(sss, yy, xx)
+            txt_Name.Text = yy
+
+            '------- Contacts -----
+            yy = "Source_Key = " & ce.ToString
+            yy &= " And Source_Type = 'S'"
+            If DB_Access.RowsExist(NA_Globals.DBType, "Contact_Keys", yy) = True Then
+                Dim sr As New RptSubContactsAbbr()
+                sr.Tag = yy
+                SubRptContacts.Report = sr
+                dx = True
+            Else
+                SubRptContacts.Report = Nothing
+            End If
+
+            '------- Alerts -----
+            genAlrtz.Clear()
+            yy = "Student_Key = " & ce.ToString
+            yy &= " And Alert_Type IN('Alert', 'Allergy')"
+            kk = genAlrtz.Load_col(yy)
+
+            If kk > 0 Then
+                '[Allergy1] [Notes1], [SI Date]
+                'e.g., Seasonal allergies, no antihistamines: Notes blah blah blah [2/26/19]
+
+                lbl_Hdr4.Height = 0.188!
+                lbl_Hdr4.Visible = True
+                txt_Alerts.Height = 0.188!
+                txt_Alerts.Visible = True
+                yy = ""
+                For ii = 0 To kk - 1
+                    With genAlrtz.Item(ii)
+                        For jj = 0 To .Notes.Count - 1
+                            If .Notes.Item(jj).Confidential = False Then
+                                If .Alert_Type = "Alert" Then
+                                    If .AlertAllergy.Trim.Length > 0 AndAlso .Notes.Item(jj).DateOfEntry > #1/3/1900# Then
+                                        tmp = .AlertAllergy & " [" & .Notes.Item(jj).DateOfEntry.ToString("M/d/yy") & "]: "
+                                    ElseIf .AlertAllergy.Trim.Length > 0 Then
+                                        tmp = .AlertAllergy & ": "
+                                    ElseIf .Notes.Item(jj).DateOfEntry > #1/3/1900# Then
+                                        tmp = "[" & .Notes.Item(jj).DateOfEntry.ToString("M/d/yy") & "]: "
+                                    Else
+                                        tmp = ""
+                                    End If
+                                    tmp &= RemoveStarredText(.Notes.Item(jj).Notes.Trim)
+
+                                Else
+                                    tmp = RemoveStarredText(.Notes.Item(jj).Notes.Trim)
+                                    If .AlertAllergy.Trim.Length > 0 Then
+                                        If tmp.Trim.Length > 0 Then
+                                            tmp = .AlertAllergy.Trim & ": " & tmp
+                                        Else
+                                            tmp = .AlertAllergy.Trim & " [allergy]"
+                                        End If
+                                    End If
+                                End If
+                                If yy.Length > 0 AndAlso tmp.Length > 0 Then yy &= CRLF
+                                yy &= tmp
+                            End If
+                        Next
+                    End With
+                Next
+                txt_Alerts.Text = yy
+                dx = True
+            Else
+                lbl_Hdr4.Height = 0.0!
+                lbl_Hdr4.Visible = False
+                txt_Alerts.Height = 0.0!
+                txt_Alerts.Visible = False
+            End If
+
+
+            If dx = True Then
+                LayoutAction = LayoutAction.MoveLayout Or LayoutAction.NextRecord Or LayoutAction.PrintSection
+            Else
+                LayoutAction = LayoutAction.PrintSection
+            End If
+
+        Catch ex As Exception
+            Err_Hndler(ex, UserCancelled, "RptContsAlrtz:Detail")
+        End Try
+    End Sub
+End Class

@@ -1,0 +1,293 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Public Class RptMedCntAudit
+    Inherits NABaseSQLRpt
+
+    'Report overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso ARcomponents IsNot Nothing Then
+            ARcomponents.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Private Variable to force object disposal
+    Private ARcomponents As System.ComponentModel.IContainer
+    Private WithEvents Detail As GrapeCity.ActiveReports.SectionReportModel.Detail
+
+
+    'NOTE: The following procedure is required by the ActiveReports Designer
+    'It can be modified using the ActiveReports Designer.
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(RptMedCntAudit))
+        Me.Detail = New GrapeCity.ActiveReports.SectionReportModel.Detail()
+        Me.txt_Date = New GrapeCity.ActiveReports.SectionReportModel.TextBox()
+        Me.txt_Pre = New GrapeCity.ActiveReports.SectionReportModel.TextBox()
+        Me.txt_Post = New GrapeCity.ActiveReports.SectionReportModel.TextBox()
+        Me.txt_Time = New GrapeCity.ActiveReports.SectionReportModel.TextBox()
+        Me.txt_Day = New GrapeCity.ActiveReports.SectionReportModel.TextBox()
+        Me.txt_Notes = New GrapeCity.ActiveReports.SectionReportModel.TextBox()
+        Me.GrpHdrTitles = New GrapeCity.ActiveReports.SectionReportModel.GroupHeader()
+        Me.lbl_Date1 = New GrapeCity.ActiveReports.SectionReportModel.Label()
+        Me.lin_Header2 = New GrapeCity.ActiveReports.SectionReportModel.Line()
+        Me.lbl_Post1 = New GrapeCity.ActiveReports.SectionReportModel.Label()
+        Me.lbl_Pre1 = New GrapeCity.ActiveReports.SectionReportModel.Label()
+        Me.lbl_PF1 = New GrapeCity.ActiveReports.SectionReportModel.Label()
+        Me.lbl_Time = New GrapeCity.ActiveReports.SectionReportModel.Label()
+        Me.lbl_Day = New GrapeCity.ActiveReports.SectionReportModel.Label()
+        Me.lbl_Notes = New GrapeCity.ActiveReports.SectionReportModel.Label()
+        Me.GrpFtrTitles = New GrapeCity.ActiveReports.SectionReportModel.GroupFooter()
+        CType(Me.txt_Date, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txt_Pre, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txt_Post, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txt_Time, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txt_Day, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txt_Notes, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lbl_Date1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lbl_Post1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lbl_Pre1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lbl_PF1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lbl_Time, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lbl_Day, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lbl_Notes, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me, System.ComponentModel.ISupportInitialize).BeginInit()
+        '
+        'Detail
+        '
+        Me.Detail.Controls.AddRange(New GrapeCity.ActiveReports.SectionReportModel.ARControl() {Me.txt_Date, Me.txt_Pre, Me.txt_Post, Me.txt_Time, Me.txt_Day, Me.txt_Notes})
+        Me.Detail.Height = 0.2085!
+        Me.Detail.KeepTogether = True
+        Me.Detail.Name = "Detail"
+        '
+        'txt_Date
+        '
+        Me.txt_Date.CanGrow = False
+        Me.txt_Date.Height = 0.1875!
+        Me.txt_Date.Left = 1.25!
+        Me.txt_Date.MultiLine = False
+        Me.txt_Date.Name = "txt_Date"
+        Me.txt_Date.Text = Nothing
+        Me.txt_Date.Top = 0.0!
+        Me.txt_Date.Width = 1.25!
+        '
+        'txt_Pre
+        '
+        Me.txt_Pre.CanGrow = False
+        Me.txt_Pre.Height = 0.1875!
+        Me.txt_Pre.Left = 3.375!
+        Me.txt_Pre.MultiLine = False
+        Me.txt_Pre.Name = "txt_Pre"
+        Me.txt_Pre.Style = "text-align: right"
+        Me.txt_Pre.Text = Nothing
+        Me.txt_Pre.Top = 0.0!
+        Me.txt_Pre.Width = 0.8430006!
+        '
+        'txt_Post
+        '
+        Me.txt_Post.CanGrow = False
+        Me.txt_Post.Height = 0.1875!
+        Me.txt_Post.Left = 4.437!
+        Me.txt_Post.MultiLine = False
+        Me.txt_Post.Name = "txt_Post"
+        Me.txt_Post.Style = "text-align: right"
+        Me.txt_Post.Text = Nothing
+        Me.txt_Post.Top = 0.0!
+        Me.txt_Post.Width = 0.625!
+        '
+        'txt_Time
+        '
+        Me.txt_Time.CanGrow = False
+        Me.txt_Time.Height = 0.1875!
+        Me.txt_Time.Left = 2.5625!
+        Me.txt_Time.MultiLine = False
+        Me.txt_Time.Name = "txt_Time"
+        Me.txt_Time.Style = "text-align: right"
+        Me.txt_Time.Text = Nothing
+        Me.txt_Time.Top = 0.0!
+        Me.txt_Time.Width = 0.75!
+        '
+        'txt_Day
+        '
+        Me.txt_Day.CanGrow = False
+        Me.txt_Day.Height = 0.1875!
+        Me.txt_Day.Left = 0.3125!
+        Me.txt_Day.MultiLine = False
+        Me.txt_Day.Name = "txt_Day"
+        Me.txt_Day.Text = Nothing
+        Me.txt_Day.Top = 0.0!
+        Me.txt_Day.Width = 0.875!
+        '
+        'txt_Notes
+        '
+        Me.txt_Notes.Height = 0.1875!
+        Me.txt_Notes.Left = 5.187!
+        Me.txt_Notes.Name = "txt_Notes"
+        Me.txt_Notes.Style = "ddo-char-set: 0"
+        Me.txt_Notes.Text = Nothing
+        Me.txt_Notes.Top = 0.0!
+        Me.txt_Notes.Width = 2.2085!
+        '
+        'GrpHdrTitles
+        '
+        Me.GrpHdrTitles.CanGrow = False
+        Me.GrpHdrTitles.ColumnLayout = False
+        Me.GrpHdrTitles.Controls.AddRange(New GrapeCity.ActiveReports.SectionReportModel.ARControl() {Me.lbl_Date1, Me.lin_Header2, Me.lbl_Post1, Me.lbl_Pre1, Me.lbl_PF1, Me.lbl_Time, Me.lbl_Day, Me.lbl_Notes})
+        Me.GrpHdrTitles.GroupKeepTogether = GrapeCity.ActiveReports.SectionReportModel.GroupKeepTogether.FirstDetail
+        Me.GrpHdrTitles.Height = 0.4479167!
+        Me.GrpHdrTitles.KeepTogether = True
+        Me.GrpHdrTitles.Name = "GrpHdrTitles"
+        Me.GrpHdrTitles.RepeatStyle = GrapeCity.ActiveReports.SectionReportModel.RepeatStyle.OnPage
+        '
+        'lbl_Date1
+        '
+        Me.lbl_Date1.Height = 0.1875!
+        Me.lbl_Date1.HyperLink = Nothing
+        Me.lbl_Date1.Left = 1.25!
+        Me.lbl_Date1.MultiLine = False
+        Me.lbl_Date1.Name = "lbl_Date1"
+        Me.lbl_Date1.Style = ""
+        Me.lbl_Date1.Text = "Date"
+        Me.lbl_Date1.Top = 0.25!
+        Me.lbl_Date1.Width = 1.25!
+        '
+        'lin_Header2
+        '
+        Me.lin_Header2.Height = 0.0004999936!
+        Me.lin_Header2.Left = 0.3125!
+        Me.lin_Header2.LineWeight = 1.0!
+        Me.lin_Header2.Name = "lin_Header2"
+        Me.lin_Header2.Top = 0.437!
+        Me.lin_Header2.Width = 7.0825!
+        Me.lin_Header2.X1 = 0.3125!
+        Me.lin_Header2.X2 = 7.395!
+        Me.lin_Header2.Y1 = 0.4375!
+        Me.lin_Header2.Y2 = 0.437!
+        '
+        'lbl_Post1
+        '
+        Me.lbl_Post1.Height = 0.1875!
+        Me.lbl_Post1.HyperLink = Nothing
+        Me.lbl_Post1.Left = 4.312!
+        Me.lbl_Post1.MultiLine = False
+        Me.lbl_Post1.Name = "lbl_Post1"
+        Me.lbl_Post1.Style = "text-align: right"
+        Me.lbl_Post1.Text = "Cumulative"
+        Me.lbl_Post1.Top = 0.26!
+        Me.lbl_Post1.Width = 0.75!
+        '
+        'lbl_Pre1
+        '
+        Me.lbl_Pre1.Height = 0.1875!
+        Me.lbl_Pre1.HyperLink = Nothing
+        Me.lbl_Pre1.Left = 3.593!
+        Me.lbl_Pre1.MultiLine = False
+        Me.lbl_Pre1.Name = "lbl_Pre1"
+        Me.lbl_Pre1.Style = "text-align: right"
+        Me.lbl_Pre1.Text = "Amount"
+        Me.lbl_Pre1.Top = 0.249!
+        Me.lbl_Pre1.Width = 0.625!
+        '
+        'lbl_PF1
+        '
+        Me.lbl_PF1.Height = 0.1875!
+        Me.lbl_PF1.HyperLink = Nothing
+        Me.lbl_PF1.Left = 0.06200004!
+        Me.lbl_PF1.MultiLine = False
+        Me.lbl_PF1.Name = "lbl_PF1"
+        Me.lbl_PF1.Style = "font-weight: bold; text-align: left"
+        Me.lbl_PF1.Text = "Medication"
+        Me.lbl_PF1.Top = 0.0625!
+        Me.lbl_PF1.Width = 5.125!
+        '
+        'lbl_Time
+        '
+        Me.lbl_Time.Height = 0.1875!
+        Me.lbl_Time.HyperLink = Nothing
+        Me.lbl_Time.Left = 2.5625!
+        Me.lbl_Time.MultiLine = False
+        Me.lbl_Time.Name = "lbl_Time"
+        Me.lbl_Time.Style = "text-align: right"
+        Me.lbl_Time.Text = "Time-In"
+        Me.lbl_Time.Top = 0.25!
+        Me.lbl_Time.Width = 0.75!
+        '
+        'lbl_Day
+        '
+        Me.lbl_Day.Height = 0.1875!
+        Me.lbl_Day.HyperLink = Nothing
+        Me.lbl_Day.Left = 0.3125!
+        Me.lbl_Day.MultiLine = False
+        Me.lbl_Day.Name = "lbl_Day"
+        Me.lbl_Day.Style = ""
+        Me.lbl_Day.Text = "Day"
+        Me.lbl_Day.Top = 0.25!
+        Me.lbl_Day.Width = 0.875!
+        '
+        'lbl_Notes
+        '
+        Me.lbl_Notes.Height = 0.1875!
+        Me.lbl_Notes.HyperLink = Nothing
+        Me.lbl_Notes.Left = 5.25!
+        Me.lbl_Notes.MultiLine = False
+        Me.lbl_Notes.Name = "lbl_Notes"
+        Me.lbl_Notes.Style = "text-align: right"
+        Me.lbl_Notes.Text = "Notes"
+        Me.lbl_Notes.Top = 0.25!
+        Me.lbl_Notes.Width = 0.5!
+        '
+        'GrpFtrTitles
+        '
+        Me.GrpFtrTitles.Height = 0.02083333!
+        Me.GrpFtrTitles.KeepTogether = True
+        Me.GrpFtrTitles.Name = "GrpFtrTitles"
+        '
+        'RptMedCntAudit
+        '
+        Me.MasterReport = False
+        Me.PageSettings.PaperHeight = 11.0!
+        Me.PageSettings.PaperWidth = 8.5!
+        Me.PrintWidth = 7.447917!
+        Me.ScriptLanguage = "VB.NET"
+        Me.Sections.Add(Me.GrpHdrTitles)
+        Me.Sections.Add(Me.Detail)
+        Me.Sections.Add(Me.GrpFtrTitles)
+        Me.StyleSheet.Add(New DDCssLib.StyleSheetRule("font-family: Arial; font-style: normal; text-decoration: none; font-weight: normal; font" &
+            "-size: 10pt; color: Black", "Normal"))
+        Me.StyleSheet.Add(New DDCssLib.StyleSheetRule("font-size: 16pt; font-weight: bold", "Heading1", "Normal"))
+        Me.StyleSheet.Add(New DDCssLib.StyleSheetRule("font-family: Times New Roman; font-size: 14pt; font-weight: bold; font-style: italic", "Hea" &
+            "ding2", "Normal"))
+        Me.StyleSheet.Add(New DDCssLib.StyleSheetRule("font-size: 13pt; font-weight: bold", "Heading3", "Normal"))
+        CType(Me.txt_Date, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txt_Pre, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txt_Post, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txt_Time, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txt_Day, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txt_Notes, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lbl_Date1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lbl_Post1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lbl_Pre1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lbl_PF1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lbl_Time, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lbl_Day, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lbl_Notes, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me, System.ComponentModel.ISupportInitialize).EndInit()
+
+    End Sub
+    Friend WithEvents GrpHdrTitles As GrapeCity.ActiveReports.SectionReportModel.GroupHeader
+    Friend WithEvents GrpFtrTitles As GrapeCity.ActiveReports.SectionReportModel.GroupFooter
+    Friend WithEvents txt_Date As GrapeCity.ActiveReports.SectionReportModel.TextBox
+    Friend WithEvents txt_Pre As GrapeCity.ActiveReports.SectionReportModel.TextBox
+    Friend WithEvents txt_Post As GrapeCity.ActiveReports.SectionReportModel.TextBox
+    Friend WithEvents txt_Time As GrapeCity.ActiveReports.SectionReportModel.TextBox
+    Friend WithEvents txt_Day As GrapeCity.ActiveReports.SectionReportModel.TextBox
+    Friend WithEvents lbl_Date1 As GrapeCity.ActiveReports.SectionReportModel.Label
+    Friend WithEvents lin_Header2 As GrapeCity.ActiveReports.SectionReportModel.Line
+    Friend WithEvents lbl_Post1 As GrapeCity.ActiveReports.SectionReportModel.Label
+    Friend WithEvents lbl_Pre1 As GrapeCity.ActiveReports.SectionReportModel.Label
+    Friend WithEvents lbl_PF1 As GrapeCity.ActiveReports.SectionReportModel.Label
+    Friend WithEvents lbl_Time As GrapeCity.ActiveReports.SectionReportModel.Label
+    Friend WithEvents lbl_Day As GrapeCity.ActiveReports.SectionReportModel.Label
+    Friend WithEvents txt_Notes As GrapeCity.ActiveReports.SectionReportModel.TextBox
+    Friend WithEvents lbl_Notes As GrapeCity.ActiveReports.SectionReportModel.Label
+End Class

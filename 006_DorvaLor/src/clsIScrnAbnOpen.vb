@@ -1,0 +1,88 @@
+''' <summary>
+''' Open means Completed = 0. Since that condition is always added, a Where or And prefix is always
+''' needed.
+''' </summary>
+Public Class clsIScrnAbnOpen
+    Inherits GenericReport
+
+    Public Sub New()
+        ActiveReport = Nothing
+        ReportName = "ScrnAbnOpen"
+        Open_IRpts.Fill_Defaults(Me)
+        SubReportNo = 15
+        Title = "Open Abnormal Screening"
+        RecordDescrip = "# of Records to check"
+        KeyName = clsRptList.Get_Next_Key()
+        'Change
+        TableList.Add("Screenings")
+        TableList.Add("Teachers")
+        'Change End
+        Select_String = "0.Student_Key, 0.Last_Name, 0.First_Name, 0.Middle_Initial, 0.Student_ID, 0.Yr_Started_K, 2.Last_Name as TLast_Name, 2.First_Name as TFirst_Name, 2.Middle_Initial as TMiddle_Initial, 0.Gender, 0.Date_of_Birth, 0.School_No, 1.Screening_Type, 1.Screening_Value, 1.Screening_Measure, 1.Screening_Date, 1.Referred, 1.Under_Care, 1.Result, 1.ExtraInfo"
+        FileName = AppPath_data & "Reports\rptScrnAbnOpen.htm"
+        ReviewFlag = 1
+        ReviewType = -15
+    End Sub
+
+    Public Overrides Property ActiveReport As NABaseRpt
+        Get
+            If MyBase.ActiveReport Is Nothing Then
+                MyBase.ActiveReport = New RptScrnAbn()
+            End If
+            Return MyBase.ActiveReport
+        End Get
+        Set(value As NABaseRpt)
+            MyBase.ActiveReport = value
+        End Set
+    End Property
+
+    Public Overrides Function GetSQLStatement(typ As Integer) As String
+        Dim SqlStmt As String
+        Dim SelectClause As String
+
+        SqlStmt = SQL_Stmt_Get(Me)
+        SelectClause = ""
+        Dim StuAbbr As String = Table_Abbr("Students")
+        'major table abbr.
+        Dim NowAbbr As String = Table_Abbr("Screenings")
+        ' The prefix is unconditional here because the Completed test always follows.
+        If SqlStmt.Length > 0 Then
+            SqlStmt &= " And "
+        Else
+            SqlStmt = "Where "
+        End If
+        ' The type filter ends in " And " so the Completed test chains after it.
+        If String.Compare(BodyText, "(All)", True) <> 0 Then SqlStmt &= NowAbbr & ".Screening_Type = '" & Replace(BodyText, "'", "''") & "' And "
+        SqlStmt &= NowAbbr & ".Completed = 0"
+        Select Case typ
+            Case 0
+                SelectClause = "Select count(Distinct " & StuAbbr & ".Student_Key)"
+
+            Case 1
+                SelectClause = "Select Distinct " & DistinctWithSort(Select_String, sqlClause_OrderBy)
+                Dim sort As String = sqlClause_OrderBy
+                Dim orderby As String
+                If sort.Length > 0 Then
+                    orderby = " " & sort & ", "
+                Else
+                    orderby = " Order By "
+                End If
+                ' The match is on upper case, so a user sort that already names Screening_Date in
+                ' any case is not given a second copy.
+                If Not orderby.ToUpper().Contains("SCREENING_DATE") Then
+                    orderby &= NowAbbr & ".Screening_Date desc"
+                End If
+                ' When the date was already present, orderby ends in ", ". Trimming leaves a final
+                ' "," that is then cut. Example: " Order By S.Screening_Date, " becomes "Order By
+                ' S.Screening_Date".
+                orderby = orderby.Trim()
+                If orderby.EndsWith(",") Then orderby = orderby.Substring(0, orderby.Length - 1)
+                SqlStmt &= orderby
+                ' Rebuilt from the final orderby so the Distinct select matches the order appended
+                ' above.
+                SelectClause = "Select Distinct " & DistinctWithSort(Select_String, orderby)
+        End Select
+
+        SqlStmt = SelectClause & " " & sqlClause_From & " " & SqlStmt
+        Return SqlStmt
+    End Function
+End Class

@@ -1,0 +1,3 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class RptSubMedsLst
+End Class
