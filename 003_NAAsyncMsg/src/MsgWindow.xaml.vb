@@ -31,6 +31,19 @@ Partial Public Class MsgWindow
     Private WithEvents tmr_Show As New System.Windows.Threading.DispatcherTimer
     Private WithEvents tmr_Fade As New System.Windows.Threading.DispatcherTimer
 
+    ' The storyboard and its animation live in Window.Resources, where XAML makes no field for them.
+    Private ReadOnly Property FormFade As System.Windows.Media.Animation.Storyboard
+        Get
+            Return CType(Me.Resources("FormFade"), System.Windows.Media.Animation.Storyboard)
+        End Get
+    End Property
+
+    Private ReadOnly Property AminFade As System.Windows.Media.Animation.DoubleAnimation
+        Get
+            Return CType(FormFade.Children(0), System.Windows.Media.Animation.DoubleAnimation)
+        End Get
+    End Property
+
     Public Sub New()
 
         ' This call is required by the designer.
