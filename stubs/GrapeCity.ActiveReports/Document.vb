@@ -255,11 +255,9 @@ End Namespace
 
 Namespace Controls
 
+    ''' <summary>The rounding of a shape's corners; shapes are drawn with square corners.</summary>
     Public Structure CornersRadius
-        Friend ReadOnly Radius As Single
-
         Public Sub New(radius As Single)
-            Me.Radius = radius
         End Sub
     End Structure
 

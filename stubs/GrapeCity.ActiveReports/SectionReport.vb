@@ -25,6 +25,7 @@ Public Enum ReportState
     Completed
 End Enum
 
+''' <summary>Space inside a text's box; texts are drawn without it.</summary>
 Public Structure PaddingEx
     Public Sub New(left As Integer, top As Integer, right As Integer, bottom As Integer)
     End Sub
