@@ -94,6 +94,17 @@ namespace GrapeCity.ActiveReports.Export.Image.GcCommon
 
         IRenderersFactory IGenerator.RenderersFactory => _renderersFactory;
 
+        /// <summary>
+        /// Draws the page on a new bitmap and saves it to the page's own stream.
+        /// </summary>
+        void IGenerator.RenderPage(int pageNumber, SizeF sizeTwips, Action<GcGraphics> drawPage)
+        {
+            using var bitmap = _createBitmapFn(_info, sizeTwips);
+            drawPage(bitmap.Graphics);
+            using var stream = _streamProvider(pageNumber);
+            bitmap.Save(stream, _info.Format);
+        }
+
         void IGenerator.StartOutline(string key, string parentKey, int targetPage, RectangleF targetArea, string name)
         {
         }

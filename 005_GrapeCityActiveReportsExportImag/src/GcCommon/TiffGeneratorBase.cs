@@ -81,6 +81,16 @@ namespace GrapeCity.ActiveReports.Export.Image.GcCommon
 		public IRenderersFactory RenderersFactory => _renderersFactory;
 
 		/// <summary>
+		/// Writes the page before as a frame, then starts this page's frame and draws on it; Dispose writes
+		/// the last one.
+		/// </summary>
+		void IGenerator.RenderPage(int pageNumber, SizeF sizeTwips, Action<GcGraphics> drawPage)
+		{
+			CompleteCurrentPage();
+			drawPage(AppendFrame(sizeTwips));
+		}
+
+		/// <summary>
 		/// Runs once before any page. All pages go into the single stream requested with index 1,
 		/// which makes one multi-frame file.
 		/// </summary>

@@ -6,6 +6,10 @@ namespace GrapeCity.ActiveReports.Export.Image.Page
 	public enum ImageFormats
 	{
 		/// <summary>
+		/// No format recognised.
+		/// </summary>
+		None = -1,
+		/// <summary>
 		/// Defines .png image format, a default one.
 		/// </summary>
 		Png,
