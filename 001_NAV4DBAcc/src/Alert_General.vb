@@ -246,6 +246,7 @@ End Class
 <System.Runtime.InteropServices.ComVisible(False)>
 Public Class AlertGenerals
     Inherits GenericDBTable(Of AlertGeneral)
+    Public Const TblName As String = "ALERTZ"   'the flag Student.Modified knows this table by
 
     Dim rethrow As Boolean
 

@@ -484,6 +484,13 @@ Public Module CntrlHelpers
     ''' Filter names match without regard to case ("date" acts as "Date"). A name that is not listed
     ''' below, such as "Text", accepts every character.
     ''' </summary>
+    ''' <summary>Results of Chk_KeyPress</summary>
+    Public Enum Res
+        NoEntry = -1
+        NoAction = 0
+        User_Complete = 1
+    End Enum
+
     Public Function Chk_KeyPress(e As System.Windows.Input.TextCompositionEventArgs,
                                  fltrType As String, ByRef allTxt As String) As Integer
         ' OBJECTIVE: See if the typed char is allowed.

@@ -88,7 +88,7 @@ Public Class ContLinks
 
         Catch e As Exception
             rethrow = StartDB.DB_Access.Error_Hndlr.HandleError(
-                            Global.Error_Handler.ErrActions.Toss, 235073,
+                            Error_Handler.ErrActions.Toss, 235073,
                             "Error adding/updating Contact Link records in database.", e,
                             "No remedy is available.", lclClsName & ":AssureKeyIsSet")
             If rethrow Then Throw
@@ -139,7 +139,7 @@ Public Class ContLinks
 
         Catch e As Exception
             rethrow = StartDB.DB_Access.Error_Hndlr.HandleError(
-                            Global.Error_Handler.ErrActions.Toss, 235073,
+                            Error_Handler.ErrActions.Toss, 235073,
                             "Error adding/updating Contact Link records in database.", e,
                             "No remedy is available.", lclClsName & ":AssureKeyIsSet")
             If rethrow Then Throw
@@ -286,7 +286,7 @@ Public Class ContLinks
 
         Catch ex As Exception
             rethrow = StartDB.DB_Access.Error_Hndlr.HandleError(
-                            Global.Error_Handler.ErrActions.Toss, 235076,
+                            Error_Handler.ErrActions.Toss, 235076,
                "Error deleting records from database.", ex,
                "No remedy is available.", lclClsName & ":DB_Delete")
             If rethrow Then Throw
@@ -309,7 +309,7 @@ Public Class ContLinks
 
         Catch ex As Exception
             rethrow = StartDB.DB_Access.Error_Hndlr.HandleError(
-                        Global.Error_Handler.ErrActions.Toss, 235136,
+                        Error_Handler.ErrActions.Toss, 235136,
                         "Error updating Contact Link record in database.", ex,
                         "No remedy is available.", lclClsName & ":DB_Update_SubTables")
             If rethrow Then Throw
@@ -333,7 +333,7 @@ Public Class ContLinks
 
         Catch ex As Exception
             rethrow = StartDB.DB_Access.Error_Hndlr.HandleError(
-                        Global.Error_Handler.ErrActions.Toss, 235136,
+                        Error_Handler.ErrActions.Toss, 235136,
                         "Error updating Contact Link record in database.", ex,
                         "No remedy is available.", lclClsName & ":DB_Update_SubTables")
             If rethrow Then Throw
@@ -403,7 +403,7 @@ Public Class ContLinks
 
         Catch ex As Exception
             rethrow = StartDB.DB_Access.Error_Hndlr.HandleError(
-                        Global.Error_Handler.ErrActions.Toss, 235077,
+                        Error_Handler.ErrActions.Toss, 235077,
                "Error reading records from database.", ex,
                "No remedy is available.", lclClsName & ":Get_Alerts")
             If rethrow Then Throw

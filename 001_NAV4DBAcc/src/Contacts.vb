@@ -9,6 +9,7 @@
 <System.Runtime.InteropServices.ComVisible(False)>
 Public Class Contacts
     Inherits GenericDBTableWithDeletes(Of Contact)
+    Public Const TblName As String = "CONTAX"   'the flag Student.Modified knows this table by
 
 #Region " Local vars and properties"
 
@@ -234,7 +235,7 @@ Public Class Contacts
             ' HandleError decides whether to rethrow. When it returns False the error ends
             ' here, and the caller gets no sign that nothing was deleted.
             rethrow = StartDB.DB_Access.Error_Hndlr.HandleError(
-                            Global.Error_Handler.ErrActions.Toss, 235070,
+                            Error_Handler.ErrActions.Toss, 235070,
                "Error deleting records from database.", ex,
                "No remedy is available.", lclClsName & ":DB_Delete")
             If rethrow Then Throw
@@ -288,7 +289,7 @@ Public Class Contacts
 
         Catch ex As Exception
             rethrow = StartDB.DB_Access.Error_Hndlr.HandleError(
-                        Global.Error_Handler.ErrActions.Toss, 235071,
+                        Error_Handler.ErrActions.Toss, 235071,
                "Error reading records from database.", ex,
                "No remedy is available.", lclClsName & ":Get_Alerts")
             If rethrow Then Throw
@@ -347,7 +348,7 @@ Public Class Contacts
             End If
         Catch e As Exception
             rethrow = StartDB.DB_Access.Error_Hndlr.HandleError(
-                            Global.Error_Handler.ErrActions.Toss, 235072,
+                            Error_Handler.ErrActions.Toss, 235072,
                "Error retrieving data from Contacts table.", e,
                  "No remedy is available.", lclClsName & ":Get_Next_Key")
             ' If the error is swallowed, the band's first key set above is returned.

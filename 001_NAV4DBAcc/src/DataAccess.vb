@@ -6,6 +6,7 @@ Imports System.Text
 <System.Runtime.InteropServices.ComVisible(False)>
 Partial Public Class Procedures
     Inherits GenericDBTable(Of Procedure)
+    Public Const TblName As String = "PROCS"   'the flag Student.Modified knows this table by
 
     Dim rethrow As Boolean
     Dim lclClsName As String

@@ -466,6 +466,156 @@ Public Class Error_Handler
         ''' <remarks>Clear the error structures before recording the error</remarks>
         Initialize = 16
 
+        ''' <remarks>Names used across the parts, each a combination of the flags above</remarks>
+        ' No action: the caller carries on.
+        Allow_Resume_Next = None
+        Ignore = None
+        NoAction = None
+        ' Record only: the error is kept (the message text is built) and nothing else.
+        Add_Info = Record
+        RecordOnly = Record
+        ReturnMsgStr = Record
+        ' Display only.
+        act_ErrMsg = Display
+        Alert = Display
+        CancelContinue = Display
+        Disp = Display
+        Disp_Dbase_Info = Display
+        DispAlert = Display
+        display_msg = Display
+        DisplayMsgBox = Display
+        DispMsg = Display
+        DsplyErr = Display
+        ErrMsg = Display
+        Message = Display
+        Msg_BadData = Display
+        MsgBox = Display
+        Msgbx = Display
+        MsgOnly = Display
+        Notify = Display
+        Notify_Continue = Display
+        OK_Cancel = Display
+        Oops = Display
+        Pseudo_MsgBox = Display
+        SendErrorEmail = Display
+        ShowErrorMsg = Display
+        ShowMsg = Display
+        ShowUser = Display
+        Tell_User = Display
+        TellUser = Display
+        UserErr_NoRethrow = Display
+        Warning = Display
+        ' Log only.
+        act_LogIgnore = Log
+        act_LogPermIgnore = Log
+        act_LogPermSQLIgnore = Log
+        act_LogTempIgnore = Log
+        AddToLog = Log
+        CheckandContinue = Log
+        [Continue] = Log
+        CreateLogEntry = Log
+        Debug = Log
+        DB_Dependant_NonCriticl = Log
+        DoNoPrompt = Log
+        Fix_and_continue = Log
+        Fix_Log = Log
+        Just_Log_It = Log
+        Log_and_Continue = Log
+        LogAlert = Log
+        LogAndContinue = Log
+        LogErrAct = Log
+        LogErrorMsg = Log
+        Logit = Log
+        retNeg_one = Log
+        WriteEventLog = Log
+        WriteLogfile = Log
+        [WriteOnly] = Log
+        WriteToLog = Log
+        ' Log and display; the caller carries on.
+        act_LogIgnoreMsg = Log Or Display
+        act_PermErrMsg = Log Or Display
+        Database = Log Or Display
+        DB_Delete = Log Or Display
+        DB_Err = Log Or Display
+        DbError = Log Or Display
+        Disp_AND_Log = Log Or Display
+        DisplayLog = Log Or Display
+        DoEvents = Log Or Display
+        Err_24Hours = Log Or Display
+        Err_MayTry = Log Or Display
+        ErrLogAndUsrMsg = Log Or Display
+        ERROR_NO_REMEDY = Log Or Display
+        FailOvrRide = Log Or Display
+        FixAndRetry = Log Or Display
+        FullRecovery = Log Or Display
+        HAND_LOGW_POP = Log Or Display
+        handleAsErr = Log Or Display
+        HandleGenEx = Log Or Display
+        Log_And_Display = Log Or Display
+        Log_and_Notify = Log Or Display
+        Log_and_Show_User_Msg = Log Or Display
+        Log_Notify = Log Or Display
+        LogAndDisplay = Log Or Display
+        logAndMessage = Log Or Display
+        LogAndShow = Log Or Display
+        LogAndTell = Log Or Display
+        Logit_n_Dsply = Log Or Display
+        LogIt_ShowUser = Log Or Display
+        LogMsgBox = Log Or Display
+        LogNotice = Log Or Display
+        LogWriteNotify = Log Or Display
+        Msg_Log_Cont = Log Or Display
+        No_Remedy = Log Or Display
+        rEdit = Log Or Display
+        Report = Log Or Display
+        ReportAndContinue = Log Or Display
+        [Resume] = Log Or Display
+        Resume_Next = Log Or Display
+        Resume_OK = Log Or Display
+        Retry = Log Or Display
+        RetryContinue = Log Or Display
+        ShowMsg_LogError = Log Or Display
+        UsrMsg_N_Log = Log Or Display
+        ' Rethrow only.
+        CATCH_THROW = ReThrow
+        ErrThrow = ReThrow
+        rethrw = ReThrow
+        rethrwerr = ReThrow
+        [Throw] = ReThrow
+        Toss = ReThrow
+        ' Display and rethrow.
+        DisplayAndThrow = Display Or ReThrow
+        ShowMsg_Rethrow = Display Or ReThrow
+        ShowMsgRethrow = Display Or ReThrow
+        UserErr = Display Or ReThrow
+        ' Log and rethrow.
+        act_LogPerm = Log Or ReThrow
+        act_LogPermSQL = Log Or ReThrow
+        ' Log, display and rethrow: the action stops.
+        Abort = Log Or Display Or ReThrow
+        AllStop = Log Or Display Or ReThrow
+        clean_up_and_exit = Log Or Display Or ReThrow
+        Error_SysExit = Log Or Display Or ReThrow
+        Halt = Log Or Display Or ReThrow
+        Log_Msg_Rethrow = Log Or Display Or ReThrow
+        LogMsg_DisplayMsg_Rethrn = Log Or Display Or ReThrow
+        LogMsg_ErrBox_EndProg = Log Or Display Or ReThrow
+        LogNotifyThrow = Log Or Display Or ReThrow
+        Logoff_Stop = Log Or Display Or ReThrow
+        NoRecovery = Log Or Display Or ReThrow
+        Quit_Action = Log Or Display Or ReThrow
+        ReportAndExit = Log Or Display Or ReThrow
+        RethrowAfterHandling = Log Or Display Or ReThrow
+        ' Everything but Initialize.
+        All = Record Or Display Or Log Or ReThrow
+        ' Clear the stored errors first.
+        Reset = Initialize
+
+    End Enum
+
+    ''' <summary>Error groups, OR-ed into an action; Unassigned adds nothing to it</summary>
+    Public Enum ErrGroups
+        Unassigned = 0
     End Enum
 
 #End Region

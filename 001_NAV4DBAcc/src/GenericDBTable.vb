@@ -281,7 +281,7 @@ Public MustInherit Class GenericDBTable(Of ItemType As {IDBTable, New})
          If RecordIsValid(add_rec) Then
             SqlCmd = "INSERT INTO " & lclTableName & " VALUES ("
             If dbtyp = -1 Then
-               SqlCmd &= add_rec.fld(",") & ")"
+               SqlCmd &= CObj(add_rec).Text(",") & ")"
 
                Try
                   ra = 0
@@ -324,7 +324,7 @@ Public MustInherit Class GenericDBTable(Of ItemType As {IDBTable, New})
                   End If
                End Try
             Else
-               SqlCmd &= add_rec.fld(",") & ")"
+               SqlCmd &= CObj(add_rec).Text(",") & ")"
 
                Try
                   StartDB.DB_Access.Run_SQL_Cmd(dbtyp, SqlCmd, rc)

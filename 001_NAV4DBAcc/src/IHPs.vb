@@ -3,6 +3,7 @@
 ''' row, and no key is generated here.
 ''' </summary>
 <System.Runtime.InteropServices.ComVisible(False)> Public Class IHPs : Inherits GenericDBTable(Of IHP)
+    Public Const TblName As String = "IHPZ"   'the flag Student.Modified knows this table by
 
    Private rethrow As Boolean
 
@@ -135,12 +136,12 @@
                Call nnObj.DB_Delete(student_ky, IHP_No, Seq_No, (dbType))     'Remove any related records from the IHP_NicNoc table
                Call edObj.DB_Delete(dbType, student_ky, "EAP", Seq_No)        'Remove any related records from the ExtDocs table
             Else
-               Call nnObj.DB_Delete(student_ky, IHP_No, , (dbType))   'Remove any related records from the IHP_NicNoc table
-               Call edObj.DB_Delete(dbType, student_ky, "EAP")        'Remove any related records from the ExtDocs table
+               Call nnObj.DB_Delete(student_ky, IHP_No, -1, (dbType))   'Remove any related records from the IHP_NicNoc table
+               Call edObj.DB_Delete(dbType, student_ky, "EAP", 0)        'Remove any related records from the ExtDocs table
             End If
          Else
-            Call nnObj.DB_Delete(student_ky, , , (dbType))        'Remove any related records from the IHP_NicNoc table
-            Call edObj.DB_Delete(dbType, student_ky, "EAP")       'Remove any related records from the ExtDocs table
+            Call nnObj.DB_Delete(student_ky, -1, -1, (dbType))        'Remove any related records from the IHP_NicNoc table
+            Call edObj.DB_Delete(dbType, student_ky, "EAP", 0)       'Remove any related records from the ExtDocs table
          End If
 
          Call DB_Access.Run_SQL_Cmd((dbType), sql, rowsAffected, newID)

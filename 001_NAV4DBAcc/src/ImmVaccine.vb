@@ -569,10 +569,10 @@ Public Class ImmVaccine
                                 ' skips an equal one. Inserting day 20 into days 10 and 30 stops
                                 ' at index 1, giving 10, 20, 30.
                                 For loc2 = 0 To Get_Dates.Count - 1
-                                    If Get_Dates(loc2) = .Immunized_On Then
+                                    If Get_Dates.Item(loc2) = .Immunized_On Then
                                         ok = False
                                         Exit For
-                                    ElseIf Get_Dates(loc2) > .Immunized_On Then
+                                    ElseIf Get_Dates.Item(loc2) > .Immunized_On Then
                                         Exit For
                                     End If
                                 Next

@@ -69,7 +69,7 @@ Imports System.IO, System.Runtime.InteropServices
         End If
       Catch ex As Exception
         If StartDB.DB_Access.Error_Hndlr.HandleError _
-            (NAV4_Storage.Error_Handler.ErrActions.DbError, 235100, _
+            (Error_Handler.ErrActions.DbError, 235100, _
              "Error setting immunization noices list.", ex, _
              "No remedy is available." _
              , "ImmuNots:Immunizations") Then Throw

@@ -167,7 +167,7 @@ Imports NAV4_Structs, NAV4_MSAccessAcc, System.Runtime.InteropServices
 
     Catch ex As Exception
       rethrow = StartDB.DB_Access.Error_Hndlr.HandleError _
-                (NAV4_Storage.Error_Handler.ErrActions.DbError, 235098, _
+                (Error_Handler.ErrActions.DbError, 235098, _
                  "Error deleting records from database.", ex, _
                  "No remedy is available.", lclClsName & ":DB_Delete")
       If rethrow Then Throw
@@ -227,7 +227,7 @@ Imports NAV4_Structs, NAV4_MSAccessAcc, System.Runtime.InteropServices
     Catch ex As Exception
       Get_Next_Key = 1
       rethrow = StartDB.DB_Access.Error_Hndlr.HandleError _
-              (NAV4_Storage.Error_Handler.ErrActions.DbError, 235099, _
+              (Error_Handler.ErrActions.DbError, 235099, _
                "Error determining next Immunization Notice key.", ex, _
                "No remedy is available.", lclClsName & ":Get_Next_Key")
       If rethrow Then Throw

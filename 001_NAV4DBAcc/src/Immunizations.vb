@@ -13,6 +13,7 @@ Imports System.Runtime.InteropServices
 ''' </summary>
 <ComVisible(False)> Public Class Immunizations
   Inherits GenericDBTableWithDeletes(Of Immunization)
+  Public Const TblName As String = "IMMUNZ"   'the flag Student.Modified knows this table by
 
 #Region "Non-Standard Column Variables"
 
@@ -255,7 +256,7 @@ Imports System.Runtime.InteropServices
       ' HandleError decides whether the exception is rethrown. If it is not, the function
       ' returns 0.
       rethrow = StartDB.DB_Access.Error_Hndlr.HandleError _
-                (NAV4_Storage.Error_Handler.ErrActions.DbError, 235096, _
+                (Error_Handler.ErrActions.DbError, 235096, _
                  "Error adding next immunization record.", ex, _
                  "No remedy is available." _
                  , lclClsName & ":DB_AddNext")
@@ -315,7 +316,7 @@ Imports System.Runtime.InteropServices
 
     Catch ex As Exception
       rethrow = StartDB.DB_Access.Error_Hndlr.HandleError _
-                (NAV4_Storage.Error_Handler.ErrActions.DbError, 235094, _
+                (Error_Handler.ErrActions.DbError, 235094, _
                  "Error deleting records from database.", ex, _
                  "No remedy is available." _
                  , lclClsName & ":DB_Delete")
@@ -358,7 +359,7 @@ Imports System.Runtime.InteropServices
 
     Catch ex As Exception
       rethrow = StartDB.DB_Access.Error_Hndlr.HandleError _
-                (NAV4_Storage.Error_Handler.ErrActions.DbError, 235138, _
+                (Error_Handler.ErrActions.DbError, 235138, _
                  "Error locating Student Immunization data in collection.", ex, _
                  "No remedy is available.", lclClsName & ":Find_Index")
       If rethrow Then Throw
@@ -462,7 +463,7 @@ Imports System.Runtime.InteropServices
 
     Catch ex As Exception
       rethrow = StartDB.DB_Access.Error_Hndlr.HandleError _
-                (NAV4_Storage.Error_Handler.ErrActions.DbError, 235134, _
+                (Error_Handler.ErrActions.DbError, 235134, _
                  "Error reading records from database.", ex, _
                  "No remedy is available.", lclClsName & ":Get_Immuns")
       If rethrow Then Throw
@@ -528,7 +529,7 @@ Imports System.Runtime.InteropServices
 
       Catch ex As Exception
         rethrow = StartDB.DB_Access.Error_Hndlr.HandleError _
-                  (NAV4_Storage.Error_Handler.ErrActions.DbError, 235095, _
+                  (Error_Handler.ErrActions.DbError, 235095, _
                    "Error loading immunization sort information.", ex, _
                    "No remedy is available.", lclClsName & ":Initialize_SortCol")
         If rethrow Then Throw
@@ -608,7 +609,7 @@ Imports System.Runtime.InteropServices
 
     Catch ex As Exception
       rethrow = StartDB.DB_Access.Error_Hndlr.HandleError _
-                (NAV4_Storage.Error_Handler.ErrActions.DbError, 235097, _
+                (Error_Handler.ErrActions.DbError, 235097, _
                  "Error sorting immunization records.", ex, _
                  "No remedy is available.", lclClsName & ":Sort")
       If rethrow Then Throw

@@ -2,6 +2,7 @@ Option Compare Text
 
 <System.Runtime.InteropServices.ComVisible(False)>
 Public Class MedGenerals : Inherits GenericDBTable(Of MedGeneral)
+    Public Const TblName As String = "MEDZ"   'the flag Student.Modified knows this table by
 
     Dim rethrow As Boolean
     Dim lclClsName, lclTableName, lclObjType, lclDfltSortOrder As String
@@ -58,7 +59,7 @@ Public Class MedGenerals : Inherits GenericDBTable(Of MedGeneral)
                     .IsNew = True
                 End With
                 ' Flag so DB_Update_SubTables writes the tracking rows.
-                medG.Item("Track") = True
+                medG.Modified("Track") = True
             End If
         Else
             'History record
@@ -113,7 +114,7 @@ Public Class MedGenerals : Inherits GenericDBTable(Of MedGeneral)
                     .Tracking(i).IsNew = False
                 Next
                 'make sure that all the records get moved to the doc for the change log (including inactive ones)
-                .Item("All") = True
+                .Modified("All") = True
             End With
 
             tNo = 0
@@ -172,7 +173,7 @@ Public Class MedGenerals : Inherits GenericDBTable(Of MedGeneral)
                     medG.Doses.RemoveAt(i)
                 End If
             Next
-            medG.Item("All") = True
+            medG.Modified("All") = True
         End If
     End Function
     Public Overrides Function AssureKeyIsSet(ByRef rec As MedGeneral) As Integer
@@ -299,7 +300,7 @@ Public Class MedGenerals : Inherits GenericDBTable(Of MedGeneral)
         Dim stdtKy As Integer = rec.Student_Key
         Dim recsaff As Integer
 
-        If rec.Item("Dose") Then
+        If rec.Modified("Dose") Then
             If rec.Doses.Count = 0 Then
                 recsaff = 0
                 Dim newdeletesql As String = rec.Doses.BuildDeleteStatement(rec.Student_Key)
@@ -315,7 +316,7 @@ Public Class MedGenerals : Inherits GenericDBTable(Of MedGeneral)
             End If
         End If
 
-        If rec.Item("Track") Then
+        If rec.Modified("Track") Then
             If rec.Tracking.Count = 0 Then
                 ' delete the table
                 recsaff = 0
@@ -708,7 +709,7 @@ Public Class MedGenerals : Inherits GenericDBTable(Of MedGeneral)
                     .Dose_No = .Calc_Dose_No
                     .StartDate = Date.Today
                 End With
-                cur_med.Item("Dose") = True
+                cur_med.Modified("Dose") = True
             End If
 
             '  Requires an active Tracking item as well
@@ -731,7 +732,7 @@ Public Class MedGenerals : Inherits GenericDBTable(Of MedGeneral)
                     .Seq_No = cur_med.Tracking.GetHighestSeq_No(strngNo) + 1
                     .Brought_Date = Date.Today
                 End With
-                cur_med.Item("Track") = True
+                cur_med.Modified("Track") = True
             End If
         End If
 

@@ -1115,7 +1115,7 @@ Public Class NNLinks
             End Select
 
             ' Existing NNLinks instances keep their old usable lists until rebuilt.
-            DB_Access.Run_SQL_Cmd(TransType.T_Update, SQLStr)
+            DB_Access.Run_SQL_Cmd(NA_Globals.DBType, SQLStr)
 
         Catch ex As Exception
             ' -1 is returned only when HandleError does not rethrow.

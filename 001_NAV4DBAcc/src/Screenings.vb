@@ -6,6 +6,7 @@ Imports System.Text
 <ComVisible(False)>
 Partial Public Class Screenings
    Inherits GenericDBTable(Of Screening)
+   Public Const TblName As String = "SCREENZ"   'the flag Student.Modified knows this table by
 
    Private rethrow As Boolean
    Private lclClsName As String

@@ -14,6 +14,7 @@ Imports System.Windows.Media
 <System.Runtime.InteropServices.ComVisible(False)> _
 Public Class Student
     Implements IdbTable
+    Public Const TblName As String = "STUDENT"   'the flag Student.Modified knows this table by
 
     ''' <summary>
     ''' -1 marks a key or school number that has not been set, and 1/1/1900 marks an empty date.

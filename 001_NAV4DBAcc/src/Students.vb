@@ -54,7 +54,7 @@ Public Class Students
             rec.Student_Key = h
         End If
         If rec.School_No < 1 Then rec.School_No = StartDB.School_Number
-        If rec.Soundex.Length = 0 Then rec.Soundex = SharedFns.Get_Soundex(rec.Soundex)
+        If rec.Soundex.Length = 0 Then rec.Soundex = SharedFns.Get_Soundex(rec.Last_Name)
         rec.Last_Changed = Now
         Return h
     End Function
@@ -69,7 +69,7 @@ Public Class Students
                 e = nextKy
             End If
             If rec.School_No < 1 Then rec.School_No = StartDB.School_Number
-            If rec.Soundex.Length = 0 Then rec.Soundex = SharedFns.Get_Soundex(rec.Soundex)
+            If rec.Soundex.Length = 0 Then rec.Soundex = SharedFns.Get_Soundex(rec.Last_Name)
             rec.Last_Changed = Now()
         End If
         Return e

@@ -251,14 +251,14 @@ Public Class To_Dos
                 Find_Rec_Anywhere = New To_Do(schlNo, Inits)
                 Exit Function
             End If
-            If lastAttempt.Get_To_Dos(999, Inits) = 0 Then
+            If lastAttempt.Get_To_Dos(999S, Inits) = 0 Then
                 bypasses.Add(bypsKey)
                 bypsKey = "0-" & Inits
                 If bypasses.Contains(bypsKey) Then
                     Find_Rec_Anywhere = New To_Do(schlNo, Inits)
                     Exit Function
                 End If
-                If lastAttempt.Get_To_Dos(-1, Inits) = 0 Then
+                If lastAttempt.Get_To_Dos(-1S, Inits) = 0 Then
                     bypasses.Add(bypsKey)
                     Find_Rec_Anywhere = New To_Do(schlNo, Inits)
                     Exit Function

@@ -12,6 +12,30 @@ Imports System.Windows.Media
 Public Class Visit_Log
     Implements IdbTable
 
+    ' Field positions in Text, in the order the getter writes them.
+    Private Const COL_Student_Key As Integer = 0
+    Private Const COL_Visit_No As Integer = 1
+    Private Const COL_Revision_No As Integer = 2
+    Private Const COL_Visit_Type As Integer = 3
+    Private Const COL_On_Going As Integer = 4
+    Private Const COL_Visit_Date As Integer = 5
+    Private Const COL_Time_In As Integer = 6
+    Private Const COL_Time_Out As Integer = 7
+    Private Const COL_Admitted_By As Integer = 8
+    Private Const COL_ReleaseTo As Integer = 9
+    Private Const COL_Student_Explanation As Integer = 10
+    Private Const COL_Pain_Level_In As Integer = 11
+    Private Const COL_Pain_Level_Out As Integer = 12
+    Private Const COL_Temperature As Integer = 13
+    Private Const COL_Notes As Integer = 14
+    Private Const COL_Last_Changed As Integer = 15
+    Private Const COL_SentFrom As Integer = 16
+    Private Const COL_Contacted As Integer = 17
+    Private Const COL_School_No As Integer = 18
+    Private Const COL_ShortDescr As Integer = 19
+    Private Const COL_VisitResult As Integer = 20
+    Private Const COL_Recorded_By As Integer = 21
+
     ''' <summary>
     ''' A value of -1 for Student_Key, Visit_No and School_No marks a record not yet assigned, and
     ''' 1900-01-01 stands for an empty date.

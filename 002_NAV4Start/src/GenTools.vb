@@ -72,14 +72,6 @@ Module GenTools
       Return EndTime.Subtract(StartTime).TotalMilliseconds * 0.001
    End Function
    '----------------------------------------------------------------
-   Public Function EndDelim(ByVal txt As String, _
-                            Optional ByRef delim As String = "\") As String
-      txt = txt.Trim
-      If txt.Length = 0 Then Return txt
-      If Not txt.EndsWith(delim) Then txt &= delim
-      Return txt
-   End Function
-   '----------------------------------------------------------------
    Public Function Get_Form_Index(ByVal frm_id As String) As Integer
       Return Get_Form_Index(frm_id, 0)
    End Function
@@ -106,28 +98,6 @@ Module GenTools
          Next
       End If
       '---------------------------------------------------
-      Return rtn
-   End Function
-   '----------------------------------------------------------------
-   Public Function Kill_Rpt(ByVal FN As String) As Integer
-      Return Kill_Rpt(FN, True)
-   End Function
-   '----------------------------------------------------------------
-   Public Function Kill_Rpt(ByVal FN As String, ByVal sup As Boolean) As Integer
-      Dim rtn As Integer = 0
-      Dim Uerr As String
-      Try
-         File.Delete(FN)
-      Catch ex As FileNotFoundException
-      Catch ex As DirectoryNotFoundException
-      Catch ex As Exception
-         If Not sup Then
-            Uerr = "Could not erase file(s) specified by '" & FN
-            Uerr &= "'." & CRLF & CRLF & "Program will continue."
-            ShowMsg(Uerr, "Error Deleting File")
-         End If
-         rtn = -1
-      End Try
       Return rtn
    End Function
    '----------------------------------------------------------------
@@ -164,28 +134,6 @@ Module GenTools
       Return rtn
    End Function
    '----------------------------------------------------------------
-   'replaces character in 'txt' at 'posn' (0-based) with 'rep'
-   Public Function RepChar(ByVal txt As String, ByVal posn As Integer, ByVal rep As Char) As String
-      Dim T2 As String
-      Dim i2 As Integer = txt.Length
-      If posn > -1 And posn < i2 Then
-         If posn = 0 Then
-            If i2 = 1 Then
-               T2 = rep
-            Else
-               T2 = rep & txt.Substring(1)
-            End If
-         ElseIf posn = txt.Length - 1 Then
-            T2 = txt.Substring(0, i2 - 1) & rep
-         Else
-            T2 = txt.Substring(0, posn) & rep & txt.Substring(posn + 1)
-         End If
-      Else
-         T2 = txt
-      End If
-      Return T2
-   End Function
-   '----------------------------------------------------------------
    Public Function Replace_Rpt(ByVal old_fn As String, ByVal new_fn As String) As Integer
       Return Replace_Rpt(old_fn, new_fn, True)
    End Function
@@ -217,36 +165,5 @@ Module GenTools
       End Try
       Return rtn
    End Function
-   '----------------------------------------------------------------
-   Public Sub ShowMsg(ByVal bodyTxt As String, ByVal titleTxt As String)
-      MessageBox.Show(bodyTxt, titleTxt, MessageBoxButton.OK, _
-                                                    MessageBoxImage.Information, MessageBoxResult.OK)
-   End Sub
-   '----------------------------------------------------------------
-   Public Sub Split_FnExt(ByVal fullfn As String, ByRef FN As String, ByRef ext As String)
-      fullfn = fullfn.Trim
-      ext = Path.GetExtension(fullfn)
-      ext = ext.Replace(".", "")
-      If ext.Length = 0 Then
-         If fullfn.EndsWith(".") Then
-            FN = fullfn.Substring(0, fullfn.Length - 1)
-         Else
-            FN = fullfn
-         End If
-      Else
-         FN = fullfn.Substring(0, fullfn.Length - ext.Length - 1)
-      End If
-   End Sub
-   '----------------------------------------------------------------
-   Public Sub Split_PthFn(ByVal fullp As String, ByRef pth As String, ByRef FN As String)
-      fullp = fullp.Trim
-      FN = Path.GetFileName(fullp)
-      If FN.Length = 0 Then
-         pth = fullp
-      Else
-         pth = fullp.Substring(0, fullp.Length - FN.Length)
-      End If
-      pth = pth.Replace("\bin", "").Replace("\Debug", "")
-   End Sub
    '----------------------------------------------------------------
 End Module

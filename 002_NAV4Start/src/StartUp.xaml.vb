@@ -68,7 +68,7 @@ Public Class StartUp
             Case Is < 3000
 
                 If idx >= 0 AndAlso idx < fils2Trans.Count Then
-                    GenTools.Split_PthFn(fils2Trans(idx), fullfile, filenm)
+                    SharedFns.Split_PthFn(fils2Trans(idx), fullfile, filenm)
                     progFrm.file1_Text = "Downloading: " + filenm
                 End If
 
@@ -250,7 +250,7 @@ Public Class StartUp
             UpdFromNet.LogIt.FileName = UpdFromNet.AppPath_data + "NAV4_Log.ini"
             UpdFromNet.LogIt.Section = "NAV4_Start_" + DateTime.Now.ToString("yyyy/MM/dd_HH:mm:ss")
 
-            UpdFromNet.AppPath_pgm = GenTools.EndDelim(My.Application.Info.DirectoryPath, "\")
+            UpdFromNet.AppPath_pgm = SharedFns.EndDelim(My.Application.Info.DirectoryPath, "\")
 
             UpdFromNet.AppPath_pgm = UpdFromNet.AppPath_pgm.Replace("\bin", "").Replace("\Debug", "").Replace("\Release", "")
 
@@ -532,11 +532,11 @@ Public Class StartUp
                             msg = msg.Substring(1).Trim
                             If msg.Length > 0 Then
 
-                                If GenTools.Kill_Rpt(UpdFromNet.AppPath_pgm + msg, True) <> 0 Then
+                                If SharedFns.Kill_Rpt(UpdFromNet.AppPath_pgm + msg, True) <> 0 Then
                                     UpdFromNet.Put2LogFile("StartUp.Doit: Could not delete file '" + UpdFromNet.AppPath_pgm + msg + "'. File not copied from host.")
                                 End If
 
-                                If GenTools.Kill_Rpt(lclLocalPath + msg, True) <> 0 Then
+                                If SharedFns.Kill_Rpt(lclLocalPath + msg, True) <> 0 Then
                                     UpdFromNet.Put2LogFile("StartUp.Doit: Could not delete file '" + lclLocalPath + msg + "'. File not copied from host.")
                                 End If
 
@@ -629,7 +629,7 @@ Public Class StartUp
                 loc = 27
                 fil_len = data_dir(ndx).Size
 
-                If GenTools.Kill_Rpt(fname, True) <> 0 Then
+                If SharedFns.Kill_Rpt(fname, True) <> 0 Then
                     loc = 34
                     UpdFromNet.Put2LogFile("StartUp.Doit: Could not erase file '" + fname + "'")
                     lclLocalPath = ""
@@ -646,7 +646,7 @@ Public Class StartUp
                     msg = "Error downloading '" + lclRemotePath + msg + "'. Error = " + ex.Message
                     msg += GenTools.CRLF + "Location = " + CStr(loc)
                     UpdFromNet.LogIt.LogMulti("StartUp.Doit: " + msg)
-                    GenTools.Kill_Rpt(fname, True)
+                    SharedFns.Kill_Rpt(fname, True)
                     lclLocalPath = ""
                     msg += GenTools.CRLF + "Automatic updates not performed [3]." + GenTools.CRLF + GenTools.CRLF
                     msg += "Please check our website for updates:" + GenTools.CRLF + "      http://www.updates.example/PgmUpdate"
@@ -662,7 +662,7 @@ Public Class StartUp
                     msg = "Complete file did not get transferred."
                     msg += GenTools.CRLF + "Location = " + CStr(loc)
                     UpdFromNet.LogIt.LogMulti("StartUp.Doit: " + msg)
-                    GenTools.Kill_Rpt(fname, True)
+                    SharedFns.Kill_Rpt(fname, True)
                     lclLocalPath = ""
                     msg += GenTools.CRLF + "Automatic updates not performed [4]." + GenTools.CRLF + GenTools.CRLF
                     msg += "Please check our website for updates:" + GenTools.CRLF + "      http://www.updates.example/PgmUpdate"
@@ -767,7 +767,7 @@ Public Class StartUp
                 End If
 
                 lclRemotePath = tmp.Replace("NewestCodeXP", "NewestCodeV4").Replace("/wwwroot/", "/NAroot/").Replace("/NAroot/", "/")
-                lclRemotePath = GenTools.EndDelim(lclRemotePath, "/")
+                lclRemotePath = SharedFns.EndDelim(lclRemotePath, "/")
 
                 ' Step 2) The directory on the local (this) computer to where the files
                 '   will be sent to.
@@ -863,7 +863,7 @@ Public Class StartUp
                 tmp = UpdFromNet.AppPath_pgm + tmp.Substring(11)
             End If
             tmp = tmp.Replace("NewestCodeXP", "NewestCodeV4")
-            tmp = GenTools.EndDelim(tmp, "\") ' local temp local directory to store new code
+            tmp = SharedFns.EndDelim(tmp, "\") ' local temp local directory to store new code
         End If
 
         Return tmp

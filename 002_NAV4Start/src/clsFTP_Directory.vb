@@ -158,7 +158,7 @@ Public Class clsFTP_Directory
         Next
 
         'do sort    and store index results in inds  
-        Sorts.Sort_strs(vals, inds)
+        SharedFns.Sort_strs(vals, inds)
 
         Dim clsFTP_Dir As New clsFTP_Directory
         If ordr = 1 Then   'ascending  

@@ -446,17 +446,6 @@ Partial Module Generic
         Return retVal
     End Function
 
-    Public Function Get_Proc_Name(procNo As Short) As String
-        Dim retVal As String = ""
-        ' Returns the first match, or an empty string when there is none.
-        For j = 0 To ProcsLst_All.Count - 1
-            If ProcsLst_All.Item(j).Number = procNo Then
-                retVal = ProcsLst_All.Item(j).Text
-                Exit For
-            End If
-        Next
-        Return retVal
-    End Function
 
     Public Function Get_Screenings_List() As Collection(Of String)
         Dim found_Vision As Boolean = False

@@ -60,7 +60,7 @@ Partial Public Class StudentInfo
             If wk_Proc.Proc_No < 0 Then
                 proc_text = "[New]"
             Else
-                proc_text = Generic.Get_Proc_Name(wk_Proc.Proc_No)
+                proc_text = SharedFns.Get_Proc_Name(wk_Proc.Proc_No)
 
                 With wk_Proc
                     ' Rows are sorted into three bands: 2 means still current (no end date, stored

@@ -414,7 +414,7 @@ Public Class dispProcDtl
             Me.Student_Key = .Student_Key
             Me.lclProc_No = .Proc_No
             Me.lclSeq_No = .Seq_No
-            Me.lclProcName = Generic.Get_Proc_Name(.Proc_No)
+            Me.lclProcName = SharedFns.Get_Proc_Name(.Proc_No)
             Me.lclTime_of_Day = SharedFns.FmtTime(.Time_Of_Day, False)
             ' Dates earlier than the cutoff are treated as unset and shown blank, which SetColors
             ' then marks as required.

@@ -1210,7 +1210,7 @@ Public Class PrtRpt
 
     Private Sub txt_AddAddress_GotFocus(sender As Object, e As System.Windows.RoutedEventArgs) Handles txt_AddAddress.GotFocus
         DisplayInfo.Text = "Enter additional e-mail addresses here."
-        Share_Rpts.SelText(txt_AddAddress)
+        SharedFns.SelText(txt_AddAddress)
     End Sub
     Private Sub txt_AddAddress_PreviewLostKeyboardFocus(sender As Object, e As System.Windows.Input.KeyboardFocusChangedEventArgs) Handles txt_AddAddress.PreviewLostKeyboardFocus
         Dim newName As String = txt_AddAddress.Text.Trim
@@ -1231,7 +1231,7 @@ Public Class PrtRpt
 
     Private Sub txt_Copies_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txt_Copies.GotFocus
         DisplayInfo.Text = "Enter the number of copies to be printed."
-        Share_Rpts.SelText(txt_Copies)
+        SharedFns.SelText(txt_Copies)
     End Sub
     Private Sub txt_Copies_PreviewLostKeyboardFocus(sender As Object, e As System.Windows.Input.KeyboardFocusChangedEventArgs) Handles txt_Copies.PreviewLostKeyboardFocus
         ' ***************************************
@@ -1262,7 +1262,7 @@ Public Class PrtRpt
 
     Private Sub txt_Filename_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txt_Filename.GotFocus
         DisplayInfo.Text = "This shows where the report will be saved and its default name."
-        Share_Rpts.SelText(txt_Filename)
+        SharedFns.SelText(txt_Filename)
     End Sub
     Private Sub txt_Filename_PreviewLostKeyboardFocus(sender As Object, e As System.Windows.Input.KeyboardFocusChangedEventArgs) Handles txt_Filename.PreviewLostKeyboardFocus
         Dim fs As String
@@ -1343,7 +1343,7 @@ Public Class PrtRpt
 
     Private Sub txt_RptTitle_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txt_RptTitle.GotFocus
         DisplayInfo.Text = "Change this report’s title as needed."
-        Share_Rpts.SelText(txt_RptTitle)
+        SharedFns.SelText(txt_RptTitle)
     End Sub
     Private Sub txt_RptTitle_PreviewLostKeyboardFocus(sender As Object, e As System.Windows.Input.KeyboardFocusChangedEventArgs) Handles txt_RptTitle.PreviewLostKeyboardFocus
         If RptIParms IsNot Nothing AndAlso RptIParms.Title IsNot Nothing Then
@@ -1355,7 +1355,7 @@ Public Class PrtRpt
     End Sub
     Private Sub txt_SubjectLine_GotFocus(sender As Object, e As System.Windows.RoutedEventArgs) Handles txt_SubjectLine.GotFocus
         DisplayInfo.Text = "Enter the subject line for this e-mail."
-        Share_Rpts.SelText(txt_SubjectLine)
+        SharedFns.SelText(txt_SubjectLine)
     End Sub
     Private Sub txt_SubjectLine_PreviewLostKeyboardFocus(sender As Object, e As System.Windows.Input.KeyboardFocusChangedEventArgs) Handles txt_SubjectLine.PreviewLostKeyboardFocus
         Dim lclSubj As String = txt_SubjectLine.Text.Trim

@@ -1933,31 +1933,6 @@ Module RptStuf
     End Function
 #End Region
 
-    ''' <summary>
-    ''' A position outside 0 to Length-1 returns txt unchanged.
-    ''' </summary>
-    Public Function RepChar(txt As String, posn As Integer, rep As Char) As String
-        Dim retStr As String
-        Dim txtLen As Integer = txt.Length
-
-        If posn > -1 And posn < txtLen Then
-            If posn = 0 Then
-                If txtLen = 1 Then
-                    retStr = rep
-                Else
-                    retStr = rep & txt.Substring(1)
-                End If
-            ElseIf posn = txt.Length - 1 Then
-                retStr = NAS.MaxLength(txt, txtLen - 1) & rep
-            Else
-                retStr = NAS.MaxLength(txt, posn) & rep & txt.Substring(posn + 1)
-            End If
-        Else
-            retStr = txt
-        End If
-
-        Return retStr
-    End Function
 
     ''' <summary>
     ''' Removes one occurrence per row, so a key held twice in col and once in dt stays once. Each

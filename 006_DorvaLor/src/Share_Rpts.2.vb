@@ -305,48 +305,6 @@ Partial Public Module Share_Rpts
         Return ns
     End Function
 
-    Public Function Get_AbnVisionLimit() As Integer
-        Return Get_AbnVisionLimit(DB_Access.Get_from_Lists(GetINISource("Abnormal_Screen:Vision"),
-                                                           "Abnormal_Screen", "Vision", "20/40"))
-    End Function
-    Public Function Get_AbnVisionLimit(ByVal visAcuity As String) As Integer
-        ' Returns integer limit at/above which vision is abnormal.
-        '         If visAcuity is not a valid format, return result is -1
-
-        Dim limit, lft As String
-        Dim wrk As Decimal
-        Dim hlf As Decimal      ' return result is based on 50% of limit
-        Dim wid As Integer      ' width of abnormal zone
-        Dim i1 As Integer
-        Dim ex As Boolean       ' flag if limit ends with "+"
-        ' Without a "/", or with nothing after it, the result is -1. A non-numeric or non-positive
-        ' side also returns -1.
-        i1 = visAcuity.IndexOf("/")
-        If i1 > -1 Then
-            If i1 < visAcuity.Length - 1 Then
-                lft = visAcuity.Substring(0, i1)
-                limit = visAcuity.Substring(i1 + 1)
-            Else
-                Return -1
-            End If
-        Else
-            Return -1
-        End If
-        ex = limit.EndsWith("+")
-        If ex Then limit = limit.Replace("+", "")
-        hlf = ParseInt(limit, -1)
-        If hlf < 1 Then Return -1
-        ' A trailing "+" doubles the denominator, which halves the result.
-        If ex Then hlf = hlf * 2
-        wrk = ParseInt(lft, -1)
-        If wrk < 1 Then Return -1
-        ' VB applies * and / before Mod, so the ratio is taken modulo 1000. For example, "20/40"
-        ' gives 100*20/40 = 50, and "20/40+" gives 100*20/80 = 25.
-        wid = RoundNum(100 * wrk / hlf Mod 1000, 1)
-        ' A result of zero falls back to 50.
-        If wid = 0 Then wid = 50
-        Return wid
-    End Function
 
     ''' <summary>Return a list containing column names from a provided sql SELECT or ORDER BY clause.</summary>
     ''' <param name="sqlClause"></param>

@@ -205,21 +205,6 @@ Partial Public Module Share_Rpts
         End Try
     End Function
 
-    ''' <summary>
-    ''' An empty box gets a single space so that there is always something selected, which means
-    ''' calling this can change the Text.
-    ''' </summary>
-    Public Sub SelText(ByRef cntrl As Controls.TextBox)
-        Dim nChars As Integer = cntrl.Text.Length
-
-        cntrl.SelectionStart = 0
-        If nChars > 0 Then
-            cntrl.SelectionLength = nChars
-        Else
-            cntrl.Text = " "
-            cntrl.SelectionLength = 1
-        End If
-    End Sub
 #End Region
 #Region "Get Values Functions"
     Public Function Set_Imm_Result(ByVal rslt As String) As String

@@ -1,4 +1,4 @@
-Module SafeNativeMethods
+Public Module SafeNativeMethods
 
     Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String,
                                                                                                     ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer,
@@ -61,6 +61,12 @@ Module SafeNativeMethods
             Return dflt
         End If
 
+        ' Off Windows there is no kernel32: the file is read directly, with the same results.
+        If Not OperatingSystem.IsWindows() Then
+            rv = Read_INI(FileName, Section, Entry)
+            Return If(rv.Length > 0, rv, dflt)
+        End If
+
         rv = Space(1024)
 
         Dim SizeOfBuf As Integer = rv.Length
@@ -112,7 +118,67 @@ Module SafeNativeMethods
         End If
 
         ' If profile file specified, write to the profile file 
+        If Not OperatingSystem.IsWindows() Then Return Write_INI(FileName, Section, Entry, Value)
         Return WritePrivateProfileString(Section, Entry, Value, FileName)
+    End Function
+
+    ''' <summary>
+    ''' Managed reading of an INI file, used off Windows: section and key names match in any case,
+    ''' the value is trimmed and one pair of enclosing quotes is dropped. A missing file, section or
+    ''' key gives "".
+    ''' </summary>
+    Private Function Read_INI(FileName As String, Section As String, Entry As String) As String
+        If Not IO.File.Exists(FileName) Then Return ""
+        Dim inSect As Boolean = False
+        For Each ln As String In IO.File.ReadAllLines(FileName)
+            Dim t As String = ln.Trim
+            If t.StartsWith("[") AndAlso t.EndsWith("]") Then
+                inSect = String.Equals(t.Substring(1, t.Length - 2).Trim, Section, StringComparison.OrdinalIgnoreCase)
+            ElseIf inSect AndAlso t.IndexOf("="c) > 0 AndAlso
+                   String.Equals(t.Substring(0, t.IndexOf("="c)).Trim, Entry, StringComparison.OrdinalIgnoreCase) Then
+                t = t.Substring(t.IndexOf("="c) + 1).Trim
+                If t.Length > 1 AndAlso t.StartsWith("""") AndAlso t.EndsWith("""") Then t = t.Substring(1, t.Length - 2)
+                Return t
+            End If
+        Next
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' Managed writing of an INI file, used off Windows: replaces the key's value in its section,
+    ''' or adds the key (and the section) when missing. Returns 1 on success and 0 on failure, as
+    ''' WritePrivateProfileString does.
+    ''' </summary>
+    Private Function Write_INI(FileName As String, Section As String, Entry As String, Value As String) As Integer
+        Try
+            Dim lines As New List(Of String)
+            If IO.File.Exists(FileName) Then lines.AddRange(IO.File.ReadAllLines(FileName))
+            Dim ins As Integer = -1
+            For i As Integer = 0 To lines.Count - 1
+                Dim t As String = lines(i).Trim
+                If t.StartsWith("[") AndAlso t.EndsWith("]") Then
+                    If ins >= 0 Then Exit For
+                    If String.Equals(t.Substring(1, t.Length - 2).Trim, Section, StringComparison.OrdinalIgnoreCase) Then ins = i + 1
+                ElseIf ins >= 0 AndAlso t.Length > 0 Then
+                    ins = i + 1
+                    If t.IndexOf("="c) > 0 AndAlso
+                       String.Equals(t.Substring(0, t.IndexOf("="c)).Trim, Entry, StringComparison.OrdinalIgnoreCase) Then
+                        lines(i) = Entry & "=" & Value
+                        IO.File.WriteAllLines(FileName, lines)
+                        Return 1
+                    End If
+                End If
+            Next
+            If ins < 0 Then
+                lines.Add("[" & Section & "]")
+                ins = lines.Count
+            End If
+            lines.Insert(ins, Entry & "=" & Value)
+            IO.File.WriteAllLines(FileName, lines)
+            Return 1
+        Catch ex As Exception
+            Return 0
+        End Try
     End Function
 
 End Module
