@@ -1,0 +1,373 @@
+' Stand-in for SQL Server: turns the T-SQL that the program sends into SQLite where the two differ,
+' and adds the T-SQL functions the program's SQL calls (Left, Right, PatIndex, DateAdd, DatePart,
+' GetDate, Convert with a style) to each SQLite connection.
+Imports System.Globalization
+Imports System.IO
+Imports System.Text
+Imports System.Text.RegularExpressions
+Imports Microsoft.Data.Sqlite
+
+Friend Module TSql
+
+    Private Enum TokKind
+        Space
+        Word
+        Str
+        Num
+        Punct
+    End Enum
+
+    Private Structure Tok
+        Public Kind As TokKind
+        Public Text As String
+        Public Sub New(k As TokKind, t As String)
+            Kind = k
+            Text = t
+        End Sub
+    End Structure
+
+    Private ReadOnly TextFunctions As String() = {"left", "right", "substring", "replace", "ltrim", "rtrim", "upper", "lower", "tsql_convert"}
+    Private ReadOnly CharTypes As String() = {"char", "varchar", "nchar", "nvarchar", "text", "ntext"}
+
+    ''' <summary>
+    ''' Turns one batch of T-SQL into SQLite. folder is where the database files lie (for sp_databases).
+    ''' </summary>
+    Friend Function ToSqlite(sql As String, folder As String) As String
+        Dim toks As List(Of Tok) = Tokenize(sql)
+        Dim words As List(Of Tok) = toks.FindAll(Function(t) t.Kind <> TokKind.Space)
+        If words.Count > 0 AndAlso words(words.Count - 1).Text = "sp_databases" OrElse
+           words.Count = 1 AndAlso words(0).Text.Equals("sp_databases", StringComparison.OrdinalIgnoreCase) Then
+            Return ListDatabases(folder)
+        End If
+        Dim tr As New Translator With {.Toks = toks}
+        Return tr.Emit(0, toks.Count)
+    End Function
+
+    Private Function Tokenize(sql As String) As List(Of Tok)
+        Dim toks As New List(Of Tok)
+        Dim i As Integer = 0
+        Do While i < sql.Length
+            Dim c As Char = sql(i)
+            Dim j As Integer = i + 1
+            If Char.IsWhiteSpace(c) Then
+                Do While j < sql.Length AndAlso Char.IsWhiteSpace(sql(j)) : j += 1 : Loop
+                toks.Add(New Tok(TokKind.Space, sql.Substring(i, j - i)))
+            ElseIf c = "-"c AndAlso j < sql.Length AndAlso sql(j) = "-"c Then
+                Do While j < sql.Length AndAlso sql(j) <> vbLf : j += 1 : Loop
+                toks.Add(New Tok(TokKind.Space, " "))
+            ElseIf c = "'"c OrElse ((c = "N"c OrElse c = "n"c) AndAlso j < sql.Length AndAlso sql(j) = "'"c) Then
+                ' A string literal; N'...' loses its N.
+                If c <> "'"c Then i += 1 : j += 1
+                Do While j < sql.Length
+                    If sql(j) = "'"c Then
+                        If j + 1 < sql.Length AndAlso sql(j + 1) = "'"c Then j += 2 Else j += 1 : Exit Do
+                    Else
+                        j += 1
+                    End If
+                Loop
+                toks.Add(New Tok(TokKind.Str, sql.Substring(i, j - i)))
+            ElseIf c = "["c OrElse c = """"c Then
+                Dim close As Char = If(c = "["c, "]"c, """"c)
+                Do While j < sql.Length AndAlso sql(j) <> close : j += 1 : Loop
+                j = Math.Min(j + 1, sql.Length)
+                toks.Add(New Tok(TokKind.Word, sql.Substring(i, j - i)))
+            ElseIf Char.IsLetter(c) OrElse c = "_"c OrElse c = "@"c OrElse c = "#"c Then
+                Do While j < sql.Length AndAlso (Char.IsLetterOrDigit(sql(j)) OrElse "_@#$".Contains(sql(j))) : j += 1 : Loop
+                toks.Add(New Tok(TokKind.Word, sql.Substring(i, j - i)))
+            ElseIf Char.IsDigit(c) Then
+                Do While j < sql.Length AndAlso (Char.IsDigit(sql(j)) OrElse sql(j) = "."c) : j += 1 : Loop
+                toks.Add(New Tok(TokKind.Num, sql.Substring(i, j - i)))
+            Else
+                toks.Add(New Tok(TokKind.Punct, c.ToString))
+            End If
+            i = j
+        Loop
+        Return toks
+    End Function
+
+    ''' <summary>sp_databases: one row per database file in the folder.</summary>
+    Private Function ListDatabases(folder As String) As String
+        Dim sb As New StringBuilder("SELECT '' AS DATABASE_NAME, 0 AS DATABASE_SIZE, NULL AS REMARKS WHERE 0")
+        For Each fn As String In Directory.GetFiles(folder, "*.db")
+            sb.Append(" UNION ALL SELECT '" & Path.GetFileNameWithoutExtension(fn).Replace("'", "''") & "', " &
+                      (New FileInfo(fn).Length \ 1024).ToString & ", NULL")
+        Next
+        Return sb.ToString
+    End Function
+
+    Private Class Translator
+        Public Toks As List(Of Tok)
+        Private inCreateTable As Boolean = False
+        Private lastTextual As Boolean = False
+
+        Private Function Nxt(i As Integer, b As Integer) As Integer
+            i += 1
+            Do While i < b AndAlso Toks(i).Kind = TokKind.Space : i += 1 : Loop
+            Return i
+        End Function
+
+        Private Function Closing(i As Integer) As Integer
+            Dim depth As Integer = 0
+            For k As Integer = i To Toks.Count - 1
+                If Toks(k).Text = "(" Then depth += 1
+                If Toks(k).Text = ")" Then depth -= 1 : If depth = 0 Then Return k
+            Next
+            Return Toks.Count
+        End Function
+
+        Private Function IsWord(i As Integer, ParamArray names As String()) As Boolean
+            If i >= Toks.Count OrElse Toks(i).Kind <> TokKind.Word Then Return False
+            For Each n As String In names
+                If Toks(i).Text.Equals(n, StringComparison.OrdinalIgnoreCase) Then Return True
+            Next
+            Return False
+        End Function
+
+        Private Function IsText(i As Integer, t As String) As Boolean
+            Return i < Toks.Count AndAlso Toks(i).Text = t
+        End Function
+
+        ''' <summary>(NOLOCK) hints and the (max) of varchar(max): SQLite has neither.</summary>
+        Private Function IsHint(i As Integer) As Boolean
+            Dim c As Integer = Closing(i)
+            Dim w As Integer = Nxt(i, c)
+            Return IsWord(w, "nolock", "max") AndAlso Nxt(w, c + 1) = c
+        End Function
+
+        ''' <summary>Splits the tokens a..b-1 at the commas of this level.</summary>
+        Private Function Args(a As Integer, b As Integer) As List(Of Integer())
+            Dim res As New List(Of Integer())
+            Dim start As Integer = a
+            Dim k As Integer = a
+            Do While k < b
+                If Toks(k).Text = "(" Then
+                    k = Closing(k)
+                ElseIf Toks(k).Text = "," Then
+                    res.Add({start, k}) : start = k + 1
+                End If
+                k += 1
+            Loop
+            res.Add({start, b})
+            Return res
+        End Function
+
+        Private Function Raw(a As Integer, b As Integer) As String
+            Dim sb As New StringBuilder
+            For k As Integer = a To b - 1 : sb.Append(Toks(k).Text) : Next
+            Return sb.ToString.Trim
+        End Function
+
+        ''' <summary>Whether the operand starting at i is text (for + as concatenation).</summary>
+        Private Function TextualAt(i As Integer, b As Integer) As Boolean
+            If i >= b Then Return False
+            If Toks(i).Kind = TokKind.Str Then Return True
+            Dim p As Integer = Nxt(i, b)
+            If Toks(i).Kind <> TokKind.Word OrElse Not IsText(p, "(") Then Return False
+            Dim name As String = Toks(i).Text.ToLowerInvariant
+            If TextFunctions.Contains(name) Then Return True
+            Dim inner As String = Raw(p + 1, Closing(p)).ToLowerInvariant
+            If name = "convert" Then Return CharTypes.Any(Function(t) Regex.IsMatch(inner, "^" & t & "\b"))
+            If name = "cast" Then Return CharTypes.Any(Function(t) Regex.IsMatch(inner, "\bas\s+" & t & "\b"))
+            Return False
+        End Function
+
+        ''' <summary>Emits tokens a..b-1 of one nesting level.</summary>
+        Public Function Emit(a As Integer, b As Integer) As String
+            Dim sb As New StringBuilder
+            Dim limit As String = ""
+            Dim i As Integer = a
+            Do While i < b
+                Dim t As Tok = Toks(i)
+                Dim p As Integer = Nxt(i, b)
+                Dim textual As Boolean = False
+                If t.Kind = TokKind.Word Then
+                    Dim w As String = t.Text.ToLowerInvariant
+                    If w = "with" AndAlso IsText(p, "(") AndAlso IsWord(Nxt(p, b), "nolock") Then
+                        ' WITH (NOLOCK): SQLite reads without table hints.
+                        i = Closing(p) + 1 : Continue Do
+                    ElseIf w = "dbo" AndAlso IsText(p, ".") Then
+                        i = p + 1 : Continue Do
+                    ElseIf w = "@@version" Then
+                        sb.Append("('SQL Server stand-in - 16.0.0 (SQLite ' || sqlite_version() || ')')")
+                    ElseIf w = "information_schema" AndAlso IsText(p, ".") AndAlso IsWord(Nxt(p, b), "columns") Then
+                        sb.Append("(SELECT m.name AS table_name, c.name AS column_name, c.cid + 1 AS ordinal_position, c.type AS data_type" &
+                                  " FROM sqlite_master AS m JOIN pragma_table_info(m.name) AS c WHERE m.type IN ('table', 'view'))")
+                        i = Nxt(p, b) + 1 : Continue Do
+                    ElseIf w = "select" AndAlso (IsWord(p, "top") OrElse IsWord(p, "distinct") AndAlso IsWord(Nxt(p, b), "top")) Then
+                        ' SELECT [DISTINCT] TOP n: LIMIT n at the end of this level.
+                        sb.Append(t.Text)
+                        If IsWord(p, "distinct") Then sb.Append(" " & Toks(p).Text) : p = Nxt(p, b)
+                        Dim n As Integer = Nxt(p, b)
+                        If IsText(n, "(") Then
+                            limit = " LIMIT " & Raw(n + 1, Closing(n))
+                            n = Closing(n)
+                        Else
+                            limit = " LIMIT " & Toks(n).Text
+                        End If
+                        i = n + 1 : Continue Do
+                    ElseIf w = "convert" AndAlso IsText(p, "(") Then
+                        ' CONVERT(type, expr[, style]) is CAST(expr AS type); a style formats dates.
+                        Dim c As Integer = Closing(p)
+                        Dim parts As List(Of Integer()) = Args(p + 1, c)
+                        Dim typ As String = Raw(parts(0)(0), parts(0)(1))
+                        Dim expr As String = Emit(parts(1)(0), parts(1)(1))
+                        If parts.Count > 2 Then
+                            Dim m As Match = Regex.Match(typ, "\(\s*(\d+)\s*\)")
+                            sb.Append("tsql_convert(" & expr & ", " & Raw(parts(2)(0), parts(2)(1)) & ", " &
+                                      If(m.Success, m.Groups(1).Value, "30") & ")")
+                        Else
+                            sb.Append("CAST(" & expr & " AS " & typ & ")")
+                        End If
+                        textual = TextualAt(i, b)
+                        i = c + 1 : lastTextual = textual : Continue Do
+                    ElseIf (w = "dateadd" OrElse w = "datepart" OrElse w = "datediff") AndAlso IsText(p, "(") Then
+                        ' The date part is a keyword in T-SQL; the function takes it as text.
+                        Dim c As Integer = Closing(p)
+                        Dim partTok As Integer = Nxt(p, c)
+                        sb.Append(w & "('" & Toks(partTok).Text.ToLowerInvariant & "'" & Emit(Nxt(partTok, c), c) & ")")
+                        i = c + 1 : lastTextual = False : Continue Do
+                    Else
+                        sb.Append(t.Text)
+                        If w = "create" AndAlso IsWord(p, "table") Then inCreateTable = True
+                        If inCreateTable AndAlso CharTypes.Contains(w) Then
+                            ' SQL Server compares text without regard to case.
+                            If IsText(p, "(") AndAlso Not IsHint(p) Then sb.Append(Emit(p, Closing(p) + 1)) : i = Closing(p)
+                            sb.Append(" COLLATE NOCASE")
+                        ElseIf IsText(p, "(") AndAlso Not IsHint(p) Then
+                            ' A call or a parenthesised list after a word.
+                            textual = TextualAt(i, b)
+                            Dim c As Integer = Closing(p)
+                            sb.Append(Raw(i + 1, p) & "(" & Emit(p + 1, Math.Min(c, b)) & ")")
+                            i = c + 1 : lastTextual = textual : Continue Do
+                        End If
+                        textual = TextualAt(i, b)
+                    End If
+                ElseIf t.Text = "(" Then
+                    Dim c As Integer = Closing(i)
+                    If Not IsHint(i) Then sb.Append("(" & Emit(i + 1, Math.Min(c, b)) & ")")
+                    i = c + 1 : lastTextual = False : Continue Do
+                ElseIf t.Text = "+" AndAlso (lastTextual OrElse TextualAt(p, b)) Then
+                    sb.Append("||")
+                    textual = True
+                ElseIf t.Text = ";" Then
+                    sb.Append(limit) : limit = ""
+                    sb.Append(t.Text)
+                    inCreateTable = False
+                Else
+                    sb.Append(t.Text)
+                    textual = (t.Kind = TokKind.Str)
+                End If
+                If t.Kind <> TokKind.Space Then lastTextual = textual
+                i += 1
+            Loop
+            sb.Append(limit)
+            Return sb.ToString
+        End Function
+    End Class
+
+#Region " Functions added to each connection "
+
+    Friend Sub AddFunctions(conn As SqliteConnection)
+        conn.CreateFunction(Of String, Integer, String)("left", Function(s, n) If(s Is Nothing, Nothing, s.Substring(0, Math.Max(0, Math.Min(n, s.Length)))))
+        conn.CreateFunction(Of String, Integer, String)("right", Function(s, n) If(s Is Nothing, Nothing, s.Substring(Math.Max(0, s.Length - Math.Max(0, n)))))
+        conn.CreateFunction(Of String, String, Integer)("patindex", AddressOf PatIndex)
+        conn.CreateFunction(Of String)("getdate", Function() DateText(Date.Now))
+        conn.CreateFunction(Of String, Integer, Object, String)("dateadd", AddressOf DateAdd)
+        conn.CreateFunction(Of String, Object, Object)("datepart", AddressOf DatePart)
+        conn.CreateFunction(Of Object, Integer, Integer, String)("tsql_convert", AddressOf ConvertStyle)
+    End Sub
+
+    ''' <summary>Dates are stored as the program writes them: yyyy/MM/dd, with the time when it has one.</summary>
+    Friend Function DateText(d As Date) As String
+        If d.TimeOfDay = TimeSpan.Zero Then Return d.ToString("yyyy\/MM\/dd", CultureInfo.InvariantCulture)
+        Return d.ToString("yyyy\/MM\/dd HH:mm:ss", CultureInfo.InvariantCulture)
+    End Function
+
+    Friend Function ParseDate(v As Object) As Date?
+        If v Is Nothing OrElse TypeOf v Is DBNull Then Return Nothing
+        If TypeOf v Is Date Then Return CDate(v)
+        Dim s As String = v.ToString.Trim
+        If s.Length = 0 Then Return #1/1/1900#
+        Dim d As Date
+        If Date.TryParse(s, CultureInfo.InvariantCulture, DateTimeStyles.None, d) Then Return d
+        ' SQL Server also reads milliseconds after a colon.
+        If Date.TryParseExact(s, "yyyy/MM/dd HH:mm:ss:fff", CultureInfo.InvariantCulture, DateTimeStyles.None, d) Then Return d
+        Return Nothing
+    End Function
+
+    Private Function DateAdd(part As String, n As Integer, v As Object) As String
+        Dim d As Date? = ParseDate(v)
+        If Not d.HasValue Then Return Nothing
+        Select Case part
+            Case "year", "yy", "yyyy" : Return DateText(d.Value.AddYears(n))
+            Case "month", "mm", "m" : Return DateText(d.Value.AddMonths(n))
+            Case "week", "wk", "ww" : Return DateText(d.Value.AddDays(7 * n))
+            Case "hour", "hh" : Return DateText(d.Value.AddHours(n))
+            Case "minute", "mi", "n" : Return DateText(d.Value.AddMinutes(n))
+            Case "second", "ss", "s" : Return DateText(d.Value.AddSeconds(n))
+            Case Else : Return DateText(d.Value.AddDays(n))
+        End Select
+    End Function
+
+    Private Function DatePart(part As String, v As Object) As Object
+        Dim d As Date? = ParseDate(v)
+        If Not d.HasValue Then Return Nothing
+        Select Case part
+            Case "year", "yy", "yyyy" : Return d.Value.Year
+            Case "month", "mm", "m" : Return d.Value.Month
+            Case "dayofyear", "dy", "y" : Return d.Value.DayOfYear
+            Case "weekday", "dw" : Return CInt(d.Value.DayOfWeek) + 1
+            Case "hour", "hh" : Return d.Value.Hour
+            Case "minute", "mi", "n" : Return d.Value.Minute
+            Case Else : Return d.Value.Day
+        End Select
+    End Function
+
+    ''' <summary>CONVERT(varchar(len), value, style) for the date styles.</summary>
+    Private Function ConvertStyle(v As Object, style As Integer, len As Integer) As String
+        If v Is Nothing OrElse TypeOf v Is DBNull Then Return Nothing
+        Dim d As Date? = ParseDate(v)
+        Dim s As String = v.ToString
+        If d.HasValue Then
+            Dim fmt As String = "yyyy\/MM\/dd HH:mm:ss"
+            Select Case style
+                Case 101 : fmt = "MM\/dd\/yyyy"
+                Case 111 : fmt = "yyyy\/MM\/dd"
+                Case 112 : fmt = "yyyyMMdd"
+                Case 23 : fmt = "yyyy-MM-dd"
+            End Select
+            s = d.Value.ToString(fmt, CultureInfo.InvariantCulture)
+        End If
+        Return If(s.Length > len, s.Substring(0, len), s)
+    End Function
+
+    ''' <summary>PATINDEX: 1-based position of a LIKE pattern (with [..] classes), 0 when absent.</summary>
+    Private Function PatIndex(pattern As String, s As String) As Integer
+        If pattern Is Nothing OrElse s Is Nothing Then Return 0
+        Dim rx As New StringBuilder
+        Dim k As Integer = 0
+        Do While k < pattern.Length
+            Dim c As Char = pattern(k)
+            If c = "%"c Then
+                rx.Append(".*?")
+            ElseIf c = "_"c Then
+                rx.Append(".")
+            ElseIf c = "["c AndAlso pattern.IndexOf("]"c, k) > k Then
+                Dim e As Integer = pattern.IndexOf("]"c, k)
+                rx.Append("[" & pattern.Substring(k + 1, e - k - 1).Replace("\", "\\") & "]")
+                k = e
+            Else
+                rx.Append(Regex.Escape(c.ToString))
+            End If
+            k += 1
+        Loop
+        Dim core As String = rx.ToString
+        If core.StartsWith(".*?") Then core = core.Substring(3) Else core = "^" & core
+        If core.EndsWith(".*?") Then core = core.Substring(0, core.Length - 3) Else core &= "$"
+        Dim m As Match = Regex.Match(s, core, RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+        Return If(m.Success, m.Index + 1, 0)
+    End Function
+
+#End Region
+
+End Module
