@@ -30,11 +30,11 @@ Module GenTools
       Catch ex As FileNotFoundException
          rtn = 235462
          Uerr = Uerr.Replace("XXX", "Source file not found")
-         If verbose Then MessageBox.Show(Uerr, "Error Copying File(s)", MessageBoxButton.OK, MessageBoxImage.Error, MessageBoxResult.OK)
+         If verbose Then CopyErrBox(Uerr)
       Catch ex As DirectoryNotFoundException
          rtn = 235463
          Uerr = Uerr.Replace("XXX", "Directory not found")
-         If verbose Then MessageBox.Show(Uerr, "Error Copying File(s)", MessageBoxButton.OK, MessageBoxImage.Error, MessageBoxResult.OK)
+         If verbose Then CopyErrBox(Uerr)
       Catch ex As DriveNotFoundException
          If CD_retry AndAlso to_fn.Length > 3 Then
             rtn = 235466
@@ -45,19 +45,24 @@ Module GenTools
                Return Copy_Rpt(from_fn, cdp & to_fn.Substring(3), verbose, False)
             End If
             Uerr = Uerr.Replace("XXX", "Drive not found")
-            If verbose Then MessageBox.Show(Uerr, "Error Copying File(s)", MessageBoxButton.OK, MessageBoxImage.Error, MessageBoxResult.OK)
+            If verbose Then CopyErrBox(Uerr)
          Else
             rtn = 235464
             Uerr = Uerr.Replace("XXX", "Drive not found")
-            If verbose Then MessageBox.Show(Uerr, "Error Copying File(s)", MessageBoxButton.OK, MessageBoxImage.Error, MessageBoxResult.OK)
+            If verbose Then CopyErrBox(Uerr)
          End If
       Catch ex As Exception
          rtn = 235465
          Uerr = Uerr.Replace("XXX", ex.Message)
-         If verbose Then MessageBox.Show(Uerr, "Error Copying File(s)", MessageBoxButton.OK, MessageBoxImage.Error, MessageBoxResult.OK)
+         If verbose Then CopyErrBox(Uerr)
       End Try
       Return rtn
    End Function
+   '----------------------------------------------------------------
+   ' Shown from its own method, so that Copy_Rpt also runs where WPF is absent (the tests).
+   Private Sub CopyErrBox(ByVal Uerr As String)
+      MessageBox.Show(Uerr, "Error Copying File(s)", MessageBoxButton.OK, MessageBoxImage.Error, MessageBoxResult.OK)
+   End Sub
    '----------------------------------------------------------------
    Public Function Delay(ByRef secs As Double) As Double
       Dim StartTime As DateTime = DateTime.Now

@@ -112,9 +112,10 @@ Public Class StartUp
             ' Run any .Install.### files that were newer than the previous version
             For num4pgm = 0 To UpdFromNet.RunPgms.Count - 1
 
-                If IO.File.Exists(UpdFromNet.AppPath_pgm + UpdFromNet.RunPgms(num4pgm)) Then
+                Dim pgmArgs = (UpdFromNet.RunPgms(num4pgm) + " ").Split(New Char() {" "c}, 2) ' "!prog args" in FileList.txt
+                If IO.File.Exists(UpdFromNet.AppPath_pgm + pgmArgs(0)) Then
 
-                    Process.Start(UpdFromNet.AppPath_pgm + UpdFromNet.RunPgms(num4pgm), "")
+                    Process.Start(UpdFromNet.AppPath_pgm + pgmArgs(0), pgmArgs(1).Trim)
                     SafeNativeMethods.Do_Events()
 
                 End If
@@ -377,6 +378,7 @@ Public Class StartUp
                 '=========================================================================
                 UpdFromNet.Put2LogFile("StartUp.CheckAndStart: Program calling FTP transfer program")
 
+                UpdFromNet.NA_Dir = UpdFromNet.AppPath_pgm
                 tmp = FTP2Local(tmp)  ' Download latest version of code
 
             Else
