@@ -8,9 +8,9 @@ Imports System.Windows.Input
 Imports System.ComponentModel
 Imports Microsoft.Win32
 Imports GrapeCity.ActiveReports
-Imports GARROTIA_DBAcc
-Imports GARROTIA_DBAcc.SharedFns
-Imports GARROTIA_DBAcc.INAReport
+Imports NAV4_DBAcc
+Imports NAV4_DBAcc.SharedFns
+Imports NAV4_DBAcc.INAReport
 
 ''' <summary>
 ''' The dialog sets up and runs one report, chosen by key through Set_Report. It shows the record

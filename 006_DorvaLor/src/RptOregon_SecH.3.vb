@@ -40,28 +40,6 @@ Partial Public Class RptOregon_SecH
     Private WithEvents Label19 As SectionReportModel.Label
     Private WithEvents Label20 As SectionReportModel.Label
 
-    Private Property txt_Studs_K_7_HepA As SectionReportModel.TextBox
-    Private Property txt_StudsWithAll As SectionReportModel.TextBox
-    Private Property txt_AllReq_DTP As SectionReportModel.TextBox
-    Private Property txt_AllReq_Varicella As SectionReportModel.TextBox
-    Private Property txt_AllReq_Measles As SectionReportModel.TextBox
-    Private Property txt_AllReq_Polio As SectionReportModel.TextBox
-    Private Property txt_AllReq_MMR As SectionReportModel.TextBox
-    Private Property txt_AllReq_HepB As SectionReportModel.TextBox
-    Private Property txt_MedExempts As SectionReportModel.TextBox
-    Private Property txt_NonMedExempts As SectionReportModel.TextBox
-    Private Property txt_NonMed_Module As SectionReportModel.TextBox
-    Private Property txt_NonMed_HCP As SectionReportModel.TextBox
-    Private Property txt_NonMedEx_DTP As SectionReportModel.TextBox
-    Private Property txt_NonMedEx_Varicella As SectionReportModel.TextBox
-    Private Property txt_NonMedEx_Polio As SectionReportModel.TextBox
-    Private Property txt_NonMedEx_Measles As SectionReportModel.TextBox
-    Private Property txt_NonMedEx_Rubella As SectionReportModel.TextBox
-    Private Property txt_NonMedEx_Mumps As SectionReportModel.TextBox
-    Private Property txt_NonMedEx_HepA As SectionReportModel.TextBox
-    Private Property txt_NonMedEx_HepB As SectionReportModel.TextBox
-    Private Property txt_AllNonMedExempts As SectionReportModel.TextBox
-
     Public Property As_of_Date As Date
         Get
             Return asofDate

@@ -23,5 +23,8 @@ Partial Public Class RptStudent
     Private lclTypes As String = ""
     Private hdrName As String = ""
     Private hdrID As String = ""
+    Private gdata As Date
+    Private gkey As Integer = -1
+    Private gndx As Integer = 0
 
 End Class

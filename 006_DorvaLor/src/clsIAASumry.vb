@@ -19,7 +19,7 @@ Public Class clsIAASumryShort
     Public Overrides Property ActiveReport() As NABaseRpt
         Get
             If Not MyBase.ActiveReport Is Nothing Then Return MyBase.ActiveReport
-            MyBase.ActiveReport = New Rpt_Blank.RptAASumry
+            MyBase.ActiveReport = New RptAASumry
             Return MyBase.ActiveReport
         End Get
         Set(value As NABaseRpt)
@@ -73,7 +73,7 @@ Public Class clsIAlertUpdate
     Public Overrides Property ActiveReport() As NABaseRpt
         Get
             If Not MyBase.ActiveReport Is Nothing Then Return MyBase.ActiveReport
-            MyBase.ActiveReport = New Rpt_Blank.RptAASumry
+            MyBase.ActiveReport = New RptAASumry
             Return MyBase.ActiveReport
         End Get
         Set(value As NABaseRpt)
@@ -121,7 +121,7 @@ Public Class clsIAllergySumry
     Public Overrides Property ActiveReport() As NABaseRpt
         Get
             If Not MyBase.ActiveReport Is Nothing Then Return MyBase.ActiveReport
-            MyBase.ActiveReport = New Rpt_Blank.RptAASumry
+            MyBase.ActiveReport = New RptAASumry
             Return MyBase.ActiveReport
         End Get
         Set(value As NABaseRpt)
@@ -168,7 +168,7 @@ Public Class clsIAAI
     Public Overrides Property ActiveReport() As NABaseRpt
         Get
             If Not MyBase.ActiveReport Is Nothing Then Return MyBase.ActiveReport
-            MyBase.ActiveReport = New Rpt_Blank.RptAAI
+            MyBase.ActiveReport = New RptAAI
             Return MyBase.ActiveReport
         End Get
         Set(value As NABaseRpt)
@@ -217,7 +217,7 @@ Public Class clsIAASumry
     Public Overrides Property ActiveReport() As NABaseRpt
         Get
             If Not MyBase.ActiveReport Is Nothing Then Return MyBase.ActiveReport
-            MyBase.ActiveReport = New Rpt_Blank.RptAASumry
+            MyBase.ActiveReport = New RptAASumry
             Return MyBase.ActiveReport
         End Get
         Set(value As NABaseRpt)

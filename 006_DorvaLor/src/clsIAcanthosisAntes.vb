@@ -14,7 +14,7 @@ Public Class clsIAcanthosisAntes
     Public Overrides Property ActiveReport() As NABaseRpt
         Get
             If Not MyBase.ActiveReport Is Nothing Then Return MyBase.ActiveReport
-            MyBase.ActiveReport = New Rpt_Blank.RptAcanthosisAntes
+            MyBase.ActiveReport = New RptAcanthosisAntes
             Return MyBase.ActiveReport
         End Get
         Set(value As NABaseRpt)

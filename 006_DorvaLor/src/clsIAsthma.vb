@@ -8,7 +8,7 @@ Public Class clsIAsthma
     Public Overrides Property ActiveReport() As NABaseRpt
         Get
             If Not MyBase.ActiveReport Is Nothing Then Return MyBase.ActiveReport
-            MyBase.ActiveReport = New Rpt_Blank.RptGeneric
+            MyBase.ActiveReport = New RptGeneric
             Return MyBase.ActiveReport
         End Get
         Set(value As NABaseRpt)

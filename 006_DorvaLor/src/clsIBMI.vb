@@ -14,7 +14,7 @@ Public Class clsIBMIRange
     Public Overrides Property ActiveReport() As NABaseRpt
         Get
             If Not MyBase.ActiveReport Is Nothing Then Return MyBase.ActiveReport
-            MyBase.ActiveReport = New Rpt_Blank.RptBMIRange
+            MyBase.ActiveReport = New RptBMIRange
             Return MyBase.ActiveReport
         End Get
         Set(value As NABaseRpt)
@@ -130,7 +130,7 @@ Public Class clsIBMIRangeLast
     Public Overrides Property ActiveReport() As NABaseRpt
         Get
             If Not MyBase.ActiveReport Is Nothing Then Return MyBase.ActiveReport
-            MyBase.ActiveReport = New Rpt_Blank.RptBMIRange
+            MyBase.ActiveReport = New RptBMIRange
             Return MyBase.ActiveReport
         End Get
         Set(value As NABaseRpt)
@@ -233,7 +233,7 @@ Public Class clsIBMIRangeOpen
     Public Overrides Property ActiveReport() As NABaseRpt
         Get
             If Not MyBase.ActiveReport Is Nothing Then Return MyBase.ActiveReport
-            MyBase.ActiveReport = New Rpt_Blank.RptBMIRange
+            MyBase.ActiveReport = New RptBMIRange
             Return MyBase.ActiveReport
         End Get
         Set(value As NABaseRpt)
@@ -340,7 +340,7 @@ Public Class clsIBMISumry
     Public Overrides Property ActiveReport() As NABaseRpt
         Get
             If Not MyBase.ActiveReport Is Nothing Then Return MyBase.ActiveReport
-            MyBase.ActiveReport = New Rpt_Blank.RptBMISumry
+            MyBase.ActiveReport = New RptBMISumry
             Return MyBase.ActiveReport
         End Get
         Set(value As NABaseRpt)
@@ -466,7 +466,7 @@ Public Class clsIBMISumryCDC
     Public Overrides Property ActiveReport() As NABaseRpt
         Get
             If Not MyBase.ActiveReport Is Nothing Then Return MyBase.ActiveReport
-            MyBase.ActiveReport = New Rpt_Blank.RptBMISumryCDC
+            MyBase.ActiveReport = New RptBMISumryCDC
             Return MyBase.ActiveReport
         End Get
         Set(value As NABaseRpt)

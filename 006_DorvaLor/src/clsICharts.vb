@@ -12,7 +12,7 @@ Public Class clsIChartHtWt
         ' ActiveReport builds a new layout.
         ActiveReport = Nothing
         ReportName = "ChartHtWt"
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         ' Values assigned after Fill_Defaults replace anything it set for the same properties.
         Title = "CDC Height/Weight Chart"
         RecordDescrip = "# of Students to check"
@@ -43,7 +43,7 @@ Public Class clsIChartBMI
     Public Sub New()
         ActiveReport = Nothing
         ReportName = "ChartBMI"
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         Title = "CDC BMI Chart"
         RecordDescrip = "# of Students to check"
         KeyName = clsRptList.Get_Next_Key()
@@ -71,7 +71,7 @@ Public Class clsIChartHtWt_BMI
     Public Sub New()
         ActiveReport = Nothing
         ReportName = "ChartHtWt_BMI"
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         Title = "CDC Ht/Wt & BMI Charts"
         RecordDescrip = "# of Students to check"
         KeyName = clsRptList.Get_Next_Key()

@@ -10,7 +10,7 @@ Public Class clsICntsList
     Public Sub New()
         ActiveReport = Nothing
         ReportName = "CntsList"
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         Title = "Counts: Visit Details"
         RecordDescrip = "# of Visits"
         KeyName = clsRptList.Get_Next_Key()
@@ -52,7 +52,7 @@ Public Class clsICntsListSI
         ActiveReport = Nothing
         ReportName = "CntsListSI"
         SubReportNo = 10
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         Title = "Counts: Student Info"
         RecordDescrip = "# of Student records"
         KeyName = clsRptList.Get_Next_Key()
@@ -87,7 +87,7 @@ Public Class clsICntsVisits
     Public Sub New()
         ActiveReport = Nothing
         ReportName = "CntsVisits"
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         Title = "Counts: Visit Totals"
         RecordDescrip = "# of Visits"
         KeyName = clsRptList.Get_Next_Key()

@@ -10,7 +10,7 @@ Public Class clsIComments
     Public Sub New()
         ActiveReport = Nothing
         ReportName = "Comments"
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         Title = "Comments Summary"
         RecordDescrip = "# of Students to check"
         SubReportNo = 1

@@ -10,7 +10,7 @@ Public Class clsIContacts
     Public Sub New()
         ActiveReport = Nothing
         ReportName = "Contacts"
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         Title = "Student Contacts"
         RecordDescrip = "# of Contact Recs"
         KeyName = clsRptList.Get_Next_Key()
@@ -39,7 +39,7 @@ Public Class clsIContsAlrtz
     Public Sub New()
         ActiveReport = Nothing
         ReportName = "ContsAlrtz"
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         Title = "Student Contacts and Alerts"
         RecordDescrip = "# of Contact Recs"
         KeyName = clsRptList.Get_Next_Key()

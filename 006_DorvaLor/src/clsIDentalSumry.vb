@@ -10,7 +10,7 @@ Public Class clsIDentalSumry
     Public Sub New()
         ActiveReport = Nothing
         ReportName = "DentalSumry"
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         MyBase.BodyText = "Dental"
         ' BodyText is also the Screening_Type value in the SQL.
         Title = BodyText & " Summary"

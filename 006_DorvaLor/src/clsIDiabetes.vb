@@ -10,7 +10,7 @@ Public Class clsIDiabetes
     Public Sub New()
         ActiveReport = Nothing
         ReportName = "Diabetes"
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         SubReportNo = 1
         Title = "Glucometer Report"
         RecordDescrip = "# of Students to check"

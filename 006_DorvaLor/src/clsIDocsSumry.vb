@@ -9,7 +9,7 @@ Public Class clsIDocsSumry
     Public Sub New()
         ActiveReport = Nothing
         ReportName = "DocsSumry"
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         SubReportNo = 0
         Title = "Documents Summary"
         RecordDescrip = "# of Students to check"
@@ -42,7 +42,7 @@ Public Class clsIDocsSumryVst
     Public Sub New()
         ActiveReport = Nothing
         ReportName = "DocsSumryVst"
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         SubReportNo = 2
         Title = "Visit Documents Summary"
         RecordDescrip = "# of Visits to check"

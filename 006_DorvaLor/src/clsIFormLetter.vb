@@ -10,7 +10,7 @@ Public Class clsIFormLetter
     Public Sub New()
         ActiveReport = Nothing
         ReportName = "FormLetter"
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         Title = "Important Message"
         RecordDescrip = "# of Students"
         KeyName = clsRptList.Get_Next_Key()
@@ -42,7 +42,7 @@ Public Class clsIFormLetterFillin
     Public Sub New()
         ActiveReport = Nothing
         ReportName = "FormLetterFillIn"
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         Title = "Fill In Form Letter"
         RecordDescrip = "# of Students"
         KeyName = clsRptList.Get_Next_Key()

@@ -9,7 +9,7 @@ Public Class clsIGenAlert
     Public Sub New()
         ActiveReport = Nothing
         ReportName = "GenAlert"
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         SubReportNo = 5
         Title = "Alerts (Need to know)"
         RecordDescrip = "# of Students to check"

@@ -9,7 +9,7 @@ Public Class clsIHearingSumry
     Public Sub New()
         ActiveReport = Nothing
         ReportName = "HearingSumry"
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         MyBase.BodyText = "Hearing"
         Title = BodyText & " Summary"
         RecordDescrip = "Screening Records to check"

@@ -9,7 +9,7 @@ Public Class clsIIHPs
     Public Sub New()
         ActiveReport = Nothing
         ReportName = "IHPs"
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         SubReportNo = 9
         Title = "IHP Report"
         RecordDescrip = "# of Students to check"
@@ -72,7 +72,7 @@ Public Class clsIIHPsSumry
     Public Sub New()
         ActiveReport = Nothing
         ReportName = "IHPsSumry"
-        Fill_Defaults(Me)
+        Open_IRpts.Fill_Defaults(Me)
         SubReportNo = 1
         Title = "EAPs/IHPs Summary"
         RecordDescrip = "# of Students to check"

@@ -665,7 +665,7 @@ Public Class clsRptList
             Case "MEDSLST"
                 RptReturned = New clsIMedsLst
 
-            Case "MEDICAIDLSTIRV"
+            Case "MEDICAIDLSTVELTAZO"
                 RptReturned = New clsIMedicaidListVeltazo
 
             Case "MEDSLSTHIST"
