@@ -1149,6 +1149,41 @@ Public Class sqlItem
         ''' numbers keep their meaning.
         ''' </summary>
         StringList1
+        ' The names RenneFen's criteria use for the types above
+        none = Unspecified
+        noType = Unspecified
+        DT_Unknown = Unspecified
+        charData = StringItem
+        text = StringItem
+        [String] = StringItem
+        DT_String = StringItem
+        dtText = StringItem
+        DT_Guid = StringItem
+        timeBit = StringList
+        charList = StringList
+        lookup = StringList
+        stringList2 = StringList1
+        lookup2 = StringList1
+        numeric = NumericItem
+        longInteger = NumericItem
+        GenNumber = NumericItem
+        dbInteger = NumericItem
+        dtInteger = NumericItem
+        isInteger = NumericItem
+        DB_Int = NumericItem
+        DT_Numeric = NumericItem
+        shortDate = DateItem
+        date_ = DateItem
+        dtDate = DateItem
+        DateType = DateItem
+        dateTime = DateItem
+        DT_Date = DateItem
+        time = TimeItem
+        simpleTime = TimeItem
+        DT_Time = TimeItem
+        yesNo = BooleanValue
+        [boolean] = BooleanValue
+        DT_Logical = BooleanValue
     End Enum
 
     '*******************************************************************************
@@ -1417,6 +1452,19 @@ Public Class sqlItem
         ''' reorder.
         ''' </summary>
         sqlClause   '4    (can only be used to PREPEND an SQL Clausee)
+        ' The names RenneFen's criteria use for the types above
+        SQL = Direct
+        Main_Test = Direct
+        Compare = Direct
+        colm = Direct
+        ConstVal = Direct
+        isString_List = Direct
+        Criterion = Direct
+        Argument = Direct
+        SqlFieldItem = Direct
+        RC4Student = Direct
+        BoolCheckBox = Direct
+        SQL_Code = sqlClause
     End Enum
 
     '*******************************************************************************

@@ -246,7 +246,7 @@ Partial Public Class NABaseRpt
                     'THESE TWO LINES ARE FOR THE WEB SERVER TO WORK WITH P.C. PRNTER SETTINGS!
                     Me.Document.Printer.Landscape = False
                 End If
-                Application.DoEvents() ' insure report header prints
+                Do_Events() ' insure report header prints
             End If
             ' Create Flat File
             If RptParms.createFlatFile Then
@@ -282,7 +282,7 @@ Partial Public Class NABaseRpt
             ' 1 row. In that case the report is treated as empty and cancelled.
             If RptParms.RetrieveData(1, lclSQLSelect) < 1 Then numrecs = 0 ' Report specific data
 
-            Application.DoEvents() ' insure RunOptions form update (if called from VFP as a nested form) does not cause problems
+            Do_Events() ' insure RunOptions form update (if called from VFP as a nested form) does not cause problems
 
             dr = RptParms.Recordset
             RptParms.callingForm.numRecs = numrecs ' Must Be Done After Data Retrieval In RetrieveData()
@@ -303,7 +303,7 @@ Partial Public Class NABaseRpt
                 ' looking up these names.
                 Me.Fields.Add(dr.GetName(i))
             Next i
-            Application.DoEvents() ' N4V4 ap 4
+            Do_Events() ' N4V4 ap 4
         Catch ex As Exception
             RptStuf.Err_Hndler(ex, ReportData.UserCancelled, "NABaseRpt.DataInitialize [" & ReportData.ReportName & "]")
         End Try
@@ -322,7 +322,7 @@ Partial Public Class NABaseRpt
 
         Try
             ' Pumps Windows messages on every fetch, so UI events can run between rows.
-            Application.DoEvents() ' N4V4 ip3
+            Do_Events() ' N4V4 ip3
 
             ErrLoc = 1
             ' The checks run in this order so that dr.Read() is called only when every other stop
@@ -388,7 +388,7 @@ Partial Public Class NABaseRpt
                 End If
                 ErrLoc = 12
             End If
-            Application.DoEvents() ' N4V4 ap 2
+            Do_Events() ' N4V4 ap 2
             ErrLoc = 13
             ' This runs only on the call that reports EOF, not once per row.
             If eArgs.EOF AndAlso ShowRecordCount Then
@@ -420,7 +420,7 @@ Partial Public Class NABaseRpt
 
             'THIS CHECK IS TO FIX AN ERROR PRODUCED WHEN THE CHART REPORT IS RUN
             If ReportData.ReportName = "ChartHtWt_BMI" Then
-                Application.DoEvents()
+                Do_Events()
             ElseIf ReportData.ReportName.StartsWith("OregonCompl") Then
                 'FORM CLEANS UP PRIOR TO SUBMITTING TO SERVER, NOT DOING IT HERE.
                 Exit Sub
@@ -428,7 +428,7 @@ Partial Public Class NABaseRpt
 
             ' Reports whose name starts with "OregonCompl" return above and never reach this
             ' cleanup. StartsWith is case-sensitive even under Option Compare Text.
-            Application.DoEvents()
+            Do_Events()
             ' Readers are closed here before the connection is closed at the end.
             If Not dr Is Nothing Then
                 RptStuf.DB_Access.CloseDataReader(dr)

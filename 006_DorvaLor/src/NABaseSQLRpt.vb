@@ -136,7 +136,7 @@ Public Class NABaseSQLRpt
             End If
 
             ' Runs once per fetch so the form keeps responding during long reports.
-            Application.DoEvents()
+            Do_Events()
 
         Catch clsE As Exception
             Call RptStuf.Err_Hndler(clsE, ReportData.UserCancelled, "NABaseSQLRpt:FetchData [" + ReportData.ReportName + "]")
@@ -146,7 +146,7 @@ Public Class NABaseSQLRpt
 
     Public Sub NABaseRpt_ReportEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ReportEnd
         Try
-            Application.DoEvents()
+            Do_Events()
 
             If Not (drSub Is Nothing) Then
                 RptStuf.DB_Access.CloseDataReader(drSub)

@@ -138,7 +138,7 @@ Public Class NABaseSubRpt
                 eArgs.EOF = False
             End If
 
-            Application.DoEvents()
+            Do_Events()
         Catch clsE As Exception
             Call RptStuf.Err_Hndler(clsE, ReportData.UserCancelled, "NABaseSubRpt:FetchData [" + ReportData.ReportName + "]")
         End Try

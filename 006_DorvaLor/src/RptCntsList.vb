@@ -380,7 +380,7 @@ Public Class RptCntsList
                                 Else
                                     shclCtr(rev) += 1
                                 End If
-                                Application.DoEvents()
+                                Do_Events()
                             Next
                         End If
                     End If
@@ -411,7 +411,7 @@ Public Class RptCntsList
                 ' Need this info to print itemized list at the end of the report.
                 Call SharedFns.Sort_strs(schlSortd, sPtrArry)
             End If
-            Application.DoEvents()
+            Do_Events()
 
             ' Get total count of the List-Items; Add # Occurrences of the same List-Item. 
             itmCnts = New List(Of Integer)
@@ -430,7 +430,7 @@ Public Class RptCntsList
                 itm = itm.Substring(4)
                 schlItems.Add(itm)
                 schlSortd(idx) = itm
-                Application.DoEvents()
+                Do_Events()
             Next
 
             ' Entries from all schools are merged by item text into school-0 entries. These are
@@ -526,7 +526,7 @@ Public Class RptCntsList
                     End If
                 Next
             End If
-            Application.DoEvents()
+            Do_Events()
 
             DB_Access.CloseDataReader(dr)
 
@@ -560,7 +560,7 @@ Public Class RptCntsList
 
         GetListItems = New List(Of String)
         Try
-            Application.DoEvents()
+            Do_Events()
 
             ' Replace substitutes every occurrence, so "XXX", "YYY" and "ZZZ" must not appear
             ' anywhere else in the statement, including the clauses taken from ReportData.
@@ -589,7 +589,7 @@ Public Class RptCntsList
                             GetListItems.Add(lstItem)
                         End If
                     End If
-                    Application.DoEvents()
+                    Do_Events()
                 End While
             End If
 

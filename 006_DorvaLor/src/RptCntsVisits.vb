@@ -68,7 +68,7 @@ Public Class RptCntsVisits
 
 			sql = ReportData.GetSQLStatement(1)
 
-			Application.DoEvents()
+			Do_Events()
 			rdr = DB_Access.Run_SQL_Select(NA_Globals.DBType, sql, CommandType.Text, 300)
 
 			If rdr.HasRows Then
@@ -124,7 +124,7 @@ Public Class RptCntsVisits
 						SumryData(curSumry + 6) += vis_tm
 
                         med.Clear()
-                        Application.DoEvents()
+                        Do_Events()
                         parmtr = med.Get_Meds(stdnt_key, visit_no)
                         ' A visit counts once, however many doses it has, if any entry has a
                         ' Med_Key above zero.
@@ -142,7 +142,7 @@ Public Class RptCntsVisits
                         End If
 
                         Proc.Clear()
-                        Application.DoEvents()
+                        Do_Events()
                         parmtr = Proc.Get_Procs(stdnt_key, visit_no)
                         If parmtr > 0 Then
                             Dim dosing As Boolean = False
@@ -160,7 +160,7 @@ Public Class RptCntsVisits
 					End If
 
 					prvstdnt = dt
-                    Application.DoEvents()
+                    Do_Events()
 				Loop
 
 				' The last school has no following school to trigger its totals.
@@ -210,7 +210,7 @@ Public Class RptCntsVisits
                             Next
                         End If
 
-                        Application.DoEvents()
+                        Do_Events()
                     Loop
 
 				End If

@@ -108,7 +108,7 @@ Partial Public Class RptFormLetter
                 Catch ex As Exception
                     rtb_Letter.Text = tc
                 End Try
-                Application.DoEvents()
+                Do_Events()
             End If
         Catch ex As Exception
             Err_Hndler(ex, ReportData.UserCancelled, "RptFormLetter:Detail")

@@ -407,7 +407,7 @@ Public Class RptGeneric
       If (Me.LayoutAction = LayoutAction.PrintSection) Then SQL_Stmt_Set(Me.ReportData, "No_Sub")
 
       ' Pending window messages are processed between detail rows.
-      System.Windows.Forms.Application.DoEvents()
+      Do_Events()
 
     Catch ex As Exception
       Err_Hndler(ex, ReportData.UserCancelled, "RptGeneric:Detail")

@@ -266,7 +266,7 @@ Public Class RptImmNonCompStuds
                 immCol.Add(ImmDLst(i1))
                 notCol.Add(ImmNLst(i1))
 
-                Application.DoEvents()
+                Do_Events()
                 i1 += 1
                 If doAdd Then Exit Do
             Loop
@@ -468,7 +468,7 @@ Public Class RptImmNonCompStuds
                     ' full history when it returns nothing.
                     If i1 <= 0 AndAlso rptyp <> 6 AndAlso rptyp <> 7 Then
                         'For ped & tchr imms reports, retrieve immunizations 
-                        Application.DoEvents()
+                        Do_Events()
                         i1 = StudImms.Get_Immuns(lstid)
                     End If
                     If i1 < 0 Then
@@ -877,7 +877,7 @@ Public Class RptImmNonCompStuds
                 End If
                 cnt += 1
                 ReportData.Progress = cnt
-                Application.DoEvents()
+                Do_Events()
             Loop
             DB_Access.CloseDataReader(dr)
             If j > 0 Then

@@ -367,7 +367,7 @@ Public Class RptImmNonCompSumry
 
                         ' Zero or fewer matching records triggers a second load by student key.
                         If idx <= 0 Then
-                            System.Windows.Forms.Application.DoEvents()
+                            Do_Events()
                             idx = Me.StudImms.Get_Immuns(stud_key)
                         End If
 
@@ -449,7 +449,7 @@ Public Class RptImmNonCompSumry
                 holdstd = stud_key
                 recnbr += 1
                 ReportData.callingForm.Progress = recnbr
-                System.Windows.Forms.Application.DoEvents()
+                Do_Events()
 
             Loop
 

@@ -175,7 +175,7 @@ Public Class RptImmunz
                     lbl_Assessment.Text = imm
                 End If
                 ' Lets the calling form repaint and handle input between students.
-                Application.DoEvents()
+                Do_Events()
 
                 'add a Report_Progress entry
                 Share_Rpts.Update_RevTbl(sID, ReportData.ReviewType, RptDat(ec).School_No, ReportData)

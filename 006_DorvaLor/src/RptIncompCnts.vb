@@ -252,7 +252,7 @@ Public Class RptIncompCnts
             Do While rr.Read  '  ** Students **
                ' Keeps the form responsive and the progress display current during the long
                ' student loop.
-               Application.DoEvents()
+               Do_Events()
                cnt += 1
                ReportData.callingForm.Progress = cnt
                stdnt = GenDB.drInt(rr, "Student_Key")
@@ -289,7 +289,7 @@ Public Class RptIncompCnts
                      ' immunizations. When blank, all of the student's immunizations are loaded.
                      Dim imxes As String = ReportData.BodyText.Trim()
                      Dim unrst As Boolean = (imxes.Length = 0) 'unrestricted
-                     Application.DoEvents()
+                     Do_Events()
                      ' The same collection is cleared and reloaded for each student.
                      Imms.Clear()
                      If imxes.Length = 0 Then
@@ -349,7 +349,7 @@ Public Class RptIncompCnts
                   End If
                   '
                   If anyScrns Then
-                     Application.DoEvents()
+                     Do_Events()
                      Scrns.Clear()
                      Scrns.Get_Scrns(stdnt)
                      ' The offset passed is the block start plus the type's first slot.
@@ -398,7 +398,7 @@ Public Class RptIncompCnts
             Loop
          End If
          '
-         Application.DoEvents()
+         Do_Events()
          ' One school fills exactly 88 slots, so more than 90 means at least two blocks, and a
          ' combined block is added.
          If SumryData.Count > 90 Then
@@ -418,7 +418,7 @@ Public Class RptIncompCnts
          End If
          ' After the loop, school equals the number of schools.
          ReportData.callingForm.Progress = school
-         Application.DoEvents()
+         Do_Events()
          '  Add student data
          school = SumryData.Count  '   Does not select dups
          If school < 1 Then school = 1  '   Make sure it's > 0
@@ -431,7 +431,7 @@ Public Class RptIncompCnts
          '
          school = ReportData.RetrieveData(1, sql)
          '  Reset to avoid addln sql call retrieve empty recordset
-         Application.DoEvents()
+         Do_Events()
          ' The report binds to these rows only to drive Detail_Format; no text box shows their
          ' fields.
          dr = ReportData.Recordset
@@ -457,7 +457,7 @@ Public Class RptIncompCnts
       '
       Try
          dataIndex += 1
-         Application.DoEvents()
+         Do_Events()
          ' After the 88 slots of a block, move on to the next block.
          If dataIndex > 88 Then
             pgeIndex += 1   '  Move to next data page

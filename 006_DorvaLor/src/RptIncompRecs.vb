@@ -290,7 +290,7 @@ Partial Public Class RptIncompRecs
 
       Dim nocodes As Boolean = (selcol.Length = 0)
       ' Lets the window repaint during long per-student lookups.
-      System.Windows.Forms.Application.DoEvents()
+      Do_Events()
 
       Imms.Clear()
       If selcol.Length = 0 Then
@@ -343,7 +343,7 @@ Partial Public Class RptIncompRecs
 
     If anyScrns Then
 
-      System.Windows.Forms.Application.DoEvents()
+      Do_Events()
       Scrns.Clear()
       Scrns.Get_Scrns(studKey)
       If scrVision Then

@@ -179,7 +179,7 @@ Public Class RptJustText
                     ' School comes first here, so sorting this array orders the second list by
                     ' school and then by login.
                     astrWork(intWork) = strAns & "   " & strWhereClause
-                    System.Windows.Forms.Application.DoEvents()
+                    Do_Events()
                 End While
                 DB_Access.CloseDataReader(dr)
 

@@ -25,7 +25,7 @@ Partial Public Class RptMedCounts
             If (j < 1) Then
                 cols = 0
             End If
-            Call System.Windows.Forms.Application.DoEvents()
+            Call Do_Events()
             dr = ReportData.Recordset
             ' Reports the chart row count to the calling form's progress.
             ReportData.callingForm.Progress = cols

@@ -426,7 +426,7 @@ Partial Public Class RptMoActivity
             End If
 
             ' Lets the calling form repaint and react between rows while the report builds.
-            System.Windows.Forms.Application.DoEvents()
+            Do_Events()
             location = 38
 
             Exit Sub

@@ -58,7 +58,7 @@ Public Class RptNurseStats : Inherits NABaseRpt
 
             Try
                 ' Keeps the calling form responsive while the query runs.
-                Application.DoEvents()
+                Do_Events()
                 dr = DB_Access.Run_SQL_Select(NA_Globals.DBType, msg)
             Catch ex As Exception
                 errhdlr.ErrorData(-1, "Error retrieving Visit data.", ex.Message, "", "RptNurseStats:Get_Data")
@@ -121,7 +121,7 @@ Public Class RptNurseStats : Inherits NABaseRpt
 
                         mins(el + 4) += elap
                     End If
-                    Application.DoEvents()
+                    Do_Events()
                 End While
             End If
 

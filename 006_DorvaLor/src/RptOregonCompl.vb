@@ -220,7 +220,7 @@ Partial Public Class RptOregonCompl
             End If
 
             '=====================
-            System.Windows.Forms.Application.DoEvents()
+            Do_Events()
             '=====================
 
         Catch ex As Exception
@@ -630,7 +630,7 @@ BypassReqCheck:
                         End If
 
                         ' Yields to the UI on each slot so progress can repaint during long runs.
-                        System.Windows.Forms.Application.DoEvents()
+                        Do_Events()
                     Next i1 'check all vaccines for required/valid
 
                     If hasAll Then 'has All

@@ -120,7 +120,7 @@ Partial Public Class RptOregonComplSub1
 
             End If
             ' Lets the window process pending messages while the report formats.
-            System.Windows.Forms.Application.DoEvents()
+            Do_Events()
 
         Catch ex As Exception
             RptStuf.Err_Hndler(ex, ReportData.UserCancelled, "RptOregonComplSub1:Format")

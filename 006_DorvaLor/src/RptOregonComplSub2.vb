@@ -200,7 +200,7 @@ Public Class RptOregonComplSub2
                     End If
                 End If
             End If
-            System.Windows.Forms.Application.DoEvents()
+            Do_Events()
         Catch ie As Exception
             ' Errors go to Err_Hndler and are not rethrown here.
             RptStuf.Err_Hndler(ie, ReportData.UserCancelled, "RptOregonComplSub2:Format")

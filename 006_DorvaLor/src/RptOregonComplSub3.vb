@@ -64,7 +64,7 @@ Public Class RptOregonComplSub3
             Field3.Height = lcl_height
             Field4.Height = lcl_height
             Field5.Height = lcl_height
-            System.Windows.Forms.Application.DoEvents()
+            Do_Events()
         Catch ex As Exception
             Err_Hndler(ex, ReportData.UserCancelled, "RptOregonComplSub3:Format")
         Finally

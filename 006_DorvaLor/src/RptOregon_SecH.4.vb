@@ -137,7 +137,7 @@ Partial Public Class RptOregon_SecH
             Case Else
               If first = 1 Then RptData(mmd) += 1
           End Select
-          rCodes.Add(catCode) : Application.DoEvents() : first += 1
+          rCodes.Add(catCode) : Do_Events() : first += 1
         End While
         first = State_ImmReqs.OR_Category_Primary(rCodes, exempt)
         If first = 6 Then RptData(1) += 1
@@ -155,7 +155,7 @@ Partial Public Class RptOregon_SecH
                rCodes.Contains(9) = False Then RptData(6) += 1
           End If
         End If
-        Application.DoEvents()
+        Do_Events()
       End While
       exempt = "Select Count(Student_Key) From Students" & " Where " & schlClause &
          " And Yr_Started_K Between " & GenDB.Prep_Fld(SharedFns.Get_Yr_Started_K(12)) &

@@ -465,7 +465,7 @@ Partial Public Class RptStudent
         catloc = 40
         Update_RevTbl(key, ReportData.ReviewType, grade, ReportData)
         ' This processes pending Windows messages before the next student is formatted.
-        System.Windows.Forms.Application.DoEvents()
+        Do_Events()
       End If
       catloc = 41
       Return

@@ -643,7 +643,7 @@ Module RptStuf
                     End If
                 End With
             Next
-            System.Windows.Forms.Application.DoEvents()
+            Do_Events()
         Catch ex As Exception
             ' Errors go out with cancelld False, so Err_Hndler reports them. Lines built before
             ' the error are still returned.

@@ -63,7 +63,7 @@ Public Class RptSubVisitSumry
             ' Cleared first so stdnts(0) is always this visit's student and never one left from
             ' the previous row.
             stdnts.Clear()
-            Application.DoEvents()
+            Do_Events()
             Lcl_Cnt = stdnts.Load_col("Student_Key = " & Lcl_Vst.Student_Key.ToString, False)
             If Lcl_Cnt > 0 Then
                 With stdnts(0)
@@ -142,7 +142,7 @@ Public Class RptSubVisitSumry
             '   For now just get first med
             If Rpt_Type = 2 Then                                    'Meds Given report
                 Lcl_Str = ""
-                Application.DoEvents()
+                Do_Events()
                 ' Only the first medication of the visit is shown.
                 Lcl_Cnt = vst_meds.Get_Meds(Lcl_Vst.Student_Key, Lcl_Vst.Visit_No)
                 If Lcl_Cnt > 0 Then
@@ -365,7 +365,7 @@ Public Class RptSubVisitSumry
         Finally
             ' The reader is closed on every path, including errors.
             DB_Access.CloseDataReader(drMed)
-            Application.DoEvents()
+            Do_Events()
 
         End Try
     End Function

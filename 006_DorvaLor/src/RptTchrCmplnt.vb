@@ -164,7 +164,7 @@ Public Class RptTchrCmplnt
                     cnt += 1
                     ReportData.callingForm.Progress = cnt
                     ' Lets the form repaint the progress while rows are read.
-                    System.Windows.Forms.Application.DoEvents()
+                    Do_Events()
                 Loop
                 Me.numSchools = CShort(schools.Count)
             End If

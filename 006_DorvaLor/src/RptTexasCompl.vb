@@ -162,7 +162,7 @@ Public Class RptTexasCompl
                 rpt1.GradeNo = grds(shl)
                 rpt1.Rpt_Data = RptData
 
-                Application.DoEvents()
+                Do_Events()
             End If
 
         Catch ex As Exception
@@ -372,7 +372,7 @@ Public Class RptTexasCompl
 
                     End Select
 
-                    Application.DoEvents()
+                    Do_Events()
                 Next
             Loop
 

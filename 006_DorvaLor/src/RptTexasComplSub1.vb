@@ -170,7 +170,7 @@ Partial Public Class RptTexasComplSub1
             RptStuf.Err_Hndler(ex, ReportData.UserCancelled, "RptTexasComplSub1:Format")
         Finally
             ' Runs for every row, including the early Exit Sub paths.
-            Application.DoEvents()
+            Do_Events()
         End Try
 
     End Sub

@@ -327,7 +327,7 @@ Partial Public Class RptVisionSumry : Inherits NABaseRpt
           End If
 
           ' Keeps the progress display responsive during a long read.
-          Windows.Forms.Application.DoEvents()
+          Do_Events()
 
         End If
 

@@ -28,6 +28,10 @@ Public Class clsRptList
         ClinicVisit_Dates
         Screening_Dates
         CanSort
+        ' The names RenneFen uses for the fields above
+        MinimalData = OnlyWithData
+        dateVstLog = ClinicVisit_Dates
+        dateScren = Screening_Dates
     End Enum
 
     ''' <summary>
