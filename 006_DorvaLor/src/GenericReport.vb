@@ -16,7 +16,7 @@ Imports NAV4_DBAcc.SharedFns
 
 #Region " Class Property Variable Declarations "
 
-    Private lclcallingForm As PrtRpt
+    Private lclcallingForm As Object
     Private activeRpt As NABaseRpt
     Private rptyp As NAV4_DBAcc.INAReport.INARptType
     Private subtyp As NAV4_DBAcc.INAReport.INARptSubType
@@ -195,13 +195,14 @@ Imports NAV4_DBAcc.SharedFns
     End Property
 
     '*******************************************************************************
-    '** Holds a reference to the calling form
+    '** Holds a reference to the calling form (a PrtRpt; its Progress, numRecs and Cancelled are
+    '** reached late-bound, so a report runs without loading the window's type)
     '*******************************************************************************
-    Public Property callingForm() As PrtRpt
+    Public Property callingForm() As Object
         Get
             Return lclcallingForm
         End Get
-        Set(ByVal Value As PrtRpt)
+        Set(ByVal Value As Object)
             lclcallingForm = Value
         End Set
     End Property
@@ -913,7 +914,7 @@ Imports NAV4_DBAcc.SharedFns
     ''' includes ToDisk. The report is returned even when nothing was exported.
     ''' </summary>
     Public Function Submit(ByVal rpt As NABaseRpt, _
-                         ByRef callingFrm As PrtRpt) As NABaseRpt
+                         ByRef callingFrm As Object) As NABaseRpt
         Dim filnamstr As String
 
         Try

@@ -1979,7 +1979,7 @@ Module RptStuf
     ''' Submits the report. When bit 1 of Destination is set and ByPassRptForm is not, it also shows
     ''' the report in a ViewRpt. A cancelled run returns at once, without any clean-up.
     ''' </summary>
-    Public Sub RunReport(ByRef RptIParms As GenericReport, ByRef callingForm As PrtRpt, rptCancelled As Boolean, prtrName As String)
+    Public Sub RunReport(ByRef RptIParms As GenericReport, ByRef callingForm As Object, rptCancelled As Boolean, prtrName As String)
         'In the base class themselves, the Submit function sets the Destination.
         Dim rptobj As NABaseRpt = Nothing
 
@@ -1999,13 +1999,7 @@ Module RptStuf
                     "Error: " & ex.Message, "Report Error")
         End Try
 
-        If ((RptIParms.Destination And 1) = 1) AndAlso Not rptobj.ByPassRptForm Then
-            Dim Rpt_Viewer As New ViewRpt() With {.Title = RptIParms.Title}
-            ' A PrintWidth over 7.5 switches the printer to landscape.
-            rptobj.Document.Printer.Landscape = (RptIParms.PrintWidth > 7.5)
-            Rpt_Viewer.AR_Report = rptobj
-            Rpt_Viewer.Show()
-        End If
+        If ((RptIParms.Destination And 1) = 1) AndAlso Not rptobj.ByPassRptForm Then ShowViewer(RptIParms, rptobj)
 
         If rptobj Is Nothing Then Exit Sub
 
@@ -2025,6 +2019,16 @@ Module RptStuf
 
         rptobj.Dispose()
         rptobj = Nothing
+    End Sub
+
+    ' The viewer window is opened here, apart from RunReport, so a report sent to a file or a
+    ' printer runs without loading the window's type.
+    Private Sub ShowViewer(RptIParms As GenericReport, rptobj As NABaseRpt)
+        Dim Rpt_Viewer As New ViewRpt() With {.Title = RptIParms.Title}
+        ' A PrintWidth over 7.5 switches the printer to landscape.
+        rptobj.Document.Printer.Landscape = (RptIParms.PrintWidth > 7.5)
+        Rpt_Viewer.AR_Report = rptobj
+        Rpt_Viewer.Show()
     End Sub
 
 
