@@ -14,6 +14,7 @@ Public Class ViewRpt
     Dim rpt3 As New NABaseRpt
 
     Public Sub New()
+        InitializeComponent()
         SetWindow("ViewRpt", Me)
     End Sub
 
