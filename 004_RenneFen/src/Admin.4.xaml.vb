@@ -540,7 +540,7 @@ Partial Public Class Admin
 
                         Else
                             grp = CntrlHelpers.Get_Form_Index("StartUp")
-                            If grp > -1 Then DirectCast(My.Application.Windows(grp), StartUp)("RBld") = ""
+                            If grp > -1 Then DirectCast(My.Application.Windows(grp), ControlPanel)("RBld") = ""
                         End If
 
                         cmd_Retrieve_Click(cmd_Retrieve, New RoutedEventArgs)

@@ -225,7 +225,7 @@ Partial Public Class AdminCP
         Case "Rest"
           Me.Close()
           ' The window is closed before the splash is shown.
-          My.Windows.NA_Splash.Show()
+          Call New NA_Splash().Show()
       End Select
     End Set
   End Property

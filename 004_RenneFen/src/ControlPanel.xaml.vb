@@ -305,9 +305,9 @@ Partial Public Class ControlPanel
             ' re-enables it even after an error.
             Dim fm_idx As Integer = Get_Form_Index("Admin")
             If fm_idx >= 0 Then
-                Call Form2Front(CType(My.Application.Windows(fm_idx), frmADMIN))
+                Call Form2Front(CType(My.Application.Windows(fm_idx), Admin))
             Else
-                Dim myForm As New frmADMIN
+                Dim myForm As New Admin
                 myForm.Show()
             End If
         Catch ex As Exception
@@ -394,7 +394,7 @@ Partial Public Class ControlPanel
 
             ' Unlike the other forms, student records open a new window on every click, and each
             ' one is listed in disp_StudRecs.
-            Dim tmp As SI_MainWindow = New SI_MainWindow
+            Dim tmp As StudentInfo = New StudentInfo
 
             tmp.Show()
 
@@ -639,7 +639,7 @@ Partial Public Class ControlPanel
                             Dim ky As Integer = studlst_All.Find_Index(i)
                             If Not ky = -1 Then
                                 If uiTrace Then Logit.LogMulti("ControlPanel.Check4Backups: Opening Student record for " & studlst_All(ky).Student_Name)
-                                Dim myForm As SI_MainWindow = New SI_MainWindow
+                                Dim myForm As StudentInfo = New StudentInfo
                                 myForm.Show()
                                 myForm.Remote_Cmd = "Slct " & s2
                             End If

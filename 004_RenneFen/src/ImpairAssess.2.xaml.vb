@@ -296,7 +296,7 @@ Partial Public Class ImpairAssess
 		If ShowingStudentInfo Then Exit Sub
 		Try
 			ShowingStudentInfo = True
-			Dim stud_form As Student_Frm = Find_Open_StudentForm(stud_Rec.Student_Key)
+			Dim stud_form As StudentInfo = Find_Open_StudentForm(stud_Rec.Student_Key)
 			' An empty Remote_Cmd or "-1" is taken to mean the student form is not yet showing a
 			' student, so it is shown and told to select this one; otherwise it is brought to the
 			' front.

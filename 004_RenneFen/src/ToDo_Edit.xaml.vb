@@ -263,7 +263,7 @@ Partial Public Class ToDo_Edit
                 End If
             Else
                 cMsg = "Error initializing Student Information form."
-                Dim ff As Student_Info = Find_Open_StudentForm(curTD.Student_Key)
+                Dim ff As StudentInfo = Find_Open_StudentForm(curTD.Student_Key)
                 ' An empty Remote_Cmd or "-1" is taken as a form that has not been told which
                 ' student to show. It is shown and then sent "Slct" with the key; otherwise it is
                 ' only brought to the front.

@@ -1,0 +1,525 @@
+Option Compare Text
+
+Imports System.IO
+Imports System.Collections.ObjectModel
+Imports System.Windows.Media
+Imports System.Windows.Shell
+Imports NAV4_DBAcc
+Imports DorvaLor
+
+''' <summary>
+''' The program's own global state and the procedures that start, set up and end a Nurse's Aide
+''' session. NA_Splash runs NA_Start; the shared pieces are handed to NAV4_DBAcc (New Acc_DB,
+''' Acc_DB.Share_Globals) and to DorvaLor (the clsRptList kept in Open_IRpts).
+''' </summary>
+Module ProjStuf
+
+#Region " Constants "
+    Public Const cCmdLineFlgLOG As String = "/LOG"      'Command-line flag that turns tracing on
+    Public Const cCmdLineFlgTRACE As String = "/TRACE"  'Command-line flag that turns tracing on
+    Public Const cCmdLineFlgINI As String = "/F"        'Command-line flag naming the .ini file (as the launcher reads it)
+    Public Const NavLog As String = "NAV4_RenneFen"     'Section of the trace log written by this program
+    Public Const cIniFileName As String = "NursesAide.ini"
+    Public Const cDfltAccessLevel As String = "App_2 CV_22110 SI_22211022211 ADM_22211112211 PDA_2"
+#End Region
+
+#Region " Enumerations "
+    ''' <summary>
+    ''' How this computer reaches its data: 0 = not (yet) known, a stand-alone computer with its own
+    ''' database, a client on a network (with or without a local back-up database), or the
+    ''' administrator who sees every school.
+    ''' </summary>
+    Public Enum UserType As Short
+        NotDefined = 0
+        Unknown = 0
+        None = 0
+        StandAlone = 1
+        Networked = 2
+        NetworkNoBU = 2
+        Networked_WithoutBU = 2
+        Networked_WithBU = 3
+        Administrator = 4
+        SysAdmin = 4
+        Clinic = 5
+    End Enum
+#End Region
+
+#Region " Program-wide state "
+    Public CRLF As String = Convert.ToChar(13) & Convert.ToChar(10)
+    Public uiTrace As Boolean = False       'Trace on: everything is logged to Logit
+    Public uiAppPath_pgm As String = ""     'Program folder, ends with "\"
+    Public uiAppPath_data As String = ""    'Data folder, ends with "\"
+    Public Logit As Log2Ini                 'Trace log
+    Public rethrow As Boolean = False       'Last answer of a HandleError
+    Public errhdlr As Error_Handler
+    Public NA_Globals As clsGlobals
+    Public DB_Access As Acc_DB
+    Public TblsUpdated As TablesUpdated
+    Public Open_IRpts As clsRptList         'The reports (DorvaLor)
+    Public INILists As clsIniLists
+    Public Pass_Data As String = ""         'Message handed from one window to the next
+
+    Public CurrentUser As UserType = UserType.NotDefined
+    Public UserAccess As New clsPgmAccs
+    Public NA_Users As NA_Users
+    Public curUser As Integer = -1          'Index of the logged-on user in NA_Users
+    Public rptsOnly As Boolean = False      'Session that only runs reports
+
+    Public Lcl_School As School
+    Public allSchls As SchoolAccess
+    Public numSchools As Short = 0
+
+    Public Immunz_All As St_Immunz
+    Public studlst_All As StudLst
+    Public Teacherlst_All As Teachers
+    Public MedsLst_All As MedsList
+    Public Gradelst_All As ObservableCollection(Of String)
+    Public To_Do_Types As Collection(Of String)
+
+    Public backupRec As RecordBackup
+    Public PrtList As clsDispRpts
+    Public rgbVals As clsRGB
+    Public CS_Current As clsClrScheme
+    Public CS_ColorSchemes As clsClrSchemes
+
+    ' Colours of the current colour scheme (SetWPF_Colors).
+    Public brush_Window As SolidColorBrush
+    Public brush_Error As SolidColorBrush
+    Public brush_Required As SolidColorBrush
+    Public brush_Acceptable As SolidColorBrush
+    Public brush_Border As SolidColorBrush
+    Public brush_Top As SolidColorBrush
+    Public brush_Focus As SolidColorBrush
+    Public brush_ColorScheme As Brush       'Background of the control panel's buttons
+
+    Public MyJumpList As JumpList
+#End Region
+
+#Region " Start "
+    ''' <summary>
+    ''' Starts a session: connects to the database, lets the user log in and opens the control
+    ''' panel. False when the program cannot go on (no database, login cancelled).
+    ''' </summary>
+    Public Function NA_Start() As Boolean
+        Try
+            If Not Init_DB(Command()) Then Return False
+
+            Dim inits As String = ""
+            If Not Login(inits) Then Return False
+
+            Call SetUserData(NA_Globals.ConnectionStringMain, Lcl_School.School_No, inits, True)
+            Call SetGlobals()
+
+            If uiTrace Then Logit.LogMulti("ProjStuf:Init_DB-Checking whether backup needs to be performed.")
+            Call ProcBackup("Logon")
+
+            Dim cp As New ControlPanel
+            cp.Show()
+            Return True
+        Catch ex As Exception
+            If uiTrace Then Logit.LogMulti("ProjStuf.NA_Start: Error - " & ex.Message)
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235312, "Error starting the Nurse's Aide program.",
+                                          ex, "No remedy is available.", "ProjStuf.NA_Start")
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The window-free part of the start: reads the .ini file (named after /F on the command line,
+    ''' else NursesAide.ini in the data folder), connects through NAV4_DBAcc and shares the globals
+    ''' with it and with DorvaLor, and loads the schools of this SQL login.
+    ''' </summary>
+    Public Function Init_DB(ByVal cmdLine As String) As Boolean
+        If uiTrace Then Logit.LogMulti("ProjStuf:Init_DB-Entering")
+
+        errhdlr = New Error_Handler
+        errhdlr.log_name = uiAppPath_data & "error.log"
+        NA_Globals = New clsGlobals
+        NA_Globals.IniFile = IniFileFromCommandLine(cmdLine)
+        Acc_DB.Share_Globals = NA_Globals
+
+        DB_Access = New Acc_DB
+        DB_Access.Error_Hndlr = errhdlr
+        DB_Access.TraceIt = uiTrace
+        If uiTrace AndAlso Logit IsNot Nothing Then DB_Access.LogFilename = Logit.FileName
+        TblsUpdated = Acc_DB.Share_TblsUpdated
+
+        Dim connStr As String = GenDB.Build_ConnectionString(NA_Globals.DBType, NA_Globals.IniFile)
+        DB_Access.EstablishConnection(connStr)
+        If NA_Globals.ConnectionStringMain.Trim.Length = 0 Then
+            If uiTrace Then Logit.LogMulti("ProjStuf:Init_DB-No database connection")
+            Return False
+        End If
+
+        Dim sqlID As String = SharedFns.Get_ParmVal(NA_Globals.ConnectionStringMain, "User ID", ";")
+        If sqlID.Trim.Length = 0 Then sqlID = "NursesAide"
+        allSchls = New SchoolAccess
+        allSchls.SQLID = sqlID
+        allSchls.Fetch()
+        numSchools = CShort(allSchls.Count)
+
+        If NA_Globals.DBType = 1 Then
+            CurrentUser = UserType.StandAlone
+        ElseIf allSchls.IsAdmin Then
+            CurrentUser = UserType.Administrator
+        Else
+            CurrentUser = UserType.Networked
+        End If
+        NA_Globals.IsAdministrator = (CurrentUser = UserType.Administrator)
+        NA_Globals.WhichSchool = allSchls.WhichSchoolType_Get(sqlID)
+
+        Dim schlNo As Short = 999
+        If Not NA_Globals.IsAdministrator Then
+            schlNo = 0
+            For Each s As Integer In allSchls
+                If s > 0 Then schlNo = CShort(s) : Exit For
+            Next
+        End If
+        DB_Access.School_No = schlNo
+        Lcl_School = Get_School(schlNo)
+        NA_Users = New NA_Users
+        NA_Users.Get_Users(-1S)
+
+        INILists = New clsIniLists
+        Open_IRpts = New clsRptList(If(uiTrace AndAlso Logit IsNot Nothing, Logit.FileName, ""), errhdlr, NA_Globals, DB_Access)
+        Open_IRpts.Share_Data = DB_Access
+        If uiTrace Then Logit.LogMulti("ProjStuf:Init_DB-Connected; schools = " & allSchls.ListofActiveSchools)
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' The .ini file the launcher names after /F, else NursesAide.ini in the data folder.
+    ''' </summary>
+    Public Function IniFileFromCommandLine(ByVal cmdLine As String) As String
+        Dim ini As String = ""
+        Dim pos As Integer = cmdLine.ToUpper.IndexOf(cCmdLineFlgINI)
+        If pos > -1 AndAlso pos < cmdLine.Length - 2 Then
+            ini = cmdLine.Substring(pos + 2).Trim.Replace("""", "")
+            pos = ini.IndexOf("/"c)
+            If pos > -1 Then ini = ini.Substring(0, pos).Trim
+        End If
+        If ini.Length = 0 Then ini = uiAppPath_data & cIniFileName
+        Return ini
+    End Function
+
+    ''' <summary>
+    ''' Shows the login window until the user is in ("1 inits", or "3 inits" with the maintenance
+    ''' password), cancels ("0 ...") or asks to log in under another SQL account ("8 ...").
+    ''' </summary>
+    Private Function Login(ByRef inits As String) As Boolean
+        Do
+            Pass_Data = If(Lcl_School.Nurse_Initials, "")
+            Dim ga As New NA_GainAccess
+            ga.SQLID = allSchls.SQLID
+            ga.ShowDialog()
+
+            Select Case Pass_Data.Substring(0, Math.Min(1, Pass_Data.Length))
+                Case "1", "3"
+                    inits = Pass_Data.Substring(2).Trim
+                    Return True
+                Case "8"
+                    Dim connStr As String = GenDB.Build_ConnectionString(NA_Globals.DBType, NA_Globals.IniFile, "", "")
+                    connStr = GenDB.Rep_Attrib(connStr, "Password", "", ";")
+                    DB_Access.EstablishConnection(connStr)
+                    If Not Init_DB(Command()) Then Return False
+                Case Else
+                    If uiTrace Then Logit.LogMulti("ProjStuf:Login-Login cancelled (" & Pass_Data & ")")
+                    Return False
+            End Select
+        Loop
+    End Function
+
+    Private Function Get_School(ByVal schlNo As Short) As School
+        Dim schls As New Schools
+        If schls.Get_Schools(schlNo) > 0 Then Return schls(0)
+        Dim schl As New School
+        schl.School_No = schlNo
+        Return schl
+    End Function
+#End Region
+
+#Region " Session data "
+    ''' <summary>
+    ''' Sets the school, nurse and user of this session and (re)loads the program's lists:
+    ''' users and their access, students, teachers, medications, immunizations, grades and to-do
+    ''' types; DorvaLor's lists are reloaded through Open_IRpts.Share_Data.
+    ''' </summary>
+    Public Sub SetUserData(ByVal connStr As String, ByVal schoolNo As Short, ByVal inits As String, ByVal reload As Boolean)
+        If uiTrace Then Logit.LogMulti("ProjStuf:SetUserData-School " & schoolNo.ToString & ", user " & inits)
+        NA_Globals.ConnectionStringMain = connStr
+        DB_Access.School_No = schoolNo
+        If reload OrElse Lcl_School Is Nothing OrElse Lcl_School.School_No <> schoolNo Then Lcl_School = Get_School(schoolNo)
+        NA_Globals.NursesInitials = inits
+
+        If reload OrElse NA_Users Is Nothing Then
+            NA_Users = New NA_Users
+            NA_Users.Get_Users(-1S)
+        End If
+        curUser = SetCurUser(schoolNo, inits)
+        UserAccess = New clsPgmAccs
+        If curUser = -1 Then
+            UserAccess.AccessLevel = cDfltAccessLevel
+        Else
+            UserAccess.AccessLevel = NA_Users(curUser).Access_Level
+        End If
+
+        If reload OrElse studlst_All Is Nothing Then
+            studlst_All = New StudLst
+            studlst_All.Load_col(allSchls.SQL_WhichSchool())
+            Teacherlst_All = New Teachers
+            If allSchls.ListofActiveSchools.Length > 0 Then
+                Teacherlst_All.Load_col("School_No IN(" & allSchls.ListofActiveSchools & ")", False, NA_Globals.DBType)
+            Else
+                Teacherlst_All.Load_col("", False, NA_Globals.DBType)
+            End If
+            MedsLst_All = New MedsList
+            MedsLst_All.Load_col("")
+            Immunz_All = New St_Immunz
+            Immunz_All.Load_col("", NA_Globals.DBType)
+            Gradelst_All = Generic.GetAllGrades()
+            To_Do_Types = New Collection(Of String)
+            Share_Rpts.col_Load_from_INI(INILists.GetSource("To_Do_Types"), To_Do_Types, "To_Do_Types")
+            Open_IRpts.Share_Data = DB_Access
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Index in NA_Users of the user with these initials at this school (or at school 999), -1 if
+    ''' there is none.
+    ''' </summary>
+    Public Function SetCurUser(ByVal schoolNo As Short, ByVal inits As String) As Integer
+        If NA_Users Is Nothing Then Return -1
+        For i As Integer = 0 To NA_Users.Count - 1
+            If NA_Users(i).School_No = schoolNo AndAlso NA_Users(i).Initials = inits Then Return i
+        Next
+        For i As Integer = 0 To NA_Users.Count - 1
+            If NA_Users(i).School_No = 999 AndAlso NA_Users(i).Initials = inits Then Return i
+        Next
+        Return -1
+    End Function
+
+    ''' <summary>
+    ''' Reads the program's settings (the "Global" entries of the Lists table) into NA_Globals,
+    ''' and sets up the colour scheme and the helper objects every window uses.
+    ''' </summary>
+    Public Sub SetGlobals()
+        If uiTrace Then Logit.LogMulti("ProjStuf:SetGlobals-Entering")
+        INILists = New clsIniLists
+        Dim v As String
+
+        With NA_Globals
+            v = clsListParams.Value("Global", "AlarmMinutes").Trim
+            If IsNumeric(v) Then .AlarmMinutes = CShort(Val(v))
+            v = clsListParams.Value("Global", "AutoUpdScrn") : If v.Length > 0 Then .AutoUpdScrn = IsYes(v)
+            v = clsListParams.Value("Global", "Custom_Date").Trim : If v.Length > 0 Then .Custom_Date_Name = v
+            v = clsListParams.Value("Global", "Med_Code_Name").Trim : If v.Length > 0 Then .Med_Code_Name = v
+            v = clsListParams.Value("Global", "MilitaryTime") : If v.Length > 0 Then .UseMilitaryTime = IsYes(v)
+            v = clsListParams.Value("Global", "ShowMedicaidNo") : If v.Length > 0 Then .ShowMedicaidNo = IsYes(v)
+            v = clsListParams.Value("Global", "ShowSSN") : If v.Length > 0 Then .ShowSSN = IsYes(v)
+            v = clsListParams.Value("Global", "ShowVisBothEyes") : If v.Length > 0 Then .ShowVisBothEyes = IsYes(v)
+            v = clsListParams.Value("Global", "StudentPix") : If v.Length > 0 Then .HaveStudentPix = IsYes(v)
+            v = clsListParams.Value("Global", "Pict_Location").Trim : If v.Length > 0 Then .dfltPictLoc = v
+            v = clsListParams.Value("Global", "Hearing_Tests").Trim : If v.Length > 0 Then .Hearing_Test_Mask = v
+            v = clsListParams.Value("Global", "StartDate").Trim : If IsDate(v) Then .StartDate = CDate(v)
+        End With
+
+        rgbVals = New clsRGB
+        PrtList = New clsDispRpts
+        backupRec = New RecordBackup
+        backupRec.BackupFolder = uiAppPath_data
+
+        CS_ColorSchemes = New clsClrSchemes
+        Dim ix As Integer = CS_ColorSchemes.GetList("School_No IN(" & Lcl_School.School_No.ToString & ", 999)")
+        If ix > -1 Then
+            CS_Current = CS_ColorSchemes(ix)
+        Else
+            CS_Current = New clsClrScheme
+        End If
+        Call SetBrushes()
+    End Sub
+
+    Private Function IsYes(ByVal v As String) As Boolean
+        Return "YT1".Contains((v.Trim & " ").Substring(0, 1).ToUpper)
+    End Function
+#End Region
+
+#Region " Colour schemes "
+    ''' <summary>
+    ''' Makes the named scheme (of this school, else of any school) the current one and takes
+    ''' its colours into the brush_* values.
+    ''' </summary>
+    Public Sub SetWPF_Colors(ByVal schemeName As String)
+        If CS_ColorSchemes IsNot Nothing Then
+            Dim ix As Integer = CS_ColorSchemes.Get_Index(Lcl_School.School_No, schemeName)
+            If ix = -1 Then ix = CS_ColorSchemes.Get_Index(-1, schemeName)
+            If ix > -1 Then CS_Current = CS_ColorSchemes(ix)
+        End If
+        Call SetBrushes()
+    End Sub
+
+    Private Sub SetBrushes()
+        If CS_Current Is Nothing Then CS_Current = New clsClrScheme
+        brush_Window = New SolidColorBrush(SystemColors.WindowColor)
+        brush_Error = CS_Current.CS_Error
+        brush_Required = CS_Current.CS_Required
+        brush_Acceptable = CS_Current.CS_Acceptable
+        brush_Border = CS_Current.CS_Border
+        brush_Top = CS_Current.CS_Top
+        brush_Focus = CS_Current.CS_Focus
+        If brush_ColorScheme Is Nothing Then brush_ColorScheme = CS_Current.CS_Top
+    End Sub
+
+    ''' <summary>
+    ''' Moves this SQL login's "ColorIndex" on to the next scheme of its in-use list ("ColorList")
+    ''' and returns that scheme's name; "" when the list holds fewer than two schemes.
+    ''' </summary>
+    Public Function Det_Next_ColorScheme() As String
+        Dim inUse() As String = CS_ColorSchemes.Get_InUseList()
+        If inUse.Length < 2 Then Return ""
+        Dim sqlID As String = SharedFns.Get_ParmVal(NA_Globals.ConnectionStringMain, "User ID", ";")
+        Dim ix As Integer = SharedFns.ParseInt(DB_Access.Get_from_Lists(NA_Globals.DBType, "ColorIndex", ">" & sqlID, ""), -1)
+        ix = (ix + 1) Mod inUse.Length
+        DB_Access.Put_to_Lists(NA_Globals.DBType, "ColorIndex", ">" & sqlID, ix.ToString)
+        Return inUse(ix)
+    End Function
+#End Region
+
+#Region " Database back-up "
+    ''' <summary>
+    ''' Runs the scheduled back-up of a stand-alone database when the "Backup" settings ask for it
+    ''' at this moment ("Logon" or "Logoff") and it is due: Daily once a day, Weekly/Monthly once a
+    ''' period from OffsetDays into it. Keeps the newest RetentionNumber files (0 keeps all).
+    ''' </summary>
+    Public Sub ProcBackup(ByVal processAt As String)
+        Try
+            If CurrentUser <> UserType.StandAlone Then Exit Sub
+            If clsListParams.Value("Backup", "ProcessAt").Trim <> processAt Then Exit Sub
+            Dim lastBU As Date = Date.MinValue
+            Dim v As String = clsListParams.Value("Backup", "LastBackUp").Trim
+            If IsDate(v) Then lastBU = CDate(v).Date
+            If Not BackupIsDue(clsListParams.Value("Backup", "Frequency").Trim,
+                               SharedFns.ParseInt(clsListParams.Value("Backup", "OffsetDays"), 0), lastBU, Date.Today) Then Exit Sub
+
+            Dim dbName As String = SharedFns.Get_ParmVal(NA_Globals.ConnectionStringMain, "Initial Catalog", ";")
+            Dim fldr As String = Generic.dbSaveLocation(dbName)
+            If Not SQLBackup(dbName, fldr & dbName & "_" & Date.Now.ToString("yyyyMMdd_HHmmss") & ".bak") Then Exit Sub
+            clsListParams.Value("Backup", "LastBackUp") = Date.Today.ToString("yyyy/MM/dd")
+
+            Dim keep As Integer = SharedFns.ParseInt(clsListParams.Value("Backup", "RetentionNumber"), 0)
+            If keep > 0 Then
+                Dim files() As String = Directory.GetFiles(fldr, dbName & "_*.bak")
+                Array.Sort(files)
+                For i As Integer = 0 To files.Length - keep - 1
+                    File.Delete(files(i))
+                Next
+            End If
+        Catch ex As Exception
+            If uiTrace Then Logit.LogMulti("ProjStuf.ProcBackup: Error - " & ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Whether a back-up of the given frequency (None, Daily, Weekly, Monthly) is due today when the
+    ''' last one was made on lastBU; Weekly and Monthly periods start offsetDays after their Sunday
+    ''' or first day.
+    ''' </summary>
+    Public Function BackupIsDue(ByVal frequency As String, ByVal offsetDays As Integer, ByVal lastBU As Date, ByVal today As Date) As Boolean
+        Dim periodStart As Date
+        Select Case frequency
+            Case "Daily"
+                periodStart = today
+            Case "Weekly"
+                periodStart = today.AddDays(-CInt(today.DayOfWeek)).AddDays(offsetDays)
+                If periodStart > today Then periodStart = periodStart.AddDays(-7)
+            Case "Monthly"
+                periodStart = New Date(today.Year, today.Month, 1).AddDays(offsetDays)
+                If periodStart > today Then periodStart = New Date(today.Year, today.Month, 1).AddMonths(-1).AddDays(offsetDays)
+            Case Else
+                Return False
+        End Select
+        Return lastBU < periodStart
+    End Function
+
+    ''' <summary>
+    ''' Backs the database up into the file (full back-up, overwriting the file). True on success.
+    ''' </summary>
+    Public Function SQLBackup(ByVal dbName As String, ByVal fileName As String) As Boolean
+        Try
+            Using conn As New SqlClient.SqlConnection(NA_Globals.ConnectionStringMain)
+                conn.Open()
+                Using cmd As New SqlClient.SqlCommand("BACKUP DATABASE @db TO DISK = @file WITH INIT", conn)
+                    cmd.CommandTimeout = 0
+                    cmd.Parameters.AddWithValue("@db", dbName)
+                    cmd.Parameters.AddWithValue("@file", fileName)
+                    cmd.ExecuteNonQuery()
+                End Using
+            End Using
+            If uiTrace Then Logit.LogMulti("ProjStuf.SQLBackup: " & dbName & " backed up to " & fileName)
+            Return True
+        Catch ex As Exception
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235313, "Error backing up database " & dbName & ".",
+                                          ex, "Check that the back-up folder exists and that SQL Server may write to it.", "ProjStuf.SQLBackup")
+            Return False
+        End Try
+    End Function
+#End Region
+
+#Region " Version "
+    ''' <summary>
+    ''' The version in the program's "x.yy.zz" form: "5.12.3" and "5.12.03" both give "5.12.03".
+    ''' </summary>
+    Public Function ShowVersionNo(ByVal versNo As String) As String
+        Dim parts() As String = versNo.Trim.Split("."c)
+        For i As Integer = 1 To parts.Length - 1
+            parts(i) = SharedFns.ParseInt(parts(i), 0).ToString("00")
+        Next
+        Return String.Join(".", parts)
+    End Function
+#End Region
+
+#Region " End "
+    ''' <summary>
+    ''' Ends the program: closes the connection and shuts the WPF application down.
+    ''' </summary>
+    Public Sub ShutDown()
+        If uiTrace AndAlso Logit IsNot Nothing Then Logit.LogMulti("ProjStuf.ShutDown: Program ending.")
+        Try
+            If DB_Access IsNot Nothing Then DB_Access.CloseConnection()
+        Catch ex As Exception
+        End Try
+        System.Windows.Application.Current.Shutdown()
+    End Sub
+
+    ''' <summary>
+    ''' Mails the trace log to support (through NAV4_DBAcc's EmailOut, with its window so the user
+    ''' can add to it), using the mail server of the Lists "E-Mail" entries when there is one.
+    ''' </summary>
+    Public Sub send_Trace_Email()
+        Try
+            If Logit Is Nothing OrElse Not File.Exists(Logit.FileName) Then Exit Sub
+            Dim msg As String = ""
+            Dim eml As New EmailOut(True)
+            With eml
+                .SendTo.Add("support@helpdesk.example")
+                .Subject = "NAV4 trace, " & Date.Now.ToString("MM/dd/yy HH:mm:ss")
+                .Body = "Computer/user: " & Environment.UserName & CRLF & "Version: " & ShowVersionNo("5.12.03")
+                .Attachments.Add(Logit.FileName)
+                Dim srvr As String = ""
+                If NA_Globals IsNot Nothing AndAlso DB_Access IsNot Nothing Then
+                    srvr = DB_Access.Get_from_Lists(NA_Globals.DBType, "E-Mail", "Srvr_IP", "")
+                End If
+                If srvr.Trim.Length > 0 Then
+                    .MailServer = srvr
+                    .MailServer_ID = DB_Access.Get_from_Lists(NA_Globals.DBType, "E-Mail", "Srvr_LoginID", "")
+                    .MailServer_Password = DB_Access.Get_from_Lists(NA_Globals.DBType, "E-Mail", "Srvr_LoginPswd", "")
+                    .SMTP_Port = SharedFns.ParseInt(DB_Access.Get_from_Lists(NA_Globals.DBType, "E-Mail", "SMTP_Port", "25"), 25)
+                End If
+            End With
+            If Not eml.Send(msg) Then Logit.LogMulti("ProjStuf.send_Trace_Email: " & msg)
+        Catch ex As Exception
+            If Logit IsNot Nothing Then Logit.LogMulti("ProjStuf.send_Trace_Email: Error - " & ex.Message)
+        End Try
+    End Sub
+#End Region
+
+End Module
