@@ -343,6 +343,65 @@ Module ProjStuf
     End Function
 #End Region
 
+#Region " Schools of a login "
+    ''' <summary>
+    ''' Fills the check list with the schools of this SQL login ("Lists" entries "&gt;" + SQL ID):
+    ''' Key = school number, Text = "number - name", checked when the school is in use.
+    ''' </summary>
+    Public Sub SchoolList_Populate(ByRef disp As dispSimpleList, ByVal sqlID As String, ByVal inits As String)
+        Dim lgn As New SchoolAccess
+        lgn.SQLID = sqlID
+        lgn.Fetch()
+        Dim nums As New List(Of Integer)
+        Dim names As New List(Of String)
+        lgn.GetAllSystemSchoolsWithNames(nums, names)
+
+        disp.Clear()
+        For Each n As Integer In lgn
+            Dim ix As Integer = nums.IndexOf(Math.Abs(n))
+            Dim itm As New dispSimpleItem(Math.Abs(n), If(ix > -1, names(ix), Math.Abs(n).ToString))
+            itm.IsChecked = (n > 0)
+            disp.Add(itm)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Stores a school's changed check mark for this SQL login and reloads the login's schools.
+    ''' </summary>
+    Public Sub SchoolList_ChangeSelection(ByRef dsi As dispSimpleItem, ByRef disp As dispSimpleList, ByVal sqlID As String, ByVal inits As String)
+        Dim lgn As New SchoolAccess
+        lgn.SQLID = sqlID
+        lgn.DB_Delete(dsi.Key, 0)
+        lgn.DB_Add(dsi.Key, disp.IndexOf(dsi) + 1, dsi.IsChecked)
+        If allSchls IsNot Nothing AndAlso allSchls.SQLID = sqlID Then
+            allSchls.Fetch()
+            numSchools = CShort(allSchls.Count)
+        End If
+    End Sub
+#End Region
+
+#Region " Small helpers "
+    ''' <summary>
+    ''' Opens the file with the program Windows associates with it.
+    ''' </summary>
+    Public Sub Shell2App4File(ByVal fileName As String)
+        Try
+            Process.Start(New ProcessStartInfo(fileName) With {.UseShellExecute = True})
+        Catch ex As Exception
+            If uiTrace Then Logit.LogMulti("ProjStuf.Shell2App4File: Error opening '" & fileName & "' - " & ex.Message)
+            SharedFns.ShowMsg("The file '" & fileName & "' could not be opened." & CRLF & ex.Message, "File Not Opened")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Puts a blank entry first in a student list (the "no student" choice of the pickers).
+    ''' </summary>
+    Public Sub addBlankStudItem(ByRef lst As StudLst)
+        If lst.Count > 0 AndAlso lst(0).Student_Name.Trim.Length = 0 Then Exit Sub
+        lst.Insert(0, New StudItem)
+    End Sub
+#End Region
+
 #Region " Colour schemes "
     ''' <summary>
     ''' Makes the named scheme (of this school, else of any school) the current one and takes
