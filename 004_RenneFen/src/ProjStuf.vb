@@ -93,12 +93,22 @@ Module ProjStuf
     Public brush_ColorScheme As Brush       'Background of the control panel's buttons
 
     Public MyJumpList As JumpList
+
+    ' Settings and lists read by SetGlobals / SetUserData.
+    Public iniGlobal_Params As clsListParams    'The program's Lists parameters
+    Public Immunz_Reqs As ImmRex                'Immunization requirements of the school's state
+    Public hearingHzLvls As List(Of Integer)    'Hearing test levels (Hz), HearingHzLevel ListItem_0..4
+    Public dflt_acuity As String = ""           'Vision screening default
+    Public dflt_dblvl As String = ""            'Hearing decibel level
+    Public dflt_chart As String = ""            'Vision eye chart
+    Public ProcsLst_All As List(Of TxtNum)
+    Public Stdnts As New Students
 #End Region
 
 #Region " Start "
     ''' <summary>
     ''' Starts a session: connects to the database, lets the user log in and opens the control
-    ''' panel. False when the program cannot go on (no database, login cancelled).
+    ''' panel (AdminCP for the administrator). False when the program cannot go on (no database, login cancelled).
     ''' </summary>
     Public Function NA_Start() As Boolean
         Try
@@ -113,8 +123,15 @@ Module ProjStuf
             If uiTrace Then Logit.LogMulti("ProjStuf:Init_DB-Checking whether backup needs to be performed.")
             Call ProcBackup("Logon")
 
-            Dim cp As New ControlPanel
-            cp.Show()
+            ' The administrator's hub is AdminCP (the student query over every school); Admin sends
+            ' it "RBld" for administrators. Everyone else works from the ControlPanel.
+            If NA_Globals.IsAdministrator Then
+                Dim acp As New AdminCP
+                acp.Show()
+            Else
+                Dim cp As New ControlPanel
+                cp.Show()
+            End If
             Return True
         Catch ex As Exception
             If uiTrace Then Logit.LogMulti("ProjStuf.NA_Start: Error - " & ex.Message)
@@ -276,6 +293,7 @@ Module ProjStuf
             MedsLst_All.Load_col("")
             Immunz_All = New St_Immunz
             Immunz_All.Load_col("", NA_Globals.DBType)
+            ProcsLst_All = SharedFns.Get_ProcsList(NA_Globals.DBType)
             Gradelst_All = Generic.GetAllGrades()
             To_Do_Types = New Collection(Of String)
             Share_Rpts.col_Load_from_INI(INILists.GetSource("To_Do_Types"), To_Do_Types, "To_Do_Types")
@@ -322,6 +340,18 @@ Module ProjStuf
             v = clsListParams.Value("Global", "Hearing_Tests").Trim : If v.Length > 0 Then .Hearing_Test_Mask = v
             v = clsListParams.Value("Global", "StartDate").Trim : If IsDate(v) Then .StartDate = CDate(v)
         End With
+
+        iniGlobal_Params = New clsListParams
+        dflt_acuity = clsListParams.Value("Global", "Vision_Acuity").Trim
+        dflt_dblvl = clsListParams.Value("Global", "db_Level").Trim
+        dflt_chart = clsListParams.Value("Global", "Eye_Chart").Trim
+        hearingHzLvls = New List(Of Integer)
+        For i As Integer = 0 To 4
+            hearingHzLvls.Add(SharedFns.ParseInt(clsListParams.Value("HearingHzLevel", "ListItem_" & i.ToString), 0))
+        Next
+        Immunz_Reqs = New ImmRex
+        Dim immFN As String = Share_Rpts.Get_ImmReqs_FN(Lcl_School.State)
+        If immFN.Length > 0 Then Immunz_Reqs.FromFile(immFN)
 
         rgbVals = New clsRGB
         PrtList = New clsDispRpts
