@@ -144,7 +144,7 @@ Module ProjStuf
     ''' <summary>
     ''' The window-free part of the start: reads the .ini file (named after /F on the command line,
     ''' else NursesAide.ini in the data folder), connects through NAV4_DBAcc and shares the globals
-    ''' with it and with DorvaLor, and loads the schools of this SQL login.
+    ''' with it and with DorvaLor, then runs Init_Login.
     ''' </summary>
     Public Function Init_DB(ByVal cmdLine As String) As Boolean
         If uiTrace Then Logit.LogMulti("ProjStuf:Init_DB-Entering")
@@ -168,6 +168,14 @@ Module ProjStuf
             Return False
         End If
 
+        Return Init_Login()
+    End Function
+
+    ''' <summary>
+    ''' Loads what the connected SQL login gives: its schools (and so the kind of user), the
+    ''' school of this session, the users, and the report list.
+    ''' </summary>
+    Public Function Init_Login() As Boolean
         Dim sqlID As String = SharedFns.Get_ParmVal(NA_Globals.ConnectionStringMain, "User ID", ";")
         If sqlID.Trim.Length = 0 Then sqlID = "NursesAide"
         allSchls = New SchoolAccess
@@ -199,7 +207,6 @@ Module ProjStuf
 
         INILists = New clsIniLists
         Open_IRpts = New clsRptList(If(uiTrace AndAlso Logit IsNot Nothing, Logit.FileName, ""), errhdlr, NA_Globals, DB_Access)
-        Open_IRpts.Share_Data = DB_Access
         If uiTrace Then Logit.LogMulti("ProjStuf:Init_DB-Connected; schools = " & allSchls.ListofActiveSchools)
         Return True
     End Function
@@ -238,7 +245,7 @@ Module ProjStuf
                     Dim connStr As String = GenDB.Build_ConnectionString(NA_Globals.DBType, NA_Globals.IniFile, "", "")
                     connStr = GenDB.Rep_Attrib(connStr, "Password", "", ";")
                     DB_Access.EstablishConnection(connStr)
-                    If Not Init_DB(Command()) Then Return False
+                    If Not Init_Login() Then Return False
                 Case Else
                     If uiTrace Then Logit.LogMulti("ProjStuf:Login-Login cancelled (" & Pass_Data & ")")
                     Return False
@@ -573,7 +580,7 @@ Module ProjStuf
     Public Sub ShutDown()
         If uiTrace AndAlso Logit IsNot Nothing Then Logit.LogMulti("ProjStuf.ShutDown: Program ending.")
         Try
-            If DB_Access IsNot Nothing Then DB_Access.CloseConnection()
+            If DB_Access IsNot Nothing Then DB_Access.CloseConnection(False)
         Catch ex As Exception
         End Try
         System.Windows.Application.Current.Shutdown()
