@@ -1,4 +1,4 @@
-Partial Class a
+Partial Class StudentInfo
     Inherits System.Windows.Window
 
 End Class

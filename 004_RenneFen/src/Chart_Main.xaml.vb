@@ -6,42 +6,10 @@ Imports System.Windows.Media
 Imports NAV4_DBAcc
 Imports DorvaLor
 
-Partial Public Class Chart_Main
+Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
-    Private cur_stud As Student
-    Private HW_Vals As HtsWts               'for Acanthosis Nigricans and BP Notes popups
-    Private disp_Visits As dispVisits       'this reflects what is actually displayed
-    Private disp_ScrnRecs As dispScrnRecs   'this reflects what is actually displayed
 
-    Friend WithEvents cbo_PrintList As System.Windows.Controls.ComboBox
-    Friend WithEvents lbl_Scrn_HtWtDescr_0 As System.Windows.Controls.Label
-    Friend WithEvents txt_HtWt_0 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_HtWt_1 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_HtWt_2 As System.Windows.Controls.TextBox
-    Friend WithEvents lbl_Scrn_HtWtDescr_1 As System.Windows.Controls.Label
-    Friend WithEvents lbl_Scrn_HtWtDescr_2 As System.Windows.Controls.Label
-    Friend WithEvents lbl_Scrn_HtWtDescr_3 As System.Windows.Controls.Label
-    Friend WithEvents lbl_Scrn_HtWtDescr_7 As System.Windows.Controls.Label
-    Friend WithEvents txt_HtWt_10 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_HtWt_11 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_HtWt_20 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_HtWt_21 As System.Windows.Controls.TextBox
-    Friend WithEvents dg_ScrnHist As System.Windows.Controls.DataGrid
-    Friend WithEvents opt_Time_0 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Time_7 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Time_1 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Time_2 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Time_3 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Time_4 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Time_5 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Time_6 As System.Windows.Controls.RadioButton
-    Friend WithEvents txt_VisitDates_0 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_VisitDates_1 As System.Windows.Controls.TextBox
-    Friend WithEvents cmd_Visit_Detail As System.Windows.Controls.Button
-    Friend WithEvents cbo_IHPNames As System.Windows.Controls.ComboBox
-    Friend WithEvents lbl_VisitTots As System.Windows.Controls.Label
-    Friend WithEvents lv_Visits As System.Windows.Controls.ListView
 
 #Region " HtWt "
 

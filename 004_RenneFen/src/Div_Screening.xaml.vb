@@ -13,26 +13,13 @@ Imports NAV4_DBAcc.SharedFns
 Imports RenneFen.ProjStuf
 Imports DorvaLor.Share_Rpts
 
-Partial Public Class Div_Screening
+Partial Public Class StudentInfo
    Inherits Window
 
-   Private cur_stud As Student
 
-   Private StartUp_Shutdown As Boolean, prog_ctrl As Boolean
-   Private scrnDate_ForceTab As Boolean
    Private _changing_data As Boolean
    Private _busy_flag As Boolean
 
-   Friend WithEvents DisplayInfo As TextBlock
-   Friend WithEvents txt_ScrnDate As TextBox
-   Friend WithEvents txt_HtWt_0 As TextBox
-   Friend WithEvents txt_HtWt_1 As TextBox
-   Friend WithEvents txt_HtWt_10 As TextBox
-   Friend WithEvents txt_HtWt_11 As TextBox
-   Friend WithEvents txt_HtWt_20 As TextBox
-   Friend WithEvents txt_HtWt_21 As TextBox
-   Friend WithEvents chk_ScrnRes_Fail As CheckBox
-   Friend WithEvents chk_Disposition_0 As CheckBox
 
    '====================================
    Private Sub txt_HtWt_PreviewLostKeyboardFocus(sender As Object, e As KeyboardFocusChangedEventArgs) _

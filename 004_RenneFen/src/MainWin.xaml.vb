@@ -12,39 +12,12 @@ Imports NAV4_DBAcc.SharedFns
 Imports NAV4_DBAcc
 
 
-Partial Class MainWindow
+Partial Class StudentInfo
     Inherits Window
 
 #Region "Local Properties and Data Stores"
 
-    ''' <summary>
-    ''' StartUp_Shutdown makes every focus and input handler here return at once while it is set.
-    ''' </summary>
-    Private cur_stud As Student
-    Private disp_ScrnRecs As dispScrnRecs
-    Private StartUp_Shutdown As Boolean
-    ''' <summary>
-    ''' Set by the date box key handler and used up by its focus-loss handler.
-    ''' </summary>
-    Private scrnDate_ForceTab As Boolean
 
-    Friend WithEvents StudentInfo As MainWindow
-    Friend WithEvents DisplayInfo As TextBlock
-    Friend WithEvents cmd_AddScrn As Button
-    Friend WithEvents txt_ScrnDate As TextBox
-    Friend WithEvents Opt_Distance_1 As RadioButton
-    Friend WithEvents Opt_Distance_0 As RadioButton
-    Friend WithEvents txt_ScrnNotes As TextBox
-    Friend WithEvents chk_ScrnRes_Pass As CheckBox
-    Friend WithEvents chk_ScrnRes_Fail As CheckBox
-    Friend WithEvents chk_Disposition_0 As CheckBox
-    Friend WithEvents opt_Time_8 As RadioButton
-    Friend WithEvents txt_VisitDates_0 As TextBox
-    Friend WithEvents txt_VisitDates_1 As TextBox
-    Friend WithEvents cmd_IHPChg As Button
-    Friend WithEvents txt_IHPNotes As TextBox
-    Friend WithEvents txt_IHPName As TextBox
-    Friend WithEvents rtb_EAP As NA_rtfEditor.NA_rtfEditor.RTFBox
 #End Region
 
 #Region "Screening Data Subroutines"

@@ -4,7 +4,7 @@ Imports System.Windows.Automation
 Imports System.Windows.Controls
 Imports NAV4_DBAcc.DBAcc
 
-Partial Public Class MainWindow
+Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
 #Disable Warning IDE1006 ' Naming Styles

@@ -1,7 +1,7 @@
 Imports System.Windows
 Imports System.Windows.Controls
 
-Partial Public Class SearchIn
+Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
 #Region "Form Controls"

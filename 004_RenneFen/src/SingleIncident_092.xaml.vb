@@ -3,7 +3,7 @@ Imports System.Windows.Controls
 
 Imports NA_rtfEditor.NA_rtfEditor
 
-Partial Public Class SingleIncident
+Partial Public Class StudentInfo
     Inherits Window
 
 #Region " Visits and IHPS Controls "

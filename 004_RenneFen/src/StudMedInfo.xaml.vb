@@ -7,55 +7,17 @@ Imports System.Windows.Input
 Imports NAV4_DBAcc
 Imports DorvaLor.Share_Rpts
 
-Partial Public Class frmStudentF
+Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
-    Dim studlst_cur As StudLst
-    Dim cur_stud As Student
-    Dim disp_AA2_Descrip As dispAA2Notes
 
-    ''' <summary>
-    ''' While set, every edit handler here exits without saving.
-    ''' </summary>
-    Dim StartUp_Shutdown As Boolean
 
-    ''' <summary>
-    ''' While set, the alert date and alert note handlers skip their work.
-    ''' </summary>
-    Dim prog_ctrl As Boolean
     ''' <summary>
     ''' This is the re-entry guard for the alert date handler.
     ''' </summary>
     Dim fc As Boolean
 
-    Dim WithEvents tmr_Alerts As System.Windows.Threading.DispatcherTimer
 
-    Friend WithEvents DisplayInfo As System.Windows.Controls.TextBlock
-    Friend WithEvents txt_StudID_LU As System.Windows.Controls.TextBox
-    Friend WithEvents txt_Student_ID As System.Windows.Controls.TextBox
-    Friend WithEvents txt_SSN As System.Windows.Controls.TextBox
-    Friend WithEvents opt_Relation_0 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Relation_1 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Relation_2 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Relation_3 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Relation_4 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_DocType_0 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_DocType_1 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_DocType_2 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_DocType_3 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_DocType_4 As System.Windows.Controls.RadioButton
-    Friend WithEvents txt_RelName_0 As System.Windows.Controls.TextBox
-    Friend WithEvents chk_SameAddr As System.Windows.Controls.CheckBox
-    Friend WithEvents txt_RelAddr_0 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelAddr_5 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_ContactNotes As System.Windows.Controls.TextBox
-    Friend WithEvents txt_AA2Notes As System.Windows.Controls.TextBox
-    Friend WithEvents dg_MedDoses As System.Windows.Controls.DataGrid
-    Friend WithEvents cbo_Medlist As System.Windows.Controls.ComboBox
-    Friend WithEvents txt_Medlist As System.Windows.Controls.TextBox
-    Friend WithEvents txt_MedNum As System.Windows.Controls.TextBox
-    Friend WithEvents chk_Student_Take_Home As System.Windows.Controls.CheckBox
-    Friend WithEvents txt_Med_Instructions As System.Windows.Controls.TextBox
 
     Private Sub txt_SSN_PreviewLostKeyboardFocus(sender As Object, e As KeyboardFocusChangedEventArgs) Handles txt_SSN.PreviewLostKeyboardFocus
         Dim control_text As String = Me.txt_SSN.Text

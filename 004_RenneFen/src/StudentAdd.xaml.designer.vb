@@ -7,7 +7,7 @@ Imports System.Windows.Controls
 Imports System.Windows.Markup
 
 
-Partial Public Class StudentAdd
+Partial Public Class StudentInfo
         Inherits System.Windows.Window
 
         Friend WithEvents cbo_Grade_1 As System.Windows.Controls.ComboBox

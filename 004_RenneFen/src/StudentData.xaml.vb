@@ -12,31 +12,10 @@ Imports RenneFen.Generic
 Imports DorvaLor
 Imports DorvaLor.Share_Rpts
 
-Partial Public Class StudentData
+Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
-    Dim cur_stud As Student
-    ''' <summary>
-    ''' While this is set, every save handler on this form returns at once, so that text set by the
-    ''' program is not saved back as an edit.
-    ''' </summary>
-    Dim StartUp_Shutdown As Boolean
-    Dim prog_ctrl As Boolean
 
-    Friend WithEvents DisplayInfo As TextBlock
-    Friend WithEvents txt_MedNum As TextBox
-    Friend WithEvents dg_Procs As DataGrid
-    Friend WithEvents cbo_Procedure As ComboBox
-    Friend WithEvents txt_Procedure As TextBox
-    Friend WithEvents txt_ProcNotes As TextBox
-    Friend WithEvents cbo_ProcCbo_1 As ComboBox
-    Friend WithEvents cbo_ProcCbo_2 As ComboBox
-    Friend WithEvents cbo_ProcCbo_4 As ComboBox
-    Friend WithEvents txt_ProcLocn As TextBox
-    Friend WithEvents txt_ProcSupplies As TextBox
-    Friend WithEvents txt_Assess_Date As TextBox
-    Friend WithEvents txt_ImmNotes As TextBox
-    Friend WithEvents dg_Imms As DataGrid_SpedUp
 
 
     ''' <summary>

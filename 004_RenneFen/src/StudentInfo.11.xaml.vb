@@ -9,13 +9,6 @@ Imports DorvaLor
 Partial Public Class StudentInfo
     Inherits Window
 
-    Friend WithEvents exp_Gender As Expander
-    Friend WithEvents chk_NoEyeMove As CheckBox
-    Friend WithEvents chk_EyeMove As CheckBox
-    Friend WithEvents chk_Hearing_Caption_0 As CheckBox
-    Friend WithEvents chk_Hearing_0 As CheckBox
-    Friend WithEvents dg_ScrnHist As DataGrid
-    Friend WithEvents chk_Disposition_2 As CheckBox
 
     '' Indicates that the program is starting up or shutting down.
 

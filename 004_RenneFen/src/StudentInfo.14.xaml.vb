@@ -11,7 +11,6 @@ Imports System.Windows.Input
 Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
-    Friend WithEvents dg_IHPs As System.Windows.Controls.DataGrid
 
 #Region "Local Variable declarations"
 

@@ -9,7 +9,6 @@ Imports DorvaLor
 Partial Public Class StudentInfo
     Inherits Window
 
-    Private disp_Imms As dispImms
 
     ''' <summary>
     ''' Checks the edited IHP cell (col 0 start, 1 stop, 2 approved by) and copies an accepted value
@@ -727,8 +726,5 @@ Partial Public Class StudentInfo
         End Try
     End Sub
 
-    Friend WithEvents chk_Exempts As CheckBox
-    Friend WithEvents cbo_TBInduration As ComboBox
-    Friend WithEvents dg_Imms As DataGrid_SpedUp
 
 End Class

@@ -15,8 +15,6 @@ Partial Public Class StudentInfo
 
 #Region "Variables"
 
-  Friend WithEvents cmd_MedSSChg As Button
-  Friend WithEvents exp_MedCounts As Expander
 
 #End Region
 

@@ -10,7 +10,6 @@ Imports System.Windows.Input
 Partial Public Class StudentInfo
     Inherits Window
 
-    Friend WithEvents dg_MedTrack As DataGrid
 
     ''' <summary>
     ''' Checks the edited cell of the dose grid and stores accepted values. It returns False after

@@ -10,7 +10,7 @@ Imports System.Windows.Input
 Imports System.Text.RegularExpressions
 Imports System.Security.Permissions
 
-Partial Public Class a
+Partial Public Class StudentInfo
   Inherits System.Windows.Window
 
 #Region "Common Routines"

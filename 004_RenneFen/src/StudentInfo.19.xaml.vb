@@ -14,9 +14,7 @@ Imports DorvaLor.Print_Utils
 Partial Class StudentInfo
     Inherits System.Windows.Window
 
-    Private disp_Spinals As dispSpinals
 
-    Friend WithEvents dg_Spinal As System.Windows.Controls.DataGrid
 
     '===================================================================================================
     '       PROCEDURE ADMINISTRATION EVENTS

@@ -12,20 +12,6 @@ Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
 #Region " Globals "
-    Private cur_stud As Student
-    Private disp_Procs As dispProcs
-    Private disp_ProcDtls As dispProcDtls
-    ''' <summary>
-    ''' Every selection handler in this file returns at once while this is True.
-    ''' </summary>
-    Private StartUp_Shutdown As Boolean
-    ''' <summary>
-    ''' Set while cbo_Procedure_SelectionChanged rebuilds the detail controls. The selection
-    ''' handlers ignore events raised in that time.
-    ''' </summary>
-    Private prog_ctrl As Boolean
-    Friend WithEvents DisplayInfo As TextBlock
-    Friend WithEvents cbo_ProcSelfCare As ComboBox
 #End Region
 
 #Region " Procedures Data "

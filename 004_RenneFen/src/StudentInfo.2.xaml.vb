@@ -7,13 +7,7 @@ Imports System.Windows.Controls
 Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
-    Friend WithEvents cbo_Students As ComboBox
-    Friend WithEvents cmd_Print As Button
-    Friend WithEvents txt_Name_0 As TextBox
     Friend WithEvents cbo_ShowAA2s As ComboBox
-    Friend WithEvents cbo_ShowMeds As ComboBox
-    Friend WithEvents txt_Assess_Date As TextBox
-    Friend WithEvents rtb_EAP As NA_rtfEditor.NA_rtfEditor.RTFBox
 
     Private Sub cmd_Print_Click(eventSender As System.Object, eventArgs As System.Windows.RoutedEventArgs) Handles cmd_Print.Click
         ' Opens a report preview window with the correct report and student.

@@ -8,66 +8,7 @@ Imports System.Windows.Input
 Partial Public Class StudentInfo
 	Inherits Window
 
-	Private Tchrlst_cur As Teachers
-	Private PrevTab As TabItem
-	Private allowAddStudent As Boolean
 	Private ig As Boolean
-	Friend WithEvents tab_SI_General As TabItem
-	Friend WithEvents txt_Name_1 As TextBox
-	Friend WithEvents txt_Name_2 As TextBox
-	Friend WithEvents txt_Student_ID As TextBox
-	Friend WithEvents txt_DOB As TextBox
-	Friend WithEvents txt_Enrolled As TextBox
-	Friend WithEvents opt_Female As RadioButton
-	Friend WithEvents opt_Male As RadioButton
-	Friend WithEvents grd_GenCentral As Grid
-	Friend WithEvents cbo_Grade_1 As ComboBox
-	Friend WithEvents grd_Gen2 As Grid
-	Friend WithEvents txt_SSN As TextBox
-	Friend WithEvents txt_MedicaidNo As TextBox
-	Friend WithEvents chk_CustomYN_1 As CheckBox
-	Friend WithEvents chk_CustomYN_2 As CheckBox
-	Friend WithEvents chk_CustomYN_3 As CheckBox
-	Friend WithEvents chk_CustomYN_4 As CheckBox
-	Friend WithEvents lbl_CustomDate As Label
-	Friend WithEvents txt_CustomDate As TextBox
-	Friend WithEvents lbl_CustomDate2 As Label
-	Friend WithEvents txt_CustomDate2 As TextBox
-	Friend WithEvents cmd_LocatePix As Button
-	Friend WithEvents txt_Notes As TextBox
-	Friend WithEvents tab_SI_Contacts As TabItem
-	Friend WithEvents txt_RelName_1 As TextBox
-	Friend WithEvents txt_RelName_2 As TextBox
-	Friend WithEvents chk_LivesHere As CheckBox
-	Friend WithEvents chk_SameAddr As CheckBox
-	Friend WithEvents cmd_ContactSameAs As Button
-	Friend WithEvents cmd_DelContact As Button
-	Friend WithEvents txt_RelAddr_0 As TextBox
-	Friend WithEvents txt_RelAddr_1 As TextBox
-	Friend WithEvents txt_RelAddr_2 As TextBox
-	Friend WithEvents txt_RelAddr_3 As TextBox
-	Friend WithEvents txt_RelAddr_4 As TextBox
-	Friend WithEvents txt_RelAddr_5 As TextBox
-	Friend WithEvents txt_RelPhone_0 As TextBox
-	Friend WithEvents txt_RelPhone_1 As TextBox
-	Friend WithEvents txt_RelPhone_5 As TextBox
-	Friend WithEvents txt_RelPhone_2 As TextBox
-	Friend WithEvents txt_RelPhone_3 As TextBox
-	Friend WithEvents txt_RelPhone_4 As TextBox
-	Friend WithEvents txt_ContactNotes As TextBox
-	Friend WithEvents tab_SI_Alerts2 As TabItem
-	Friend WithEvents tab_SI_Immunizations As TabItem
-	Friend WithEvents cmd_ImmunNotice As Button
-	Friend WithEvents cmd_ScrnNotice As Button
-	Friend WithEvents grd_NearFarData As Grid
-	Friend WithEvents tab_SI_Visits As TabItem
-	Friend WithEvents cmd_CreateVisit As Button
-	Friend WithEvents cbo_IHPNames As ComboBox
-	Friend WithEvents tab_SI_Documents As TabItem
-	Friend WithEvents cmd_IHPChg As Button
-	Friend WithEvents cmd_IHPAdd As Button
-	Friend WithEvents lbl_NN_UnAvail As Label
-	Friend WithEvents cmd_IHPDisplay As Button
 
 	Private Sub Exp_ProcMore_Collapsed(sender As Object, e As System.Windows.RoutedEventArgs) Handles Exp_ProcMore.Collapsed
 		Exp_ProcMore.Header = "Show procedure details"

@@ -16,7 +16,6 @@ Imports System.Windows.Input
 Partial Class StudentInfo
     Inherits System.Windows.Window
 
-    Private ImmNotes As List(Of TxtNum)
 
     ''' <summary>
     ''' Sets each record tab's weight and colour. Bold means the tab holds data; brush_Error and

@@ -7,9 +7,7 @@ Imports NAV4_DBAcc.SharedFns
 
 Partial Public Class StudentInfo
     Inherits Window
-    Private docs2BDeleted As List(Of String)
 
-    Friend WithEvents lbl_DobAgeGrd As Label
 
 
     ''' <summary>

@@ -9,14 +9,6 @@ Imports System.Windows.Controls.Primitives
 Partial Class StudentInfo
    Inherits Window
 
-   Friend WithEvents gb_ContactType As GroupBox
-   Friend WithEvents opt_AA2_Alert As RadioButton
-   Friend WithEvents opt_AA2_Allergy As RadioButton
-   Friend WithEvents opt_AA2_HH As RadioButton
-   Friend WithEvents opt_AA2_Comments As RadioButton
-   Friend WithEvents txt_AA2_Date_1 As TextBox
-   Friend WithEvents chk_PE_Excused As CheckBox
-   Friend WithEvents txt_AA2Notes As TextBox
 
 #Region "Routine/function for updating or deletion of a contact"
 

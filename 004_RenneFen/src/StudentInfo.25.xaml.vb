@@ -10,11 +10,7 @@ Imports NAV4_DBAcc
 Partial Public Class StudentInfo
     Inherits Window
 
-    Dim disp_SL_CreatedBy As dispSimpleList
 
-    Friend WithEvents chk_ShowAllAA2s As CheckBox
-    Friend WithEvents txt_AA2 As TextBox
-    Friend WithEvents dg_cbo_EnteredBy As DataGridComboBoxColumn
 
     Private Sub Fill_AA2sDtl(alrtNo As Short)
 

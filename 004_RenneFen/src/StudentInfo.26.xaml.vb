@@ -13,11 +13,6 @@ Partial Public Class StudentInfo
 #End Region
 
 #Region " Controls "
-	Friend WithEvents chk_Phys_Sig_0 As System.Windows.Controls.CheckBox
-	Friend WithEvents chk_Phys_Sig_1 As System.Windows.Controls.CheckBox
-	Friend WithEvents chk_Student_Take_Home As System.Windows.Controls.CheckBox
-	Friend WithEvents chk_SHARS_Med As System.Windows.Controls.CheckBox
-	Friend WithEvents txt_Med_Instructions As System.Windows.Controls.TextBox
 #End Region
 
 #Region "Student Meds Functions"

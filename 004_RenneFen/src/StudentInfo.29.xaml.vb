@@ -7,11 +7,7 @@ Imports System.ComponentModel
 Partial Public Class StudentInfo
     Inherits Window
 
-    Private disp_SL_ProcFreq As NAV4_DBAcc.dispSimpleList
 
-    Friend WithEvents gv_ProcsList As GridView
-    Friend WithEvents dg_cbo_ProcFreq As DataGridComboBoxColumn
-    Friend WithEvents txt_Procedure As TextBox
 
 #Region "Properties"
 #End Region

@@ -12,38 +12,7 @@ Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
 #Region "Module level declarations"
-    Private disp_Visits As dispVisits
 
-    Friend WithEvents StudentInfo As StudentInfo
-    Friend WithEvents cbo_PrintList As ComboBox
-    Friend WithEvents cmd_ProcChg As Button
-    Friend WithEvents cmd_ProcAdd As Button
-    Friend WithEvents lv_ProcsList As ListView
-    Friend WithEvents tab_SI_Screenings As TabItem
-    Friend WithEvents cmd_GrpInsert As Button
-    Friend WithEvents tab_Scr As TabControl
-    Friend WithEvents Opt_Distance_1 As RadioButton
-    Friend WithEvents lv_SignsSymptoms As ListView
-    Friend WithEvents cbo_dbs As ComboBox
-    Friend WithEvents Tab_Scr_HtWt As TabItem
-    Friend WithEvents txt_HtWt_0 As TextBox
-    Friend WithEvents Opt_Spinal_0 As RadioButton
-    Friend WithEvents cbo_AcanthDegree As ComboBox
-    Friend WithEvents lbl_Scrn_HLDescr As Label
-    Friend WithEvents lv_ObsrvListHL As ListView
-    Friend WithEvents lv_ObsrvListDental As ListView
-    Friend WithEvents txt_BloodPress_0 As TextBox
-    Friend WithEvents Tab_Scr_drug As TabItem
-    Friend WithEvents txt_DrugTime As TextBox
-    Friend WithEvents dg_ScrnHist_Col1 As DataGridTextColumn
-    Friend WithEvents dg_ScrnHist_Col2 As DataGridTextColumn
-    Friend WithEvents gb_Screen_1 As System.Windows.Controls.GroupBox
-    Friend WithEvents chk_ScrnRes_Pass As CheckBox
-    Friend WithEvents chk_ScrnRes_Fail As CheckBox
-    Friend WithEvents chk_Disposition_0 As CheckBox
-    Friend WithEvents cbo_Under_Care As ComboBox
-    Friend WithEvents cmd_Visit_Detail As Button
-    Friend WithEvents lv_Visits As ListView
 #End Region
 
 #Region "Procedure Control Tab & Controls -- Codes"
@@ -490,7 +459,6 @@ exit_here:
     ' This handles the 'Visits' listview mouse double click by calling the record detail button;
     '      if no record is checked, the last-selected record is checked first.
     ' ------------------------------------------------------------------------------------------
-    Private lastVisitSelected As Integer
     Private Sub lv_Visits_GotFocus(eventSender As Object, eventArgs As System.Windows.RoutedEventArgs) Handles lv_Visits.GotFocus
         Me.DisplayInfo.Text = "Allows viewing the selected visit records. For details, click the 'Show Visit Details' button."
     End Sub

@@ -24,33 +24,11 @@ Partial Class StudentInfo
 
 #Region "Student - Contact - Global Vars & Create functions =================================="
 
-    Friend WithEvents img_Picture As Image
-    Friend WithEvents cmd_DelStudent As Button
-    Friend WithEvents opt_Relation_0 As RadioButton
-    Friend WithEvents opt_Relation_1 As RadioButton
-    Friend WithEvents opt_Relation_2 As RadioButton
-    Friend WithEvents opt_Relation_3 As RadioButton
-    Friend WithEvents opt_Relation_4 As RadioButton
-    Friend WithEvents opt_DocType_0 As RadioButton
-    Friend WithEvents opt_DocType_1 As RadioButton
-    Friend WithEvents opt_DocType_2 As RadioButton
-    Friend WithEvents opt_DocType_3 As RadioButton
-    Friend WithEvents opt_DocType_4 As RadioButton
-    Friend WithEvents txt_RelName_0 As TextBox
     Friend WithEvents cmd_AA2Chg As Button
     Friend WithEvents cmd_AA2Add As Button
-    Friend WithEvents lv_AA2sList As ListView
-    Friend WithEvents cbo_AA2 As ComboBox
-    Friend WithEvents txt_AA2_Date_0 As TextBox
-    Friend WithEvents dg_AA2_Descrip As DataGrid_SpedUp
-    Friend WithEvents tab_SI_Medications As TabItem
 
-    Dim studlst_cur As StudLst
 
-    Dim disp_AA2_Descrip As dispAA2Notes
-    Dim disp_AlertsAllergies As dispProcs
 
-    Dim allowRecordsDel As Boolean
 #End Region
 
 #Region "Students tab _______________________________________________________________________"

@@ -10,19 +10,12 @@ Imports DorvaLor
 Partial Class StudentInfo
     Inherits Window
 
-    Private VaccineNotes As ExtDocuments
 
-    Private disp_SL_ImmExempts, disp_SL_TBInds As dispSimpleList
 
     'Procedures tab
 
     'Immunizations tab
 
-    Friend WithEvents lbl_SI_Immstat_1 As Label
-    Friend WithEvents lbl_SI_Immstat_0 As Label
-    Friend WithEvents lbl_SI_Immstat_2 As Label
-    Friend WithEvents lbl_ImmNotes As Label
-    Friend WithEvents dg_cbo_ImmsExempts As DataGridComboBoxColumn
 
 #Region "Procedures Tab"
 

@@ -10,11 +10,6 @@ Imports Generic
 Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
-    Friend WithEvents Opt_Lens_0 As System.Windows.Controls.RadioButton
-    Friend WithEvents Opt_Distance_2 As System.Windows.Controls.RadioButton
-    Friend WithEvents txt_HtWt_1 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_ScrnNotes As System.Windows.Controls.TextBox
-    Friend WithEvents gb_Screen_0 As System.Windows.Controls.GroupBox
 
     Private Sub Add_Scrn_If_New(ByRef cur_scrn As NAV4_DBAcc.Screening)
 

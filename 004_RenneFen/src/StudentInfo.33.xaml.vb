@@ -3,22 +3,6 @@ Partial Public Class StudentInfo
     Inherits System.Windows.Window
     'This file contains structure and functions pertaining to the Visits tab
 
-    Friend WithEvents opt_Time_0 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Time_7 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Time_1 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Time_2 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Time_3 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Time_4 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Time_5 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Time_6 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Time_8 As System.Windows.Controls.RadioButton
-    Friend WithEvents gv_Visits As System.Windows.Controls.GridView
-    Friend WithEvents cbo_ShowIHPs As System.Windows.Controls.ComboBox
-    Friend WithEvents lv_IHPsList As System.Windows.Controls.ListView
-    Friend WithEvents opt_IHPNicNoc As System.Windows.Controls.RadioButton
-    Friend WithEvents cbo_IHP As System.Windows.Controls.ComboBox
-    Friend WithEvents opt_EAPFreeForm As System.Windows.Controls.RadioButton
-    Friend WithEvents cbo_EAP As System.Windows.Controls.ComboBox
 
 
     Private Sub Fill_Tab_Visits()           'fills the Visits tab

@@ -9,7 +9,7 @@ Imports NAV4_DBAcc.CntrlHelpers
 Imports DorvaLor.MiscRptFns
 
 
-Partial Public Class a
+Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
 

@@ -8,23 +8,14 @@ Imports NAV4_DBAcc.CntrlHelpers
 Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
-    Dim disp_ScrnRecs As dispScrnRecs
 
-    Friend WithEvents cmd_MedChg As Button
 
-    Friend WithEvents cmd_MedAdd As Button
 
-    Friend WithEvents dg_MedDoses As DataGrid
 
-    Friend WithEvents cbo_Medlist As ComboBox
 
-    Friend WithEvents cbo_ShowProcs As ComboBox
 
-    Friend WithEvents Exp_ProcMore As Expander
 
-    Friend WithEvents txt_ScrnDate As TextBox
 
-    Friend WithEvents Opt_Distance_0 As RadioButton
 
 #Region "Meds Routines"
 

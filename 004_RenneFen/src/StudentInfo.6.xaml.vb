@@ -11,11 +11,6 @@ Imports sRpt = DorvaLor.Share_Rpts
 Partial Public Class StudentInfo
   Inherits Window
 
-  Friend WithEvents txt_ImmNotes As TextBox
-  Friend WithEvents txt_Chart As TextBox
-  Friend WithEvents txt_BloodPressure_0 As TextBox
-  Friend WithEvents txt_BloodPress_1 As TextBox
-  Friend WithEvents txt_BP_Pulse As TextBox
 
 #Region "Screening Value Validation Code"
 

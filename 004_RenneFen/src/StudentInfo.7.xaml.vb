@@ -12,25 +12,9 @@ Imports DorvaLor.Share_Rpts
 Partial Public Class StudentInfo
     Inherits Window
 
-    Private studHdlr As clsHandleStuds
-    Private inProc As ProgProc
-    Private disp_MedDoses As dispMedDoses
-    Private disp_MedTracks As dispMedTracks
 
-    Private disp_IHPs As dispIHPs
-    Private disp_IHPDtls As dispIHPDtls
 
-    Private allowArchStudent As Boolean
 
-    Friend WithEvents txt_StudID_LU As TextBox
-    Friend WithEvents cbo_Grade_0 As ComboBox
-    Friend WithEvents cbo_Teacher_0 As ComboBox
-    Friend WithEvents tab_SI As TabControl
-    Friend WithEvents cbo_Teacher_1 As ComboBox
-    Friend WithEvents cmd_AddStudent As Button
-    Friend WithEvents tab_SI_Procedures As TabItem
-    Friend WithEvents cbo_Screen_by As ComboBox
-    Friend WithEvents tab_SI_IHPs As TabItem
 
     Private Sub cbo_Students_SelectionChanged(sender As Object, e As Controls.SelectionChangedEventArgs) Handles cbo_Students.SelectionChanged
 

@@ -14,27 +14,16 @@ Imports ProjStuf
 Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
-    Friend WithEvents cbo_Vision_1 As System.Windows.Controls.ComboBox
 
-    Friend WithEvents cbo_Vision_0 As System.Windows.Controls.ComboBox
 
-    Friend WithEvents cbo_Vision_2 As System.Windows.Controls.ComboBox
 
-    Friend WithEvents cbo_Chart As System.Windows.Controls.ComboBox
 
-    Friend WithEvents cbo_AutoScrnDev As System.Windows.Controls.ComboBox
 
-    Friend WithEvents cbo_Scoliometer As System.Windows.Controls.ComboBox
 
-    Friend WithEvents cbo_DrugReason As System.Windows.Controls.ComboBox
 
-    Friend WithEvents cbo_DrugResult As System.Windows.Controls.ComboBox
 
-    Friend WithEvents chk_Disposition_1 As System.Windows.Controls.CheckBox
 
-    Friend WithEvents cbo_SpinalCare As System.Windows.Controls.ComboBox
 
-    Friend WithEvents cbo_CarePlans As System.Windows.Controls.ComboBox
 
     ''' <summary>
     ''' Cached across calls and filled on the first device change that finds the vision value still

@@ -10,7 +10,6 @@ Imports DorvaLor
 Partial Public Class StudentInfo
     Inherits Window
 
-    Private WithEvents tmr_Alerts As DispatcherTimer
 
     ''' <summary>
     ''' Starts in shutdown mode (StartUp_Shutdown = True), so the StudRecModified setter ignores

@@ -4,8 +4,7 @@ Imports DorvaLor
 Imports System.Data.SqlClient
 Imports Microsoft.Win32
 Imports System.Drawing
-<Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
-Partial Public Class a
+Partial Public Class StudentInfo
     Inherits System.Windows.Window
 #Region "Shared Vars"
     ''' <summary>
@@ -118,56 +117,13 @@ Partial Public Class a
 
 #End Region
 #Region "Controls"
-    ''' <summary>
-    ''' This field is typed as the enclosing window class itself, so a Handles clause on it receives
-    ''' the events of whichever instance is assigned to it.
-    ''' </summary>
-    Friend WithEvents StudentInfo As a
-    ''' <summary>
-    ''' Each WithEvents field is Nothing until assigned. Reassigning one detaches every Handles
-    ''' clause from the old object and attaches it to the new one.
-    ''' </summary>
-    Friend WithEvents DisplayInfo As System.Windows.Controls.TextBlock
     Friend WithEvents lbl_Student As System.Windows.Controls.Label
-    Friend WithEvents cbo_Students As System.Windows.Controls.ComboBox
     Friend WithEvents txt_StudID_LU As System.Windows.Controls.TextBox
     Friend WithEvents lbl_DobAgeGrd As System.Windows.Controls.Label
     Friend WithEvents cmd_Quit As System.Windows.Controls.Button
-    Friend WithEvents cmd_Print As System.Windows.Controls.Button
     Friend WithEvents cbo_PrintList As System.Windows.Controls.ComboBox
-    Friend WithEvents cbo_Grade_0 As System.Windows.Controls.ComboBox
-    Friend WithEvents cbo_Teacher_0 As System.Windows.Controls.ComboBox
-    ''' <summary>
-    ''' SelectionChanged is a routed event, so a selection change in any ComboBox, ListBox or
-    ''' ListView on these pages bubbles up to handlers on this TabControl as well. Such a handler
-    ''' has to compare e.OriginalSource with the control before treating the event as a tab switch.
-    ''' </summary>
-    Friend WithEvents tab_SI As System.Windows.Controls.TabControl
-    Friend WithEvents tab_SI_General As System.Windows.Controls.TabItem
-    Friend WithEvents txt_Name_0 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_Name_1 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_Name_2 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_Student_ID As System.Windows.Controls.TextBox
-    Friend WithEvents txt_DOB As System.Windows.Controls.TextBox
-    Friend WithEvents txt_Enrolled As System.Windows.Controls.TextBox
     Friend WithEvents exp_Gender As System.Windows.Controls.Expander
-    Friend WithEvents opt_Female As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Male As System.Windows.Controls.RadioButton
-    Friend WithEvents grd_GenCentral As System.Windows.Controls.Grid
     Friend WithEvents grd_Gen0 As System.Windows.Controls.Grid
-    Friend WithEvents cbo_Grade_1 As System.Windows.Controls.ComboBox
-    Friend WithEvents cbo_Teacher_1 As System.Windows.Controls.ComboBox
-    Friend WithEvents grd_Gen2 As System.Windows.Controls.Grid
-    Friend WithEvents txt_SSN As System.Windows.Controls.TextBox
-    Friend WithEvents txt_MedicaidNo As System.Windows.Controls.TextBox
-    Friend WithEvents chk_CustomYN_1 As System.Windows.Controls.CheckBox
-    Friend WithEvents chk_CustomYN_2 As System.Windows.Controls.CheckBox
-    Friend WithEvents chk_CustomYN_3 As System.Windows.Controls.CheckBox
-    Friend WithEvents chk_CustomYN_4 As System.Windows.Controls.CheckBox
-    Friend WithEvents lbl_CustomDate As System.Windows.Controls.Label
-    Friend WithEvents txt_CustomDate As System.Windows.Controls.TextBox
-    Friend WithEvents lbl_CustomDate2 As System.Windows.Controls.Label
-    Friend WithEvents txt_CustomDate2 As System.Windows.Controls.TextBox
     Friend WithEvents grd_Gen1 As System.Windows.Controls.Grid
     Friend WithEvents lv_CustomList_0 As System.Windows.Controls.ListView
     Friend WithEvents gv_CustomList_0 As System.Windows.Controls.GridView
@@ -181,12 +137,6 @@ Partial Public Class a
     Friend WithEvents lv_CustomList_3 As System.Windows.Controls.ListView
     Friend WithEvents gv_CustomList_3 As System.Windows.Controls.GridView
     Friend WithEvents lv_CustomList_3_Hdr As System.Windows.Controls.GridViewColumn
-    Friend WithEvents cmd_LocatePix As System.Windows.Controls.Button
-    Friend WithEvents img_Picture As System.Windows.Controls.Image
-    Friend WithEvents txt_Notes As System.Windows.Controls.TextBox
-    Friend WithEvents cmd_AddStudent As System.Windows.Controls.Button
-    Friend WithEvents cmd_DelStudent As System.Windows.Controls.Button
-    Friend WithEvents tab_SI_Contacts As System.Windows.Controls.TabItem
     ''' <summary>
     ''' RadioButtons with no GroupName are mutually exclusive only among siblings in the same parent
     ''' panel.
@@ -203,19 +153,6 @@ Partial Public Class a
     Friend WithEvents opt_DocType_4 As System.Windows.Controls.RadioButton
     Friend WithEvents cmd_Contacts_0 As System.Windows.Controls.Button
     Friend WithEvents gb_ContactType As System.Windows.Controls.GroupBox
-    Friend WithEvents txt_RelName_0 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelName_1 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelName_2 As System.Windows.Controls.TextBox
-    Friend WithEvents chk_LivesHere As System.Windows.Controls.CheckBox
-    Friend WithEvents chk_SameAddr As System.Windows.Controls.CheckBox
-    Friend WithEvents cmd_ContactSameAs As System.Windows.Controls.Button
-    Friend WithEvents cmd_DelContact As System.Windows.Controls.Button
-    Friend WithEvents txt_RelAddr_0 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelAddr_1 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelAddr_2 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelAddr_3 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelAddr_4 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelAddr_5 As System.Windows.Controls.TextBox
     Friend WithEvents lbl_RelPhone_0 As System.Windows.Controls.Label
     Friend WithEvents opt_AA2_Alert As System.Windows.Controls.RadioButton
     Friend WithEvents opt_AA2_Allergy As System.Windows.Controls.RadioButton
@@ -238,19 +175,12 @@ Partial Public Class a
     ''' </summary>
     Friend WithEvents dg_cbo_EnteredBy As System.Windows.Controls.DataGridComboBoxColumn
     Friend WithEvents txt_AA2Notes As System.Windows.Controls.TextBox
-    Friend WithEvents tab_SI_Medications As System.Windows.Controls.TabItem
     Friend WithEvents grd_Meds As System.Windows.Controls.Grid
     Friend WithEvents cmd_MedChg As System.Windows.Controls.Button
     Friend WithEvents cmd_MedAdd As System.Windows.Controls.Button
     Friend WithEvents cbo_ShowMeds As System.Windows.Controls.ComboBox
-    Friend WithEvents lv_MedsList As System.Windows.Controls.ListView
     Friend WithEvents gv_MedsList As System.Windows.Controls.GridView
     Friend WithEvents cmd_MedSSChg As System.Windows.Controls.Button
-    ''' <summary>
-    ''' Text typed into a DataGrid cell reaches the bound item only when the cell or row edit is
-    ''' committed. Reading the item while an edit is still open returns the old value.
-    ''' </summary>
-    Friend WithEvents dg_MedDoses As System.Windows.Controls.DataGrid
     Friend WithEvents dg_cbo_DosesDosage As System.Windows.Controls.DataGridComboBoxColumn
     Friend WithEvents dg_cbo_DosesFreq As System.Windows.Controls.DataGridComboBoxColumn
     Friend WithEvents dg_cbo_DosesRoute As System.Windows.Controls.DataGridComboBoxColumn
@@ -265,17 +195,12 @@ Partial Public Class a
     Friend WithEvents chk_SHARS_Med As System.Windows.Controls.CheckBox
     Friend WithEvents txt_Med_Instructions As System.Windows.Controls.TextBox
     Friend WithEvents exp_MedCounts As System.Windows.Controls.Expander
-    Friend WithEvents dg_MedTrack As System.Windows.Controls.DataGrid
     Friend WithEvents dg_cbo_MedDisposition As System.Windows.Controls.DataGridComboBoxColumn
     Friend WithEvents dg_cbo_TrackBrought As System.Windows.Controls.DataGridComboBoxColumn
-    Friend WithEvents tab_SI_Procedures As System.Windows.Controls.TabItem
     Friend WithEvents cmd_ProcChg As System.Windows.Controls.Button
     Friend WithEvents cmd_ProcAdd As System.Windows.Controls.Button
-    Friend WithEvents cbo_ShowProcs As System.Windows.Controls.ComboBox
-    Friend WithEvents lv_ProcsList As System.Windows.Controls.ListView
     Friend WithEvents gv_ProcsList As System.Windows.Controls.GridView
     Friend WithEvents lvCol_ProcName As System.Windows.Controls.GridViewColumn
-    Friend WithEvents dg_Procs As System.Windows.Controls.DataGrid
     Friend WithEvents dg_cbo_ProcFreq As System.Windows.Controls.DataGridComboBoxColumn
     Friend WithEvents cbo_Procedure As System.Windows.Controls.ComboBox
     Friend WithEvents txt_Procedure As System.Windows.Controls.TextBox
@@ -304,7 +229,6 @@ Partial Public Class a
     Friend WithEvents Lbl_SI_125 As System.Windows.Controls.Label
     Friend WithEvents txt_ProcTxt_3 As System.Windows.Controls.TextBox
     Friend WithEvents cbo_ProcCbo_4 As System.Windows.Controls.ComboBox
-    Friend WithEvents Exp_ProcMore As System.Windows.Controls.Expander
     Friend WithEvents cbo_ProcPerformer_1 As System.Windows.Controls.ComboBox
     Friend WithEvents cbo_ProcPerformer_2 As System.Windows.Controls.ComboBox
     Friend WithEvents cbo_ProcLocn As System.Windows.Controls.ComboBox
@@ -316,25 +240,19 @@ Partial Public Class a
     Friend WithEvents chk_ProcMedOrders As System.Windows.Controls.CheckBox
     Friend WithEvents chk_LatexAllergy As System.Windows.Controls.CheckBox
     Friend WithEvents chk_SHARS_Proc As System.Windows.Controls.CheckBox
-    Friend WithEvents tab_SI_Immunizations As System.Windows.Controls.TabItem
     Friend WithEvents chk_Exempts As System.Windows.Controls.CheckBox
     Friend WithEvents lbl_Assess_Date As System.Windows.Controls.Label
     Friend WithEvents txt_Assess_Date As System.Windows.Controls.TextBox
-    Friend WithEvents cmd_ImmunNotice As System.Windows.Controls.Button
     Friend WithEvents lbl_SI_Immstat_1 As System.Windows.Controls.Label
     Friend WithEvents lbl_SI_Immstat_0 As System.Windows.Controls.Label
     Friend WithEvents lbl_SI_Immstat_2 As System.Windows.Controls.Label
     Friend WithEvents lbl_TBInduration As System.Windows.Controls.Label
     Friend WithEvents cbo_TBInduration As System.Windows.Controls.ComboBox
     Friend WithEvents lbl_ImmNotes As System.Windows.Controls.Label
-    Friend WithEvents txt_ImmNotes As System.Windows.Controls.TextBox
-    Friend WithEvents dg_Imms As DataGrid_SpedUp
     Friend WithEvents dg_cbo_ImmsExempts As System.Windows.Controls.DataGridComboBoxColumn
-    Friend WithEvents tab_SI_Screenings As System.Windows.Controls.TabItem
     Friend WithEvents cmd_AddScrn As System.Windows.Controls.Button
     Friend WithEvents cmd_DelScrn As System.Windows.Controls.Button
     Friend WithEvents cmd_GrpInsert As System.Windows.Controls.Button
-    Friend WithEvents cmd_ScrnNotice As System.Windows.Controls.Button
     Friend WithEvents cbo_Screen_by As System.Windows.Controls.ComboBox
     Friend WithEvents txt_ScrnDate As System.Windows.Controls.TextBox
     ''' <summary>
@@ -344,7 +262,6 @@ Partial Public Class a
     Friend WithEvents tab_Scr As System.Windows.Controls.TabControl
     Friend WithEvents Tab_Scr_Vision As System.Windows.Controls.TabItem
     Friend WithEvents grd_ScrnVis As System.Windows.Controls.Grid
-    Friend WithEvents grd_NearFarData As System.Windows.Controls.Grid
     Friend WithEvents cbo_Vision_1 As System.Windows.Controls.ComboBox
     Friend WithEvents cbo_Vision_0 As System.Windows.Controls.ComboBox
     Friend WithEvents cbo_Vision_2 As System.Windows.Controls.ComboBox
@@ -403,7 +320,6 @@ Partial Public Class a
     Friend WithEvents chk_ScrnSpnl_2 As System.Windows.Controls.CheckBox
     Friend WithEvents cbo_Scoliometer As System.Windows.Controls.ComboBox
     Friend WithEvents lbl_SpinalCat As System.Windows.Controls.Label
-    Friend WithEvents dg_Spinal As System.Windows.Controls.DataGrid
     ''' <summary>
     ''' By default a DataGridCheckBoxColumn needs one click to select the cell and a second click to
     ''' toggle the box.
@@ -442,7 +358,6 @@ Partial Public Class a
     Friend WithEvents cbo_DrugResult As System.Windows.Controls.ComboBox
     Friend WithEvents chk_Drug_Notify As System.Windows.Controls.CheckBox
     Friend WithEvents txt_ScrnNotes As System.Windows.Controls.TextBox
-    Friend WithEvents dg_ScrnHist As System.Windows.Controls.DataGrid
     Friend WithEvents dg_ScrnHist_Col1 As System.Windows.Controls.DataGridTextColumn
     Friend WithEvents dg_ScrnHist_Col2 As System.Windows.Controls.DataGridTextColumn
     Friend WithEvents gb_Screen_1 As System.Windows.Controls.GroupBox
@@ -455,7 +370,6 @@ Partial Public Class a
     Friend WithEvents chk_Disposition_2 As System.Windows.Controls.CheckBox
     Friend WithEvents chk_LiceTreatment As System.Windows.Controls.CheckBox
     Friend WithEvents cbo_SpinalCare As System.Windows.Controls.ComboBox
-    Friend WithEvents tab_SI_Visits As System.Windows.Controls.TabItem
     Friend WithEvents opt_Time_0 As System.Windows.Controls.RadioButton
     Friend WithEvents opt_Time_7 As System.Windows.Controls.RadioButton
     Friend WithEvents opt_Time_1 As System.Windows.Controls.RadioButton
@@ -467,21 +381,12 @@ Partial Public Class a
     Friend WithEvents opt_Time_8 As System.Windows.Controls.RadioButton
     Friend WithEvents txt_VisitDates_0 As System.Windows.Controls.TextBox
     Friend WithEvents txt_VisitDates_1 As System.Windows.Controls.TextBox
-    Friend WithEvents cmd_Visit_Detail As System.Windows.Controls.Button
-    Friend WithEvents cmd_CreateVisit As System.Windows.Controls.Button
-    Friend WithEvents cbo_IHPNames As System.Windows.Controls.ComboBox
     Friend WithEvents lbl_IHPNames As System.Windows.Controls.Label
     Friend WithEvents lbl_VisitTots As System.Windows.Controls.Label
-    Friend WithEvents lv_Visits As System.Windows.Controls.ListView
     Friend WithEvents gv_Visits As System.Windows.Controls.GridView
-    Friend WithEvents tab_SI_Documents As System.Windows.Controls.TabItem
-    Friend WithEvents tab_SI_IHPs As System.Windows.Controls.TabItem
-    Friend WithEvents cmd_IHPChg As System.Windows.Controls.Button
-    Friend WithEvents cmd_IHPAdd As System.Windows.Controls.Button
     Friend WithEvents cbo_ShowIHPs As System.Windows.Controls.ComboBox
     Friend WithEvents lv_IHPsList As System.Windows.Controls.ListView
     Friend WithEvents gv_IHPsList As System.Windows.Controls.GridView
-    Friend WithEvents dg_IHPs As System.Windows.Controls.DataGrid
     Friend WithEvents dg_cbo_IHPCreatedBy As System.Windows.Controls.DataGridComboBoxColumn
     Friend WithEvents gb_CarePlans As System.Windows.Controls.GroupBox
     Friend WithEvents cbo_CarePlans As System.Windows.Controls.ComboBox
@@ -489,20 +394,13 @@ Partial Public Class a
     Friend WithEvents txt_IHPNotes As System.Windows.Controls.TextBox
     Friend WithEvents opt_IHPNicNoc As System.Windows.Controls.RadioButton
     Friend WithEvents cbo_IHP As System.Windows.Controls.ComboBox
-    Friend WithEvents lbl_NN_UnAvail As System.Windows.Controls.Label
     Friend WithEvents opt_EAPFreeForm As System.Windows.Controls.RadioButton
     Friend WithEvents cbo_EAP As System.Windows.Controls.ComboBox
     Friend WithEvents lbl_IHPName As System.Windows.Controls.Label
     Friend WithEvents txt_IHPName As System.Windows.Controls.TextBox
     Friend WithEvents chk_IHPMedOrders As System.Windows.Controls.CheckBox
-    Friend WithEvents cmd_IHPDisplay As System.Windows.Controls.Button
     Friend WithEvents rtb_EAP As NA_rtfEditor.NA_rtfEditor.RTFBox
 
-    ''' <summary>
-    ''' WPF's generated InitializeComponent sets this flag to True on its first run and returns at
-    ''' once on any later call, so the XAML content is loaded only once for each window instance.
-    ''' </summary>
-    Private _contentLoaded As Boolean
 #End Region
 
 End Class

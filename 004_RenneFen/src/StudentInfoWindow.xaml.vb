@@ -12,7 +12,7 @@ Imports NAV4_DBAcc.ProjStuf
 Imports DorvaLor.Share_Rpts
 #End Region
 
-Partial Public Class StudentInfoWindow
+Partial Public Class StudentInfo
     Inherits Window
 
 #Region " IHP Stuff "

@@ -1,7 +1,7 @@
 Imports System.Windows
 Imports System.Windows.Controls
 
-Partial Public Class SubWindow_Health
+Partial Public Class StudentInfo
     Inherits Window
 
 #Region "Health Info Tab"

@@ -4,7 +4,7 @@ Imports System.Windows.Controls
 Imports NAV4_DBAcc
 Imports DorvaLor
 
-Partial Public Class Subject_Intake
+Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
     ''' <summary>

@@ -10,24 +10,11 @@ Imports NAV4_DBAcc
 Imports DorvaLor
 
 
-Partial Public Class StudentInfoWindow
+Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
-    Private cur_stud As NAV4_DBAcc.Student
-    Private disp_Meds As dispMeds
-    Private disp_AlertsAllergies As dispProcs
-    ''' <summary>
-    ''' Every handler shown returns at once while StartUp_Shutdown or prog_ctrl is True. That lets
-    ''' code fill the controls without running user-change logic.
-    ''' </summary>
-    Private StartUp_Shutdown As Boolean
 
-    Private prog_ctrl As Boolean
 
-    Friend WithEvents StudentInfo As StudentInfoWindow
-    Friend WithEvents DisplayInfo As System.Windows.Controls.TextBlock
-    Friend WithEvents cbo_Teacher_1 As System.Windows.Controls.ComboBox
-    Friend WithEvents cbo_Grade_1 As System.Windows.Controls.ComboBox
 
 
     Private Sub cbo_Teacher_1_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) _
@@ -153,7 +140,6 @@ Partial Public Class StudentInfoWindow
 
     End Sub
 
-    Friend WithEvents cbo_AA2 As System.Windows.Controls.ComboBox
     Private Sub cbo_AA2_GotFocus(eventSender As Object, eventArgs As RoutedEventArgs) _
             Handles cbo_AA2.GotFocus
 
@@ -328,17 +314,7 @@ Partial Public Class StudentInfoWindow
 
     End Sub
 
-    Friend WithEvents lv_AA2sList As System.Windows.Controls.ListView
-    Friend WithEvents opt_AA2_Allergy As System.Windows.Controls.RadioButton
-    Friend WithEvents cbo_ShowAA2s As System.Windows.Controls.ComboBox
-    Friend WithEvents cmd_AA2Chg As System.Windows.Controls.Button
 
-    Friend WithEvents lv_MedsList As System.Windows.Controls.ListView
-    Friend WithEvents cbo_Medlist As System.Windows.Controls.ComboBox
-    Friend WithEvents txt_Medlist As System.Windows.Controls.TextBox
-    Friend WithEvents txt_MedNum As System.Windows.Controls.TextBox
-    Friend WithEvents cbo_MedMeasure As System.Windows.Controls.ComboBox
-    Friend WithEvents cbo_MedRelease As System.Windows.Controls.ComboBox
 
     Private Sub cbo_Medlist_GotFocus(eventSender As Object, eventArgs As RoutedEventArgs) _
             Handles cbo_Medlist.GotFocus
@@ -683,7 +659,6 @@ Partial Public Class StudentInfoWindow
 
     End Sub
 
-    Friend WithEvents cmd_MedChg As System.Windows.Controls.Button
 
     ''' <summary>
     ''' This shows help text for procedure combos 0 to 4, chosen by procedure number and combo

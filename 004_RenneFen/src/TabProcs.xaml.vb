@@ -6,45 +6,6 @@ Imports System.Windows.Controls
 Partial Public Class StudentInfo
     Inherits Window
 
-    Private disp_Meds As dispMeds
-    Friend WithEvents lv_MedsList As ListView
-    Friend WithEvents dg_Procs As DataGrid
-    Friend WithEvents cbo_Procedure As ComboBox
-    Friend WithEvents txt_ProcNotes As TextBox
-    Friend WithEvents Lbl_SI_121 As Label
-    Friend WithEvents cbo_ProcCbo_0 As ComboBox
-    Friend WithEvents Lbl_SI_120 As Label
-    Friend WithEvents lst_ProcLst As ListBox
-    Friend WithEvents Lbl_SI_122 As Label
-    Friend WithEvents cbo_ProcCbo_3 As ComboBox
-    Friend WithEvents chk_Procchk_0 As CheckBox
-    Friend WithEvents chk_Procchk_1 As CheckBox
-    Friend WithEvents chk_Procchk_2 As CheckBox
-    Friend WithEvents Lbl_SI_126 As Label
-    Friend WithEvents txt_ProcTxt_0 As TextBox
-    Friend WithEvents Lbl_SI_129 As Label
-    Friend WithEvents txt_ProcTxt_4 As TextBox
-    Friend WithEvents Lbl_SI_123 As Label
-    Friend WithEvents txt_ProcTxt_1 As TextBox
-    Friend WithEvents cbo_ProcCbo_1 As ComboBox
-    Friend WithEvents Lbl_SI_127 As Label
-    Friend WithEvents Lbl_SI_124 As Label
-    Friend WithEvents txt_ProcTxt_2 As TextBox
-    Friend WithEvents cbo_ProcCbo_2 As ComboBox
-    Friend WithEvents Lbl_SI_128 As Label
-    Friend WithEvents Lbl_SI_125 As Label
-    Friend WithEvents txt_ProcTxt_3 As TextBox
-    Friend WithEvents cbo_ProcCbo_4 As ComboBox
-    Friend WithEvents cbo_ProcPerformer_1 As ComboBox
-    Friend WithEvents cbo_ProcPerformer_2 As ComboBox
-    Friend WithEvents cbo_ProcLocn As ComboBox
-    Friend WithEvents txt_ProcLocn As TextBox
-    Friend WithEvents cbo_ProcSupplies As ComboBox
-    Friend WithEvents txt_ProcSupplies As TextBox
-    Friend WithEvents chk_ProcParentPerm As CheckBox
-    Friend WithEvents chk_ProcMedOrders As CheckBox
-    Friend WithEvents chk_LatexAllergy As CheckBox
-    Friend WithEvents chk_SHARS_Proc As CheckBox
 
     ''' <summary>
     ''' Copies key, strength and regimen number from the current medication onto the selected list

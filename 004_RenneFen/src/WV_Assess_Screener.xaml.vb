@@ -5,7 +5,7 @@ Imports System.Windows.Controls
 Imports System.Windows.Markup
 Imports System.Windows.Interop
 Imports System.Windows.Threading
-Partial Public Class WV_Assess_Screener
+Partial Public Class StudentInfo
     Inherits Window
 
     ''' <summary>

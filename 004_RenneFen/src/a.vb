@@ -3,7 +3,7 @@ Imports RenneFen.ProjStuf
 Imports NAV4_DBAcc.CntrlHelpers
 Imports System.Windows.Controls
 
-Partial Public Class a
+Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
 #Region "Methods"

@@ -3,7 +3,7 @@ Imports System.Windows.Controls
 Imports System.Data.SqlClient
 Imports System.Windows.Controls.Primitives
 
-Partial Public Class a
+Partial Public Class StudentInfo
     Inherits Window
 
     ''' <summary>

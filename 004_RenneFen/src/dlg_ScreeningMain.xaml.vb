@@ -1,4 +1,4 @@
-Partial Public Class a
+Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
 End Class

@@ -4,7 +4,7 @@ Option Explicit On
 Imports System.Windows
 Imports System.Windows.Controls
 
-Partial Public Class ptProgNotes_Assess_v2
+Partial Public Class StudentInfo
 
     Inherits Window
     Implements System.Windows.Markup.IComponentConnector

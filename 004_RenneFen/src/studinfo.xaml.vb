@@ -8,35 +8,14 @@ Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Speech
 
-Partial Public Class Student_Info_window
+Partial Public Class StudentInfo
     Inherits Window
 
     ''=======================
     ''= Meds vars & support functions
     ''=======================
 
-    Private cur_stud As Student
-    Private disp_Meds As dispMeds
-    Private disp_MedDoses As dispMedDoses
-    Private disp_MedTracks As dispMedTracks
 
-    Friend WithEvents StudentInfo As Student_Info_window
-    Friend WithEvents cmd_MedChg As Button
-    Friend WithEvents cmd_MedAdd As Button
-    Friend WithEvents lv_MedsList As ListView
-    Friend WithEvents cmd_MedSSChg As Button
-    Friend WithEvents dg_MedDoses As DataGrid
-    Friend WithEvents cbo_Medlist As ComboBox
-    Friend WithEvents txt_MedNum As TextBox
-    Friend WithEvents cbo_MedMeasure As ComboBox
-    Friend WithEvents cbo_MedRelease As ComboBox
-    Friend WithEvents chk_Phys_Sig_0 As CheckBox
-    Friend WithEvents chk_Phys_Sig_1 As CheckBox
-    Friend WithEvents chk_Student_Take_Home As CheckBox
-    Friend WithEvents chk_SHARS_Med As CheckBox
-    Friend WithEvents txt_Med_Instructions As TextBox
-    Friend WithEvents exp_MedCounts As Expander
-    Friend WithEvents dg_MedTrack As DataGrid
 
     ''' <summary>
     ''' Appends one blank dose row and one blank tracking row when none exist yet, so the user

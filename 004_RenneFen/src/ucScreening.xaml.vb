@@ -5,7 +5,7 @@ Imports System.Windows.Threading
 Imports System.ComponentModel.Design
 Imports System.Windows.Annotations
 
-Partial Public Class a
+Partial Public Class StudentInfo
   Inherits Window
 
 End Class

@@ -14,18 +14,10 @@ Imports DorvaLor.Share_Rpts
 Imports NAV4_DBAcc
 
 
-Partial Public Class ucs_StudentInfo
+Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
-    Private cur_stud As NAV4_DBAcc.Student
-    Private disp_Imms As RenneFen.dispImms
-    Private ImmNotes As List(Of NAV4_DBAcc.TxtNum)
-    Private prog_ctrl As Boolean
 
-    Friend WithEvents StudentInfo As ucs_StudentInfo
-    Friend WithEvents cbo_TBInduration As System.Windows.Controls.ComboBox
-    Friend WithEvents txt_ImmNotes As System.Windows.Controls.TextBox
-    Friend WithEvents dg_Imms As RenneFen.DataGrid_SpedUp
 
     ''' <summary>
     ''' Handles keys typed into date cells, including those from the on-screen keyboard. The new
