@@ -68,7 +68,7 @@ Public Class StartUp
             Case Is < 3000
 
                 If idx >= 0 AndAlso idx < fils2Trans.Count Then
-                    GenTools.Split_PthFn(fils2Trans(idx), fullfile, filenm)
+                    SharedFns.Split_PthFn(fils2Trans(idx), fullfile, filenm)
                     progFrm.file1_Text = "Downloading: " + filenm
                 End If
 
@@ -112,9 +112,10 @@ Public Class StartUp
             ' Run any .Install.### files that were newer than the previous version
             For num4pgm = 0 To UpdFromNet.RunPgms.Count - 1
 
-                If IO.File.Exists(UpdFromNet.AppPath_pgm + UpdFromNet.RunPgms(num4pgm)) Then
+                Dim pgmArgs = (UpdFromNet.RunPgms(num4pgm) + " ").Split(New Char() {" "c}, 2) ' "!prog args" in FileList.txt
+                If IO.File.Exists(UpdFromNet.AppPath_pgm + pgmArgs(0)) Then
 
-                    Process.Start(UpdFromNet.AppPath_pgm + UpdFromNet.RunPgms(num4pgm), "")
+                    Process.Start(UpdFromNet.AppPath_pgm + pgmArgs(0), pgmArgs(1).Trim)
                     SafeNativeMethods.Do_Events()
 
                 End If
@@ -250,7 +251,7 @@ Public Class StartUp
             UpdFromNet.LogIt.FileName = UpdFromNet.AppPath_data + "NAV4_Log.ini"
             UpdFromNet.LogIt.Section = "NAV4_Start_" + DateTime.Now.ToString("yyyy/MM/dd_HH:mm:ss")
 
-            UpdFromNet.AppPath_pgm = GenTools.EndDelim(My.Application.Info.DirectoryPath, "\")
+            UpdFromNet.AppPath_pgm = SharedFns.EndDelim(My.Application.Info.DirectoryPath, "\")
 
             UpdFromNet.AppPath_pgm = UpdFromNet.AppPath_pgm.Replace("\bin", "").Replace("\Debug", "").Replace("\Release", "")
 
@@ -377,6 +378,7 @@ Public Class StartUp
                 '=========================================================================
                 UpdFromNet.Put2LogFile("StartUp.CheckAndStart: Program calling FTP transfer program")
 
+                UpdFromNet.NA_Dir = UpdFromNet.AppPath_pgm
                 tmp = FTP2Local(tmp)  ' Download latest version of code
 
             Else
@@ -532,11 +534,11 @@ Public Class StartUp
                             msg = msg.Substring(1).Trim
                             If msg.Length > 0 Then
 
-                                If GenTools.Kill_Rpt(UpdFromNet.AppPath_pgm + msg, True) <> 0 Then
+                                If SharedFns.Kill_Rpt(UpdFromNet.AppPath_pgm + msg, True) <> 0 Then
                                     UpdFromNet.Put2LogFile("StartUp.Doit: Could not delete file '" + UpdFromNet.AppPath_pgm + msg + "'. File not copied from host.")
                                 End If
 
-                                If GenTools.Kill_Rpt(lclLocalPath + msg, True) <> 0 Then
+                                If SharedFns.Kill_Rpt(lclLocalPath + msg, True) <> 0 Then
                                     UpdFromNet.Put2LogFile("StartUp.Doit: Could not delete file '" + lclLocalPath + msg + "'. File not copied from host.")
                                 End If
 
@@ -629,7 +631,7 @@ Public Class StartUp
                 loc = 27
                 fil_len = data_dir(ndx).Size
 
-                If GenTools.Kill_Rpt(fname, True) <> 0 Then
+                If SharedFns.Kill_Rpt(fname, True) <> 0 Then
                     loc = 34
                     UpdFromNet.Put2LogFile("StartUp.Doit: Could not erase file '" + fname + "'")
                     lclLocalPath = ""
@@ -646,7 +648,7 @@ Public Class StartUp
                     msg = "Error downloading '" + lclRemotePath + msg + "'. Error = " + ex.Message
                     msg += GenTools.CRLF + "Location = " + CStr(loc)
                     UpdFromNet.LogIt.LogMulti("StartUp.Doit: " + msg)
-                    GenTools.Kill_Rpt(fname, True)
+                    SharedFns.Kill_Rpt(fname, True)
                     lclLocalPath = ""
                     msg += GenTools.CRLF + "Automatic updates not performed [3]." + GenTools.CRLF + GenTools.CRLF
                     msg += "Please check our website for updates:" + GenTools.CRLF + "      http://www.updates.example/PgmUpdate"
@@ -662,7 +664,7 @@ Public Class StartUp
                     msg = "Complete file did not get transferred."
                     msg += GenTools.CRLF + "Location = " + CStr(loc)
                     UpdFromNet.LogIt.LogMulti("StartUp.Doit: " + msg)
-                    GenTools.Kill_Rpt(fname, True)
+                    SharedFns.Kill_Rpt(fname, True)
                     lclLocalPath = ""
                     msg += GenTools.CRLF + "Automatic updates not performed [4]." + GenTools.CRLF + GenTools.CRLF
                     msg += "Please check our website for updates:" + GenTools.CRLF + "      http://www.updates.example/PgmUpdate"
@@ -767,7 +769,7 @@ Public Class StartUp
                 End If
 
                 lclRemotePath = tmp.Replace("NewestCodeXP", "NewestCodeV4").Replace("/wwwroot/", "/NAroot/").Replace("/NAroot/", "/")
-                lclRemotePath = GenTools.EndDelim(lclRemotePath, "/")
+                lclRemotePath = SharedFns.EndDelim(lclRemotePath, "/")
 
                 ' Step 2) The directory on the local (this) computer to where the files
                 '   will be sent to.
@@ -863,7 +865,7 @@ Public Class StartUp
                 tmp = UpdFromNet.AppPath_pgm + tmp.Substring(11)
             End If
             tmp = tmp.Replace("NewestCodeXP", "NewestCodeV4")
-            tmp = GenTools.EndDelim(tmp, "\") ' local temp local directory to store new code
+            tmp = SharedFns.EndDelim(tmp, "\") ' local temp local directory to store new code
         End If
 
         Return tmp
