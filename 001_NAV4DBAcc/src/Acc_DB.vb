@@ -1101,6 +1101,24 @@ Read_SQL:
         nn_Intervention = 3
         nn_Activity = 4
         nn_Indicator = 5
+        ' Names the program and the reports use
+        diag = nn_Diagnosis
+        DiagnosisType = nn_Diagnosis
+        outc = nn_Outcome
+        OutcomeType = nn_Outcome
+        intv = nn_Intervention
+        InterventionType = nn_Intervention
+        actv = nn_Activity
+        ActivityType = nn_Activity
+        IndicatorType = nn_Indicator
+        NOCScales = nn_Indicator
+        ' Care-plan kinds, numbered 0 to 5
+        Daily = 0
+        Discharge = 1
+        Emergency = 2
+        HealthCare = 3
+        Transport_To = 4
+        Transport_From = 5
     End Enum
 
 #End Region

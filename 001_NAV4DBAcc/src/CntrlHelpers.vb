@@ -33,18 +33,22 @@ Public Module CntrlHelpers
     ''' <summary>
     ''' Items added without a key carry -999. Get_cbo_SelectedKey returns -999 for them, not -1.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub Add_cbo_Item(ByRef cbo As ComboBox, txt As String)
         Add_cbo_Item(cbo, txt, -999, False)
     End Sub
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub Add_cbo_Item(ByRef cbo As ComboBox, txt As String, slctd As Boolean)
         Add_cbo_Item(cbo, txt, -999, slctd)
     End Sub
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub Add_cbo_Item(ByRef cbo As ComboBox, txt As String, ky As Integer)
         Add_cbo_Item(cbo, txt, ky, False)
     End Sub
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub Add_cbo_Item(ByRef cbo As ComboBox, txt As String, ky As Integer, slctd As Boolean)
         Dim cbi As New ComboBoxItem With {
             .Content = txt,
@@ -59,18 +63,22 @@ Public Module CntrlHelpers
     ''' <summary>
     ''' Items added without a key carry -999 in Tag.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub Add_lst_Item(ByRef lb As ListBox, txt As String)
         Add_lst_Item(lb, txt, -999, False)
     End Sub
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub Add_lst_Item(ByRef lb As ListBox, txt As String, slctd As Boolean)
         Add_lst_Item(lb, txt, -999, slctd)
     End Sub
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub Add_lst_Item(ByRef lb As ListBox, txt As String, ky As Integer)
         Add_lst_Item(lb, txt, ky, False)
     End Sub
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub Add_lst_Item(ByRef lb As ListBox, txt As String, ky As Integer, slctd As Boolean)
         Dim lbi As New ListBoxItem With {
             .Content = txt,
@@ -168,6 +176,7 @@ Public Module CntrlHelpers
     ''' combobox stays enabled so its text can still be selected and copied. Disabling each item
     ''' keeps the user from picking another entry. Every item must be a ComboBoxItem.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub cbo_IsReadOnly(ByRef cbo As System.Windows.Controls.ComboBox, bool As Boolean)
         ' Makes a ComboBox (dropdown) control readonly.
         ' is like disabled but visually different
@@ -787,6 +796,7 @@ Public Module CntrlHelpers
     ''' Replaces the target's items with copies of the source's items. Plain items become
     ''' ComboBoxItems with key -999. The item kind is decided by the first source item.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub Clone_Combobox(ByRef cbo_src As ComboBox, ByRef cbo_targ As ComboBox)
         ' Clones a combobox.
         '
@@ -1121,16 +1131,19 @@ Public Module CntrlHelpers
 #End Region
 
 #Region "Get_cbo_index"
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Get_cbo_index(ByRef ctrl As System.Windows.Controls.ComboBox,
                                   txt As String) As Integer
         Return Get_cbo_index(ctrl, txt, False, "", True)
     End Function
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Get_cbo_index(ByRef ctrl As System.Windows.Controls.ComboBox,
                                   txt As String, are_sorted As Boolean) As Integer
         Return Get_cbo_index(ctrl, txt, are_sorted, "", True)
     End Function
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Get_cbo_index(ByRef ctrl As System.Windows.Controls.ComboBox,
                                   txt As String, are_sorted As Boolean, after_char As String) As Integer
         Return Get_cbo_index(ctrl, txt, are_sorted, after_char, True)
@@ -1142,6 +1155,7 @@ Public Module CntrlHelpers
     ''' retried with the last character of txt removed. When do_parse is set, only the part of the
     ''' item after after_char is compared. Returns -1 for empty txt, an empty list, or no match.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Get_cbo_index(ByRef ctrl As ComboBox, txt As String,
                       are_sorted As Boolean, after_char As String, exactMatch As Boolean) As Integer
         ' OBJECTIVE: locate an item inside a combobox.
@@ -1282,6 +1296,7 @@ Public Module CntrlHelpers
     ''' Returns the index of the first ComboBoxItem whose Tag parses to ky. Every item must be a
     ''' ComboBoxItem. Items added without a key carry -999, so ky -999 finds the first of them.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Get_cbo_index(ByRef ctrl As ComboBox, ky As Integer) As Integer
         ' Gets the combobox index of the item containing the key.
         Dim cbi As ComboBoxItem
@@ -1320,6 +1335,7 @@ Public Module CntrlHelpers
     ''' Returns the trimmed Content of a selected ComboBoxItem. A plain item falls back to its
     ''' untrimmed ToString. Returns "" when nothing is selected.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Get_cbo_SelectedText(ByRef cbo As ComboBox) As String
         ' Gets the text of the current item from the cmbx_Select control.
         '
@@ -1341,6 +1357,7 @@ Public Module CntrlHelpers
     ''' Same text rule as Get_cbo_SelectedText, for any index. Returns "" when the index is out of
     ''' range.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Get_cbo_Text(ByRef cbo As ComboBox, indx As Integer) As String
         '
         ' Gets the text of the combobox item at position indx.
@@ -1410,10 +1427,12 @@ Public Module CntrlHelpers
     End Function
 #End Region
 #Region "Get_lst_index"
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Get_lst_index(ByRef ctrl As ListBox, txt As String) As Integer
         Return Get_lst_index(ctrl, txt, False, True)
     End Function
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Get_lst_index(ByRef ctrl As ListBox, txt As String, are_sorted As Boolean) As Integer
         Return Get_lst_index(ctrl, txt, are_sorted, True)
     End Function
@@ -1423,6 +1442,7 @@ Public Module CntrlHelpers
     ''' Get_lst_ItemText, so items that are not ListBoxItems, or that have no Content, compare as ""
     ''' and are skipped.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Get_lst_index(ByRef ctrl As System.Windows.Controls.ListBox, txt As String,
                                   are_sorted As Boolean, exactMatch As Boolean) As Integer
         '
@@ -1512,6 +1532,7 @@ Public Module CntrlHelpers
     ''' Returns the index of the first item whose key equals ky. Every item must be a ListBoxItem
     ''' with a non-empty Tag.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Get_lst_index(ByRef ctrl As ListBox, ky As Integer) As Integer
         For ii As Integer = 0 To ctrl.Items.Count - 1
             If ky = Get_lst_ItemKey(ctrl, ii) Then Return ii
@@ -1522,6 +1543,7 @@ Public Module CntrlHelpers
     ''' <summary>
     ''' Returns -1 for an index out of range or a Tag that does not parse. A Tag of Nothing throws.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Get_lst_ItemKey(ByRef lv As ListBox, indx As Integer) As Integer
         ' OBJECTIVE: Retrieve a ListBoxItem.Tag object 
         '            from a ListBoxItem (as an integer value).
@@ -1709,6 +1731,7 @@ Public Module CntrlHelpers
         Return result
     End Function
 #End Region
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Get_lv_ItemsChecked(ByRef lv As ListView) As String
         Return Get_lv_ItemsChecked(lv, "[]")
     End Function
@@ -1718,6 +1741,7 @@ Public Module CntrlHelpers
     ''' empty delim also gives "~a~b", with no closing mark. The first item decides the kind:
     ''' dispSimpleItem, or else dispClrItem for every item.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Get_lv_ItemsChecked(ByRef lv As ListView, delim As String) As String
         ' OBJECTIVE: Creates a string containing all items currently checked
         '            from a ListView.
@@ -2476,14 +2500,17 @@ Public Module CntrlHelpers
     End Sub
 #End Region
 #Region "Insert_cbo_Item"
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub Insert_cbo_Item(ByRef cbo As ComboBox, locn As Integer, txt As String)
         Insert_cbo_Item(cbo, locn, txt, -999, False)
     End Sub
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub Insert_cbo_Item(ByRef cbo As ComboBox, locn As Integer, txt As String, slctd As Boolean)
         Insert_cbo_Item(cbo, locn, txt, -999, slctd)
     End Sub
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub Insert_cbo_Item(ByRef cbo As ComboBox, locn As Integer, txt As String, ky As Integer)
         Insert_cbo_Item(cbo, locn, txt, ky, False)
     End Sub
@@ -2491,6 +2518,7 @@ Public Module CntrlHelpers
     ''' <summary>
     ''' A location at or past the end appends the item, and a negative location inserts at the top.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub Insert_cbo_Item(ByRef cbo As ComboBox, locn As Integer, txt As String, ky As Integer, slctd As Boolean)
         Dim cbi As New ComboBoxItem With {
             .Content = txt,
@@ -3045,6 +3073,7 @@ Public Module CntrlHelpers
 #End Region
 
 #Region "set_cbo_Value"
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub set_cbo_Value(ByRef ctrl As System.Windows.Controls.ComboBox,
                              txt As String)
         set_cbo_Value(ctrl, txt, False, "", True)
@@ -3054,6 +3083,7 @@ Public Module CntrlHelpers
     ''' index of -1 clears the selection and shows txt as typed text, which is visible only when the
     ''' combobox is editable. Any other index selects that item and shows its text.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub set_cbo_Value(ByRef ctrl As System.Windows.Controls.ComboBox,
                              txt As String,
                              indx As Integer)
@@ -3067,12 +3097,14 @@ Public Module CntrlHelpers
         End If
     End Sub
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub set_cbo_Value(ByRef ctrl As System.Windows.Controls.ComboBox,
                              txt As String,
                              are_sorted As Boolean)
         set_cbo_Value(ctrl, txt, are_sorted, "", True)
     End Sub
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub set_cbo_Value(ByRef ctrl As System.Windows.Controls.ComboBox,
                              txt As String,
                              are_sorted As Boolean,
@@ -3083,6 +3115,7 @@ Public Module CntrlHelpers
     ''' <summary>
     ''' A missing item gives index -1, which clears the selection and shows txt.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub set_cbo_Value(ByRef ctrl As System.Windows.Controls.ComboBox,
                              txt As String,
                              are_sorted As Boolean,

@@ -10,6 +10,10 @@ Imports System.Windows
 Imports Microsoft.VisualBasic.Devices
 
 Public Module GenDB
+   ''' <summary>Field lengths for Prep_Fld(datum, leng)</summary>
+   Public Enum Fld_Type As Short
+      LengthVarChar = 32
+   End Enum
 
    Public Function Build_ConnectionString(ByRef dbtyp As Short, ByRef IniFile As String) As String
 

@@ -17,6 +17,12 @@ Imports System.Windows
 Public Class ImmRex
     Inherits Generic.List(Of ImmVaccine)
 
+    ''' <summary>Exemption kinds as Get_ExemptType numbers them</summary>
+    Public Enum ExempTypes
+        ''' <remarks>Religious or conscientious: lapses ConsExmptMos months after its date</remarks>
+        LongTerm = 8
+    End Enum
+
 #Region "Properties and Constructors"
     ''' <summary>
     ''' One list per index entry: element 0 is the vaccine code, and later elements are codes

@@ -1,6 +1,23 @@
 Option Compare Text
 <Runtime.InteropServices.ComVisible(False)>
 Public Class ImmVaccine
+    ''' <summary>
+    ''' A student's standing for one vaccine as the state reports grade it (Oregon rules), in
+    ''' this order: Incomplete and below need action; Up_To_Date, Insufficient and Complete lie
+    ''' between Incomplete and Not_Reqd; the exemptions come after.
+    ''' </summary>
+    Public Enum Category As Short
+        Not_Calculated = 0
+        No_Record = 1
+        Non_Med = 2
+        Incomplete = 3
+        Up_To_Date = 4
+        Insufficient = 5
+        Complete = 6
+        Not_Reqd = 7
+        Perm_Med = 8
+        Temp_Ex = 9
+    End Enum
     Public Doses As New List(Of ImmDose)
     Private lclImmuniz_Code As Short = 0      'Vaccine combo of ccccssss - Series identification
     Private lclSubstitute_Code As String = "" 'Must match 'Vaccine' - Could be used as single

@@ -23,6 +23,10 @@ Public Interface INAReport
         naViewer = 1
         naPrinter = 2
         naExport = 4
+        ' Names the reports use
+        Printer = naPrinter
+        ToDisk = naExport
+        File = naExport
     End Enum
 
     ''' <summary>
@@ -35,6 +39,13 @@ Public Interface INAReport
         naPdf = 3
         naXls = 4
         naTif = 5
+        ' Names the reports use
+        Text = naTxt
+        Rtf = naRtf
+        Html = naHtm
+        Pdf = naPdf
+        Excel = naXls
+        Tiff = naTif
     End Enum
 
     ''' <summary>
@@ -49,6 +60,30 @@ Public Interface INAReport
         naFormLetter = 8
         naImmunization = 16
         naScreening = 32
+        ' Names the catalogue and the program use
+        Record = naStudent
+        Student = naStudent
+        Students = naStudent
+        rtStudent = naStudent
+        Diagnoses = naStudent
+        Visit = naClinicVisit
+        Visits = naClinicVisit
+        rtVisit = naClinicVisit
+        Visit_Dtl = naClinicVisit
+        GenericVisits = naClinicVisit
+        Count = naAdministrative
+        Admin = naAdministrative
+        rtAdmin = naAdministrative
+        Operations = naAdministrative
+        Letter = naFormLetter
+        rtLetter = naFormLetter
+        Immun = naImmunization
+        Immunizations = naImmunization
+        rtImmunization = naImmunization
+        Screen = naScreening
+        Screenings = naScreening
+        rtScreening = naScreening
+        Other = None
     End Enum
 
     ''' <summary>
@@ -68,6 +103,25 @@ Public Interface INAReport
         naHeadLice = 256
         naDrug = 512        '  = 2 ^ 9
         naCombined = 1024   '  CombinedTest Visit (Screening)
+        ' Names the catalogue and the program use; Any, Abnormal and FailIncomp reports serve
+        ' every screening
+        Any = naAll
+        ALL = naAll
+        Abnormal = naAll
+        FailIncomp = naAll
+        Vision = naVision
+        Hearing = naHearing
+        Measurement = naHtWt
+        HT_WT = naHtWt
+        Scoliosis = naSpinal
+        SPINAL = naSpinal
+        ACANTHOSIS = naAcanthosis
+        Document = naAcanthosis
+        BLOOD_PRESSURE = naBloodPress
+        Dental = naDental
+        HEADLICE = naHeadLice
+        DRUG_ALCOHOL = naDrug
+        Other = None
     End Enum
 
     ''' <summary>

@@ -25,6 +25,11 @@ Public Module SharedFns
         FoxPro = 4
     End Enum
 
+    ''' <summary>Where a Lists entry lives: ODBC_Mode is the local (school) database.</summary>
+    Public Enum DB_Type As Short
+        ODBC_Mode = 1
+    End Enum
+
     ''' <summary>Kinds of entry ChkKeyPress and ChkDataType check for</summary>
     Public Enum NA_DataTypes
         NA_Text = 0

@@ -397,6 +397,16 @@ Public Class Student
         End Set
     End Property
 
+    ''' <summary>The screenings' changed flag, the same as Modified("SCREENZ").</summary>
+    Public Property Screenz_IsDirty As Boolean
+        Get
+            Return Modified("SCREENZ")
+        End Get
+        Set(value As Boolean)
+            Modified("SCREENZ") = value
+        End Set
+    End Property
+
     Public Property Modified(ByVal typ As String) As Boolean
         'Only set one. PRESERVES Any other flag that's set!
         Get
