@@ -649,7 +649,8 @@ Public Module SharedFns
         Dim conn As New SqlConnection(NA_Globals.ConnectionStringMain)
         Dim cmd As New SqlCommand(sql, conn)
         For i As Integer = 0 To vals.Length - 1
-            cmd.Parameters.AddWithValue("@p" & i.ToString, vals(i))
+            Dim typ As SqlDbType = If(TypeOf vals(i) Is Date, SqlDbType.DateTime, If(TypeOf vals(i) Is String, SqlDbType.VarChar, SqlDbType.Int))
+            cmd.Parameters.Add("@p" & i.ToString, typ).Value = vals(i)
         Next
         conn.Open()
         Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
@@ -860,20 +861,18 @@ Public Module SharedFns
     End Function
 
     ''' <summary>
-    ''' What remains of a medication in the tracks that are current (brought by today and not
-    ''' expired), with their adjustment entries; medsStarting gets what those tracks started with.
+    ''' What remains of a medication in the tracks that are current (MedTrack.Status 2: brought by
+    ''' today and not expired), with their adjustment entries; medsStarting gets what those tracks
+    ''' started with.
     ''' </summary>
     Public Function CalcMedsRemainingSub(medGen As MedGeneral, ByRef medsStarting As Double) As Double
         Dim remaining As Double = 0
         medsStarting = 0
         For i As Integer = 0 To medGen.Tracking.Count - 1
-            With medGen.Tracking(i)
-                If .Start_Level >= 0 AndAlso .Brought_Date <= Date.Today AndAlso
-                    (.Expiration_Date >= Date.Today OrElse .Expiration_Date < #1/1/1900#) Then
-                    medsStarting += .Start_Level
-                    remaining += medGen.Tracking.Adjusted_Current_Level(i)
-                End If
-            End With
+            If medGen.Tracking(i).Status(Date.Today) = 2 Then
+                medsStarting += medGen.Tracking(i).Start_Level
+                remaining += medGen.Tracking.Adjusted_Current_Level(i)
+            End If
         Next
         Return remaining
     End Function
