@@ -474,6 +474,15 @@ Imports NAV4_DBAcc.SharedFns
 
     '*******************************************************************************
     '*******************************************************************************
+    ' ReviewFlag 0: no privacy review; 1: PrtRpt requires who and why; Option: offered, not required.
+    ' ReviewType is the Visit_Review type a run is logged under; the growth charts use -14.
+    Public Enum ReviewFlagsEnum
+        [Option] = 2
+    End Enum
+    Public Enum ReviewTypesEnum
+        ReportBMI = -14
+    End Enum
+
     Protected Friend Property ReviewFlag() As Integer
         Get
             Return revFlag

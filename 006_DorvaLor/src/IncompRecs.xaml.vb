@@ -72,7 +72,7 @@ Public Class IncompRecs
         If lcl_RptType = "Cnts" Then
             Title = "Incomplete Counts Selection"
             storeString = My.Settings.IncompCnts_Data.Trim
-            chk_ContInclud.Visibility = Windows.Visibility.Hidden
+            chk_ContInclud.Visibility = System.Windows.Visibility.Hidden
         Else
             Title = "Incomplete Records Selection"
             storeString = My.Settings.IncompRecs_Data.Trim

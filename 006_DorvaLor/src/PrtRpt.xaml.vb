@@ -10,7 +10,7 @@ Imports Microsoft.Win32
 Imports GrapeCity.ActiveReports
 Imports NAV4_DBAcc
 Imports NAV4_DBAcc.SharedFns
-Imports NAV4_DBAcc.INAReport
+Imports GARROTIA_DBAcc.INAReport
 
 ''' <summary>
 ''' The dialog sets up and runs one report, chosen by key through Set_Report. It shows the record
@@ -101,7 +101,7 @@ Public Class PrtRpt
                 ' When the Lists lookup is empty, the school's own Lists row is queried directly.
                 ' This happens only for SqlClient databases (DBType 1) and not for school 999.
                 If retVal.Trim.Length = 0 AndAlso Lcl_School.School_No <> 999 AndAlso NA_Globals.DBType = 1 Then
-                    Dim dtr As Data.SqlClient.SqlDataReader = Nothing
+                    Dim dtr As System.Data.SqlClient.SqlDataReader = Nothing
                     retVal = "SELECT Key_Value FROM Lists (Nolock) Where"
                     retVal &= " School_No = " & CStr(RptStuf.Lcl_School.School_No)
                     retVal &= " And Section_Name = " & GenDB.Prep_Fld("E-Mail", 16)
@@ -258,10 +258,10 @@ Public Class PrtRpt
                 disp_SL_PrivWho = New dispSimpleList
                 disp_SL_PrivWhy = New dispSimpleList
                 indx = sl_Load_from_INI(INILists.GetSource("Privacy_ToWhom"), disp_SL_PrivWho, "Privacy_ToWhom", False)
-                disp_SL_PrivWho.set_AllEnabled(lv_PrivDoc_0, True)
+                disp_SL_PrivWho.AllEnabled(lv_PrivDoc_0) = True
 
                 indx = sl_Load_from_INI(INILists.GetSource("Privacy_Reason"), disp_SL_PrivWhy, "Privacy_Reason", False)
-                disp_SL_PrivWhy.set_AllEnabled(lv_PrivDoc_1, True)
+                disp_SL_PrivWhy.AllEnabled(lv_PrivDoc_1) = True
 
                 ErrLocation = 6
                 ' For any nonzero ReviewFlag the privacy panel is shown, and its lists are loaded
@@ -610,7 +610,7 @@ Public Class PrtRpt
                     Dim outFN As String = RptStuf.AppPath_data & "Rpt_" & Date.Now.ToString("yyMMdd_HHmmss") & ".tmp"
                     Try
                         RptStuf.FileWrite(outFN, msg)
-                        Shell("notepad.exe " & outFN, AppWinStyle.NormalFocus, False)
+                        Interaction.Shell("notepad.exe " & outFN, AppWinStyle.NormalFocus, False)
                         Kill(outFN)
                     Catch ex As Exception
                         ' No code - just ignore error

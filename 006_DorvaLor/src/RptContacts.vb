@@ -151,7 +151,7 @@ Public Class RptContacts
             End If
             LayoutAction = LayoutAction.MoveLayout Or LayoutAction.NextRecord Or LayoutAction.PrintSection
         Catch ex As Exception
-            Err_Hndler(ex, UserCancelled, "RptContacts:Detail")
+            Err_Hndler(ex, ReportData.UserCancelled, "RptContacts:Detail")
         End Try
     End Sub
 End Class

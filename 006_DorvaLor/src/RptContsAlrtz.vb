@@ -127,7 +127,7 @@ Public Class RptContsAlrtz
             End If
 
         Catch ex As Exception
-            Err_Hndler(ex, UserCancelled, "RptContsAlrtz:Detail")
+            Err_Hndler(ex, ReportData.UserCancelled, "RptContsAlrtz:Detail")
         End Try
     End Sub
 End Class

@@ -10,6 +10,16 @@ Imports NAV4_DBAcc
 ''' </summary>
 Public Class RptImmNonCompSumry
 
+    ' The State_ImmReqs categories that leave a student compliant for one immunization.
+    Private Enum ImmResult
+        None_Req = ImmVaccine.Category.Not_Reqd
+        Exempt = ImmVaccine.Category.Non_Med
+        MedExmpt = ImmVaccine.Category.Perm_Med
+        Not_Enrolled = ImmVaccine.Category.Not_Calculated
+        N_A = ImmVaccine.Category.Not_Calculated
+        InProcess = ImmVaccine.Category.Up_To_Date
+    End Enum
+
     Private AllSchools As Schools
     Private StudImms As Immunizations
 

@@ -3,6 +3,12 @@ Imports NAV4_DBAcc
 
 Partial Public Class RptMedCounts
 
+    ' The two queries GenericReport.RetrieveData runs: 0 counts the rows, 1 reads them.
+    Private Enum eTblTy
+        Pat_Chart = 0
+        QuestionnaireAnswer = 1
+    End Enum
+
     Public Overrides Sub NABaseRpt_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.DataInitialize
         Try
             Dim i As Integer

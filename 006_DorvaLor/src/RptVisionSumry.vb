@@ -230,7 +230,7 @@ Partial Public Class RptVisionSumry : Inherits NABaseRpt
 
                 Else
                   cur_age = Calc_Age(drDat(dr, "Date_of_Birth"), drDat(dr, "Screening_Date")) \ 12 ' years
-                  If Is_Abnormal_Screening("Vision", cur_result, , cur_age) > 0 Then
+                  If Is_Abnormal_Screening("Vision", cur_result, "", cur_age) > 0 Then
 
                     data_vec(cur_pos + 4 + step_cnt) += 1
 

@@ -9,7 +9,7 @@ Public Class RptVisit_Privacy
     Private Sub RptVisit_Privacy_DataInitialize(sender As Object, e As EventArgs) Handles Me.DataInitialize
         Try
             'load required data for report
-            Dim s = GetSQLStatement(1)
+            Dim s = ReportData.GetSQLStatement(1)
             ' Keep everything from " From " on and rebuild the select list; the match is
             ' case-sensitive, so other casing leaves the statement unchanged.
             Dim cnt As Integer = s.IndexOf(" From ")
@@ -52,7 +52,7 @@ Public Class RptVisit_Privacy
                     vsttmp = Nothing
                 End If
             Next
-            callingForm.Progress = vsts.Count
+            ReportData.callingForm.Progress = vsts.Count
             vls.Clear()
             vls = Nothing
 
@@ -62,7 +62,7 @@ Public Class RptVisit_Privacy
             PrivacyDtl.Report = rpt
 
         Catch ex As Exception
-            Err_Hndler(ex, UserCancelled, "RptVisit_Privacy:DataInitialize")
+            Err_Hndler(ex, ReportData.UserCancelled, "RptVisit_Privacy:DataInitialize")
         End Try
 
     End Sub
@@ -138,7 +138,7 @@ Public Class RptVisit_Privacy
             End If
 
         Catch ex As Exception
-            Err_Hndler(ex, UserCancelled, "RptVisit_Privacy:Detail")
+            Err_Hndler(ex, ReportData.UserCancelled, "RptVisit_Privacy:Detail")
         End Try
 
     End Sub

@@ -538,7 +538,7 @@ Partial Public Module Share_Rpts
 
     Public Function Get_Parent_Phones(stud_key As Integer) As String
         Dim sql, strm, ans As String
-        Dim obj As GenericDBTable(Of ContLink)
+        Dim obj As ContLinks
         Dim cLk As ContLink
         Dim i1, i2 As Integer
         obj = New ContLinks

@@ -933,7 +933,7 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 							Case sqlItem.sqlItemDataType.BooleanValue
 								mcol &= " = " & Prep_Fld(.DataSelected = "Yes")
 							Case sqlItem.sqlItemDataType.DateItem
-								If ChkDate(.DataSelected) Then
+								If Date_Chk(.DataSelected) Then
 									mcol = "(" & mcol & " = " & Prep_Fld(CDate(.DataSelected)) & " AND " & mcol & " IS NOT NULL)"
 								Else
 									mcol = ""
@@ -956,7 +956,7 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 							Case sqlItem.sqlItemDataType.StringItem, sqlItem.sqlItemDataType.StringList, sqlItem.sqlItemDataType.StringList1
 								mcol = "(" & mcol & " = " & Prep_Fld(.DataSelected, .DataLength) & " AND " & mcol & " IS NOT NULL)"
 							Case sqlItem.sqlItemDataType.TimeItem
-								If ChkDate(.DataSelected, 2) Then
+								If Date_Chk(.DataSelected, 2) Then
 									mcol = "(" & mcol & " = " & FmtTime(.DataSelected).ToString & " AND " & mcol & " IS NOT NULL)"
 								Else
 									mcol = ""
@@ -975,7 +975,7 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 							End If
 							Select Case .DataType
 							Case sqlItem.sqlItemDataType.DateItem
-								If ChkDate(mmin) Then
+								If Date_Chk(mmin) Then
 									mmin = Prep_Fld(#1/4/1900#) & " And " & Prep_Fld(CDate(mmin))
 									mcol = "(" & mcol & " Between " & mmin & " AND " & mcol & " IS NOT NULL)"
 								Else
@@ -999,7 +999,7 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 							Case sqlItem.sqlItemDataType.StringItem
 								mcol = "(" & mcol & " <= " & Prep_Fld(mmin.ToUpper, .DataLength) & " AND " & mcol & " IS NOT NULL)"
 							Case sqlItem.sqlItemDataType.TimeItem
-								If ChkDate(mmin, 2) Then
+								If Date_Chk(mmin, 2) Then
 									mcol = "(" & mcol & " <= " & FmtTime(mmin).ToString & " AND " & mcol & " IS NOT NULL)"
 								Else
 									mcol = ""
@@ -1018,7 +1018,7 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 							End If
 							Select Case .DataType
 							Case sqlItem.sqlItemDataType.DateItem
-								If ChkDate(mmin) Then
+								If Date_Chk(mmin) Then
 									mcol = "(" & mcol & " >= " & Prep_Fld(CDate(mmin)) & " AND " & mcol & " IS NOT NULL)"
 								Else
 									mcol = ""
@@ -1041,7 +1041,7 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 							Case sqlItem.sqlItemDataType.StringItem
 								mcol = "(" & mcol & " >= " & Prep_Fld(mmin.ToUpper, .DataLength) & " AND " & mcol & " IS NOT NULL)"
 							Case sqlItem.sqlItemDataType.TimeItem
-								If ChkDate(mmin, 2) Then
+								If Date_Chk(mmin, 2) Then
 									mcol = "(" & mcol & " >= " & FmtTime(mmin).ToString & " AND " & mcol & " IS NOT NULL)"
 								Else
 									mcol = ""
@@ -1055,12 +1055,12 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 							ParseBetween(.DataSelected, mmin, mmax)
 							Select Case .DataType
 							Case sqlItem.sqlItemDataType.DateItem
-								If ChkDate(mmin) Then
+								If Date_Chk(mmin) Then
 									mmin = Prep_Fld(CDate(mmin))
 								Else
 									mmin = ""
 								End If
-								If ChkDate(mmax) Then
+								If Date_Chk(mmax) Then
 									mmax = Prep_Fld(CDate(mmax))
 								Else
 									mmax = ""
@@ -1097,12 +1097,12 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 									mval = mmin : mmin = mmax : mmax = mval
 								End If
 							Case sqlItem.sqlItemDataType.TimeItem
-								If ChkDate(mmin, 2) Then
+								If Date_Chk(mmin, 2) Then
 									mmin = FmtTime(mmin).ToString("0000")
 								Else
 									mmin = ""
 								End If
-								If ChkDate(mmax, 2) Then
+								If Date_Chk(mmax, 2) Then
 									mmax = FmtTime(mmax).ToString("0000")
 								Else
 									mmax = ""
@@ -1128,7 +1128,7 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 							Select Case .DataType
 							Case sqlItem.sqlItemDataType.StringItem
 								mwldcard = Get_WildCard(NA_Globals.DBType)
-								mcol &= " Like " & Prep_Fld(mwldcard & .DataSelected & mwldcard, .DataLength + 2)
+								mcol &= " Like " & Prep_Fld(mwldcard & .DataSelected & mwldcard, CShort(.DataLength + 2))
 							Case sqlItem.sqlItemDataType.StringList, sqlItem.sqlItemDataType.StringList1
 								mcol = ConvertStringList(msort.Item(mindx), rpt_dat.ReportName, mcol)
 							Case Else
@@ -1138,7 +1138,7 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 							Select Case .DataType
 							Case sqlItem.sqlItemDataType.StringItem
 								mwldcard = Get_WildCard(NA_Globals.DBType)
-								mcol &= " Like " & Prep_Fld(.DataSelected & mwldcard, .DataLength + 1)
+								mcol &= " Like " & Prep_Fld(.DataSelected & mwldcard, CShort(.DataLength + 1))
 							Case Else
 								mcol = ""
 							End Select
