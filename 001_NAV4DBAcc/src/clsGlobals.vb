@@ -218,6 +218,12 @@ Imports System
     End Set
   End Property
 
+  ''' <summary>
+  ''' Generation of the database's tables (Acc_DB.DB_VersionNo \ 10000, e.g. 4 for 4.50, 5 for
+  ''' 5.10), which tells whether the optional (non-standard) fields are in them; 0 until connected.
+  ''' </summary>
+  Public Property DBTables As Short = 0
+
   Public Property IsAdministrator() As Boolean
     Get
       Return lclIsAdministrator

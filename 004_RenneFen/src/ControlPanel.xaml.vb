@@ -780,7 +780,7 @@ Partial Public Class ControlPanel
             ' the view is treated as collapsed.
             Dim d As Double = w_wid / img_wid
             Dim w As Double
-            Dim px_clr As Drawing.Color
+            Dim px_clr As System.Drawing.Color
             Dim px_num As Integer
             Dim x_axis As Integer
             Dim y_axis As Integer

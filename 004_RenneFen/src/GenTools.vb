@@ -11,8 +11,34 @@ Module GenTools
 
 #Region "Code for Check for Open Forms"
 
+    ''' <summary>
+    ''' True when a window is open whose class is not named in excepts.
+    ''' </summary>
     Public Function Chk4OpenForms(ByRef excepts As Collection(Of String)) As Boolean
+        For Each w As Window In Application.Current.Windows
+            If Not excepts.Contains(w.GetType.Name) Then Return True
+        Next
         Return False
+    End Function
+
+#End Region
+
+#Region "Code for Non-Standard Fields"
+
+    ''' <summary>
+    ''' True when the program's settings (the Lists parameters) define the optional field keyName.
+    ''' </summary>
+    Public Function Non_Std_Field_Present(ByRef params As clsListParams, ByVal keyName As String) As Boolean
+        If params Is Nothing Then Return False
+        Return params.Exists(Function(p) p.Key_Name = keyName)
+    End Function
+
+    ''' <summary>
+    ''' True when the database's tables are of generation minTables or later, so that they hold
+    ''' the optional field fieldName (NA_Globals.DBTables).
+    ''' </summary>
+    Public Function Use_Non_Std_Field(ByVal fieldName As String, ByVal dbTables As Short, ByVal minTables As Short) As Boolean
+        Return dbTables >= minTables
     End Function
 
 #End Region

@@ -65,7 +65,7 @@ Partial Public Class NA_GainAccess
                     curAcc = nu.Access_Level
                     If curAcc.Length = 0 Then
                         Dim nus As New NA_Users
-                        If nus.Get_Users(999, "***") = 1 Then
+                        If nus.Get_Users(999S, "***") = 1 Then
                             curAcc = nus(0).Access_Level
                         End If
                         If curAcc.Length = 0 Then curAcc = "App_2 CV_22110 SI_22211022211 ADM_22211112211 PDA_2"
@@ -122,7 +122,7 @@ Partial Public Class NA_GainAccess
             If curDBUser.Trim.Length = 0 Then curDBUser = My.User.Name
             tb_ChangeLogin.Text = "Change login (from " & curDBUser & ")"
         Else
-            tb_ChangeLogin.Visibility = Windows.Visibility.Collapsed
+            tb_ChangeLogin.Visibility = System.Windows.Visibility.Collapsed
         End If
 
         '******************************************************
@@ -173,11 +173,11 @@ Partial Public Class NA_GainAccess
         SafeNativeMethods.Do_Events()
 
         If CurrentUser = 0 OrElse (curSchNo = 999 AndAlso CurrentUser <> UserType.StandAlone) Then
-            SurplusRow.Visibility = Windows.Visibility.Collapsed
+            SurplusRow.Visibility = System.Windows.Visibility.Collapsed
         Else
-            SurplusRow.Visibility = Windows.Visibility.Visible
+            SurplusRow.Visibility = System.Windows.Visibility.Visible
             If (CurrentUser = UserType.StandAlone AndAlso numSchools < 2) OrElse allSchls.Count < 2 Then
-                lv_SchoolList.Visibility = Windows.Visibility.Collapsed
+                lv_SchoolList.Visibility = System.Windows.Visibility.Collapsed
                 Grid.SetColumnSpan(StudentGroup, 2)
             Else
                 popSchoolList()
@@ -244,7 +244,7 @@ Partial Public Class NA_GainAccess
             ShowMsg(curMsg, "Login Not Complete")
             Initials.Focus()
             Pass_Data = "-"
-        ElseIf SurplusRow.Visibility <> Windows.Visibility.Collapsed AndAlso lv_SchoolList.Visibility = Windows.Visibility.Visible AndAlso disp_Schools.CountChecked = 0 Then
+        ElseIf SurplusRow.Visibility <> System.Windows.Visibility.Collapsed AndAlso lv_SchoolList.Visibility = System.Windows.Visibility.Visible AndAlso disp_Schools.CountChecked = 0 Then
             '*** We shouldn't get here except if no schools were checked and
             '*** we are not restricting which school(s) students we can view
             '*** in this session.
@@ -561,14 +561,14 @@ Partial Public Class NA_GainAccess
             pswd_user = nu.Password
             User_Name.Text = nu.User_Name
             User_Name.IsEnabled = False
-            If lv_SchoolList.Visibility = Windows.Visibility.Visible Then
+            If lv_SchoolList.Visibility = System.Windows.Visibility.Visible Then
                 popSchoolList()
             End If
             Return True
         Else
             If education_Authority <> 999 Then
                 Dim nu_s As New NA_Users
-                If 0 < nu_s.Get_Users(-1, initial) Then
+                If 0 < nu_s.Get_Users(-1S, initial) Then
                     '*** Initials exist in another school ***
                     nu = nu_s.Item(0)
                     pswd_user = nu.Password
@@ -587,7 +587,7 @@ Partial Public Class NA_GainAccess
                 pswd_user = nu.Password
             Else
                 Dim nu_s As New NA_Users
-                If nu_s.Get_Users(999, "***") = 1 Then
+                If nu_s.Get_Users(999S, "***") = 1 Then
                     pswd_user = nu_s.Item(0).Password
                     NA_Users = nu_s
                 Else
@@ -621,7 +621,7 @@ Partial Public Class NA_GainAccess
                     If UpdateTries() > 3 Then Return False
                     Check_Password = False
                     Try
-                        If Password.Visibility = Windows.Visibility.Visible AndAlso Not Password.IsFocused Then
+                        If Password.Visibility = System.Windows.Visibility.Visible AndAlso Not Password.IsFocused Then
                             Password.Focus()
                         End If
                     Catch ex As Exception

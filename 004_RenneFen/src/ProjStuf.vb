@@ -21,6 +21,10 @@ Module ProjStuf
     Public Const NavLog As String = "NAV4_RenneFen"     'Section of the trace log written by this program
     Public Const cIniFileName As String = "NursesAide.ini"
     Public Const cDfltAccessLevel As String = "App_2 CV_22110 SI_22211022211 ADM_22211112211 PDA_2"
+    Public Const GC_DT_PREHISTORIC As Date = #1/1/1900#  'The date an unset date field holds
+    Public Const FMT_DT_WOYR As Short = 1               'Date_Chk flags: a date, not left blank
+    Public Const cNEW_REC As String = "(new)"           'Date column text of a note not yet saved
+    Public Const ObsrvMaxNo As Integer = 15             'Most observations a screening's Y/N string holds
 #End Region
 
 #Region " Enumerations "
@@ -41,6 +45,108 @@ Module ProjStuf
         Administrator = 4
         SysAdmin = 4
         Clinic = 5
+    End Enum
+
+    ''' <summary>
+    ''' The pick lists, numbered as GetListName (Generic) and the list tags of Admin number them.
+    ''' </summary>
+    Public Enum SelectLists
+        Allergies = 1
+        CallReason = 2
+        Objective_Assess = 3
+        CustomList2 = 4
+        CustomList = 5
+        DetailedTypes = 6
+        Frequencies = 7
+        DetailedQty = 8
+        ReleaseTo = 9
+        PrivacyBreach = 10
+        PrivacyReason = 11
+        Exemptions = 12
+        VisitTypes = 13
+        Catheter_Size = 14
+        Eye_Chart = 15
+        SBHC_Release = 16
+        SchedMedMissed = 17
+        Screenings = 18
+        Vision_Acuity = 19
+        Complaints = 20
+        CustomList3 = 21
+        OxTher_Calibrate = 22
+        Cath_Size = 23
+        Cath_Types = 24
+        Feedings = 25
+        Flush_Types = 26
+        Treatments = 27
+        Ostomy_Types = 28
+        Med_Delivery = 29
+        Oxygen_Types = 30
+        NAProc_Locs = 31
+        NAProc_Position = 32
+        Suction_Types = 33
+        NAProc_SupLocs = 34
+        Trach_Types = 35
+        Tube_Types = 36
+        User_Position = 37
+        Visit_Contacted = 38
+        Med_Brought_By = 39
+        Pain_Scale = 40
+        Proc_CuffSize = 41
+        Proc_Bp_Sites = 42
+        AdminTasks = 43
+        ScrnRefOutc = 44
+        Hygiene_Supps = 45
+        Visit_Results = 46
+        MedDispensed = 47
+        Custom3_List = 48
+        DrugReasons = 49
+        DrugResult = 50
+        Alert_Type = 51
+        Temp_Taken = 52
+        ToDo_List = 53
+        Med_Route = 54
+        Observe_Dentition = 55
+        UrineColor = 56
+        UrineClarity = 57
+        BM_Type = 58
+        BM_Other = 59
+        BM_Volume = 60
+        Referred_By = 61
+        SignsSymptoms = 62
+        BPSupLevel = 63
+        Screener = 64
+        Ketone_Blood = 65
+        BGProcSupInt = 66
+        Preferences = 67
+    End Enum
+
+    ''' <summary>Screening types, in the order of StudentInfo's screening tabs.</summary>
+    Public Enum Screen_Types
+        Vision = 0
+        Hearing = 1
+        Spinal = 2
+        HtWt = 3
+        Acanthosis = 4
+        Dental = 5
+        HeadLice = 6
+        BloodPress = 7
+        Drug = 8
+    End Enum
+
+    ''' <summary>Access levels clsPgmAccs.GetAccess answers with.</summary>
+    Public Class NA3_Util
+        Public Enum UserAccess_Type
+            NONE = 0
+            READ = 1
+            WRITE = 2
+        End Enum
+    End Class
+
+    ''' <summary>Database kinds as AdminCP names them (NA_Globals.DBType).</summary>
+    Public Enum eDBType As Short
+        AccDB = 1
+        SQLsr = 2
+        SQLsr_Ex = 3
     End Enum
 #End Region
 
@@ -103,6 +209,14 @@ Module ProjStuf
     Public dflt_chart As String = ""            'Vision eye chart
     Public ProcsLst_All As List(Of TxtNum)
     Public Stdnts As New Students
+    Public IHPsLst_All As List(Of TxtNum)           'IHP numbers and names ("IHPs" Lists entries)
+    Public disp_SL_Dental As New dispSimpleList     'Dental screening observations ("Observe_Dental")
+    Public disp_SL_HeadLice As New dispSimpleList   'Head lice screening observations ("Observe_HeadLice")
+    Public dflt_Hearing_Pass_Level As Integer = 1   'Failed hearing tests that make a screening abnormal
+    ' Spinal screening observations: the six paired (left/right) ones, then the three single ones.
+    Public ObsrvSpinal() As String = {"Shoulder elevated", "Shoulder blade prominent", "Arm-body space increased",
+                                      "Hip elevated", "Ribs elevated", "Lumbar area elevated",
+                                      "Rib hump on forward bend", "Lumbar hump on forward bend", "Rounded back (kyphosis)"}
 #End Region
 
 #Region " Start "
@@ -163,6 +277,7 @@ Module ProjStuf
 
         Dim connStr As String = GenDB.Build_ConnectionString(NA_Globals.DBType, NA_Globals.IniFile)
         DB_Access.EstablishConnection(connStr)
+        NA_Globals.DBTables = CShort(DB_Access.DB_VersionNo \ 10000)
         If NA_Globals.ConnectionStringMain.Trim.Length = 0 Then
             If uiTrace Then Logit.LogMulti("ProjStuf:Init_DB-No database connection")
             Return False
@@ -301,6 +416,13 @@ Module ProjStuf
             Immunz_All = New St_Immunz
             Immunz_All.Load_col("", NA_Globals.DBType)
             ProcsLst_All = SharedFns.Get_ProcsList(NA_Globals.DBType)
+            IHPsLst_All = New List(Of TxtNum)
+            Dim ihps As New Ini_Data()
+            If ihps.Get_INI(NA_Globals.DBType, "IHPs") > 0 Then
+                For Each itm As IniDatum In ihps
+                    IHPsLst_All.Add(New TxtNum(itm.Key_Value.Trim, SharedFns.ParseInt(itm.Key_Name, 0)))
+                Next
+            End If
             Gradelst_All = Generic.GetAllGrades()
             To_Do_Types = New Collection(Of String)
             Share_Rpts.col_Load_from_INI(INILists.GetSource("To_Do_Types"), To_Do_Types, "To_Do_Types")
@@ -352,6 +474,9 @@ Module ProjStuf
         dflt_acuity = clsListParams.Value("Global", "Vision_Acuity").Trim
         dflt_dblvl = clsListParams.Value("Global", "db_Level").Trim
         dflt_chart = clsListParams.Value("Global", "Eye_Chart").Trim
+        dflt_Hearing_Pass_Level = SharedFns.ParseInt(clsListParams.Value("Abnormal_Screen", "Hearing"), 1)
+        CntrlHelpers.sl_Load_from_INI(INILists.GetSource("Observe_Dental"), disp_SL_Dental, "Observe_Dental")
+        CntrlHelpers.sl_Load_from_INI(INILists.GetSource("Observe_HeadLice"), disp_SL_HeadLice, "Observe_HeadLice")
         hearingHzLvls = New List(Of Integer)
         For i As Integer = 0 To 4
             hearingHzLvls.Add(SharedFns.ParseInt(clsListParams.Value("HearingHzLevel", "ListItem_" & i.ToString), 0))
@@ -378,6 +503,119 @@ Module ProjStuf
     Private Function IsYes(ByVal v As String) As Boolean
         Return "YT1".Contains((v.Trim & " ").Substring(0, 1).ToUpper)
     End Function
+#End Region
+
+#Region " Screenings "
+    ''' <summary>
+    ''' The average peak expiratory flow (L/min) of a child of this height in inches (43 to 67,
+    ''' 13 1/3 L/min an inch from 147 at 43"); 0 outside the table.
+    ''' </summary>
+    Public Function Get_Avg_Peak(ByVal heightInches As Integer) As Integer
+        Dim peaks() As Integer = {147, 160, 173, 187, 200, 214, 227, 240, 254, 267, 280, 293, 307,
+                                  320, 334, 347, 360, 373, 387, 400, 413, 427, 440, 454, 467}
+        If heightInches < 43 OrElse heightInches > 67 Then Return 0
+        Return peaks(heightInches - 43)
+    End Function
+
+    ''' <summary>
+    ''' Turns a spinal screening's observations in the older form, one Y/N per ObsrvSpinal entry,
+    ''' into the 15-character form: a pair of flags for each of the six paired observations (the
+    ''' old flag goes to the first of the pair), then the three single ones.
+    ''' </summary>
+    Public Function Map_Spinal_Obs(ByVal oldObs As String) As String
+        Dim old As String = (If(oldObs, "").Trim & New String("N"c, 9)).Substring(0, 9)
+        Dim rv As String = ""
+        For i As Integer = 0 To 5
+            rv &= old.Substring(i, 1) & "N"
+        Next
+        Return rv & old.Substring(6, 3)
+    End Function
+#End Region
+
+#Region " Users and windows "
+    ''' <summary>
+    ''' Lets another nurse log on (NA_GainAccess) without leaving the program and makes him or her
+    ''' the session's user; returns the new index in NA_Users (unchanged when cancelled).
+    ''' </summary>
+    Public Function ChangeInitials() As Integer
+        Pass_Data = NA_Globals.NursesInitials
+        Dim ga As New NA_GainAccess
+        ga.SQLID = allSchls.SQLID
+        ga.ShowDialog()
+        If Pass_Data.StartsWith("1 ") OrElse Pass_Data.StartsWith("3 ") Then
+            Call SetUserData(NA_Globals.ConnectionStringMain, Lcl_School.School_No, Pass_Data.Substring(2).Trim, False)
+        End If
+        Return curUser
+    End Function
+
+    ''' <summary>
+    ''' Shows the student's picture for the given number of seconds (StudPict).
+    ''' </summary>
+    Public Sub ShowStudPict(ByVal studKey As Integer, ByVal seconds As Integer)
+        Dim studs As New Students
+        If studs.Get_Students(studKey) < 1 Then Exit Sub
+        Dim sp As New StudPict
+        sp.StudRec = studs(0)
+        sp.DisplayTime = seconds
+        sp.Show()
+    End Sub
+
+    ''' <summary>
+    ''' True when a window other than the menus (Admin, AdminCP, ControlPanel) and the to-do clock
+    ''' is open, i.e. a form that may hold student data.
+    ''' </summary>
+    Public Function Check4OpenForms() As Boolean
+        Return GenTools.Chk4OpenForms(New Collection(Of String) From {"Admin", "AdminCP", "ControlPanel", "ToDo_Clock"})
+    End Function
+#End Region
+
+#Region " Students "
+    ''' <summary>
+    ''' The students of the session's schools in a grade (-9 = all grades) as a key condition,
+    ''' " IN(12, 40)"; "" (with a message when showMsg) when there are none.
+    ''' </summary>
+    Public Function Student_List_in_Grade(ByVal grade As Short, Optional ByVal showMsg As Boolean = True) As String
+        Dim keys As New List(Of String)
+        Dim whr As String = allSchls.SQL_WhichSchool()
+        Using conn As New SqlClient.SqlConnection(NA_Globals.ConnectionStringMain)
+            conn.Open()
+            Using cmd As New SqlClient.SqlCommand("Select Student_Key From Students", conn)
+                If grade <> -9 Then
+                    whr &= If(whr.Length > 0, " And ", "") & "Yr_Started_K = @yr"
+                    cmd.Parameters.AddWithValue("@yr", SharedFns.Get_Yr_Started_K(grade))
+                End If
+                If whr.Length > 0 Then cmd.CommandText &= " Where " & whr
+                Using rdr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+                    While rdr.Read()
+                        keys.Add(rdr.GetInt32(0).ToString)
+                    End While
+                End Using
+            End Using
+        End Using
+        If keys.Count = 0 Then
+            If showMsg Then SharedFns.ShowMsg("There are no students in this grade.", "No Students Found")
+            Return ""
+        End If
+        Return " IN(" & String.Join(", ", keys) & ")"
+    End Function
+
+    ''' <summary>
+    ''' The zip codes entered with each city ("CityAndZip" Lists entries of the school), so that a
+    ''' contact's zip can be filled in from the city.
+    ''' </summary>
+    Public Class CityAndZip
+        ''' <summary>The zip last entered with this city, "" if none.</summary>
+        Public Shared Function Get_Zip(ByVal city As String) As String
+            If city.Trim.Length = 0 Then Return ""
+            Return DB_Access.Get_from_Lists(NA_Globals.DBType, "CityAndZip", city.Trim, "").Trim
+        End Function
+
+        ''' <summary>Records the zip for the city.</summary>
+        Public Shared Sub Update(ByVal city As String, ByVal zip As String)
+            If city.Trim.Length = 0 OrElse zip.Trim.Length = 0 Then Exit Sub
+            DB_Access.Put_to_Lists(NA_Globals.DBType, "CityAndZip", city.Trim, zip.Trim)
+        End Sub
+    End Class
 #End Region
 
 #Region " Schools of a login "

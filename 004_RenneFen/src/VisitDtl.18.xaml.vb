@@ -9,7 +9,7 @@ Imports DBH = NAV4_DBAcc.clsDataBaseHelper
 Imports CH = NAV4_DBAcc.CntrlHelpers
 Imports Rpts = DorvaLor.Share_Rpts
 Imports SF = NAV4_DBAcc.SharedFns
-Imports PS = ProjStuf
+Imports PS = RenneFen.ProjStuf
 Partial Public Class VisitDtl
    Inherits Window
    ''' <summary>
