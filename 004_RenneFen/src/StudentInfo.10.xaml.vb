@@ -625,7 +625,7 @@ Partial Public Class StudentInfo
         End If
     End Sub
 
-    Private Sub lv_MedsList_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs) Handles lv_MedsList.SelectionChanged
+    Private Sub lv_MedsList_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs)
         e.Handled = True
         MedsList_Select()
     End Sub

@@ -7,7 +7,6 @@ Imports System.Windows.Controls
 Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
-    Friend WithEvents cbo_ShowAA2s As ComboBox
 
     Private Sub cmd_Print_Click(eventSender As System.Object, eventArgs As System.Windows.RoutedEventArgs) Handles cmd_Print.Click
         ' Opens a report preview window with the correct report and student.

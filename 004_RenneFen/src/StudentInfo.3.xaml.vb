@@ -24,8 +24,6 @@ Partial Class StudentInfo
 
 #Region "Student - Contact - Global Vars & Create functions =================================="
 
-    Friend WithEvents cmd_AA2Chg As Button
-    Friend WithEvents cmd_AA2Add As Button
 
 
 

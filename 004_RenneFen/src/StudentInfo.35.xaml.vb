@@ -7,13 +7,6 @@ Partial Public Class StudentInfo
     Inherits Window
 
 #Region "Controls"
-    Friend WithEvents lbl_RelPhone_1 As Label
-    Friend WithEvents lbl_RelPhone_2 As Label
-    Friend WithEvents lbl_RelPhone_3 As Label
-    Friend WithEvents gb_AA2 As GroupBox
-    Friend WithEvents grd_AA2 As Grid
-    Friend WithEvents gv_AA2sList As GridView
-    Friend WithEvents lvCol_AA2Name As GridViewColumn
 #End Region
 
     ''' <summary>
