@@ -610,7 +610,7 @@ Public Class clsDispRpts
     ''' Otherwise the text is looked up, access is checked, and the pair is recorded and added to
     ''' the combo.
     ''' </summary>
-    Public Sub Put2Cbo(ByRef cbo As ComboBox, ByVal tabName As String, ByVal rptName As String, ByVal prefx As String, Optional rptTitle As String = "")
+    Public Sub Put2Cbo(ByRef cbo As ComboBox, ByVal tabName As String, ByVal rptName As String, Optional ByVal prefx As String = "", Optional rptTitle As String = "")
         ' "*" is removed only for the lookup and access check. The stored name keeps it, so later
         ' matches use rptName as given.
         Dim tmpName As String = rptName.Replace("*", "")

@@ -64,7 +64,7 @@ Partial Class StudentInfo
         Try
             bw_ReEntry = True
 
-            Dim screening As Screening = Get_CurrentScreening(Nothing)
+            Dim screening As Screening = Get_CurrentScreening()
             Dim msg As String
             Dim dt_str As String = txt_ScrnDate.Text
             If dt_str.Length = 0 Then
@@ -281,10 +281,10 @@ Partial Class StudentInfo
 
                 ' The history grid is refreshed only once the screening is tied to a student.
                 If screening.Student_Key > 0 Then
-                    Update_ScreeningHistoryGrid(True)
+                    Update_ScreeningHistoryGrid()
                 End If
 
-                NewData("Screenz") = True
+                StudRecModified("Screenz") = True
 
 
                 Select Case Get_ScreenTypeNum()
@@ -356,7 +356,7 @@ Partial Class StudentInfo
                     If .Notes <> note Then
                         .Notes = note
                         Add_Scrn_If_New()
-                        NewData("Screenz") = True
+                        StudRecModified("Screenz") = True
                     End If
                 End With
 
@@ -387,7 +387,7 @@ Partial Class StudentInfo
                 If .Notes <> note Then
                     .Notes = note
                     Add_Scrn_If_New()
-                    NewData("Screenz") = True
+                    StudRecModified("Screenz") = True
                 End If
             End With
         End If
@@ -552,7 +552,7 @@ Partial Class StudentInfo
         With Get_CurrentIHP()
             If .FreeFormEAP <> note Then
                 .FreeFormEAP = note
-                NewData("IHPz") = True
+                StudRecModified("IHPz") = True
             End If
         End With
 
@@ -582,7 +582,7 @@ Partial Class StudentInfo
                 Fill_IHPslv(.IHP_No, .Seq_No)
                 cmd_IHPChg.Visibility = Visibility.Visible
                 Set_Access_IHPs(True)
-                NewData("IHPz") = True
+                StudRecModified("IHPz") = True
             End With
 
         Catch ex As Exception
@@ -606,7 +606,7 @@ Partial Class StudentInfo
                 .Notes = note
                 ' Editing notes clears IsNew, while a name change leaves it as it is.
                 .IsNew = False
-                NewData("IHPz") = True
+                StudRecModified("IHPz") = True
             End If
         End With
 

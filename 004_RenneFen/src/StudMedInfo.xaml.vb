@@ -35,7 +35,7 @@ Partial Public Class StudentInfo
 
         txt_SSN.Text = control_text
         cur_stud.SSN = control_text
-        StudentModified = True
+        StudRecModified("Student") = True
     End Sub
 
     Private Sub txt_Student_ID_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.RoutedEventArgs) Handles txt_Student_ID.GotFocus
@@ -59,7 +59,7 @@ Partial Public Class StudentInfo
         ' The lookup box is kept equal to the student's ID.
         txt_StudID_LU.Text = control_text
         cur_stud.Student_ID = control_text
-        StudentModified = True
+        StudRecModified("Student") = True
         'also adjust the studlst displayed for children and graduation
         Dim index As Integer = studlst_All.Find_Index(cur_stud.Student_Key)
         ' The new ID is also pushed into both student lists, so they show it without a reload.
@@ -116,7 +116,7 @@ Partial Public Class StudentInfo
             ' the relation name.
             If snaff Then txt_RelName_0.Text = cont.ContactData.Last_Name Else txt_RelName_0.Text = rel_name
         End If
-        ContaxModified = True
+        StudRecModified("Contax") = True
         cont.ContactData.Modified = True
         ' When snaff is set and Same Address is checked, the edit is passed on through
         ' Check_SameAddr.
@@ -235,7 +235,7 @@ Partial Public Class StudentInfo
             End Select
             If snaff Then txt_RelName_0.Text = cont.ContactData.Last_Name Else txt_RelName_0.Text = rel_name
         End If
-        ContaxModified = True
+        StudRecModified("Contax") = True
         cont.ContactData.Modified = True
         If snaff Then
             If chk_SameAddr.IsChecked.GetValueOrDefault = True Then
@@ -307,7 +307,7 @@ Partial Public Class StudentInfo
                 cont.ContactData.Middle_Initial = control_text
         End Select
 
-        ContaxModified = True
+        StudRecModified("Contax") = True
         cont.ContactData.Modified = True
         Dim weight As FontWeight
         ' This is measured on whichever name field was edited, so a blank first name or middle
@@ -454,7 +454,7 @@ Partial Public Class StudentInfo
             End Select
             If snaff Then txt_RelName_0.Text = cont.ContactData.Last_Name Else txt_RelName_0.Text = rel_name
         End If
-        ContaxModified = True
+        StudRecModified("Contax") = True
         cont.ContactData.Modified = True
         If snaff Then
             If chk_SameAddr.IsChecked.GetValueOrDefault = True Then
@@ -577,7 +577,7 @@ Partial Public Class StudentInfo
                     ShowMsg(S, "Dates are out of Order")
                 End If
             End If
-            AlertsModified = True
+            StudRecModified("Alertz") = True
 
             Exit Sub
         Catch ex As Exception
@@ -669,7 +669,7 @@ Partial Public Class StudentInfo
         ' is not in the displayed list, and only the alert note is updated.
         If jndx > -1 Then disp_AA2_Descrip(jndx).Notes = temp_str
 
-        AlertsModified = True
+        StudRecModified("Alertz") = True
         ' The "Notes" flag on the current alert marks which part changed, alongside the
         ' general AlertsModified flag.
         Get_CurrentAlert().Modified("Notes") = True
@@ -712,7 +712,7 @@ Partial Public Class StudentInfo
 
         mg.Instructions = temp_string
         mg = Nothing
-        MedsModified = True
+        StudRecModified("Medz") = True
     End Sub
 
     Private Sub txt_Med_Instructions_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles txt_Med_Instructions.PreviewKeyDown

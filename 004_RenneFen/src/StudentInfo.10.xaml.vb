@@ -445,7 +445,7 @@ Partial Public Class StudentInfo
             Case Else : Exit Sub
         End Select
 
-        Me.HasUnsavedData("Student") = True
+        Me.StudRecModified("Student") = True
     End Sub
 
     Private Sub lv_AA2sList_GotFocus(ByVal eventSender As Object, ByVal eventArgs As System.Windows.RoutedEventArgs) Handles lv_AA2sList.GotFocus
@@ -515,7 +515,7 @@ Partial Public Class StudentInfo
             Next
 
             disp_AlertsAllergies.Remove(dispEntry)
-            Me.HasUnsavedData("Alertz") = True
+            Me.StudRecModified("Alertz") = True
 
             lv_AA2sList.Items.Refresh()
             ' When the last entry is gone the detail tab is cleared instead of selecting a row.
@@ -725,7 +725,7 @@ Partial Public Class StudentInfo
         ' holds curValue.
         Set_lst_Selections(lst_ProcLst, curValue)
 
-        Me.HasUnsavedData("Procs") = True
+        Me.StudRecModified("Procs") = True
     End Sub
 
     Private Sub lv_ProcsList_GotFocus(ByVal eventSender As Object, ByVal eventArgs As System.Windows.RoutedEventArgs) Handles lv_ProcsList.GotFocus

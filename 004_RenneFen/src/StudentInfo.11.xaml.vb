@@ -312,8 +312,8 @@ Partial Public Class StudentInfo
         ' Administrators never get the ear boxes enabled, and a disabled box is stored as '.' in
         ' the hearing value.
         Dim enableIt As Boolean = isChkd AndAlso Not NA_Globals.IsAdministrator
-        Dim chk_R As CheckBox = CntrlHelpers.GetControl(Of CheckBox)(Me.chk_Hearing_0, chk_Index)
-        Dim chk_L As CheckBox = CntrlHelpers.GetControl(Of CheckBox)(Me.chk_Hearing_0, chk_Index + 1)
+        Dim chk_R As CheckBox = CntrlHelpers.GetControl(Me.chk_Hearing_0, chk_Index)
+        Dim chk_L As CheckBox = CntrlHelpers.GetControl(Me.chk_Hearing_0, chk_Index + 1)
         chk_R.IsEnabled = enableIt
         chk_L.IsEnabled = enableIt
 
@@ -378,7 +378,7 @@ Partial Public Class StudentInfo
         ' disabled, 'Y' when checked, 'N' otherwise. Boxes 2k and 2k+1 belong to caption k, so a
         ' caption code is added on even i only.
         For i = 0 To 9
-            itm = CntrlHelpers.GetControl(Of CheckBox)(Me.chk_Hearing_0, i)
+            itm = CntrlHelpers.GetControl(Me.chk_Hearing_0, i)
             If Not itm.IsEnabled Then
                 test_info &= "."
                 j += 1
@@ -393,7 +393,7 @@ Partial Public Class StudentInfo
             End If
             itm = Nothing
             If i Mod 2 = 0 Then
-                cur_display = CntrlHelpers.GetControl(Of CheckBox)(Me.chk_Hearing_Caption_0, i \ 2).Content.ToString
+                cur_display = CntrlHelpers.GetControl(Me.chk_Hearing_Caption_0, i \ 2).Content.ToString
                 If cur_display = "N/A" Then
                     '' for database storage. 
                     test_code &= "00"

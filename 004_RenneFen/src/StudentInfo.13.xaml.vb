@@ -745,8 +745,8 @@ Partial Public Class StudentInfo
                             ' The display list is updated after the data delete. The changed
                             ' flags, note pane and counts are refreshed last, in that order.
                             disp_AA2_Descrip.Remove(dAlert)
-                            Changes("Alertz") = True
-                            Get_CurrentAlert.set_Modified("Notes", True)
+                            StudRecModified("Alertz") = True
+                            Get_CurrentAlert.Modified("Notes") = True
                             updateAA2Notes()
                             Set_AlertCounts()
                         End If
@@ -768,8 +768,8 @@ Partial Public Class StudentInfo
                             dAlert.DateOfEntry = dtTxt
                             e.Handled = True
                             dg_SetCursorPosn(dg_AA2_Descrip, disp_AA2_Descrip.IndexOf(dAlert), col, txtPosn)
-                            Changes("Alertz") = True
-                            Get_CurrentAlert.set_Modified("Notes", True)
+                            StudRecModified("Alertz") = True
+                            Get_CurrentAlert.Modified("Notes") = True
                             Exit Sub
                         End If
                     End If

@@ -439,7 +439,7 @@ Partial Public Class StudentInfo
     Private Sub dg_IHPs_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles dg_IHPs.MouseDoubleClick
         Dim itm As New dispIHPDtl
         Dim col As Integer
-        If dg_IHPs.IsReadOnly OrElse Not canChangeIHPs() Then Return
+        If dg_IHPs.IsReadOnly OrElse Not OK2ChangeIHPs() Then Return
 
         Dim MyDataGrid As DataGrid = CType(sender, DataGrid)
         Dim MousePosn As Point = e.GetPosition(MyDataGrid)
@@ -568,7 +568,7 @@ Partial Public Class StudentInfo
             If e.Key <> Key.X OrElse e.KeyboardDevice.Modifiers = ModifierKeys.Control Then
                 ' handle changes to text here.
 
-                If canChangeIHPs() Then
+                If OK2ChangeIHPs() Then
                     If dg_IHPs_LocationGet(sender, itm, col) Then
 
                         ' Shift+Delete removes the whole IHP record, whichever column has
@@ -623,7 +623,7 @@ Partial Public Class StudentInfo
         ' Static per window; it blocks a nested PreviewTextInput raised while this one runs.
         Static inEvent As Boolean                    ' used to track and prevent multiple IHP_PreviewKeyPress event occurrences
         If inEvent Then Return
-        If dg_IHPs.IsReadOnly OrElse Not canChangeIHPs() Then Return
+        If dg_IHPs.IsReadOnly OrElse Not OK2ChangeIHPs() Then Return
 
         Try
             inEvent = True

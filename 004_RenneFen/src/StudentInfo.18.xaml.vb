@@ -120,7 +120,7 @@ Partial Public Class StudentInfo
             If Me.cmd_MedChg.Visibility <> Visibility.Visible AndAlso
                NA_Globals.IsAdministrator = False Then
               Del_Cur_Rec(Get_CurrentMedication(), Me.disp_MedTracks.IndexOf(mTrk), 1)
-              Me.Modified("Medz") = True
+              Me.StudRecModified("Medz") = True
             End If
 
             e.Handled = True
@@ -158,7 +158,7 @@ Partial Public Class StudentInfo
               ' The text is replaced in the display item, so the cell and caret are placed again
               ' afterwards.
               CntrlHelpers.dg_SetCursorPosn(Me.dg_MedTrack, Me.disp_MedTracks.IndexOf(mTrk), iRow, imf)
-              Me.Modified("Medz") = True
+              Me.StudRecModified("Medz") = True
               e.Handled = True
               Return
             End If
@@ -730,7 +730,7 @@ still_ok:
 
       cnew = Nothing
 
-      Me.Modified("Medz") = True
+      Me.StudRecModified("Medz") = True
       bRslt = True
 
     Case Else
@@ -739,7 +739,7 @@ still_ok:
 
     ' Only changes that reach this point set both Modified flags. Every early Return True above
     ' leaves them as they were.
-    Me.Modified("Medz") = True
+    Me.StudRecModified("Medz") = True
     nxtMed.Modified("Track") = True
     Return bRslt
 

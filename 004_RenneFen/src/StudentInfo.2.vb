@@ -616,14 +616,14 @@ cbo_ProcCbo_4.SelectionChanged
         ' The "0" prefix lets an empty Tag parse as zero. For example, a Tag of "" becomes
         ' "0", which is 0, and a Tag of "3" becomes "03", which is 3.
         Dim Immun_No As Short = CType("0" & cbo_TBInduration.Tag.ToString, Short) 'Formerly : ChkHpv.TB_Induration
-        Dim index As Integer = GetImmIndex(ImmTypes.TB_Induration, Immun_No)
+        Dim index As Integer = GetImmIndex(Acc_DB.ImmTypes.TB, Immun_No)
         Dim cur_Immun2Chg As Immunization
         ' If there is no TB induration record at that index, a new one is created for this
         ' student and added to the list before the value is checked.
         If index < 0 OrElse index >= cur_stud.Immunz.Count Then
             cur_Immun2Chg = New Immunization
             cur_Immun2Chg.Student_Key = (cur_stud.Student_Key)
-            cur_Immun2Chg.Immuniz_Code = ImmTypes.TB_Induration
+            cur_Immun2Chg.Immuniz_Code = Acc_DB.ImmTypes.TB
             '11.27.2016 TB Induration was moved to ScreeningRules to capture TB Asmt. Series_Nos were affecting it.
             cur_stud.Immunz.Add(cur_Immun2Chg)
         Else
@@ -636,7 +636,7 @@ cbo_ProcCbo_4.SelectionChanged
             If cur_Immun2Chg.Treatment_No < 1 Then cur_Immun2Chg.Treatment_No = TreatNo
             Me("Immunz") = True
             ' The series maximum for TB induration is recomputed after every stored change.
-            Det_MaxInSeries(ImmTypes.TB_Induration)
+            Det_MaxInSeries(Acc_DB.ImmTypes.TB)
         Catch ex As Exception
             rethrow = errhdlr.HandleError(Error_Handler.ErrActions.DisplayLog, 235360,
                 "Error processing TB Induraton selection.", ex,

@@ -300,7 +300,7 @@ Partial Public Class StudentInfo
 		PrevTab = CType(tab_SI.Items.Item(0), TabItem)
 		' Pass_Data picks the starting tab; this numbering does not follow the tab order in the
 		' window, and a value outside 0 to 9 leaves the focus unchanged.
-		Select Case Pass_Data.Trim.ParseInt
+		Select Case ParseInt(Pass_Data.Trim)
 			Case 0 : tab_SI_General.Focus()
 			Case 1 : tab_SI_Contacts.Focus()
 			Case 2 : tab_SI_Visits.Focus()

@@ -478,7 +478,7 @@ Partial Class StudentInfo
         Catch ex As Exception
             ' errhdlr decides whether the exception propagates. Either way the Finally restores
             ' the cursor, stops the progress display and releases the lock.
-            rethrow = errhdlr.HandleError(, 235375, "Error displaying tab information.", ex, , "StudentInfo:tabSelect")
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogNotice, 235375, "Error displaying tab information.", ex, "No remedy is available.", "StudentInfo:tabSelect")
             If rethrow Then Throw
         Finally
             Cursor = Cursors.Arrow

@@ -261,7 +261,7 @@ Partial Public Class StudentInfo
             ret_bool = False
             k = -1
 
-            If Modified("Any") Then
+            If StudRecModified("Any") Then
                 If uiTrace Then Logit.LogMulti("StudentInfo:Update_Student_Rec-Checking Meds")
                 ' A failed med or proc check sets keepRecOpen so the caller stays on this student
                 ' instead of moving to the next one.
@@ -281,9 +281,9 @@ Partial Public Class StudentInfo
                 End If
                 ' These flags are read before saving because Modified("All") is cleared after a
                 ' successful save, and the notices to other windows still need them.
-                Dim med As Boolean = Modified("Medz")
-                Dim proc As Boolean = Modified("Procs")
-                Dim univ_fld As Boolean = Modified("Student")
+                Dim med As Boolean = StudRecModified("Medz")
+                Dim proc As Boolean = StudRecModified("Procs")
+                Dim univ_fld As Boolean = StudRecModified("Student")
                 With stdnt
                     If .Modified("Contax") Then
                         jc = New List(Of String)
@@ -349,7 +349,7 @@ Partial Public Class StudentInfo
                         ShowConflict(TblsUpdated, stdnt, "StudentInfo.Update_Student_Rec")
                         ij = -99
                         keepRecOpen = True
-                        stdnt.set_Modified("ALERTZ", False)
+                        stdnt.Modified("ALERTZ") = False
                         Return False
                     End If
                 End If
@@ -361,7 +361,7 @@ Partial Public Class StudentInfo
                             ShowConflict(TblsUpdated, stdnt, "StudentInfo.Update_Student_Rec")
                             ij = -99
                             keepRecOpen = True
-                            stdnt.set_Modified("IMMUNZ", False)
+                            stdnt.Modified("IMMUNZ") = False
                             Return False
                         End If
                     End If
@@ -378,7 +378,7 @@ Partial Public Class StudentInfo
                             ShowConflict(TblsUpdated, stdnt, "StudentInfo.Update_Student_Rec")
                             ij = -99
                             keepRecOpen = True
-                            stdnt.set_Modified("SCREENZ", False)
+                            stdnt.Modified("SCREENZ") = False
                             Return False
                         End If
                     End If
@@ -553,7 +553,7 @@ Partial Public Class StudentInfo
                             DirectCast(My.Application.Windows(i), DaysMedsProcs).Remote_Cmd = "ReLoad " & stdnt_key.ToString
                         End If
                     End If
-                    Me.Modified("All") = False
+                    Me.StudRecModified("All") = False
                     ret_bool = True
                 Else
                     If uiTrace Then Logit.LogMulti("StudentInfo.Update_Student_Rec: Failed to update the Student record.")

@@ -301,22 +301,22 @@ Partial Public Class StudentInfo
             ' 9, 19 or 29, and none of those selects a list.
             Dim codees As Integer = lvnum * 10 + indx
             Select Case codees
-                Case 0 : disp_SL_Custom0.set_AllEnabled(lv_CustomList_0, isEnabled)
-                Case 1 : disp_SL_Custom1.set_AllEnabled(lv_CustomList_0, isEnabled)
-                Case 2 : disp_SL_Custom2.set_AllEnabled(lv_CustomList_0, isEnabled)
-                Case 3 : disp_SL_Custom3.set_AllEnabled(lv_CustomList_0, isEnabled)
-                Case 10 : disp_SL_Custom0.set_AllEnabled(lv_CustomList_1, isEnabled)
-                Case 11 : disp_SL_Custom1.set_AllEnabled(lv_CustomList_1, isEnabled)
-                Case 12 : disp_SL_Custom2.set_AllEnabled(lv_CustomList_1, isEnabled)
-                Case 13 : disp_SL_Custom3.set_AllEnabled(lv_CustomList_1, isEnabled)
-                Case 20 : disp_SL_Custom0.set_AllEnabled(lv_CustomList_2, isEnabled)
-                Case 21 : disp_SL_Custom1.set_AllEnabled(lv_CustomList_2, isEnabled)
-                Case 22 : disp_SL_Custom2.set_AllEnabled(lv_CustomList_2, isEnabled)
-                Case 23 : disp_SL_Custom3.set_AllEnabled(lv_CustomList_2, isEnabled)
-                Case 30 : disp_SL_Custom0.set_AllEnabled(lv_CustomList_3, isEnabled)
-                Case 31 : disp_SL_Custom1.set_AllEnabled(lv_CustomList_3, isEnabled)
-                Case 32 : disp_SL_Custom2.set_AllEnabled(lv_CustomList_3, isEnabled)
-                Case 33 : disp_SL_Custom3.set_AllEnabled(lv_CustomList_3, isEnabled)
+                Case 0 : disp_SL_Custom0.AllEnabled(lv_CustomList_0) = isEnabled
+                Case 1 : disp_SL_Custom1.AllEnabled(lv_CustomList_0) = isEnabled
+                Case 2 : disp_SL_Custom2.AllEnabled(lv_CustomList_0) = isEnabled
+                Case 3 : disp_SL_Custom3.AllEnabled(lv_CustomList_0) = isEnabled
+                Case 10 : disp_SL_Custom0.AllEnabled(lv_CustomList_1) = isEnabled
+                Case 11 : disp_SL_Custom1.AllEnabled(lv_CustomList_1) = isEnabled
+                Case 12 : disp_SL_Custom2.AllEnabled(lv_CustomList_1) = isEnabled
+                Case 13 : disp_SL_Custom3.AllEnabled(lv_CustomList_1) = isEnabled
+                Case 20 : disp_SL_Custom0.AllEnabled(lv_CustomList_2) = isEnabled
+                Case 21 : disp_SL_Custom1.AllEnabled(lv_CustomList_2) = isEnabled
+                Case 22 : disp_SL_Custom2.AllEnabled(lv_CustomList_2) = isEnabled
+                Case 23 : disp_SL_Custom3.AllEnabled(lv_CustomList_2) = isEnabled
+                Case 30 : disp_SL_Custom0.AllEnabled(lv_CustomList_3) = isEnabled
+                Case 31 : disp_SL_Custom1.AllEnabled(lv_CustomList_3) = isEnabled
+                Case 32 : disp_SL_Custom2.AllEnabled(lv_CustomList_3) = isEnabled
+                Case 33 : disp_SL_Custom3.AllEnabled(lv_CustomList_3) = isEnabled
 
                 ' These codes do nothing, and any code not matched by a Case also does nothing.
                 Case 4

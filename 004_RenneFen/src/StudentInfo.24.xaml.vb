@@ -45,7 +45,7 @@ Partial Class StudentInfo
          ' The contact is removed from the student's list and the list is flagged as modified, so
          ' the change is saved with the student.
          cur_stud.Contax.RemoveAt(x)
-         Me.Modified("Contax") = True
+         Me.StudRecModified("Contax") = True
 
          'set next selected radio button
          Select Case conRel
@@ -263,7 +263,7 @@ Partial Class StudentInfo
             .ContactData.State = Lcl_School.State
          End With
          cur_stud.Contax.Add(rc)
-         Me.Modified("Contax") = True
+         Me.StudRecModified("Contax") = True
       Else
          rc = cur_stud.Contax(indx)
       End If
@@ -492,7 +492,7 @@ Partial Class StudentInfo
 
          End With
 
-         Me.Modified("Alertz") = True
+         Me.StudRecModified("Alertz") = True
 
       Catch ex As Exception
          ' On any error, an empty alert is returned instead of throwing.
@@ -512,7 +512,7 @@ Partial Class StudentInfo
          cur_Alert.Notes.Remove(cur_ANote)
          If uiTrace Then Logit.LogMulti("StudentInfo.Del_Cur_AA2Note: Alert note removed: " & cur_ANote.Seq_No.ToString)
 
-         Me.Modified("Alertz") = True
+         Me.StudRecModified("Alertz") = True
          cur_Alert.Modified("Notes") = True
 
          'then remove from the notes display structure

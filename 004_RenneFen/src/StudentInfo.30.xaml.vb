@@ -454,7 +454,7 @@ Partial Class StudentInfo
                 lbl_SI_Immstat_1.Background = brush_Acceptable
                 lbl_SI_Immstat_0.Background = brush_Required
                 lbl_SI_Immstat_2.Background = brush_Error
-                Dim strMaxImms = clsListParams.get_Value("Global", "MaxImmsDoses").Trim
+                Dim strMaxImms = clsListParams.Value("Global", "MaxImmsDoses").Trim
                 If strMaxImms.Length = 0 Then strMaxImms = "9"
                 maxImmCols = SharedFns.ParseInt(strMaxImms, 9)
                 ' The dose column count comes from settings, defaults to 9, and is held between 6

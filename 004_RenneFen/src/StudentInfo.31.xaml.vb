@@ -87,7 +87,7 @@ Partial Public Class StudentInfo
                                 cur_scrn.Screening_Value = (dflt_acuity & ":" & dflt_acuity).Replace("20/", "")
                                 Me.cbo_Vision_0.SelectedIndex = Get_cbo_index(Me.cbo_Vision_0, dflt_acuity)
                                 Me.cbo_Vision_1.SelectedIndex = Get_cbo_index(Me.cbo_Vision_1, dflt_acuity)
-                                If ShowVisBothEyes Then
+                                If NA_Globals.ShowVisBothEyes Then
                                     cur_scrn.Screening_Value &= ":" & dflt_acuity.Replace("20/", "")
                                     Me.cbo_Vision_2.SelectedIndex = Get_cbo_index(Me.cbo_Vision_2, dflt_acuity)
                                 Else
@@ -208,7 +208,7 @@ Partial Public Class StudentInfo
                 adminby = Me.cbo_Screen_by.Text.Trim
                 If adminby.Length = 0 Then
                     '   Shouldn't hapen.
-                    adminby = NursesInitials
+                    adminby = NA_Globals.NursesInitials
                 ElseIf adminby = "???" Then
                     If cur_scrn.Administered_By = "???" Then
                         adminby = ""

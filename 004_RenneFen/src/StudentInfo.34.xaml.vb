@@ -24,7 +24,7 @@ Partial Public Class StudentInfo
             Me.cmd_IHPAdd.Visibility = Windows.Visibility.Collapsed
         End If
 
-        Dim can_change = Me.canChangeIHPs()
+        Dim can_change = Me.OK2ChangeIHPs()
         ' Taken before is_open may be cleared below, but an empty list already makes this True, so
         ' the grid and text fields lock whenever there are no plans.
         Dim not_edit = Not is_open OrElse Not can_change OrElse Me.lv_IHPsList.Items.Count <= 0

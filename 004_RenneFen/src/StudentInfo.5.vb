@@ -173,7 +173,7 @@ Partial Public Class StudentInfo
 			.Under_Care = ""
 			.Completed = True
 			.ReScreen = False
-			.Administered_By = NursesInitials.ToUpper
+			.Administered_By = NA_Globals.NursesInitials.ToUpper
 			' A student without a positive school number gets the local school.
 			If cur_stud.School_No > 0 Then
 				.School_No = cur_stud.School_No
@@ -327,7 +327,7 @@ Partial Public Class StudentInfo
 			cbo_IsReadOnly(cbo_Vision_1, ReadOnly_)
 			cbo_IsReadOnly(cbo_Vision_2, ReadOnly_)
 			cbo_IsReadOnly(cbo_AutoScrnDev, ReadOnly_)
-			disp_SL_SignsSymptoms.set_AllEnabled(lv_SignsSymptoms, Not ReadOnly_)
+			disp_SL_SignsSymptoms.AllEnabled(lv_SignsSymptoms) = Not ReadOnly_
 			chk_NoEyeMove.IsEnabled = Not ReadOnly_
 			chk_EyeMove.IsEnabled = Not ReadOnly_
 			chk_Corneal_Centered.IsEnabled = Not ReadOnly_
@@ -374,12 +374,12 @@ Partial Public Class StudentInfo
 
 		' Dental observations is a list view (so is Signs/symptoms), thus we must enable/disable all of the controls.
 		If tabName = "Dental" OrElse tabName = "All" Then
-			disp_SL_Dental.set_AllEnabled(lv_ObsrvListDental, Not ReadOnly_)
+			disp_SL_Dental.AllEnabled(lv_ObsrvListDental) = Not ReadOnly_
 		End If
 
 		' Head lice observations is a list view, thus we must enable/disable all of the controls.
 		If tabName = "Head Lice" OrElse tabName = "All" Then
-			disp_SL_HeadLice.set_AllEnabled(lv_ObsrvListHL, Not ReadOnly_)
+			disp_SL_HeadLice.AllEnabled(lv_ObsrvListHL) = Not ReadOnly_
 		End If
 
 
@@ -668,14 +668,14 @@ Partial Public Class StudentInfo
 						ndx = 13
 						' A blank entry is added first, ahead of the current user's initials.
 						Add_cbo_Item(cbo_Screen_by, "", -1)
-						Add_cbo_Item(cbo_Screen_by, NursesInitials, Lcl_School.School_No)
+						Add_cbo_Item(cbo_Screen_by, NA_Globals.NursesInitials, Lcl_School.School_No)
 					End If
 
 					' Get the name of the screener and do
 					' some minor conditioning if necessary.
 					scrnr = cbo_Screen_by.Text
 					If scrnr.Trim.Length = 0 Then
-						scrnr = NursesInitials.ToUpper  ' Default screener name to nurse's initials.
+						scrnr = NA_Globals.NursesInitials.ToUpper  ' Default screener name to nurse's initials.
 					Else
 						' Keeps only the text before the first space, so "ABC xyz" becomes "ABC".
 						sndx = scrnr.IndexOf(" "c)
@@ -683,7 +683,7 @@ Partial Public Class StudentInfo
 					End If
 					If String.IsNullOrEmpty(scrnr) OrElse scrnr = "???" Then
 						ndx = 14
-						sndx = Generic.Set_NurseInitials(cbo_Screen_by, NA_Users, scrn.School_No, NursesInitials.ToUpper)
+						sndx = Generic.Set_NurseInitials(cbo_Screen_by, NA_Users, scrn.School_No, NA_Globals.NursesInitials.ToUpper)
 
 						ndx = 15
 						' If the screener's name is ??? and we haven't gotten this far, 
@@ -693,7 +693,7 @@ Partial Public Class StudentInfo
 							ndx = 16
 							Remove_UnknownScreener()
 							' ...and add the current user to the list (as an unknown user).
-							Generic.Set_NurseInitials(cbo_Screen_by, NA_Users, scrn.School_No, NursesInitials)
+							Generic.Set_NurseInitials(cbo_Screen_by, NA_Users, scrn.School_No, NA_Globals.NursesInitials)
 						End If
 
 					End If
@@ -703,7 +703,7 @@ Partial Public Class StudentInfo
 					' On any failure, the selection is cleared and the screener is the nurse's
 					' initials as stored, not uppercased.
 					cbo_Screen_by.SelectedIndex = -1
-					scrnr = NursesInitials
+					scrnr = NA_Globals.NursesInitials
 				End Try
 				ndx = 18
 				With scrn

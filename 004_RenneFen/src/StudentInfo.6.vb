@@ -242,7 +242,7 @@ Partial Public Class StudentInfo
     Dim posStr, title As String
     Dim foundIt As Boolean
 
-    If Not canChangeIHPs() Then
+    If Not OK2ChangeIHPs() Then
       SharedFns.SoundBeep()
       posStr = "You must press the 'Allow Changes' button before you will be allowed to delete an IHP/EAP."
       title = "Changes not yet Allowed"

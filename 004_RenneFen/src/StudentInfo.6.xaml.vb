@@ -180,7 +180,7 @@ Partial Public Class StudentInfo
       End If
       Add_Scrn_If_New(active_scrn)
 
-      cur_stud.Screenz_IsDirty = True
+      StudRecModified("Screenz") = True
       Update_ScreeningHistoryGrid()
 
       ' A measure with exactly one "+" rewrites the leading part of the linked acanthosis
@@ -378,7 +378,7 @@ Partial Public Class StudentInfo
       End If
 
       Add_Scrn_If_New(active_scrn)
-      cur_stud.Screenz_IsDirty = True
+      StudRecModified("Screenz") = True
 
       ' Pair 0/1 links to a "Manual" BP record, pair 2/3 to a "Manual+" one. A found record gets
       ' combined_val even when it is "", so clearing the pair clears the linked reading.
@@ -481,7 +481,7 @@ Partial Public Class StudentInfo
 
       active_scrn.ExtraInfo = String.Concat(reading_val, notes_val)
       Add_Scrn_If_New(active_scrn)
-      cur_stud.Screenz_IsDirty = True
+      StudRecModified("Screenz") = True
       Update_ScreeningHistoryGrid()
     Catch ex As Exception
     Finally
@@ -515,7 +515,7 @@ Partial Public Class StudentInfo
     ' The chart name is stored as typed, untrimmed, and replaces the whole ExtraInfo.
     active_scrn.ExtraInfo = special_chart                             'Assign the chart name to the screening record
     Add_Scrn_If_New(active_scrn)
-    cur_stud.Screenz_IsDirty = True
+    StudRecModified("Screenz") = True
   End Sub
 
 #End Region
@@ -571,7 +571,7 @@ Partial Public Class StudentInfo
 
       active_scrn.Condition = db_val
       Add_Scrn_If_New(active_scrn)
-      cur_stud.Screenz_IsDirty = True
+      StudRecModified("Screenz") = True
     Catch ex As Exception
     Finally
       busy = False

@@ -157,7 +157,7 @@ Partial Public Class StudentInfo
 
                         loc = 16
                         ' On the screenings tab, a date of today or later allows entry. An empty,
-                        ' past or unparseable date gives view-only. DataChanged("Screenz") is
+                        ' past or unparseable date gives view-only. StudRecModified("Screenz") is
                         ' saved and restored so this setup does not mark the tab as edited.
                         If cur_stud.Student_Key > 0 AndAlso
                             tab_SI.SelectedItem IsNot Nothing AndAlso
@@ -165,7 +165,7 @@ Partial Public Class StudentInfo
                             ' if the screenings tab is the current tab, we need to set the screening type so the student's last screening information is displayed.
                             loc = 17
                             ' get the current state of the 'DataChanged' property; we need this to remain unaffected.
-                            Dim saveDtaChgd As Boolean = DataChanged("Screenz")
+                            Dim saveDtaChgd As Boolean = StudRecModified("Screenz")
 
                             Dim sDate As String = txt_ScrnDate.Text.Trim
                             If sDate.Length = 0 Then
@@ -184,7 +184,7 @@ Partial Public Class StudentInfo
                                 Set_ScreeningType("None")
                             End If
                             ' reset the 'data changed' property.
-                            DataChanged("Screenz") = saveDtaChgd
+                            StudRecModified("Screenz") = saveDtaChgd
                         End If
 
                         ' this is the index of the item that is going to be made the current student.
@@ -360,12 +360,12 @@ Partial Public Class StudentInfo
                         ' Retrieve the selected student record.
 
                         If NA_Globals.IsAdministrator = False AndAlso
-                                    (-1 < DirectCast(disp_StudRecs, dispStudRecs).GetIndex(fndKey.ToString)) Then
+                                    (-1 < ControlPanel.disp_StudRecs.GetIndex(fndKey.ToString)) Then
                             loc = 38
                             ddx = get_cbo_index(cbo_Students, cur_stud.FullName)
                             cbo_Students.SelectedIndex = ddx
                             myIdxPos = ddx
-                            DirectCast(disp_StudRecs, dispStudRecs).ShowItem(DirectCast(disp_StudRecs, dispStudRecs).GetIndex(fndKey.ToString))
+                            ControlPanel.disp_StudRecs.ShowItem(ControlPanel.disp_StudRecs.GetIndex(fndKey.ToString))
                             loc = 39
                             Exit Do
                         End If
@@ -603,7 +603,7 @@ Partial Public Class StudentInfo
                 loc = 65
                 ' This marks the whole form as changed only when a backup record was restored into
                 ' it.
-                DataChanged("All") = fName
+                StudRecModified("All") = fName
             Loop While False
 
             If uiTrace Then
@@ -643,7 +643,7 @@ Partial Public Class StudentInfo
             ' Every exit path records the displayed student in disp_StudRecs for
             ' non-administrators, including early exits. The check above relies on this.
             If NA_Globals.IsAdministrator = False AndAlso cbo_Students.Items.Count <> 0 Then
-                DirectCast(disp_StudRecs, dispStudRecs).AddItem(Me, cur_stud.Student_Key.ToString, cur_stud.FullName)
+                ControlPanel.disp_StudRecs.AddItem(Me, cur_stud.Student_Key.ToString, cur_stud.FullName)
             End If
             ' make sure we do not reenter this method.
             inMethod = False
@@ -875,7 +875,7 @@ Partial Public Class StudentInfo
                 ' teacher list is rebuilt for the new grade.
                 Update_Student_Refs(cur_stud.Student_Key, CurGrade, cur_stud.Teacher_Key)
 
-                DataChanged("Student") = True
+                StudRecModified("Student") = True
                 If uiTrace Then
                     Logit.LogMulti("StudentInfo.cbo_Grade_SelectionChanged(1): calling Update_Student_Rec function")
                 End If

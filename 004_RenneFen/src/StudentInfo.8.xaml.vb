@@ -81,7 +81,7 @@ Partial Public Class StudentInfo
         ' otherwise only the form is redrawn below.
         If wrk_scrn.Student_Key > 0 Then
             Add_Scrn_If_New()
-            Screenz = True
+            StudRecModified("Screenz") = True
             Update_ScreeningHistoryGrid()
         End If
         Fill_Screening(wrk_scrn)
@@ -132,7 +132,7 @@ Partial Public Class StudentInfo
             If wrk_scrn.ExtraInfo <> res Then
                 wrk_scrn.ExtraInfo = res
                 Add_Scrn_If_New()
-                Screenz = True
+                StudRecModified("Screenz") = True
             End If
         End If
 
@@ -207,7 +207,7 @@ Partial Public Class StudentInfo
             wrk_scrn.Screening_Measure = res
             Add_Scrn_If_New()
             Update_ScreeningHistoryGrid()
-            Screenz = True
+            StudRecModified("Screenz") = True
 
         Catch exS As System.Exception
             rethrow = errhdlr.HandleError(NAV4_DBAcc.Error_Handler.ErrActions.Msg_BadData, 235355, "Error validating hearing decibel level field.", exS, "No remedy is available.", "StudentInfo:cbo_dbs_SelectedIndexChanged")
@@ -255,7 +255,7 @@ Partial Public Class StudentInfo
         If wrk_scrn.ExtraInfo <> res Then
             wrk_scrn.ExtraInfo = res
             Add_Scrn_If_New()
-            Screenz = True
+            StudRecModified("Screenz") = True
             Update_ScreeningHistoryGrid()
         End If
     End Sub
@@ -293,7 +293,7 @@ Partial Public Class StudentInfo
         If wrk_scrn.Screening_Value <> res Then
             wrk_scrn.Screening_Value = res
             Add_Scrn_If_New()
-            Screenz = True
+            StudRecModified("Screenz") = True
             Update_ScreeningHistoryGrid()
         End If
     End Sub
@@ -356,7 +356,7 @@ Partial Public Class StudentInfo
             SetScoliometerText(res)
             Add_Scrn_If_New()
             Update_ScreeningHistoryGrid()
-            Screenz = True
+            StudRecModified("Screenz") = True
         End If
     End Sub
 
@@ -419,7 +419,7 @@ Partial Public Class StudentInfo
             wrk_scrn.School_No = CShort(grab_school_no)
             wrk_scrn = Nothing
 
-            Screenz = True
+            StudRecModified("Screenz") = True
         End If
 
     End Sub
@@ -451,7 +451,7 @@ Partial Public Class StudentInfo
             wrk_scrn.Condition = res
             wrk_scrn = Nothing
             Add_Scrn_If_New()
-            Screenz = True
+            StudRecModified("Screenz") = True
         End If
     End Sub
 
@@ -491,7 +491,7 @@ Partial Public Class StudentInfo
             End If
             wrk_scrn = Nothing
             Add_Scrn_If_New()
-            Screenz = True
+            StudRecModified("Screenz") = True
         End If
     End Sub
 
@@ -600,7 +600,7 @@ Partial Public Class StudentInfo
 
         Add_Scrn_If_New()
         Update_ScreeningHistoryGrid()
-        Screenz = True
+        StudRecModified("Screenz") = True
     End Sub
 
     Private Sub cbo_IHPNames_GotFocus(ByVal eventSender As Object, ByVal eventArgs As RoutedEventArgs) Handles cbo_IHPNames.GotFocus

@@ -135,7 +135,7 @@ Partial Public Class StudentInfo
                 fn = EAPForm.Fetch(eapnum, eapname, "EAPs", NA_Globals.DBType, True)
                 cur_IHP.FreeFormEAP = fn
             End If
-            cur_stud_changed("IHPz") = True
+            StudRecModified("IHPz") = True
 
             Me.Fill_IHPslv(cur_IHP.IHP_No, cur_IHP.Seq_No)
             cmd_IHPChg.Visibility = Windows.Visibility.Collapsed
@@ -303,7 +303,7 @@ Partial Public Class StudentInfo
                     cur_IHP.NicNocs.Clear
                 End If
             End If
-            cur_stud_changed("IHPz") = True
+            StudRecModified("IHPz") = True
 
             Me.Fill_IHPslv(cur_IHP.IHP_No, cur_IHP.Seq_No)
             cmd_IHPChg.Visibility = Windows.Visibility.Collapsed

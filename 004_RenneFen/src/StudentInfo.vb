@@ -143,7 +143,7 @@ Partial Public Class StudentInfo
                 ' Only non-administrators have this window removed from the main menu's
                 ' open-record list.
                 If Not ProjStuf.NA_Globals.IsAdministrator Then
-                    MainMenu.disp_StudRecs.DeleteItem(Me)
+                    ControlPanel.disp_StudRecs.DeleteItem(Me)
                 End If
                 Generic.SetWindowValues("StudentInfo", lastHt, lastWid, lastTop, lastLeft)
                 For idx As Integer = 0 To My.Application.Windows.Count - 1

@@ -115,6 +115,55 @@ Partial Public Class StudentInfo
     Dim allowArchStudent As Boolean
     Dim allowRecordsDel As Boolean
 
+    ' Re-entry guards: each is True only while the handler that sets it runs.
+    Dim closingNow As Boolean
+    Dim edit_busy As Boolean
+    Dim setting_ScrnType As Boolean
+    Dim reload_screen As Boolean
+    Dim jj As Boolean, gg As Boolean, gh As Boolean
+    Dim b_chkCustomYN As Boolean, b_chkCornealReflex As Boolean
+    Dim _InUse_Graph As Boolean, _InUse_GrpScr As Boolean, _InUse_ScrnNotice As Boolean
+    Dim _InUse_Visit As Boolean, _InUse_VisitDetail As Boolean, _InUse_AddIHP As Boolean
+
+    ' Blood pressure percentile tables, loaded on first use by Update_BP_Stats.
+    Dim BPs As BloodPressures
+
+    ' Screening type numbers, in the order of Generic.Get_ScreeningNo and Get_ScreenTypeName.
+    Private Enum Screen_Types
+        Vision = 0
+        Hearing = 1
+        Spinal = 2
+        HtWt = 3
+        Acanthosis = 4
+        Dental = 5
+        HeadLice = 6
+        BloodPress = 7
+        Drug = 8
+    End Enum
+    Private Const NDX_SPINAL As Integer = Screen_Types.Spinal
+    Private Const NDX_HT_WT As Integer = Screen_Types.HtWt
+    Private Const NDX_VITALS As Integer = Screen_Types.BloodPress
+    Private Const RSLT_FAIL As String = "Fail"
+
+    ' Procedure numbers (the Tag of cbo_Procedure's items, Procedure.Proc_No) of Set_AuxProcCntrls' cases.
+    Private Enum ProcNums
+        Enteral_Feeding = 3
+        Oxygen = 5
+        Pulse_oximetry = 6
+        Glycogen_miniDose = 9
+        Checking_Blood_Glucose = 10
+        When_to_Call_the_Physician = 14
+        Seizure_Response = 15
+        On_Field_Trips = 20
+        Other_Procedure = 22
+        Checking_Blood_Glucose_and_Administering_Insulin = 23
+    End Enum
+
+    ' MedGeneral.Status: 2 is current (started, not yet ended).
+    Private Enum Med_Status
+        Active = 2
+    End Enum
+
 #End Region
 #Region "Controls"
 

@@ -249,7 +249,7 @@ Partial Public Class StudentInfo
                 Else
                     cur_stud.Custom_Date = CDate(quser)
                 End If
-                Me.Data_Changed("Student") = True
+                Me.StudRecModified("Student") = True
             Else
                 quser = "An invalid date has been entered; please correct."
                 SoundBeep()
@@ -323,7 +323,7 @@ Partial Public Class StudentInfo
             End If
             cur_stud.Date_of_Birth = SDate
             Update_Age_Text()
-            Me.Data_Changed("Student") = True
+            Me.StudRecModified("Student") = True
             If (cur_stud.Grade = -9) Then
                 ' Yr_Started_K is set from the birth date only long enough to read the matching
                 ' grade for the combo. It is then put back to 0, so no start year is kept on the
@@ -392,7 +392,7 @@ Partial Public Class StudentInfo
                 txt_Enrolled.Focus() : e.Handled = True
                 Exit Sub
             End If
-            cur_stud.Enrolled = CDate(tmp) : Data_Changed("Student") = True
+            cur_stud.Enrolled = CDate(tmp) : StudRecModified("Student") = True
         Catch ex As Exception
             rethrow = errhdlr.HandleError(6, 235354, "Error validating enrollment date field.",
                                            ex, "No remedy is available.", "StudentInfo:txt_Enrolled_Validating")
@@ -412,7 +412,7 @@ Partial Public Class StudentInfo
         ' This comparison ignores case under Option Compare Text, so changing only the letter case
         ' of the number is not saved. No format check is applied to this number.
         If cur_stud.Medicaid_No = quser Then Exit Sub
-        cur_stud.Medicaid_No = quser : Me.Data_Changed("Student") = True
+        cur_stud.Medicaid_No = quser : Me.StudRecModified("Student") = True
     End Sub
     Private Sub txt_Name_GotFocus(ByVal eventSender As Object, ByVal eventArgs As RoutedEventArgs) Handles txt_Name_0.GotFocus, _
         txt_Name_1.GotFocus, txt_Name_2.GotFocus
@@ -465,7 +465,7 @@ Partial Public Class StudentInfo
                     cur_stud.Middle_Initial = quser
             End Select
             ' The key is captured before saving; -1 here means the record has not been stored yet.
-            i = cur_stud.Student_Key : Data_Changed("Student") = True
+            i = cur_stud.Student_Key : StudRecModified("Student") = True
 
             ' When there are several schools, a student with no school must be given one before
             ' saving.
@@ -538,7 +538,7 @@ Partial Public Class StudentInfo
         If txt_Notes.IsReadOnly Then Exit Sub
         Dim quser As String = txt_Notes.Text
         If cur_stud.Notes = quser Then Exit Sub
-        cur_stud.Notes = quser : Data_Changed("Student") = True
+        cur_stud.Notes = quser : StudRecModified("Student") = True
     End Sub
     Private Sub txt_SSN_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.RoutedEventArgs) Handles txt_SSN.GotFocus
         GotFocusTasks(txt_SSN)

@@ -546,7 +546,7 @@ Partial Public Class StudentInfo
 
         Me("Medz") = True
 
-        new_med.set_Modified("General", True)
+        new_med.Modified("General") = True
 
         Upd_MedslvRow()
 
@@ -621,7 +621,7 @@ Partial Public Class StudentInfo
 
             Me("Medz") = True
 
-            current_med.set_Modified("General", True)
+            current_med.Modified("General") = True
 
             Upd_MedslvRow()
         End If

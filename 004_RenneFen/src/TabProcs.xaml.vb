@@ -397,7 +397,7 @@ Partial Public Class StudentInfo
             End If
             cur_stud.Procs.Remove(cur_proc)
             If ProjStuf.uiTrace Then ProjStuf.Logit.LogMulti("StudentInfo.Del_Cur_Proc: Procedure removed: " & cur_proc.Proc_No.ToString & ", " & cur_proc.Seq_No.ToString)
-            Me.Changed("Medz") = True ' set that the student procs have been modified
+            Me.StudRecModified("Medz") = True ' set that the student procs have been modified
             Fill_Procslv()
             If ProjStuf.uiTrace Then ProjStuf.Logit.LogMulti("StudentInfo.Del_Cur_Proc: Refreshed the medications listview.")
             dg_SetCellFocus(dg_Procs, 0, 0)

@@ -546,7 +546,7 @@ DG_Refresh:
             If (Not einfo Is Nothing) AndAlso (einfo.Immuniz_Code = 1010) AndAlso (einfo.Exemption_Date > #1/3/1900#) AndAlso _
                     (einfo.Exemption.ToUpper.StartsWith("IMMUN")) AndAlso (Lcl_School.State.ToUpper = "TX") Then
                 If (ImmNotes.Count = 0) OrElse (-1 = Get_TN_index(ImmNotes, 1010)) Then 'Then TX rule applies.
-                    newDate = "This is to verify that " & cur_stud.get_FullName(True) & " had varicella disease"
+                    newDate = "This is to verify that " & cur_stud.FullName(True) & " had varicella disease"
                     ' The note uses M/d/yy, e.g. "3/5/21".
                     newDate = newDate & " (chickenpox) on or about " & einfo.Exemption_Date.ToString("M/d/yy")
                     newDate &= " and does not need varicella vaccine."
