@@ -107,6 +107,15 @@ Partial Public Class StudentInfo
 
   End Sub
 
+  ''' <summary>
+  ''' The Nic/Noc list, in Conv_from_NN_List's form, that a new IHP of type ihpNo starts with. No table
+  ''' or list of the program holds a per-type template, so the list starts empty and is built in the
+  ''' Nic/Noc progression form.
+  ''' </summary>
+  Private Function BuildIHP_NicNoc(ihpNo As Short) As String
+    Return ""
+  End Function
+
   Private Function Conv_from_NN_List(ByRef nicnocList As String, studKey As Integer,
                                      ihpNo As Short, seqNo As Integer) As IHP_NicNocs
     ' This conversion routine assumes a new NicNoc record has just been
