@@ -32,7 +32,6 @@ Partial Public Class StudentInfo
         studHdlr.TargetComboBox = cbo_Students
         studHdlr.CallingForm = Me
         tmr_Alerts = New DispatcherTimer()
-        AddHandler tmr_Alerts.Tick, AddressOf tmr_Alerts_Tick
         tmr_Alerts.Interval = New TimeSpan(0, 0, 5)
         ' This must stay before the disp_ScrnRecs line, which is handed this same Student object.
         cur_stud = New Student()
