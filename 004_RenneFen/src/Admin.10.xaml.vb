@@ -14,7 +14,7 @@ Imports System.Data.SqlClient
 Imports System.Drawing.Printing
 Imports System.Windows.Markup
 
-Partial Public Class b
+Partial Public Class Admin
     Inherits System.Windows.Window
 
 #Region " Listview Handlers "

@@ -6,10 +6,9 @@ Imports NAV4_DBAcc.SharedFns
 Imports DorvaLor.Share_Rpts
 Imports DorvaLor.RptFile_Share
 
-Partial Public Class b
+Partial Public Class Admin
    Inherits System.Windows.Window
 
-   Friend WithEvents opt_RptFor_1 As System.Windows.Controls.RadioButton
 
 #Region "Build SQL Clauses"
    ''' <summary>

@@ -5,7 +5,7 @@ Imports System.Windows.Controls
 Imports NAV4_DBAcc
 Imports DorvaLor
 
-Partial Public Class b
+Partial Public Class Admin
     Inherits System.Windows.Window
 
     ''' <summary>
@@ -502,9 +502,5 @@ Sect_End:
         grd_Selections.RowDefinitions(rowNum).Height = New GridLength(cellHt, GridUnitType.Star)
     End Sub
 
-    Friend WithEvents cbo_ScreeningType As ComboBox, cbo_FormLtrTypes As ComboBox, txt_ImmAssessTo As TextBox
-    Friend WithEvents tv_SelFlds As TreeView, grd_Selections As System.Windows.Controls.Grid
-    Friend WithEvents Admin As b, opt_RptFor_4 As RadioButton, opt_RptFor_5 As RadioButton
-    Friend WithEvents opt_RptFor_2 As RadioButton, opt_RptFor_3 As RadioButton
 
 End Class

@@ -6,16 +6,10 @@ Imports System.Windows.Media
 Imports NAV4_DBAcc.SharedFns
 Imports NAV4_DBAcc.CntrlHelpers
 
-Partial Public Class b
+Partial Public Class Admin
 Inherits System.Windows.Window
 
-    Private customs As List(Of String)
-    Private useYN1 As Boolean
-    Private useYN2 As Boolean
-    Private useYN3 As Boolean
-    Private useYN4 As Boolean
 
-    Friend WithEvents opt_RptFor_0 As System.Windows.Controls.RadioButton
 
     ''' <summary>
     ''' Fills cbo_FldOperation with wording that suits both each comparator and the item's data

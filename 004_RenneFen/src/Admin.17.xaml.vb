@@ -3,27 +3,9 @@ Imports System.Data.SqlClient
 Imports System.Windows.Controls
 Imports NAV4_DBAcc
 Imports DorvaLor
-Partial Public Class b
+Partial Public Class Admin
     Inherits System.Windows.Window
 
-    Friend WithEvents txt_RelName_1 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelName_2 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelAddr_0 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelAddr_1 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelAddr_2 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelAddr_3 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelAddr_4 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelAddr_5 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelPhone_0 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelPhone_1 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelPhone_5 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelPhone_2 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelPhone_3 As System.Windows.Controls.TextBox
-    Friend WithEvents txt_RelPhone_4 As System.Windows.Controls.TextBox
-    Friend WithEvents cbo_Grade_0 As System.Windows.Controls.ComboBox
-    Friend WithEvents cbo_Grade_1 As System.Windows.Controls.ComboBox
-    Friend WithEvents txt_Bldg As System.Windows.Controls.TextBox
-    Friend WithEvents txt_Notes As System.Windows.Controls.TextBox
 
 #Region "List Building Functions"
     Private Function Where_Minimal(ByRef rptdat As GenericReport, forTchrs As Boolean) As String

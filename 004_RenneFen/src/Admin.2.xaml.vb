@@ -460,7 +460,7 @@ Partial Public Class Admin
         End Try
     End Sub
 
-    Private rpt_SelFlds As sqlItems = New RptCriteria, selFlds As sqlItem = Nothing
+    Private rpt_SelFlds As sqlItems = New RptCriteria
     Private customs As List(Of String) = New List(Of String)
 
     Private Sub cmd_Clear_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles cmd_Clear.Click      'Reset criteria to defaults

@@ -20,7 +20,7 @@ Imports DorvaLor
 
 Imports System.ServiceProcess
 
-Partial Public Class admin
+Partial Public Class Admin
     Inherits System.Windows.Window
 
 #Region "AdminSchl callers"

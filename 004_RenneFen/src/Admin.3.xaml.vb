@@ -5,10 +5,9 @@ Imports System.Windows.Controls
 Imports NAV4_DBAcc
 Imports DorvaLor
 
-Partial Public Class b
+Partial Public Class Admin
 	Inherits Window
 
-	Private saved_SelCrit As List(Of TxtNum)
 
 	Private Sub cmd_DelSavedCrit_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles cmd_DelSavedCrit.Click
 		Try

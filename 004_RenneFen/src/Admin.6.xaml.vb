@@ -14,22 +14,14 @@ Imports NAV4_DBAcc.Error_Handler
 Imports NAV4_DBAcc.clsGlobals
 Imports Microsoft.Win32
 
-Partial Public Class b
+Partial Public Class Admin
     Inherits System.Windows.Window
 
-    Friend WithEvents opt_Databases_0 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Databases_1 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Databases_2 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Databases_3 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Databases_4 As System.Windows.Controls.RadioButton
-    Friend WithEvents cbo_DB_Loc As System.Windows.Controls.ComboBox
-    Friend WithEvents txt_SourceFile_0 As System.Windows.Controls.TextBox
 
     ''' <summary>
     ''' Recent database locations shared by all options, but only a successful backup saves it,
     ''' under the DBs_Backup key.
     ''' </summary>
-    Private lst_DB_Loc As clsOrderedList
 
     Private Sub cmd_Browse_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles cmd_Browse0.Click
         Dim ffilter As String

@@ -18,19 +18,9 @@ Imports RenneFen.clsValidation
 Imports RenneFen.ProjStuf
 Imports DorvaLor.Share_Rpts
 
-Partial Public Class Admin_AccessB
+Partial Public Class Admin
     Inherits System.Windows.Window
 
-    Private prog_ctrl As Boolean
-    Friend WithEvents Admin As Admin_AccessB
-    Friend WithEvents DisplayInfo As System.Windows.Controls.TextBlock
-    Friend WithEvents opt_StudMove_0 As System.Windows.Controls.RadioButton
-    Friend WithEvents cbo_MoveGrade As System.Windows.Controls.ComboBox
-    Friend WithEvents chk_ExportSave As System.Windows.Controls.CheckBox
-    Friend WithEvents txt_StudMove As System.Windows.Controls.TextBox
-    Friend WithEvents cmd_StudMove_1 As System.Windows.Controls.Button
-    Friend WithEvents lst_CS_Elements As System.Windows.Controls.ListBox
-    Friend WithEvents cbo_NamedColors As System.Windows.Controls.ComboBox
 
     Private Sub opt_StudMove_Checked(sender As Object, e As RoutedEventArgs) Handles opt_StudMove_0.Checked, opt_StudMove_1.Checked, opt_StudMove_2.Checked
         Dim msg As String = ""

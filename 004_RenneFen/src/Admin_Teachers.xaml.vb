@@ -23,7 +23,7 @@ Imports DorvaLor.Share_Rpts
 Imports Microsoft.Win32.Registry
 Imports Microsoft.VisualBasic.FileIO
 
-Partial Public Class b
+Partial Public Class Admin
     Inherits System.Windows.Window
 
 #Region " Local Module Declarations "
@@ -31,8 +31,6 @@ Partial Public Class b
     ' Current school for primary local collections.
 
     ' Object to hold the SELECT FROM phrase; selected fields, and selection criteria.
-    Dim TchrBldgText As String                  ' Text to use for Teacher's building per community.
-    Dim StartUp_Shutdown As Boolean             ' Flag to indicate a Form Load or Closing action.
 
     ' Collection of items to display in selection criteria.
 

@@ -3,7 +3,7 @@ Imports System.Windows.Controls
 Imports NAV4_DBAcc
 Imports ProjStuf
 
-Partial Public Class b
+Partial Public Class Admin
     Inherits Window
 
     ''' <summary>

@@ -8,19 +8,10 @@ Imports Microsoft.VisualBasic.FileIO
 Imports NA_rtfEditor
 Imports System.Windows
 Imports System.Windows.Controls.Primitives
-Partial Public Class b
+Partial Public Class Admin
     Inherits System.Windows.Window
 
-    Private prog_ctrl As Boolean
 
-    Friend WithEvents DisplayInfo As System.Windows.Controls.TextBlock
-    Friend WithEvents opt_RptFor_5 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_RptFor_3 As System.Windows.Controls.RadioButton
-    Friend WithEvents cbo_FormLtrTypes As System.Windows.Controls.ComboBox
-    Friend WithEvents cmd_DelLetter As System.Windows.Controls.Button
-    Friend WithEvents cmd_SaveLetter As System.Windows.Controls.Button
-    Friend WithEvents txt_LetterName As System.Windows.Controls.TextBox
-    Friend WithEvents rtb_Letter As NA_rtfEditor.NA_rtfEditor.RTFBox
 
     Private Sub cbo_ScreeningType_GotFocus(eventSender As Object, eventArgs As EventArgs) Handles cbo_ScreeningType.GotFocus,
                                          cbo_FormLtrTypes.GotFocus

@@ -7,12 +7,10 @@ Imports DorvaLor.Share_Rpts
 Imports NAV4_DBAcc.CntrlHelpers
 Imports ProjStuf.NA_Globals
 
-Partial Public Class b
+Partial Public Class Admin
     Inherits System.Windows.Window
 
-    Dim disp_FldsList As dispAuxInfo
 
-    Friend WithEvents chk_ReverseSel As System.Windows.Controls.CheckBox
 
 #Region "'Part of Selectors"
 

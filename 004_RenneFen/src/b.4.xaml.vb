@@ -8,24 +8,14 @@ Imports System.Speech.Recognition
 Imports DorvaLor
 Imports NAV4_DBAcc
 
-Partial Public Class b
+Partial Public Class Admin
     Inherits System.Windows.Window
 
 #Region "Class Varaiables"
 
-    Dim ListParms As clsListParams
-    Dim lclMedsLst As MedsList, cur_med As MedItem
-    Dim selFlds As RptCriteria
 
 #End Region
 
-    Friend WithEvents tab_Admin As System.Windows.Controls.TabControl
-    Friend WithEvents tab_Admin_Reports As System.Windows.Controls.TabItem
-    Friend WithEvents sp_InpAreas As System.Windows.Controls.StackPanel
-    Friend WithEvents lv_CS_List As System.Windows.Controls.ListView
-    Friend WithEvents tab_CS_ColorsSub As System.Windows.Controls.TabControl
-    Friend WithEvents tab_Admin_Colors2 As System.Windows.Controls.TabItem
-    Friend WithEvents lst_CS_Elements As System.Windows.Controls.ListBox
 
     Private Sub tab_Admin_Selections_MouseDown(sender As Object, e As System.Windows.Input.MouseButtonEventArgs) Handles tab_Admin_Selections.MouseDown
         Me.set_FldValues(0)

@@ -8,17 +8,12 @@ Imports DorvaLor
 
 #End Region
 
-Partial Public Class b
+Partial Public Class Admin
     Inherits System.Windows.Window
 
 #Region "Class-level declarations"
 
-    Private rpt_SelFlds As sqlItems
 
-    Friend WithEvents chk_ScrnUseSpecSchl As System.Windows.Controls.CheckBox
-    Friend WithEvents lst_Reports As System.Windows.Controls.ListBox
-    Friend WithEvents chk_StudList As System.Windows.Controls.CheckBox
-    Friend WithEvents lst_Students As System.Windows.Controls.ListBox
 
 #End Region
 

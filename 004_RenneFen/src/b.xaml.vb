@@ -5,23 +5,13 @@ Imports System.Windows.Controls
 Imports System.Windows.Input
 Imports NAV4_DBAcc
 Imports ProjStuf
-Partial Public Class b
+Partial Public Class Admin
     Inherits System.Windows.Window
 
-    Friend WithEvents cbo_School_No As System.Windows.Controls.ComboBox
-    Friend WithEvents cbo_Teachers As System.Windows.Controls.ComboBox
-    Friend WithEvents txt_RelName_0 As System.Windows.Controls.TextBox
-    Friend WithEvents cmd_ChgImms As System.Windows.Controls.Button
-    Friend WithEvents cmd_MoveUp As System.Windows.Controls.Button
-    Friend WithEvents cmd_MoveDown As System.Windows.Controls.Button
-    Friend WithEvents dg_ImmReqs As System.Windows.Controls.DataGrid
 
-    Private tLcl_School As School
 
 #Region "Staff Tab Data and Controls"
 
-    Private current_Teacher As Teacher
-    Private current_Contact As ContLink
 
 #Region "Adding/Deleting Staff"
 
@@ -423,8 +413,6 @@ Partial Public Class b
 
 #Region "Immunization Tab Data and Controls"
 
-    Private cur_Imm As Integer
-    Private disp_ImmReqs As dispImmReqs
 
     ''' <summary>
     ''' Toggles between edit mode and save. Save drops empty rows, writes the list in one

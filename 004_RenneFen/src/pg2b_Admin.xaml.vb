@@ -6,7 +6,7 @@ Imports DorvaLor.Share_Rpts
 Imports NAV4_DBAcc
 Imports ProjStuf
 
-Partial Public Class b
+Partial Public Class Admin
     Inherits System.Windows.Window
 
     Private Sub opt_ListType_Checked(sender As System.Object, e As System.Windows.RoutedEventArgs) Handles opt_ListType_0.Checked, opt_ListType_1.Checked

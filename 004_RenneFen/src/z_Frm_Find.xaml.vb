@@ -6,7 +6,7 @@ Imports System.Collections.ObjectModel
 Imports System.Data.SqlClient
 Imports System.Windows.Threading
 Imports NAV4_DBAcc
-Partial Public Class b
+Partial Public Class Admin
     Inherits System.Windows.Window
 
 #Region " Prep Select lists "
