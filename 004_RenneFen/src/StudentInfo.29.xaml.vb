@@ -7,11 +7,7 @@ Imports System.ComponentModel
 Partial Public Class StudentInfo
     Inherits Window
 
-    Private disp_SL_ProcFreq As NAV4_DBAcc.dispSimpleList
 
-    Friend WithEvents gv_ProcsList As GridView
-    Friend WithEvents dg_cbo_ProcFreq As DataGridComboBoxColumn
-    Friend WithEvents txt_Procedure As TextBox
 
 #Region "Properties"
 #End Region
@@ -60,7 +56,7 @@ Partial Public Class StudentInfo
             If wk_Proc.Proc_No < 0 Then
                 proc_text = "[New]"
             Else
-                proc_text = Generic.Get_Proc_Name(wk_Proc.Proc_No)
+                proc_text = SharedFns.Get_Proc_Name(wk_Proc.Proc_No)
 
                 With wk_Proc
                     ' Rows are sorted into three bands: 2 means still current (no end date, stored

@@ -16,7 +16,7 @@ Imports NAV4_DBAcc.SharedFns
 
 #Region " Class Property Variable Declarations "
 
-    Private lclcallingForm As PrtRpt
+    Private lclcallingForm As Object
     Private activeRpt As NABaseRpt
     Private rptyp As NAV4_DBAcc.INAReport.INARptType
     Private subtyp As NAV4_DBAcc.INAReport.INARptSubType
@@ -195,13 +195,14 @@ Imports NAV4_DBAcc.SharedFns
     End Property
 
     '*******************************************************************************
-    '** Holds a reference to the calling form
+    '** Holds a reference to the calling form (a PrtRpt; its Progress, numRecs and Cancelled are
+    '** reached late-bound, so a report runs without loading the window's type)
     '*******************************************************************************
-    Public Property callingForm() As PrtRpt
+    Public Property callingForm() As Object
         Get
             Return lclcallingForm
         End Get
-        Set(ByVal Value As PrtRpt)
+        Set(ByVal Value As Object)
             lclcallingForm = Value
         End Set
     End Property
@@ -913,7 +914,7 @@ Imports NAV4_DBAcc.SharedFns
     ''' includes ToDisk. The report is returned even when nothing was exported.
     ''' </summary>
     Public Function Submit(ByVal rpt As NABaseRpt, _
-                         ByRef callingFrm As PrtRpt) As NABaseRpt
+                         ByRef callingFrm As Object) As NABaseRpt
         Dim filnamstr As String
 
         Try
@@ -1149,6 +1150,41 @@ Public Class sqlItem
         ''' numbers keep their meaning.
         ''' </summary>
         StringList1
+        ' The names RenneFen's criteria use for the types above
+        none = Unspecified
+        noType = Unspecified
+        DT_Unknown = Unspecified
+        charData = StringItem
+        text = StringItem
+        [String] = StringItem
+        DT_String = StringItem
+        dtText = StringItem
+        DT_Guid = StringItem
+        timeBit = StringList
+        charList = StringList
+        lookup = StringList
+        stringList2 = StringList1
+        lookup2 = StringList1
+        numeric = NumericItem
+        longInteger = NumericItem
+        GenNumber = NumericItem
+        dbInteger = NumericItem
+        dtInteger = NumericItem
+        isInteger = NumericItem
+        DB_Int = NumericItem
+        DT_Numeric = NumericItem
+        shortDate = DateItem
+        date_ = DateItem
+        dtDate = DateItem
+        DateType = DateItem
+        dateTime = DateItem
+        DT_Date = DateItem
+        time = TimeItem
+        simpleTime = TimeItem
+        DT_Time = TimeItem
+        yesNo = BooleanValue
+        [boolean] = BooleanValue
+        DT_Logical = BooleanValue
     End Enum
 
     '*******************************************************************************
@@ -1417,6 +1453,19 @@ Public Class sqlItem
         ''' reorder.
         ''' </summary>
         sqlClause   '4    (can only be used to PREPEND an SQL Clausee)
+        ' The names RenneFen's criteria use for the types above
+        SQL = Direct
+        Main_Test = Direct
+        Compare = Direct
+        colm = Direct
+        ConstVal = Direct
+        isString_List = Direct
+        Criterion = Direct
+        Argument = Direct
+        SqlFieldItem = Direct
+        RC4Student = Direct
+        BoolCheckBox = Direct
+        SQL_Code = sqlClause
     End Enum
 
     '*******************************************************************************

@@ -643,7 +643,7 @@ Module RptStuf
                     End If
                 End With
             Next
-            System.Windows.Forms.Application.DoEvents()
+            Do_Events()
         Catch ex As Exception
             ' Errors go out with cancelld False, so Err_Hndler reports them. Lines built before
             ' the error are still returned.
@@ -1933,31 +1933,6 @@ Module RptStuf
     End Function
 #End Region
 
-    ''' <summary>
-    ''' A position outside 0 to Length-1 returns txt unchanged.
-    ''' </summary>
-    Public Function RepChar(txt As String, posn As Integer, rep As Char) As String
-        Dim retStr As String
-        Dim txtLen As Integer = txt.Length
-
-        If posn > -1 And posn < txtLen Then
-            If posn = 0 Then
-                If txtLen = 1 Then
-                    retStr = rep
-                Else
-                    retStr = rep & txt.Substring(1)
-                End If
-            ElseIf posn = txt.Length - 1 Then
-                retStr = NAS.MaxLength(txt, txtLen - 1) & rep
-            Else
-                retStr = NAS.MaxLength(txt, posn) & rep & txt.Substring(posn + 1)
-            End If
-        Else
-            retStr = txt
-        End If
-
-        Return retStr
-    End Function
 
     ''' <summary>
     ''' Removes one occurrence per row, so a key held twice in col and once in dt stays once. Each
@@ -1979,7 +1954,7 @@ Module RptStuf
     ''' Submits the report. When bit 1 of Destination is set and ByPassRptForm is not, it also shows
     ''' the report in a ViewRpt. A cancelled run returns at once, without any clean-up.
     ''' </summary>
-    Public Sub RunReport(ByRef RptIParms As GenericReport, ByRef callingForm As PrtRpt, rptCancelled As Boolean, prtrName As String)
+    Public Sub RunReport(ByRef RptIParms As GenericReport, ByRef callingForm As Object, rptCancelled As Boolean, prtrName As String)
         'In the base class themselves, the Submit function sets the Destination.
         Dim rptobj As NABaseRpt = Nothing
 
@@ -1999,13 +1974,7 @@ Module RptStuf
                     "Error: " & ex.Message, "Report Error")
         End Try
 
-        If ((RptIParms.Destination And 1) = 1) AndAlso Not rptobj.ByPassRptForm Then
-            Dim Rpt_Viewer As New ViewRpt() With {.Title = RptIParms.Title}
-            ' A PrintWidth over 7.5 switches the printer to landscape.
-            rptobj.Document.Printer.Landscape = (RptIParms.PrintWidth > 7.5)
-            Rpt_Viewer.AR_Report = rptobj
-            Rpt_Viewer.Show()
-        End If
+        If ((RptIParms.Destination And 1) = 1) AndAlso Not rptobj.ByPassRptForm Then ShowViewer(RptIParms, rptobj)
 
         If rptobj Is Nothing Then Exit Sub
 
@@ -2025,6 +1994,16 @@ Module RptStuf
 
         rptobj.Dispose()
         rptobj = Nothing
+    End Sub
+
+    ' The viewer window is opened here, apart from RunReport, so a report sent to a file or a
+    ' printer runs without loading the window's type.
+    Private Sub ShowViewer(RptIParms As GenericReport, rptobj As NABaseRpt)
+        Dim Rpt_Viewer As New ViewRpt() With {.Title = RptIParms.Title}
+        ' A PrintWidth over 7.5 switches the printer to landscape.
+        rptobj.Document.Printer.Landscape = (RptIParms.PrintWidth > 7.5)
+        Rpt_Viewer.AR_Report = rptobj
+        Rpt_Viewer.Show()
     End Sub
 
 
