@@ -470,7 +470,7 @@ Partial Public Class Admin
                         End If
                     End If
                 End If
-                disp_FldsList.set_AllEnabled(lv_FldsList, True)
+                disp_FldsList.AllEnabled(lv_FldsList) = True
 
             Else
                 ' NOTE: Field list items still appear, but are greyed-out

@@ -42,7 +42,7 @@ Partial Public Class Admin
             If dg.Name = "dg_ImmReqs" Then
                 Dim imm_Item As New dispImmReq
                 If dg_ImmReqs_LocationGet(sender, imm_Item, col) Then
-                    redo_edit = (cmd_MoveUp.Visibility = Windows.Visibility.Visible)
+                    redo_edit = (cmd_MoveUp.Visibility = System.Windows.Visibility.Visible)
                     ' The name column's read-only flag is reset on every cell change, because the
                     ' same column is editable on some rows and locked on others.
                     If col = 0 Then
@@ -223,7 +223,7 @@ Partial Public Class Admin
         Return ret_val
     End Function
 
-    Private Sub dg_ImmReqs_PreviewKeyDown(sender As Object, e As Windows.Input.KeyEventArgs) Handles dg_ImmReqs.PreviewKeyDown
+    Private Sub dg_ImmReqs_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles dg_ImmReqs.PreviewKeyDown
         Dim row, col As Integer
         Dim dith As New dispImmReq
         Dim max_row As Integer
@@ -525,6 +525,39 @@ Partial Public Class Admin
         Handles opt_RptFor_5.GotFocus, opt_RptFor_4.GotFocus, opt_RptFor_3.GotFocus, opt_RptFor_2.GotFocus, _
                 opt_RptFor_1.GotFocus, opt_RptFor_0.GotFocus
         DisplayInfo.Text = "Select the type of report that you want to create."
+    End Sub
+
+    ' The report type chosen: lists its reports and shows the choices that go with it (screening
+    ' type, letter type, assessment dates). opt_RptFor_6 lists the reports of every type.
+    Private Sub opt_RptFor_Checked(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.RoutedEventArgs) _
+        Handles opt_RptFor_0.Checked, opt_RptFor_1.Checked, opt_RptFor_2.Checked, opt_RptFor_3.Checked, _
+                opt_RptFor_4.Checked, opt_RptFor_5.Checked, opt_RptFor_6.Checked
+        Dim Index As Integer
+        Dim eventSender2 As RadioButton = Nothing
+        Index = ResolveControlIndex(eventSender, eventSender2)
+        If Index = -1 Then Exit Sub
+        cbo_ScreeningType.Visibility = If(Index = 5, Visibility.Visible, Visibility.Collapsed)
+        cbo_FormLtrTypes.Visibility = If(Index = 3, Visibility.Visible, Visibility.Collapsed)
+        dp_ImmAssess.Visibility = If(Index = 4, Visibility.Visible, Visibility.Collapsed)
+        gb_FormLetter.Visibility = Visibility.Collapsed
+        Call SetNodeExpansion(Index)
+        If Index = 3 OrElse Index = 5 Then
+            ' The letter or screening type picks the list.
+            cbo_ScreeningType_SelectionChanged(eventSender, New SelectionChangedEventArgs(Primitives.Selector.SelectionChangedEvent, New List(Of Object), New List(Of Object)))
+            Exit Sub
+        End If
+        Dim types() As INAReport.INARptType = {INAReport.INARptType.naStudent, INAReport.INARptType.naClinicVisit,
+            INAReport.INARptType.naAdministrative, INAReport.INARptType.naFormLetter, INAReport.INARptType.naImmunization,
+            INAReport.INARptType.naScreening}
+        Dim RptList As New Collection(Of String)
+        For t As Integer = 0 To types.Length - 1
+            If t = Index OrElse Index = 6 Then
+                For Each r As String In Open_IRpts.Get_RptList(types(t))
+                    RptList.Add(r)
+                Next
+            End If
+        Next
+        LoadReportsLB(sortCol(RptList, ">"))
     End Sub
 
     Private Sub opt_FldYesNo_Checked(sender As Object, e As System.Windows.RoutedEventArgs) Handles opt_FldYes.Checked, opt_FldNo.Checked

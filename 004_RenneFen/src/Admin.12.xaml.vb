@@ -141,10 +141,10 @@ Partial Public Class Admin
                 cbo_Teachers.SelectedIndex = 0
             End If
 
-            Load_NurseInits(cbo_NurseInits, NA_Users, False)
+            Load_NurseInits(cbo_NurseInits, NA_Users, False, False)
 
             If uiTrace Then Logit.LogMulti("Admin.InitForm-Loading meds list")
-            cnt = lclMedsLst.Load_col(, NA_Globals.DBType)
+            cnt = lclMedsLst.Load_col("", NA_Globals.DBType)
 
             If uiTrace Then Logit.LogMulti("Admin.InitForm-Loading list of lists")
             opt_ListType_0.IsChecked = True
@@ -448,7 +448,7 @@ Partial Public Class Admin
             Dim aryScreenings As Collection(Of String) = Get_Screenings_List()
             ' This combobox is loaded before the removals and the Vision split made below for
             ' cbo_Assign_1.
-            cbo_Load_from_col(cbo_ScreeningType, aryScreenings)
+            cbo_Load_from_col(cbo_ScreeningType, aryScreenings, False)
             Insert_cbo_Item(cbo_ScreeningType, 0, "(All)")
 
             saved_SelCrit = Get_SavedSelCrit()
@@ -462,7 +462,7 @@ Partial Public Class Admin
                 End With
             Next
 
-            selFlds = New RptCriteria(Tbls.None)
+            selFlds = New RptCriteria(0)
             selFlds.BuildTreeView(tv_SelFlds)
 
             If uiTrace Then Logit.LogMulti("Admin.InitForm-Loading listboxes for group changes")
@@ -521,7 +521,7 @@ Partial Public Class Admin
                         Exit For
                     End If
                 Next
-                cbo_Load_from_col(cbo_Assign_1, aryScreenings)
+                cbo_Load_from_col(cbo_Assign_1, aryScreenings, False)
                 If cbo_Assign_1.Items.Count > 0 Then cbo_Assign_1.SelectedIndex() = 0
 
                 cbo_Assign_2.Items.Clear()

@@ -297,7 +297,7 @@ Partial Public Class Admin
 				rcflg = oUses.Get_Users(.School_No)
 				' If the school has no users of its own, the initials list falls back to the 999
 				' users.
-				If rcflg = 0 Then rcflg = oUses.Get_Users(999) 'ALL_STUDENTS
+				If rcflg = 0 Then rcflg = oUses.Get_Users(CShort(999)) 'ALL_STUDENTS
 				Load_NurseInits(cbo_NurseInits, oUses, False, False)
 
 				txt_Nurse_0.Text = .Nurse_Name
@@ -433,6 +433,9 @@ Partial Public Class Admin
 
 		Return
 	End Sub
+	' Re-entry guards of resetSchools and WriteGrades2Table.
+	Private lrstrct_schl As Boolean, gsw_omschls As Boolean
+
 	Private Function resetSchools() As Boolean
 		Dim dblReset As Boolean = False
 		Dim canReset As Boolean = True

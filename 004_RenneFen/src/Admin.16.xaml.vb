@@ -317,9 +317,9 @@ Inherits System.Windows.Window
                     If itm.Length = 0 OrElse
                     itm = "8" OrElse
                     itm = "9" Then
-                        lbl_RptSelStep3.Visibility = Windows.Visibility.Collapsed
+                        lbl_RptSelStep3.Visibility = System.Windows.Visibility.Collapsed
                     Else
-                        lbl_RptSelStep3.Visibility = Windows.Visibility.Visible
+                        lbl_RptSelStep3.Visibility = System.Windows.Visibility.Visible
                     End If
                     lbl_RptSelStep3.Background = brsh
                     lbl_RptSelStep3.Height = h
@@ -388,7 +388,7 @@ Inherits System.Windows.Window
 
                 lbl_FldName.Content = sqlItm.DisplayText.Trim
                 If sqlItm.Comparators.Contains("~") Then
-                    chk_ReverseSel.Visibility = Windows.Visibility.Visible
+                    chk_ReverseSel.Visibility = System.Windows.Visibility.Visible
                     Try
                         ' prog_ctrl is True while the checkbox is set from code. The Finally
                         ' restores its earlier value even if setting it throws.
@@ -400,7 +400,7 @@ Inherits System.Windows.Window
                         prog_ctrl = progCtrlOld
                     End Try
                 Else
-                    chk_ReverseSel.Visibility = Windows.Visibility.Collapsed
+                    chk_ReverseSel.Visibility = System.Windows.Visibility.Collapsed
                     chk_ReverseSel.IsChecked = False
                 End If
 
@@ -461,7 +461,7 @@ Inherits System.Windows.Window
                 Try
                     prog_ctrl = True
                     If reportsProtected Then
-                        chk_ReportOnSelected.Visibility = Windows.Visibility.Visible
+                        chk_ReportOnSelected.Visibility = System.Windows.Visibility.Visible
                         If isNew Then  'New report field to be searched for.
                             ' When a field with the same table and column is already in the
                             ' report, the new entry takes the opposite Restrict value. That keeps
@@ -477,13 +477,13 @@ Inherits System.Windows.Window
                             chk_ReportOnSelected.IsChecked = sqlItm.Restrict
                         End If
                     Else 'Not reportsProtected
-                        chk_ReportOnSelected.Visibility = Windows.Visibility.Collapsed
+                        chk_ReportOnSelected.Visibility = System.Windows.Visibility.Collapsed
                         chk_ReportOnSelected.IsChecked = False
                     End If
-                    txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                    sp_Between.Visibility = Windows.Visibility.Collapsed
-                    sp_YandN.Visibility = Windows.Visibility.Collapsed
-                    lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                    txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                    sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                    sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                    lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                 Catch ex As Exception
 
                 Finally

@@ -67,7 +67,7 @@ Partial Public Class Admin
                     i2 = userfile.Get_Users(schl)
                     If i2 = 0 Then
                         schl = 999
-                        i2 = userfile.Get_Users(999)
+                        i2 = userfile.Get_Users(CShort(999))
                     End If
                     Call Generic.Load_NurseInits(cbo_NurseInits, userfile, False, False)
                     Call Generic.Set_NurseInitials(cbo_NurseInits, userfile, schl, cmd)

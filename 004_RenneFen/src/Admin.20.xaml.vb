@@ -131,13 +131,13 @@ Partial Public Class Admin
                     sp_ClrSliders.IsEnabled = False
 
                     txt_CS_Fontsize.IsEnabled = False
-                    disp_SL_CS_Fonts.set_AllEnabled(lv_CS_Fonts, False)
+                    disp_SL_CS_Fonts.AllEnabled(lv_CS_Fonts) = False
                 Else
                     txt_ClrSchemeName.IsReadOnly = False
                     sp_ClrSliders.IsEnabled = True
 
                     txt_CS_Fontsize.IsEnabled = True
-                    disp_SL_CS_Fonts.set_AllEnabled(lv_CS_Fonts, True)
+                    disp_SL_CS_Fonts.AllEnabled(lv_CS_Fonts) = True
                 End If
                 txt_ClrSchemeName.Text = CS_name
 

@@ -258,7 +258,7 @@ Partial Public Class Admin
                                     If Stdnts.Load_col("Student_Key = " & di1.ToString(), False) = 0 Then
                                         tstr = ""
                                     Else
-                                        tstr = Stdnts(0).get_FullName(False)
+                                        tstr = Stdnts(0).FullName(False)
                                     End If
                                 End If
                             End If

@@ -551,7 +551,7 @@ Partial Public Class Admin
                 src = NA_Globals.ConnectionStringMain
                 ' The 2 passed here is the same value written as Database_Type at the INI step
                 ' below, so the connection tested is the one the program will use after a restart.
-                UserStr = GenDB.Build_ConnectionString(2, NA_Globals.IniFile)
+                UserStr = GenDB.Build_ConnectionString(CShort(2), NA_Globals.IniFile)
                 Try
                     DB_Access.EstablishConnection(UserStr)
                 Catch ex As Exception
@@ -573,7 +573,7 @@ Partial Public Class Admin
                             dbs_cnt = CntrlHelpers.Get_Form_Index("ControlPanel")
                             ' Get_Form_Index returns -1 when no ControlPanel window is open, and
                             ' then nothing is signalled.
-                            If dbs_cnt > -1 Then CType(My.Application.Windows.Item(dbs_cnt), c)("Restart") = ""
+                            If dbs_cnt > -1 Then CType(My.Application.Windows.Item(dbs_cnt), ControlPanel)("Restart") = ""
                         End With
                     End If
                 End If
@@ -589,6 +589,20 @@ Partial Public Class Admin
         End Try
 
 
+    End Sub
+
+    ''' <summary>
+    ''' Network install with a local back-up: copies the network database into the local one
+    ''' (the connection strings of database types 2 and 1 of the .ini file).
+    ''' </summary>
+    Private Sub Sync_DBs()
+        Dim netConn As String = GenDB.Build_ConnectionString(CShort(2), NA_Globals.IniFile)
+        Dim lclConn As String = GenDB.Build_ConnectionString(CShort(1), NA_Globals.IniFile)
+        If netConn.Length = 0 OrElse lclConn.Length = 0 Then
+            ShowMsg("The network and local databases must both be set up in the configuration file.", "Cannot Synchronize")
+            Return
+        End If
+        If Copy_DB(netConn, lclConn, False) Then ShowMsg("The local database now holds the network data.", "Database Synchronized")
     End Sub
 
 End Class

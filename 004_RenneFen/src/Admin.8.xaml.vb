@@ -735,7 +735,7 @@ Partial Public Class Admin
         tLcl_School.Nurse_Name = xx.User_Name
 
         ' update current user info (if found & main nurse)
-        If CurrentUser = AccessCodes.NurseUser Then
+        If CurrentUser = UserType.StandAlone Then
             isMainNurse = True
             tLcl_School.Nurse_Name = xx.User_Name
             curUser = SetCurUser(tLcl_School.School_No, NewInit)

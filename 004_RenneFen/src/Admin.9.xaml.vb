@@ -9,6 +9,9 @@ Imports System.Windows.Data
 Partial Public Class Admin
     Inherits Window
 
+    ' Re-entry guards of the selection handlers below.
+    Private inEditChange As Boolean, inGradeChange As Boolean, inDbLocChange As Boolean
+
 #Region "   Control Events"
 
     ' this event is raised whenever one of the Assignment ComboBoxes change.

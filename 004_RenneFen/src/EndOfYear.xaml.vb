@@ -72,7 +72,7 @@ Public Class EndOfYear
     Else
       chk_Task_2.Content = "Reset '" & btnName & "' for all students -- to be blank"
     End If
-    btnName = clsListParams.get_Value("Global", "Custom_Date2").Trim
+    btnName = clsListParams.Value("Global", "Custom_Date2").Trim
     If btnName.Length = 0 Then
       grd_Tasks.RowDefinitions(5).Height = New GridLength(0, GridUnitType.Star)
     Else

@@ -70,7 +70,7 @@ Partial Public Class PgmAccess
             End If
 
             If (NA_Globals.IsAdministrator) Then
-                NA_Users.Get_Users(999)
+                NA_Users.Get_Users(CShort(999))
 
                 Generic.AssurePgmAccessUp2Date(NA_Users)
             End If
@@ -1415,13 +1415,13 @@ Partial Public Class PgmAccess
 
         With CType(sender, RadioButton)
             If .Name.EndsWith("opt_AccType_0") Then
-                ell_Edit.Visibility = Windows.Visibility.Visible
-                lbl_Edit.Visibility = Windows.Visibility.Visible
+                ell_Edit.Visibility = System.Windows.Visibility.Visible
+                lbl_Edit.Visibility = System.Windows.Visibility.Visible
                 lbl_NoSee.Content = "Cannot view"
                 lbl_SeeOnly.Content = "View only"
             Else
-                ell_Edit.Visibility = Windows.Visibility.Hidden
-                lbl_Edit.Visibility = Windows.Visibility.Hidden
+                ell_Edit.Visibility = System.Windows.Visibility.Hidden
+                lbl_Edit.Visibility = System.Windows.Visibility.Hidden
                 lbl_NoSee.Content = "Cannot create"
                 lbl_SeeOnly.Content = "Allow create"
             End If
@@ -2127,8 +2127,8 @@ Partial Public Class PgmAccess
     Private Sub Set2Add(ByVal addIt As Boolean)
 
         If (addIt) Then
-            cmd_Add.Visibility = Windows.Visibility.Hidden
-            cmd_CancelAdd.Visibility = Windows.Visibility.Visible
+            cmd_Add.Visibility = System.Windows.Visibility.Hidden
+            cmd_CancelAdd.Visibility = System.Windows.Visibility.Visible
             txt_Initials.Text = ""
             txt_Name.Text = ""
             txt_Password.Text = ""
@@ -2136,8 +2136,8 @@ Partial Public Class PgmAccess
             txt_Initials.Focus()
 
         Else
-            cmd_CancelAdd.Visibility = Windows.Visibility.Hidden
-            cmd_Add.Visibility = Windows.Visibility.Visible
+            cmd_CancelAdd.Visibility = System.Windows.Visibility.Hidden
+            cmd_Add.Visibility = System.Windows.Visibility.Visible
             txt_Initials.IsReadOnly = True
         End If
 
@@ -2273,5 +2273,16 @@ Partial Public Class PgmAccess
     End Function
 
 #End Region
+
+    ''' <summary>
+    ''' The WHERE clause that loads the users of the schools chosen for this session, with the
+    ''' system-wide users (school 999) when withSystem.
+    ''' </summary>
+    Private Function Get_Users_SelectClause(ByVal withSystem As Boolean) As String
+        Dim schls As String = If(allSchls Is Nothing, "", allSchls.ListofAllSchools.Trim)
+        If withSystem Then schls = If(schls.Length = 0, "999", "999, " & schls)
+        If schls.Length = 0 Then Return ""
+        Return "School_No IN(" & schls & ")"
+    End Function
 
 End Class

@@ -2,7 +2,6 @@ Option Compare Text
 Option Explicit On
 Imports System.Collections.ObjectModel
 Imports NAV4_DBAcc.SharedFns
-Imports NAV4_DBAcc.INAReport
 Imports NAV4_DBAcc.CntrlHelpers
 Imports Microsoft.VisualBasic.FileIO
 Imports NA_rtfEditor
@@ -48,7 +47,7 @@ Partial Public Class Admin
 
             ScreeningType = CInt(GetScreeningType)
 
-            RptList = Open_IRpts.Get_RptList(TabType.Screening, ScreeningType)
+            RptList = Open_IRpts.Get_RptList(INAReport.INARptType.naScreening, ScreeningType)
             RptList = sortCol(RptList, ">")
 
             LoadReportsLB(RptList)
@@ -57,8 +56,8 @@ Partial Public Class Admin
 
             FormLetter_Type = ""
 
-            rtb_Letter.Visibility = Windows.Visibility.Visible
-            RptList = Open_IRpts.Get_RptList(TabType.FormLetter_Type)
+            rtb_Letter.Visibility = System.Windows.Visibility.Visible
+            RptList = Open_IRpts.Get_RptList(INAReport.INARptType.naFormLetter)
 
             RtnStc = Get_cbo_SelectedText(cbo_FormLtrTypes)
 

@@ -78,9 +78,9 @@ Partial Public Class Admin
         ' The reverse option is offered only to items that carry "~". The branches below may hide
         ' it again.
         If SelItem.Comparators.Contains("~") Then
-            chk_ReverseSel.Visibility = Windows.Visibility.Visible
+            chk_ReverseSel.Visibility = System.Windows.Visibility.Visible
         Else
-            chk_ReverseSel.Visibility = Windows.Visibility.Collapsed
+            chk_ReverseSel.Visibility = System.Windows.Visibility.Collapsed
         End If
 
         ' The ComboBoxItem Tag picks the comparison, so every item needs a Tag. Tags that are not
@@ -91,11 +91,11 @@ Partial Public Class Admin
 
                 Select Case SelItem.DataType
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_Logical   'for logicals only the Equals items are used
-                        chk_ReverseSel.Visibility = Windows.Visibility.Collapsed
-                        txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Visible
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        chk_ReverseSel.Visibility = System.Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Visible
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         ' Any stored value that does not start with "N", including an empty one,
                         ' shows as Yes.
                         If SelItem.DataSelected.StartsWith("N") Then
@@ -106,28 +106,28 @@ Partial Public Class Admin
                             opt_FldYes.IsChecked = True
                         End If
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_Date
-                        txt_FldText0.Visibility = Windows.Visibility.Visible
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Visible
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         Call ParseBetween(SelItem.DataSelected, DisplayString, strTemp)
                         txt_FldText0.Text = DisplayString
                         txt_FldText0.Tag = "Date"
 
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_Numeric
-                        txt_FldText0.Visibility = Windows.Visibility.Visible
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Visible
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         Call ParseBetween(SelItem.DataSelected, DisplayString, strTemp)
                         txt_FldText0.Text = DisplayString
                         txt_FldText0.Tag = "Number"
 
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_Unknown, DorvaLor.sqlItem.sqlItemDataType.DT_String, DorvaLor.sqlItem.sqlItemDataType.DT_Guid
-                        txt_FldText0.Visibility = Windows.Visibility.Visible
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Visible
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         ' Only a value with exactly one dash is split as a range. Text with none
                         ' or several dashes, such as a GUID with four, is kept whole.
                         If Count_Chars(SelItem.DataSelected, "-") = 1 Then
@@ -142,21 +142,21 @@ Partial Public Class Admin
                         txt_FldText0.Tag = "Text"
 
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_Time
-                        txt_FldText0.Visibility = Windows.Visibility.Visible
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Visible
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         Call ParseBetween(SelItem.DataSelected, DisplayString, strTemp)
                         txt_FldText0.Text = DisplayString
                         txt_FldText0.Tag = "Time"
 
                     ' Other data types hide every input and leave the stored criterion untouched.
                     Case Else
-                        txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
-                        chk_ReverseSel.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
+                        chk_ReverseSel.Visibility = System.Windows.Visibility.Collapsed
                         Exit Sub
 
                 End Select
@@ -166,10 +166,10 @@ Partial Public Class Admin
                 sqlComparitor = "<"
                 Select Case SelItem.DataType
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_Date
-                        txt_FldText0.Visibility = Windows.Visibility.Visible
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Visible
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         Call ParseBetween(SelItem.DataSelected, DisplayString, strTemp)
                         ' A value stored as " - 100" leaves the first part empty and puts 100 in
                         ' the second. The second part is then moved into the single box.
@@ -181,10 +181,10 @@ Partial Public Class Admin
                         txt_FldText0.Tag = "Date"
 
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_Numeric
-                        txt_FldText0.Visibility = Windows.Visibility.Visible
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Visible
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         Call ParseBetween(SelItem.DataSelected, DisplayString, strTemp)
                         If DisplayString.Trim.Length = 0 AndAlso strTemp.Trim.Length > 0 Then DisplayString = strTemp
                         txt_FldText0.Text = DisplayString
@@ -192,10 +192,10 @@ Partial Public Class Admin
                         txt_FldText0.Tag = "Number"
 
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_String
-                        txt_FldText0.Visibility = Windows.Visibility.Visible
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Visible
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         If Count_Chars(SelItem.DataSelected, "-") = 1 Then
                             Call ParseBetween(SelItem.DataSelected, DisplayString, strTemp)
                         Else
@@ -211,10 +211,10 @@ Partial Public Class Admin
                         txt_FldText0.Tag = "Text"
 
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_Time
-                        txt_FldText0.Visibility = Windows.Visibility.Visible
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Visible
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         Call ParseBetween(SelItem.DataSelected, DisplayString, strTemp)
                         If DisplayString.Trim.Length = 0 AndAlso strTemp.Trim.Length > 0 Then DisplayString = strTemp
                         txt_FldText0.Text = DisplayString
@@ -222,11 +222,11 @@ Partial Public Class Admin
                         txt_FldText0.Tag = "Time"
 
                     Case Else
-                        chk_ReverseSel.Visibility = Windows.Visibility.Collapsed
-                        txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        chk_ReverseSel.Visibility = System.Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         Exit Sub
 
                 End Select
@@ -236,10 +236,10 @@ Partial Public Class Admin
                 sqlComparitor = ">"
                 Select Case SelItem.DataType
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_Date
-                        txt_FldText0.Visibility = Windows.Visibility.Visible
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Visible
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         Call ParseBetween(SelItem.DataSelected, DisplayString, strTemp)
                         If DisplayString.Trim.Length = 0 AndAlso strTemp.Trim.Length > 0 Then DisplayString = strTemp 'there was a dash
                         txt_FldText0.Text = DisplayString
@@ -249,10 +249,10 @@ Partial Public Class Admin
                         txt_FldText0.Tag = "Date"
 
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_Numeric
-                        txt_FldText0.Visibility = Windows.Visibility.Visible
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Visible
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         Call ParseBetween(SelItem.DataSelected, DisplayString, strTemp)
                         If DisplayString.Trim.Length = 0 AndAlso strTemp.Trim.Length > 0 Then DisplayString = strTemp 'there was a dash
                         txt_FldText0.Text = DisplayString
@@ -260,10 +260,10 @@ Partial Public Class Admin
                         txt_FldText0.Tag = "Number"
 
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_String
-                        txt_FldText0.Visibility = Windows.Visibility.Visible
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Visible
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         If Count_Chars(SelItem.DataSelected, "-") = 1 Then
                             Call ParseBetween(SelItem.DataSelected, DisplayString, strTemp)
                         Else
@@ -276,10 +276,10 @@ Partial Public Class Admin
                         txt_FldText0.Tag = "Text"
 
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_Time
-                        txt_FldText0.Visibility = Windows.Visibility.Visible
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Visible
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         Call ParseBetween(SelItem.DataSelected, DisplayString, strTemp)
                         If DisplayString.Trim.Length = 0 AndAlso strTemp.Trim.Length > 0 Then DisplayString = strTemp 'there was a dash
                         txt_FldText0.Text = DisplayString
@@ -287,11 +287,11 @@ Partial Public Class Admin
                         txt_FldText0.Tag = "Time"
 
                     Case Else
-                        chk_ReverseSel.Visibility = Windows.Visibility.Collapsed
-                        txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        chk_ReverseSel.Visibility = System.Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         Exit Sub
                 End Select
 
@@ -300,10 +300,10 @@ Partial Public Class Admin
                 sqlComparitor = "-"
                 Select Case SelItem.DataType
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_Date
-                        txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                        sp_Between.Visibility = Windows.Visibility.Visible
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                        sp_Between.Visibility = System.Windows.Visibility.Visible
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         ' The first part of the range fills the lower box and the second part
                         ' fills the upper box.
                         Call ParseBetween(SelItem.DataSelected, DisplayString, strTemp)
@@ -316,10 +316,10 @@ Partial Public Class Admin
                         DisplayString = SelItem.DataSelected
 
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_Numeric
-                        txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                        sp_Between.Visibility = Windows.Visibility.Visible
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                        sp_Between.Visibility = System.Windows.Visibility.Visible
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         Call ParseBetween(SelItem.DataSelected, DisplayString, strTemp)
                         txt_FldText1.Text = DisplayString
                         txt_FldText1.Tag = "Number"
@@ -328,10 +328,10 @@ Partial Public Class Admin
                         DisplayString = SelItem.DataSelected
 
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_String
-                        txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                        sp_Between.Visibility = Windows.Visibility.Visible
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                        sp_Between.Visibility = System.Windows.Visibility.Visible
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         If Count_Chars(SelItem.DataSelected, "-") = 1 Then
                             Call ParseBetween(SelItem.DataSelected, DisplayString, strTemp)
                         Else
@@ -345,10 +345,10 @@ Partial Public Class Admin
                         DisplayString = SelItem.DataSelected
 
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_Time
-                        txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                        sp_Between.Visibility = Windows.Visibility.Visible
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                        sp_Between.Visibility = System.Windows.Visibility.Visible
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         Call ParseBetween(SelItem.DataSelected, DisplayString, strTemp)
                         txt_FldText1.Text = DisplayString
                         txt_FldText1.Tag = "Time"
@@ -357,11 +357,11 @@ Partial Public Class Admin
                         DisplayString = SelItem.DataSelected
 
                     Case Else
-                        chk_ReverseSel.Visibility = Windows.Visibility.Collapsed
-                        txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        chk_ReverseSel.Visibility = System.Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         Exit Sub
 
                 End Select
@@ -371,10 +371,10 @@ Partial Public Class Admin
                 sqlComparitor = "%"
                 Select Case SelItem.DataType
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_String
-                        txt_FldText0.Visibility = Windows.Visibility.Visible
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Visible
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         If Count_Chars(SelItem.DataSelected, "-") = 1 Then
                             Call ParseBetween(SelItem.DataSelected, DisplayString, strTemp)
                         Else
@@ -385,10 +385,10 @@ Partial Public Class Admin
                         txt_FldText0.Tag = "Text"
 
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_Unknown, DorvaLor.sqlItem.sqlItemDataType.DT_Guid
-                        txt_FldText0.Visibility = Windows.Visibility.Visible
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Visible
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         ' Unknown and GUID values go through the range split whatever their dash
                         ' count, unlike text.
                         Call ParseBetween(SelItem.DataSelected, DisplayString, strTemp)
@@ -396,11 +396,11 @@ Partial Public Class Admin
                         txt_FldText0.Tag = "Text"
 
                     Case Else
-                        chk_ReverseSel.Visibility = Windows.Visibility.Collapsed
-                        txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        chk_ReverseSel.Visibility = System.Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         Exit Sub
 
 
@@ -410,10 +410,10 @@ Partial Public Class Admin
                 sqlComparitor = "["
                 Select Case SelItem.DataType
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_String 'only strings make sense here
-                        txt_FldText0.Visibility = Windows.Visibility.Visible
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Visible
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         If Count_Chars(SelItem.DataSelected, "-") = 1 Then
                             Call ParseBetween(SelItem.DataSelected, DisplayString, strTemp)
                         Else
@@ -423,11 +423,11 @@ Partial Public Class Admin
                         txt_FldText0.Text = DisplayString
                         txt_FldText0.Tag = "Text"
                     Case Else
-                        chk_ReverseSel.Visibility = Windows.Visibility.Collapsed
-                        txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        chk_ReverseSel.Visibility = System.Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         Exit Sub
                 End Select
 
@@ -435,10 +435,10 @@ Partial Public Class Admin
                 sqlComparitor = "{"
                 Select Case SelItem.DataType
                     Case DorvaLor.sqlItem.sqlItemDataType.DT_Unknown, DorvaLor.sqlItem.sqlItemDataType.DT_Guid
-                        txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Visible
+                        txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Visible
                         ' The value list is filled first, then updated, then positioned, so the
                         ' selection lands on the newly filled entries.
                         Call Fill_SelList(SelItem)
@@ -449,29 +449,29 @@ Partial Public Class Admin
                         ' exists markers never show as chosen values.
                         If DisplayString = "Sort only" OrElse DisplayString = "Exists" Then DisplayString = ""
                     Case Else 'NOT POSSIBLE
-                        chk_ReverseSel.Visibility = Windows.Visibility.Collapsed
-                        txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                        sp_Between.Visibility = Windows.Visibility.Collapsed
-                        sp_YandN.Visibility = Windows.Visibility.Collapsed
-                        lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                        chk_ReverseSel.Visibility = System.Windows.Visibility.Collapsed
+                        txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                        sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                        sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                        lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                         Exit Sub
                 End Select
 
 
             Case "8"   'exists
                 sqlComparitor = ":"
-                txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                sp_Between.Visibility = Windows.Visibility.Collapsed
-                sp_YandN.Visibility = Windows.Visibility.Collapsed
-                lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                 DisplayString = "Exists"
             Case "9"  'sort only
                 sqlComparitor = "^"
-                chk_ReverseSel.Visibility = Windows.Visibility.Collapsed
-                txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                sp_Between.Visibility = Windows.Visibility.Collapsed
-                sp_YandN.Visibility = Windows.Visibility.Collapsed
-                lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                chk_ReverseSel.Visibility = System.Windows.Visibility.Collapsed
+                txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                 ' A sort order below 1 means the item is not sorted yet. It is placed after the
                 ' highest existing number, so if the highest is 2 it becomes 3.
                 If SelItem.SortOrder < 1 Then
@@ -488,9 +488,9 @@ Partial Public Class Admin
                 End If
             Case "13" 'greater than start date
                 sqlComparitor = ">"
-                txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                sp_YandN.Visibility = Windows.Visibility.Collapsed
-                lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                 ' For the deferral date column, this choice becomes a range that runs from the
                 ' start date to the same day one year later.
                 If SelItem.ColumnName.ToUpper = "DEFERRAL_DATE" Then
@@ -503,14 +503,14 @@ Partial Public Class Admin
                     ' AddYears moves 29 February to 28 February in a non-leap year.
                     n = n.AddYears(1)
                     strTemp = n.ToString("M/dd/yy")
-                    sp_Between.Visibility = Windows.Visibility.Visible
+                    sp_Between.Visibility = System.Windows.Visibility.Visible
                     txt_FldText1.Text = DisplayString
                     txt_FldText1.Tag = "Date"
                     txt_FldText2.Text = strTemp
                     txt_FldText2.Tag = "Date"
                     DisplayString = DisplayString & " - " & strTemp
                 Else
-                    sp_Between.Visibility = Windows.Visibility.Collapsed
+                    sp_Between.Visibility = System.Windows.Visibility.Collapsed
                     Dim n As Date = ProjStuf.NA_Globals.StartDate
                     ' Other columns get an open-ended range starting at the start date. No input
                     ' box is shown for it.
@@ -518,9 +518,9 @@ Partial Public Class Admin
                 End If
             Case "14" 'last year
                 sqlComparitor = "-"
-                txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                sp_YandN.Visibility = Windows.Visibility.Collapsed
-                lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                 Dim n As Date
                 n = ProjStuf.NA_Globals.StartDate
                 n = n.AddYears(-1)
@@ -530,7 +530,7 @@ Partial Public Class Admin
                 ' to the start date without including it.
                 n = n.AddDays(-1)
                 strTemp = n.ToString("M/dd/yy")
-                sp_Between.Visibility = Windows.Visibility.Visible
+                sp_Between.Visibility = System.Windows.Visibility.Visible
                 txt_FldText1.Text = DisplayString
                 txt_FldText1.Tag = "Date"
                 txt_FldText2.Text = strTemp
@@ -539,11 +539,11 @@ Partial Public Class Admin
 
             Case Else
                 sqlComparitor = ""
-                chk_ReverseSel.Visibility = Windows.Visibility.Collapsed
-                txt_FldText0.Visibility = Windows.Visibility.Collapsed
-                sp_Between.Visibility = Windows.Visibility.Collapsed
-                sp_YandN.Visibility = Windows.Visibility.Collapsed
-                lv_fldValues.Visibility = Windows.Visibility.Collapsed
+                chk_ReverseSel.Visibility = System.Windows.Visibility.Collapsed
+                txt_FldText0.Visibility = System.Windows.Visibility.Collapsed
+                sp_Between.Visibility = System.Windows.Visibility.Collapsed
+                sp_YandN.Visibility = System.Windows.Visibility.Collapsed
+                lv_fldValues.Visibility = System.Windows.Visibility.Collapsed
                 Exit Sub
 
         End Select
@@ -566,7 +566,7 @@ Partial Public Class Admin
             prog_ctrl = True
             ' The checkbox shows the item's reverse setting only while it is visible. When hidden,
             ' it is unchecked.
-            If chk_ReverseSel.Visibility = Windows.Visibility.Visible Then chk_ReverseSel.IsChecked = SelItem.Reverse Else chk_ReverseSel.IsChecked = False
+            If chk_ReverseSel.Visibility = System.Windows.Visibility.Visible Then chk_ReverseSel.IsChecked = SelItem.Reverse Else chk_ReverseSel.IsChecked = False
         Catch ex As Exception
             Call Put2LogFile("Admin.cbo_fldOperation_SelectionCHanged: ch_ReverseSel error - " & ex.Message)
         Finally

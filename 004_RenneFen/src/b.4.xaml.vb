@@ -174,14 +174,14 @@ Partial Public Class Admin
                         Else
                             cbo_Edit.SelectedIndex = cbo_indx
                         End If
-                        cbo_Edit.Visibility = Windows.Visibility.Visible
+                        cbo_Edit.Visibility = System.Windows.Visibility.Visible
                         txt_Edit.Text = key_value
-                        txt_Edit.Visibility = Windows.Visibility.Hidden
+                        txt_Edit.Visibility = System.Windows.Visibility.Hidden
                     Else
                         cbo_Edit.Items.Clear()
-                        cbo_Edit.Visibility = Windows.Visibility.Hidden
+                        cbo_Edit.Visibility = System.Windows.Visibility.Hidden
                         txt_Edit.Text = key_value
-                        txt_Edit.Visibility = Windows.Visibility.Visible
+                        txt_Edit.Visibility = System.Windows.Visibility.Visible
                     End If
                     DisplayInfo.Text = .Description
                 End With
@@ -238,7 +238,7 @@ Partial Public Class Admin
             '-------------------------------------------------------------------
             If sub_prod Then
                 Try
-                    If CInt(cbo_Edit.Visibility) = CInt(Windows.Visibility.Visible) Then
+                    If CInt(cbo_Edit.Visibility) = CInt(System.Windows.Visibility.Visible) Then
                         cbo_Edit.Focus()
                     Else
                         txt_Edit.Focus()
@@ -333,8 +333,8 @@ Partial Public Class Admin
             Case 0     'Protocols
                 lst_code = 50
             Case 3     'Medications
-                Me.lbl_MedDesc.Visibility = Windows.Visibility.Visible : Me.txt_MedDesc.Visibility = Windows.Visibility.Visible
-                Me.cbo_MedType.Visibility = Windows.Visibility.Visible
+                Me.lbl_MedDesc.Visibility = System.Windows.Visibility.Visible : Me.txt_MedDesc.Visibility = System.Windows.Visibility.Visible
+                Me.cbo_MedType.Visibility = System.Windows.Visibility.Visible
                 lclMedsLst.Clear()
                 SelItmIndx = lclMedsLst.Load_col("", NA_Globals.DBType)
                 For ky_indx = 0 To lclMedsLst.Count - 1
@@ -496,7 +496,7 @@ Partial Public Class Admin
             End If
 
         Else
-            Me.lbl_MedDesc.Visibility = Windows.Visibility.Visible
+            Me.lbl_MedDesc.Visibility = System.Windows.Visibility.Visible
         End If
 
         Me.txt_Edit.Text = "" : txt_Edit.MaxLength = 2000 : txt_Edit.UndoLimit = lst_code
@@ -508,22 +508,22 @@ Partial Public Class Admin
         Me.txt_Edit.IsReadOnly = Not sub_prod
         If sub_prod Then
             If Me.opt_ListType_0.IsChecked = True Then
-                Me.cmd_ListDelete.Visibility = Windows.Visibility.Visible
-                Me.cmd_ListSort.Visibility = Windows.Visibility.Visible
-                Me.cmd_ListMoveUp.Visibility = Windows.Visibility.Visible
-                Me.cmd_ListMoveDown.Visibility = Windows.Visibility.Visible
-                Me.cmd_ListSave.Visibility = Windows.Visibility.Visible
+                Me.cmd_ListDelete.Visibility = System.Windows.Visibility.Visible
+                Me.cmd_ListSort.Visibility = System.Windows.Visibility.Visible
+                Me.cmd_ListMoveUp.Visibility = System.Windows.Visibility.Visible
+                Me.cmd_ListMoveDown.Visibility = System.Windows.Visibility.Visible
+                Me.cmd_ListSave.Visibility = System.Windows.Visibility.Visible
             Else
                 ' Value lists (option 0 unchecked) never show the delete, sort, move or save
                 ' buttons, even when editable.
                 GoTo NoChanges
             End If
         Else
-NoChanges:  cmd_ListDelete.Visibility = Windows.Visibility.Hidden
-            cmd_ListSort.Visibility = Windows.Visibility.Hidden
-            cmd_ListMoveUp.Visibility = Windows.Visibility.Hidden
-            cmd_ListMoveDown.Visibility = Windows.Visibility.Hidden
-            cmd_ListSave.Visibility = Windows.Visibility.Hidden
+NoChanges:  cmd_ListDelete.Visibility = System.Windows.Visibility.Hidden
+            cmd_ListSort.Visibility = System.Windows.Visibility.Hidden
+            cmd_ListMoveUp.Visibility = System.Windows.Visibility.Hidden
+            cmd_ListMoveDown.Visibility = System.Windows.Visibility.Hidden
+            cmd_ListSave.Visibility = System.Windows.Visibility.Hidden
         End If
         ' List 104 (Data_Source) shows no Local/Server label, as in lst_List_SelectionChanged.
         If lst_num = 104 Then
@@ -557,9 +557,9 @@ NoChanges:  cmd_ListDelete.Visibility = Windows.Visibility.Hidden
             ' The tab is matched by its Name, so renaming tab_Admin_Colors2 hides the entry fields
             ' on every page.
             If CType(Me.tab_CS_ColorsSub.SelectedItem, TabItem).Name = "tab_Admin_Colors2" Then
-                Me.sp_InpAreas.Visibility = Windows.Visibility.Visible
+                Me.sp_InpAreas.Visibility = System.Windows.Visibility.Visible
             Else
-                Me.sp_InpAreas.Visibility = Windows.Visibility.Hidden
+                Me.sp_InpAreas.Visibility = System.Windows.Visibility.Hidden
             End If
             e.Handled = True
         End If

@@ -664,4 +664,10 @@ Partial Public Class Admin
 
 #End Region
 
+    ''' <summary>Reloads the immunization catalogue (Immunz_All) after the requirements changed.</summary>
+    Private Sub LoadImms()
+        Immunz_All = New St_Immunz
+        Immunz_All.Load_col("", NA_Globals.DBType)
+    End Sub
+
 End Class
