@@ -319,6 +319,13 @@ Public Module SharedFns
         Return d.ToString("yyyyMMddHHmmss", CultureInfo.InvariantCulture)
     End Function
 
+    ''' <summary>The same for a date held as text; a blank or unreadable date gives "" and sorts first.</summary>
+    Public Function fmtDate4Sort(d As String) As String
+        Dim dt As Date
+        If Date.TryParse(d, dt) Then Return fmtDate4Sort(dt)
+        Return ""
+    End Function
+
 #End Region
 
 #Region "Times, dates, ages and grades"

@@ -44,7 +44,7 @@ Public Class dispScrnRecs : Inherits ObservableCollection(Of dispScrnRec) : Impl
       Return -1
    End Function
 
-   Property AllEnabled(cbo As ComboBox) As Boolean Implements IdispList.AllEnabled
+   Property AllEnabled(cbo As ComboBox) As Boolean
       Get
          ' An empty list counts as all enabled.
          For d As Int32 = 0 To Count() - 1
@@ -60,7 +60,7 @@ Public Class dispScrnRecs : Inherits ObservableCollection(Of dispScrnRec) : Impl
       End Set
    End Property
 
-   Property AllEnabled(lv As ListView) As Boolean Implements IdispList.AllEnabled
+   Property AllEnabled(lv As ListView) As Boolean
       Get
          For d As Int32 = 0 To Count() - 1
             If Not Me(d).IsEnabled Then Return False

@@ -368,6 +368,13 @@ Partial Module Generic
 
     End Sub
 
+    ''' <summary>Numbers the console lines in order: 1, 2, 3...</summary>
+    Private Function Get_NextNumber() As Integer
+        Static lastNo As Integer = 0
+        lastNo += 1
+        Return lastNo
+    End Function
+
     ''' <summary>
     ''' Put RTF text in the RTF Control
     ''' </summary>

@@ -100,7 +100,7 @@ Partial Module Generic
             '''' Grades ''''
             strSQL = "Select Max(Yr_Started_K), Min(Yr_Started_K) From "
             strSQL &= "Students (Nolock) Where Yr_Started_K > 1976"
-            strSQL &= " And " & allSchls.SQLStmt_Schools
+            strSQL &= " And " & allSchls.SQLStmt_Schools("")
             dr = DB_Access.Run_SQL_Select(NA_Globals.DBType, strSQL)
 
             Dim gr As Integer
@@ -189,7 +189,7 @@ Partial Module Generic
             '''' Grades ''''	
             strSQL = "Select Max(Yr_Started_K), Min(Yr_Started_K) From "
             strSQL &= "Students (Nolock) Where Yr_Started_K > 1976"
-            strSQL &= " And " & allSchls.SQLStmt_Schools
+            strSQL &= " And " & allSchls.SQLStmt_Schools("")
             dr = DB_Access.Run_SQL_Select(NA_Globals.DBType, strSQL)
 
             Dim gr As Integer
@@ -377,7 +377,7 @@ NextScrn:
         Dim retVal As Double = -1
         Dim ndx As Integer
         Dim dsgntr As String
-        Dim calcMeds As New SlidingScale
+        Dim calcMeds As New NAV4_DBAcc.SlidingScale
         Dim slideDose As New MedGenerals
         Dim sldMedDose As New MedDose
 

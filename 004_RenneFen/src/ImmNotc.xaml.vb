@@ -16,6 +16,11 @@ Imports DorvaLor.Share_Rpts
 ''' </summary>
 Public Class ImmNotc
 
+    ''' <summary>Date_Chk's check flags: 3 accepts a date or a blank (a blank becomes 1/1/1900).</summary>
+    Private Enum Val_Types As Short
+        isDate_or_NoDate = 3
+    End Enum
+
     ''' <summary>
     ''' prog_ctrl starts True so the grid's check and edit handlers ignore changes until Loaded has
     ''' filled the grid. 1/1/1900 marks an unset screening date.
@@ -417,7 +422,7 @@ Public Class ImmNotc
             If noticeType = "Imm" Then temp1 = "Immunization" Else temp1 = "Screening"
 
             'Assign temp the bodytext
-            ImmList += "***** " & temp1 & " Notices that have been sent for " & cur_stud.get_FullName(True) & " *****"
+            ImmList += "***** " & temp1 & " Notices that have been sent for " & cur_stud.FullName(True) & " *****"
             Dim cnt As Int32 = 0
 
             For i As Int32 = 0 To ImmNotices.Count - 1

@@ -138,7 +138,7 @@ Public Class Loc8Pict
 				End If
 				
 			Catch ex As Exception
-				rethrow = errhdlr.HandleError( , 235301, _
+				rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235301, _
 								"Error initializing form.", ex, _
 								"No remedy is available.", "Loc8Pict.frm:FormLoaded")
 				If rethrow Then Throw
@@ -223,7 +223,7 @@ Public Class Loc8Pict
 			End Try
 			
 		Catch ex As Exception
-			rethrow = errhdlr.HandleError( , 235549, "Error locating file.", ex, _
+			rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235549, "Error locating file.", ex, _
 				 "No remedy is available.", "Loc8Pict:cmd_Browse_Click")
 			If rethrow Then Throw
 			
@@ -294,7 +294,7 @@ Public Class Loc8Pict
 			Close()
 
 		Catch ex As Exception
-			rethrow = errhdlr.HandleError( , 235303, "Error saving file name and location.", ex, _
+			rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235303, "Error saving file name and location.", ex, _
 				 "No remedy is available.", "Loc8Pict:cmd_Save_Click")
 			If rethrow Then Throw
 			
@@ -411,7 +411,7 @@ Public Class Loc8Pict
 			End If
 
 		Catch ex As Exception
-			rethrow = errhdlr.HandleError( , 235305, _
+			rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235305, _
 							"Error checking filename.", ex, _
 							"No remedy is available.", "Loc8Pict:Spec_Loc_Validating")
 			If rethrow Then Throw
@@ -494,7 +494,7 @@ Public Class Loc8Pict
 			End If
 
 		Catch ex As Exception
-			rethrow = errhdlr.HandleError( , 235304, _
+			rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235304, _
 					"Error checking filename.", ex, _
 					"No remedy is available.", "Loc8Pict:txt_Pict_Name_PreviewLostKeyboardFocus")
 			If rethrow Then Throw

@@ -11,6 +11,12 @@ Imports NAV4_DBAcc
 Imports DorvaLor.Share_Rpts
 
 Partial Public Class MedEntry
+	''' <summary>A med's Prescription type: 0 OTC (standing order), 1 prescription (ordered), 2 protocol.</summary>
+	Private Enum MED_TYPES As Short
+		STANDING_ORDER = 0
+		SLI_ORDERED = 1
+		PROTOCOL = 2
+	End Enum
 	Private lastTop As Integer = 0
 	Private lastLeft As Integer = 0
 	Private lastHt As Integer = 0

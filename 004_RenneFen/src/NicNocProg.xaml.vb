@@ -46,6 +46,7 @@ Public Class NicNocProg
     Private NN_Prog As New NNLinks
     Private cur_IHP As New IHP
     Private orig_IHP As New IHP
+    Private NOC_Scls As New NOC_Scales      'The NOC scales and their response levels
 
     Public Sub New()
         InitializeComponent()

@@ -52,7 +52,7 @@ Partial Public Class SlidingScale
    ''' The whole load runs with prog_ctrl still True, so setting the checkbox and the text boxes
    ''' records no changes. The Finally block then clears prog_ctrl even if loading failed.
    ''' </summary>
-   Private Sub SlidingScale_Loaded(sender As Object, e As Windows.RoutedEventArgs) Handles Me.Loaded
+   Private Sub SlidingScale_Loaded(sender As Object, e As System.Windows.RoutedEventArgs) Handles Me.Loaded
       Try
          Me.Cursor = Input.Cursors.Wait
          txt_ItemName.Text = ItemDescrip
@@ -179,9 +179,9 @@ Partial Public Class SlidingScale
       Set(value As String)
          Select Case value.ToUpper
             Case "CANCEL"
-               cmd_Cancel_Click("Remote_Cmd", New Windows.RoutedEventArgs)
+               cmd_Cancel_Click("Remote_Cmd", New System.Windows.RoutedEventArgs)
             Case "FINISH"
-               cmd_Finished_Click("Remote_Cmd", New Windows.RoutedEventArgs)
+               cmd_Finished_Click("Remote_Cmd", New System.Windows.RoutedEventArgs)
          End Select
       End Set
    End Property
@@ -205,7 +205,7 @@ Partial Public Class SlidingScale
       End Get
       Set(ByVal Value As NAV4_DBAcc.SlidingScale)
          cur_SS = Value
-         orig_SS = NAV4_DBAcc.SlidingScale.Copy(cur_SS)
+         orig_SS = SlidingScales.Copy(cur_SS)
       End Set
    End Property
 
@@ -225,7 +225,7 @@ Partial Public Class SlidingScale
    ''' Restores the listed fields from the snapshot taken when SlidingScaleRec was set, and clears
    ''' both Modified flags so the caller sees no change.
    ''' </summary>
-   Private Sub cmd_Cancel_Click(sender As Object, e As Windows.RoutedEventArgs) Handles cmd_Cancel.Click
+   Private Sub cmd_Cancel_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles cmd_Cancel.Click
       lclModified = False
       cur_SS.Range_Amts = orig_SS.Range_Amts
       cur_SS.AutoCalc = orig_SS.AutoCalc
@@ -247,7 +247,7 @@ Partial Public Class SlidingScale
    ''' text, so the blank row kept at the end is never stored. Range_Amts changes only when the
    ''' window is editable and something was modified. Bld_dispSS reads this same format back.
    ''' </summary>
-   Private Sub cmd_Finished_Click(sender As Object, e As Windows.RoutedEventArgs) Handles cmd_Finished.Click
+   Private Sub cmd_Finished_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles cmd_Finished.Click
       If lclCanEdit AndAlso lclModified Then 'Take the disp_SSs collection, whose entries must have at least amounts
          Dim tmpStr As String = ""          'entered in the first two columns.
          For ii As Integer = 0 To disp_SSs.Count - 1   'Every row will get added to the sliding scale
@@ -266,17 +266,17 @@ Partial Public Class SlidingScale
       Me.Close()
    End Sub
 
-   Private Sub Check_KeyPress_Integer(sender As Object, e As Windows.Input.TextCompositionEventArgs) Handles txt_Threshhold1.PreviewTextInput,
+   Private Sub Check_KeyPress_Integer(sender As Object, e As System.Windows.Input.TextCompositionEventArgs) Handles txt_Threshhold1.PreviewTextInput,
                                        txt_Threshhold2.PreviewTextInput, txt_CorrectionFactor1.PreviewTextInput, txt_Target_bg.PreviewTextInput,
                                        txt_CarbCoverage.PreviewTextInput, txt_CorrectionFactor2.PreviewTextInput
       FldValidation.KeypressValidate_Integer(sender, e)
    End Sub
 
-   Private Sub Check_KeyPress_Real(sender As Object, e As Windows.Input.TextCompositionEventArgs) Handles txt_AdminAfterHrs.PreviewTextInput
+   Private Sub Check_KeyPress_Real(sender As Object, e As System.Windows.Input.TextCompositionEventArgs) Handles txt_AdminAfterHrs.PreviewTextInput
       FldValidation.KeypressValidate_Real(sender, e)
    End Sub
 
-   Private Sub Check_KeyPress_Text(sender As Object, e As Windows.Input.TextCompositionEventArgs) Handles txt_Notes.PreviewTextInput
+   Private Sub Check_KeyPress_Text(sender As Object, e As System.Windows.Input.TextCompositionEventArgs) Handles txt_Notes.PreviewTextInput
       FldValidation.KeypressValidate_Text(sender, e)
    End Sub
 
@@ -284,11 +284,11 @@ Partial Public Class SlidingScale
    ''' Ctrl+Alt+S in the notes box starts speech entry. Any error is ignored so typing is never
    ''' interrupted.
    ''' </summary>
-   Private Sub txt_2Speech_KeyUp(sender As Object, e As Windows.Input.KeyEventArgs) Handles txt_Notes.KeyUp
+   Private Sub txt_2Speech_KeyUp(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles txt_Notes.KeyUp
       Try
          If (e.KeyboardDevice.Modifiers And Input.ModifierKeys.Control) = Input.ModifierKeys.Control AndAlso
                    (e.KeyboardDevice.Modifiers And Input.ModifierKeys.Alt) = Input.ModifierKeys.Alt AndAlso
-                   e.Key = Windows.Input.Key.S Then
+                   e.Key = System.Windows.Input.Key.S Then
             Generic.EnterTextViaSpeech(CType(sender, TextBox))
          End If
       Catch ex As Exception
@@ -299,7 +299,7 @@ Partial Public Class SlidingScale
    ''' IsMouseCaptureWithinChanged fires both when capture is gained and when it is lost, so this
    ''' runs on press and on release.
    ''' </summary>
-   Private Sub txt_MouseUp(sender As Object, e As Windows.DependencyPropertyChangedEventArgs) _
+   Private Sub txt_MouseUp(sender As Object, e As System.Windows.DependencyPropertyChangedEventArgs) _
                   Handles txt_CarbCoverage.IsMouseCaptureWithinChanged,
                        txt_CorrectionFactor1.IsMouseCaptureWithinChanged, txt_CorrectionFactor2.IsMouseCaptureWithinChanged,
                        txt_Notes.IsMouseCaptureWithinChanged, txt_Target_bg.IsMouseCaptureWithinChanged,
@@ -307,7 +307,7 @@ Partial Public Class SlidingScale
       Share_Rpts.MouseClickInTextbox(CType(sender, TextBox))
    End Sub
 
-   Private Sub txt_AdminAfterHrs_GotFocus(sender As Object, e As Windows.RoutedEventArgs) Handles txt_AdminAfterHrs.GotFocus
+   Private Sub txt_AdminAfterHrs_GotFocus(sender As Object, e As System.Windows.RoutedEventArgs) Handles txt_AdminAfterHrs.GotFocus
       FldValidation.GotFocusTasks(txt_AdminAfterHrs)
       DisplayInfo.Text = "Enter the number of hours since last insulin dose."
    End Sub
@@ -409,7 +409,7 @@ Partial Public Class SlidingScale
       End If
    End Sub
 
-   Private Sub txt_CarbCoverage_GotFocus(sender As Object, e As Windows.RoutedEventArgs) Handles txt_CarbCoverage.GotFocus
+   Private Sub txt_CarbCoverage_GotFocus(sender As Object, e As System.Windows.RoutedEventArgs) Handles txt_CarbCoverage.GotFocus
       FldValidation.GotFocusTasks(txt_CarbCoverage)
       DisplayInfo.Text = "Enter the grams of carbohydrates per unit of insulin as a number."
    End Sub
@@ -515,7 +515,7 @@ Partial Public Class SlidingScale
       End If
    End Sub
 
-   Private Sub txt_CorrectionFactor1_GotFocus(sender As Object, e As Windows.RoutedEventArgs) Handles txt_CorrectionFactor1.GotFocus
+   Private Sub txt_CorrectionFactor1_GotFocus(sender As Object, e As System.Windows.RoutedEventArgs) Handles txt_CorrectionFactor1.GotFocus
       FldValidation.GotFocusTasks(txt_CorrectionFactor1)
       DisplayInfo.Text = "Enter the blood glucose correction / insulin sensitivity factor as a number."
    End Sub
@@ -607,7 +607,7 @@ Partial Public Class SlidingScale
       End If
    End Sub
 
-   Private Sub txt_CorrectionFactor2_GotFocus(sender As Object, e As Windows.RoutedEventArgs) Handles txt_CorrectionFactor2.GotFocus
+   Private Sub txt_CorrectionFactor2_GotFocus(sender As Object, e As System.Windows.RoutedEventArgs) Handles txt_CorrectionFactor2.GotFocus
       FldValidation.GotFocusTasks(txt_CorrectionFactor2)
       DisplayInfo.Text = "Enter the points of glucose for every unit of insulin."
    End Sub
@@ -699,7 +699,7 @@ Partial Public Class SlidingScale
       End If
    End Sub
 
-   Private Sub txt_Notes_GotFocus(eventSender As Object, eventArgs As Windows.RoutedEventArgs) Handles txt_Notes.GotFocus
+   Private Sub txt_Notes_GotFocus(eventSender As Object, eventArgs As System.Windows.RoutedEventArgs) Handles txt_Notes.GotFocus
       FldValidation.GotFocusTasks(txt_Notes, True)
       DisplayInfo.Text = "Enter any special notes you want to keep."
    End Sub
@@ -812,7 +812,7 @@ Partial Public Class SlidingScale
       End If
    End Sub
 
-   Private Sub txt_Threshhold1_GotFocus(sender As Object, e As Windows.RoutedEventArgs) Handles txt_Threshhold1.GotFocus
+   Private Sub txt_Threshhold1_GotFocus(sender As Object, e As System.Windows.RoutedEventArgs) Handles txt_Threshhold1.GotFocus
       FldValidation.GotFocusTasks(txt_Threshhold1)
       DisplayInfo.Text = "Enter the blood glucose threshhold as a number."
    End Sub
@@ -904,7 +904,7 @@ Partial Public Class SlidingScale
       End If
    End Sub
 
-   Private Sub txt_Threshhold2_GotFocus(sender As Object, e As Windows.RoutedEventArgs) Handles txt_Threshhold2.GotFocus
+   Private Sub txt_Threshhold2_GotFocus(sender As Object, e As System.Windows.RoutedEventArgs) Handles txt_Threshhold2.GotFocus
       FldValidation.GotFocusTasks(txt_Threshhold2)
       DisplayInfo.Text = "Enter the blood glucose threshhold as a number."
    End Sub
@@ -1009,15 +1009,15 @@ Partial Public Class SlidingScale
          lclModified = True
       End If
    End Sub
-   Private Sub chk_AutoCalc_Checked(sender As Object, e As Windows.RoutedEventArgs) Handles chk_AutoCalc.Checked
+   Private Sub chk_AutoCalc_Checked(sender As Object, e As System.Windows.RoutedEventArgs) Handles chk_AutoCalc.Checked
       chk_AutoCalc_Changed(True)
    End Sub
 
-   Private Sub chk_AutoCalc_GotFocus(eventSender As Object, eventArgs As Windows.RoutedEventArgs) Handles chk_AutoCalc.GotFocus
+   Private Sub chk_AutoCalc_GotFocus(eventSender As Object, eventArgs As System.Windows.RoutedEventArgs) Handles chk_AutoCalc.GotFocus
       DisplayInfo.Text = "Check this box if this student's insulin pump calculates the dosage."
    End Sub
 
-   Private Sub chk_AutoCalc_Unchecked(sender As Object, e As Windows.RoutedEventArgs) Handles chk_AutoCalc.Unchecked
+   Private Sub chk_AutoCalc_Unchecked(sender As Object, e As System.Windows.RoutedEventArgs) Handles chk_AutoCalc.Unchecked
       chk_AutoCalc_Changed(False)
    End Sub
 
@@ -1264,7 +1264,7 @@ Partial Public Class SlidingScale
    Private Sub dg_Scale_PreviewKeyDown(sender As Object, e As Input.KeyEventArgs) Handles dg_Scale.PreviewKeyDown
       Dim locCol As Integer, chkRV As New disp3Col
 
-      If e.Key = Windows.Input.Key.Up OrElse e.Key = Windows.Input.Key.Down Then
+      If e.Key = System.Windows.Input.Key.Up OrElse e.Key = System.Windows.Input.Key.Down Then
          If dg_Scale_LocationGet(sender, chkRV, locCol) Then   'Do the KeyPreviewer trick for DataGrids
             Dim rowNo As Integer = disp_SSs.FirstSelectedIndex ' Get the selected row                        
             If 0 <= rowNo Then
@@ -1320,11 +1320,11 @@ Partial Public Class SlidingScale
                dg_Scale_LocationSet(chkRV, locCol)
             End If
          End If
-      ElseIf e.Key = Input.Key.Back OrElse e.Key = Input.Key.Delete OrElse e.Key = Windows.Input.Key.X Then
+      ElseIf e.Key = Input.Key.Back OrElse e.Key = Input.Key.Delete OrElse e.Key = System.Windows.Input.Key.X Then
          ' X counts only with exactly Control held. Backspace and Delete count with any modifiers.
          If e.Key <> Input.Key.X OrElse e.KeyboardDevice.Modifiers = Input.ModifierKeys.Control Then
             If CanEdit AndAlso dg_Scale_LocationGet(sender, chkRV, locCol) Then 'Do the KeyPreviewer trick for DataGrids
-               If e.KeyboardDevice.Modifiers = Input.ModifierKeys.Shift AndAlso e.Key = Windows.Input.Key.Delete Then
+               If e.KeyboardDevice.Modifiers = Input.ModifierKeys.Shift AndAlso e.Key = System.Windows.Input.Key.Delete Then
                   If ProjStuf.uiTrace Then ProjStuf.Logit.LogMulti("SlidingScale.dg_Scale_PreviewKeyDown: Attempt to delete Sliding Scale record.")
                   If 0 <= disp_SSs.IndexOf(chkRV) Then
                      disp_SSs.Remove(chkRV)
@@ -1658,13 +1658,13 @@ Partial Public Class SlidingScale
       If lclCanEdit Then
          lbl_IsEditable.Content = "Editable"
          chk_AutoCalc.IsEnabled = True
-         cmd_Cancel.Visibility = Windows.Visibility.Visible
+         cmd_Cancel.Visibility = System.Windows.Visibility.Visible
          cmd_Finished.Content = "_Finished"
          txt_Notes.IsReadOnly = False
       Else
          lbl_IsEditable.Content = "Not Editable"
          chk_AutoCalc.IsEnabled = False
-         cmd_Cancel.Visibility = Windows.Visibility.Hidden
+         cmd_Cancel.Visibility = System.Windows.Visibility.Hidden
          cmd_Finished.Content = "_Quit"
          txt_Notes.IsReadOnly = True
       End If

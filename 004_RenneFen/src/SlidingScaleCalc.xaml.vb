@@ -27,7 +27,7 @@ Public Class SlidingScaleCalc
     Private lclScaleIndex As Integer = 0
     Private lclAdminTime As Integer = -1, lclBGReading As Integer = 0, lclCarbReading As Integer = 0, lclAdminTimeOK As Boolean = True
     Private prog_ctrl As Boolean = True
-    Private cur_SS As SlidingScale = New SlidingScale
+    Private cur_SS As NAV4_DBAcc.SlidingScale = New NAV4_DBAcc.SlidingScale
 
     Public Sub New()
         ' This call is required by the designer.
@@ -89,11 +89,11 @@ Public Class SlidingScaleCalc
     ''' Loaded reads this record for the combo rows, thresholds and the recent-dose query, so set it
     ''' before showing the window.
     ''' </summary>
-    Public Property SlidingScaleRec As SlidingScale
+    Public Property SlidingScaleRec As NAV4_DBAcc.SlidingScale
         Get
             Return cur_SS
         End Get
-        Set(value As SlidingScale)
+        Set(value As NAV4_DBAcc.SlidingScale)
             cur_SS = value
         End Set
     End Property
@@ -394,7 +394,7 @@ Public Class SlidingScaleCalc
     ''' shown as 1 but stored as 0. A missing upper becomes 999. Rows lacking "-", "&gt;" or an
     ''' amount add neither an item nor a triple, so items and triples stay in step.
     ''' </summary>
-    Private Sub CboPopulate(ss As SlidingScale)
+    Private Sub CboPopulate(ss As NAV4_DBAcc.SlidingScale)
         Dim tmp_rerule As String, tmpStr As String, hyphenIndex As Integer, gtIndex As Integer
         Dim lowRange As Integer, upperRange As Integer, insulinAmt As Double, rangeAmts() As String
         Dim x As Integer

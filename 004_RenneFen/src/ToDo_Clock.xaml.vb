@@ -313,7 +313,7 @@ Public Class ToDo_Clock
                 rethrow = errhdlr.HandleError(CType(12, Error_Handler.ErrActions),
                                               235527, "Error updating Nic/Noc clock (locn = " &
                                               loc_chk.ToString & "): " & ex.Message,
-                                              ex, , "nncloc:Remote_Cmd(Set)")
+                                              ex, "", "nncloc:Remote_Cmd(Set)")
                 If rethrow Then
                     Throw
                 End If
@@ -535,7 +535,7 @@ Public Class ToDo_Clock
             Catch ex As Exception
                 rethrow = errhdlr.HandleError(CType(6, Error_Handler.ErrActions), 235313,
                                               "Error printing to-do list from To-Do clock.",
-                                              ex, , "ToDo_Clock:cmd_Print_Click")
+                                              ex, "", "ToDo_Clock:cmd_Print_Click")
                 If rethrow Then : Throw : End If
             End Try
         Finally

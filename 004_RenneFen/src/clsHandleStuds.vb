@@ -21,7 +21,7 @@ Friend Class clsHandleStuds
     Private lastCharTime As Date        'Timestamp (System) of last character entered
     Private srchIndex(25) As Integer    'For ease in searching is/has user pressed alpha keys
     Private cbo As ComboBox
-    Private frm As MyVisuals
+    Private frm As StudentInfo
 #End Region
 
 #Region "Constructor"
@@ -48,11 +48,11 @@ Friend Class clsHandleStuds
         End Set
     End Property
 
-    Public Property CallingForm() As MyVisuals
+    Public Property CallingForm() As StudentInfo
         Get
             Return frm
         End Get
-        Set(Value As MyVisuals)
+        Set(Value As StudentInfo)
             frm = Value
         End Set
     End Property

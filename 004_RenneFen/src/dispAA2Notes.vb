@@ -121,14 +121,14 @@ Public Class dispAA2Notes
         Next t
     End Sub
 
-    Public Sub deSelectAll(ByVal cbo As ComboBox)
+    Public Sub deSelectAll(ByVal cbo As ComboBox) Implements IdispList.deSelectAll
         For t As Integer = 0 To Count() - 1
             MyBase.Item(t).IsSelected = False
         Next t
         cbo.Items.Refresh()
     End Sub
 
-    Public Sub deSelectAll(ByVal lv As ListView)
+    Public Sub deSelectAll(ByVal lv As ListView) Implements IdispList.deSelectAll
         For t As Integer = 0 To Count() - 1
             MyBase.Item(t).IsSelected = False
         Next t
@@ -146,7 +146,7 @@ Public Class dispAA2Notes
     ''' Compares against Text, i.e. "initials - date", ignoring case. Returns the first match, or -1
     ''' if none.
     ''' </summary>
-    Public Function Get_Index(ByVal txt As String) As Integer
+    Public Function Get_Index(ByVal txt As String) As Integer Implements IdispList.Get_Index
         txt = txt.Trim
         For t As Integer = 0 To Count() - 1
             If String.Compare(txt, MyBase.Item(t).Text, StringComparison.InvariantCultureIgnoreCase) = 0 Then Return t
@@ -197,7 +197,7 @@ Public Class dispAA2Notes
         Next t
     End Sub
 
-    Public Sub PutChecks2Top()
+    Public Sub PutChecks2Top() Implements IdispList.PutChecks2Top
         Dim lclIdx As Integer = 0
         ' Removing at t and inserting at lclIdx leaves the count unchanged and shifts only items
         ' already visited, so the loop index stays valid. Checked items keep their relative order.

@@ -42,7 +42,7 @@ Public Class dispIHPDtls : Inherits ObservableCollection(Of dispIHPDtl)
 		' -1 means no row has this plan and sequence number.
 		Return -1
 	End Function
-	Public Property AllEnabled(cbo As ComboBox) As Boolean Implements IdispList.AllEnabled
+	Public Property AllEnabled(cbo As ComboBox) As Boolean
 		Get
 			' An empty list counts as all enabled.
 			Dim allEnbld As Boolean = True
@@ -61,7 +61,7 @@ Public Class dispIHPDtls : Inherits ObservableCollection(Of dispIHPDtl)
 			cbo.Items.Refresh()
 		End Set
 	End Property
-	Public Property AllEnabled(lv As ListView) As Boolean Implements IdispList.AllEnabled
+	Public Property AllEnabled(lv As ListView) As Boolean
 		Get
 			Dim allEnbld As Boolean = True
 			For ItemCtr As Integer = 0 To Count() - 1
@@ -156,7 +156,7 @@ Public Class dispIHPDtls : Inherits ObservableCollection(Of dispIHPDtl)
 		Me(indx).IsSelected = bool
 		SortBySelected()
 	End Sub
-	Public Sub SortByChecked()
+	Public Sub SortByChecked() Implements IdispList.SortByChecked
 		Dim newTopCtr As Integer = 0
 
 		For ItemCtr As Integer = 0 To Items.Count - 1
@@ -312,7 +312,7 @@ ReverseRows:
 
 		End Sub
 
-		Public Sub SortBySelected()
+		Public Sub SortBySelected() Implements IdispList.SortBySelected
 		Dim newTopCtr As Integer = 0
 
 		For ItemCtr As Integer = 0 To Items.Count - 1
@@ -341,7 +341,7 @@ Public Class dispIHP : Implements INotifyPropertyChanged	: Implements IdispRec
 	Private lclIsEnabled As Boolean = False
 	Private lclIsSelected As Boolean = False
 	Private lclIsChecked As Boolean = False
-	Public Property IsChecked() As Boolean
+	Public Property IsChecked() As Boolean Implements IdispRec.IsChecked
 		Get
 			Return lclIsChecked
 		End Get
@@ -351,7 +351,7 @@ Public Class dispIHP : Implements INotifyPropertyChanged	: Implements IdispRec
 		End Set
 	End Property
 
-	Public Property IsEnabled() As Boolean
+	Public Property IsEnabled() As Boolean Implements IdispRec.IsEnabled
 		Get
 			Return lclIsEnabled
 		End Get
@@ -360,7 +360,7 @@ Public Class dispIHP : Implements INotifyPropertyChanged	: Implements IdispRec
 			NotifyPropertyChanged("IsEnabled")
 		End Set
 	End Property
-	Public Property IsSelected() As Boolean
+	Public Property IsSelected() As Boolean Implements IdispRec.IsSelected
 		Get
 			Return lclIsSelected
 		End Get
@@ -383,7 +383,7 @@ Public Class dispIHP : Implements INotifyPropertyChanged	: Implements IdispRec
 	End Property
 
 	Private lclStudent_Key As Integer = -1
-	Public Property Student_Key() As Integer Implements IdispRec.Student_Key
+	Public Property Student_Key() As Integer
 		Get
 			Return lclStudent_Key
 		End Get

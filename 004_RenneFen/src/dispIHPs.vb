@@ -75,11 +75,11 @@ Public Class dispIHPs : Inherits ObservableCollection(Of dispIHP) : Implements N
         End Set
     End Property
 
-    Public Function Count() As Integer
+    Public Function Count() As Integer Implements NAV4_DBAcc.IdispList.Count
         Return MyBase.Count
     End Function
 
-    Public Function CountSelected() As Integer
+    Public Function CountSelected() As Integer Implements NAV4_DBAcc.IdispList.CountSelected
         Dim cntSel As Integer = 0
         For X As Integer = 0 To Count() - 1
             If Me(X).IsSelected Then cntSel += 1
@@ -88,13 +88,13 @@ Public Class dispIHPs : Inherits ObservableCollection(Of dispIHP) : Implements N
         Return cntSel
     End Function
 
-    Public Sub deSelectAll() Implements IdispList.deSelectAll
+    Public Sub deSelectAll() Implements NAV4_DBAcc.IdispList.deSelectAll
         For X As Integer = 0 To Count() - 1
             Me(X).IsSelected = False
         Next
     End Sub
 
-    Public Sub deSelectAll(cbo As Controls.ComboBox)
+    Public Sub deSelectAll(cbo As Controls.ComboBox) Implements NAV4_DBAcc.IdispList.deSelectAll
         For X As Integer = 0 To Count() - 1
             Me(X).IsSelected = False
         Next
@@ -102,7 +102,7 @@ Public Class dispIHPs : Inherits ObservableCollection(Of dispIHP) : Implements N
         cbo.Items.Refresh()
     End Sub
 
-    Public Sub deSelectAll(lv As Controls.ListView)
+    Public Sub deSelectAll(lv As Controls.ListView) Implements NAV4_DBAcc.IdispList.deSelectAll
         For X As Integer = 0 To Count() - 1
             Me(X).IsSelected = False
         Next
@@ -110,7 +110,7 @@ Public Class dispIHPs : Inherits ObservableCollection(Of dispIHP) : Implements N
         lv.Items.Refresh()
     End Sub
 
-    Public Function FirstSelectedIndex() As Integer
+    Public Function FirstSelectedIndex() As Integer Implements NAV4_DBAcc.IdispList.FirstSelectedIndex
         For X As Integer = 0 To Count() - 1
             If Me(X).IsSelected Then Return X
         Next
@@ -121,7 +121,7 @@ Public Class dispIHPs : Inherits ObservableCollection(Of dispIHP) : Implements N
     ''' <summary>
     ''' txt is trimmed and compared ignoring case, but the row's Text is not trimmed.
     ''' </summary>
-    Public Function Get_Index(txt As String) As Integer
+    Public Function Get_Index(txt As String) As Integer Implements NAV4_DBAcc.IdispList.Get_Index
         txt = txt.Trim
         For X As Integer = 0 To Count() - 1
             If String.Compare(txt, Me(X).Text, True) = 0 Then
@@ -136,7 +136,7 @@ Public Class dispIHPs : Inherits ObservableCollection(Of dispIHP) : Implements N
     ''' at nextCheckedIndex, which is never past X, shifts only the rows in between, so X + 1 still
     ''' points at the next unvisited row.
     ''' </summary>
-    Public Sub PutChecks2Top()
+    Public Sub PutChecks2Top() Implements NAV4_DBAcc.IdispList.PutChecks2Top
         Dim nextCheckedIndex As Integer = 0
         For X As Integer = 0 To Count() - 1
             If Me(X).IsChecked Then
@@ -150,14 +150,14 @@ Public Class dispIHPs : Inherits ObservableCollection(Of dispIHP) : Implements N
         Next
     End Sub
 
-    Public Sub SetChecked(indx As Integer, bool As Boolean)
+    Public Sub SetChecked(indx As Integer, bool As Boolean) Implements NAV4_DBAcc.IdispList.SetChecked
         If indx > 0 AndAlso indx < Count() Then
             Me(indx).IsChecked = bool
             SortByChecked()
         End If
     End Sub
 
-    Public Sub SetSelected(indx As Integer, bool As Boolean)
+    Public Sub SetSelected(indx As Integer, bool As Boolean) Implements NAV4_DBAcc.IdispList.SetSelected
         If indx > 0 AndAlso indx < Count() Then
             Me(indx).IsSelected = bool
             SortBySelected()
@@ -168,7 +168,7 @@ Public Class dispIHPs : Inherits ObservableCollection(Of dispIHP) : Implements N
     ''' Does the same reordering as PutChecks2Top, but on Items, the inner list. No
     ''' CollectionChanged is raised, so a bound view shows the new order only after a refresh.
     ''' </summary>
-    Public Sub SortByChecked()
+    Public Sub SortByChecked() Implements NAV4_DBAcc.IdispList.SortByChecked
         Dim nextCheckedIndex As Integer = 0
         For x As Integer = 0 To Items.Count - 1
             If Items(x).IsChecked Then
@@ -186,7 +186,7 @@ Public Class dispIHPs : Inherits ObservableCollection(Of dispIHP) : Implements N
     ''' Asking for the same field as last time reverses the current order in place. The Static
     ''' locals keep the last field and direction between calls for each instance.
     ''' </summary>
-    Public Sub SortByField(fldName As String, Optional noReverse As Boolean = False)
+    Public Sub SortByField(fldName As String, Optional noReverse As Boolean = False) Implements NAV4_DBAcc.IdispList.SortByField
         Static lastSortField As String = ""
         Static lastSortWasDesc As Boolean = False
 
@@ -299,7 +299,7 @@ Reverse_Sort:
         End Try
     End Sub
 
-    Public Sub SortBySelected()
+    Public Sub SortBySelected() Implements NAV4_DBAcc.IdispList.SortBySelected
         Dim nextSelected As Integer = 0
         For x As Integer = 0 To Items.Count - 1
             If Items(x).IsSelected Then

@@ -95,7 +95,7 @@ Public Class dispImmReqs
     End Sub
 
 
-    Public Function FirstSelectedIndex() As Integer
+    Public Function FirstSelectedIndex() As Integer Implements NAV4_DBAcc.IdispList.FirstSelectedIndex
         For indx As Integer = 0 To Me.Count - 1
             If Item(indx).IsSelected Then Return indx
         Next indx

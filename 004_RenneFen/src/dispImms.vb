@@ -24,7 +24,7 @@ Public Class dispImms : Inherits ObservableCollection(Of dispImm) : Implements I
             Me.Add(dispImm)
         Next
     End Sub
-    Public Sub initData() Implements IdispList.initData
+    Public Sub initData()
         Dim dispImm As dispImm
         For Each dispImm In Me
             dispImm.init()
@@ -694,7 +694,7 @@ Public Class dispImms : Inherits ObservableCollection(Of dispImm) : Implements I
 
     End Sub
 
-    Public Property AllEnabled(cbo As ComboBox) As Boolean Implements IdispList.AllEnabled
+    Public Property AllEnabled(cbo As ComboBox) As Boolean
         Get
             ' An empty list reports True.
             For Each item As dispImm In Me
@@ -711,7 +711,7 @@ Public Class dispImms : Inherits ObservableCollection(Of dispImm) : Implements I
             cbo.Items.Refresh()
         End Set
     End Property
-    Public Property AllEnabled(lv As ListView) As Boolean Implements IdispList.AllEnabled
+    Public Property AllEnabled(lv As ListView) As Boolean
         Get
             For Each item As dispImm In Me
                 If Not item.IsEnabled Then Return False
@@ -766,7 +766,7 @@ Public Class dispImms : Inherits ObservableCollection(Of dispImm) : Implements I
         Return -1
     End Function
 
-    Public Function Get_Index(txt As String) As Integer
+    Public Function Get_Index(txt As String) As Integer Implements IdispList.Get_Index
         ' Only the search text is trimmed. Item Text is compared as stored, ignoring case.
         txt = txt.Trim()
         For i As Integer = 0 To Me.Count() - 1
@@ -782,7 +782,7 @@ Public Class dispImms : Inherits ObservableCollection(Of dispImm) : Implements I
         ' Returns a new blank dispImm, never Nothing, when the code is absent.
         Return New dispImm()
     End Function
-    Public Sub PutChecks2Top()
+    Public Sub PutChecks2Top() Implements IdispList.PutChecks2Top
         '------------------------------------------
         'Routine to put checked items at the top of the list
         '------------------------------------------
@@ -837,7 +837,7 @@ Public Class dispImms : Inherits ObservableCollection(Of dispImm) : Implements I
     End Sub
 
     Public Sub SortByField(fldName As String,
-                  Optional noReverse As Boolean = False)
+                  Optional noReverse As Boolean = False) Implements IdispList.SortByField
         'Sort and reverse sort items based on a field in the item
 
         Static lastFld As String = ""

@@ -47,7 +47,7 @@ Public Class dispMedDoses
         Return -1
     End Function
 
-    Public Property AllEnabled(cbo As ComboBox) As Boolean Implements NAV4_DBAcc.IdispList.AllEnabled
+    Public Property AllEnabled(cbo As ComboBox) As Boolean
         Get
             ' An empty list counts as all enabled.
             Dim retBool As Boolean = True
@@ -64,7 +64,7 @@ Public Class dispMedDoses
             cbo.Items.Refresh()
         End Set
     End Property
-    Public Property AllEnabled(lv As ListView) As Boolean Implements NAV4_DBAcc.IdispList.AllEnabled
+    Public Property AllEnabled(lv As ListView) As Boolean
         Get
             Dim retBool As Boolean = True
             For i = 0 To Count() - 1
@@ -96,13 +96,13 @@ Public Class dispMedDoses
             Me(i).IsSelected = False
         Next
     End Sub
-    Public Sub deSelectAll(cbo As ComboBox)
+    Public Sub deSelectAll(cbo As ComboBox) Implements NAV4_DBAcc.IdispList.deSelectAll
         For i = 0 To Me.Count() - 1
             Me(i).IsSelected = False
         Next
         cbo.Items.Refresh()
     End Sub
-    Public Sub deSelectAll(lv As ListView)
+    Public Sub deSelectAll(lv As ListView) Implements NAV4_DBAcc.IdispList.deSelectAll
         For i = 0 To Me.Count() - 1
             Me(i).IsSelected = False
         Next
@@ -115,7 +115,7 @@ Public Class dispMedDoses
         Return -1
     End Function
 
-    Public Function Get_Index(txt As String) As Integer
+    Public Function Get_Index(txt As String) As Integer Implements NAV4_DBAcc.IdispList.Get_Index
         txt = txt.Trim()
 
         For i = 0 To Me.Count() - 1
@@ -125,7 +125,7 @@ Public Class dispMedDoses
         Return -1
     End Function
 
-    Public Sub PutChecks2Top()
+    Public Sub PutChecks2Top() Implements NAV4_DBAcc.IdispList.PutChecks2Top
         ' Moving an item up to toIndx shifts the items between down by one, so the next unread
         ' item stays at frIndx + 1.
         Dim toIndx As Integer = 0
@@ -140,21 +140,21 @@ Public Class dispMedDoses
             End If
         Next
     End Sub
-    Public Sub SetChecked(indx As Integer, bool As Boolean)
+    Public Sub SetChecked(indx As Integer, bool As Boolean) Implements NAV4_DBAcc.IdispList.SetChecked
         If indx > 0 AndAlso indx < Me.Count Then
             Me(indx).IsChecked = bool
             ' Re-sorting keeps checked items at the top.
             SortByChecked()
         End If
     End Sub
-    Public Sub SetSelected(indx As Integer, bool As Boolean)
+    Public Sub SetSelected(indx As Integer, bool As Boolean) Implements NAV4_DBAcc.IdispList.SetSelected
         If indx > 0 AndAlso indx < Me.Count Then
             Me(indx).IsSelected = bool
             SortBySelected()
         End If
     End Sub
 
-    Public Sub SortByChecked()
+    Public Sub SortByChecked() Implements NAV4_DBAcc.IdispList.SortByChecked
         Dim firstInx As Integer = 0
         ' Editing Items directly raises no CollectionChanged event. Checked items keep their
         ' relative order.
@@ -173,7 +173,7 @@ Public Class dispMedDoses
     ''' A second call with the same field reverses the list unless noReverse is True. Unknown names
     ''' beep and leave the order and the last field unchanged.
     ''' </summary>
-    Public Sub SortByField(fldName As String, Optional noReverse As Boolean = False)
+    Public Sub SortByField(fldName As String, Optional noReverse As Boolean = False) Implements NAV4_DBAcc.IdispList.SortByField
         ' These Static locals are kept per collection across calls. With Option Compare Text,
         ' "text" matches "Text" as a repeat.
         Static lastFldname As String = ""
@@ -336,7 +336,7 @@ DO_NORMAL:
 
 
     End Sub
-    Public Sub SortBySelected()
+    Public Sub SortBySelected() Implements NAV4_DBAcc.IdispList.SortBySelected
         Dim firstInx As Integer = 0
         For m = 0 To Me.Items.Count - 1
             If Me.Items(m).IsSelected = True Then

@@ -129,13 +129,13 @@ Public Class dispMedProcs
   ''' <summary>
   ''' cbo must not be Nothing, because Refresh is called without a check.
   ''' </summary>
-  Public Sub deSelectAll(ByVal cbo As ComboBox)
+  Public Sub deSelectAll(ByVal cbo As ComboBox) Implements NAV4_DBAcc.IdispList.deSelectAll
     For ndx As Integer = 0 To Me.Count - 1
       Me.Item(ndx).IsSelected = False
     Next
     cbo.Items.Refresh()
   End Sub
-  Public Sub deSelectAll(ByVal lv As ListView)
+  Public Sub deSelectAll(ByVal lv As ListView) Implements NAV4_DBAcc.IdispList.deSelectAll
     For ndx As Integer = 0 To Me.Count - 1
       Me.Item(ndx).IsSelected = False
     Next
@@ -162,7 +162,7 @@ Public Class dispMedProcs
   ''' This is a stable partition: checked entries move to the front in their existing order, e.g.
   ''' A,b,C,d with A and C checked becomes A,C,b,d.
   ''' </summary>
-  Public Sub PutChecks2Top()
+  Public Sub PutChecks2Top() Implements NAV4_DBAcc.IdispList.PutChecks2Top
     Dim chkNdx As Integer = 0
     For srcNdx As Integer = 0 To Me.Count - 1
       If Me.Item(srcNdx).IsChecked() Then
@@ -192,7 +192,7 @@ Public Class dispMedProcs
     End If
   End Sub
 
-  Public Sub SortByChecked()
+  Public Sub SortByChecked() Implements NAV4_DBAcc.IdispList.SortByChecked
     Dim chkNdx As Integer = 0
     For srcNdx As Integer = 0 To Me.Items.Count - 1
       If Me.Items(srcNdx).IsChecked() Then
@@ -296,7 +296,7 @@ reverseit:
     End Try
   End Sub
 
-  Public Sub SortBySelected()
+  Public Sub SortBySelected() Implements NAV4_DBAcc.IdispList.SortBySelected
     Dim srcNdx As Integer
     Dim chkNdx As Integer = 0
     For srcNdx = 0 To Me.Items.Count - 1

@@ -98,7 +98,7 @@ Public Class dispMedTracks
         Return MyBase.Count
     End Function
 
-    Public Function FindIndex(mKey As Short, mNo As Integer) As Integer Implements IdispList.FindIndex
+    Public Function FindIndex(mKey As Short, mNo As Integer) As Integer
         For c = 0 To Count() - 1
             If Me(c).Med_Key = mKey Then
                 If Me(c).Med_No = mNo Then
@@ -412,7 +412,7 @@ rev_seq:
         Next
     End Sub
 
-    Public Property AllEnabled(cbo As System.Windows.Controls.ComboBox) As Boolean Implements IdispList.AllEnabled
+    Public Property AllEnabled(cbo As System.Windows.Controls.ComboBox) As Boolean
         Get
             ' An empty list reports True.
             Dim rslt As Boolean = True
@@ -432,7 +432,7 @@ rev_seq:
         End Set
     End Property
 
-    Public Property AllEnabled(lv As System.Windows.Controls.ListView) As Boolean Implements IdispList.AllEnabled
+    Public Property AllEnabled(lv As System.Windows.Controls.ListView) As Boolean
         Get
             Dim rslt As Boolean = True
             For x = 0 To Me.Count - 1

@@ -132,7 +132,7 @@ Public Class dispMeds
         Return MyBase.Count
     End Function
 
-    Public Function CountSelected() As Integer
+    Public Function CountSelected() As Integer Implements NAV4_DBAcc.IdispList.CountSelected
         Dim result As Integer = 0
 
         For i = 0 To Count() - 1
@@ -141,7 +141,7 @@ Public Class dispMeds
         Return result
     End Function
 
-    Public Sub deSelectAll()
+    Public Sub deSelectAll() Implements NAV4_DBAcc.IdispList.deSelectAll
         For i = 0 To Count() - 1
             Me(i).IsSelected = False
         Next
@@ -162,7 +162,7 @@ Public Class dispMeds
     End Sub
 
 
-    Public Function FirstSelectedIndex() As Integer
+    Public Function FirstSelectedIndex() As Integer Implements NAV4_DBAcc.IdispList.FirstSelectedIndex
         For i = 0 To Count() - 1
             If Me(i).IsSelected Then Return i
         Next
@@ -176,7 +176,7 @@ Public Class dispMeds
     ''' Only the search text is trimmed. Entry Text is compared as is, ignoring case. The first
     ''' match wins, and -1 means none.
     ''' </summary>
-    Public Function Get_Index(ByVal txt As String) As Integer
+    Public Function Get_Index(ByVal txt As String) As Integer Implements NAV4_DBAcc.IdispList.Get_Index
         txt = txt.Trim
         For i = 0 To Count() - 1
             If String.Compare(txt, Me(i).Text, StringComparison.InvariantCultureIgnoreCase) = 0 Then Return i
@@ -190,7 +190,7 @@ Public Class dispMeds
     ''' at a lower indx leaves later entries in place, so the forward loop still visits each entry
     ''' once.
     ''' </summary>
-    Public Sub PutChecks2Top()
+    Public Sub PutChecks2Top() Implements NAV4_DBAcc.IdispList.PutChecks2Top
         Dim indx As Integer = 0
         For i As Integer = 0 To Count() - 1
             If Me(i).IsChecked Then
@@ -204,14 +204,14 @@ Public Class dispMeds
         Next
     End Sub
 
-    Public Sub SetChecked(ByVal indx As Integer, ByVal bool As Boolean)
+    Public Sub SetChecked(ByVal indx As Integer, ByVal bool As Boolean) Implements NAV4_DBAcc.IdispList.SetChecked
         If indx > 0 AndAlso indx < Count() Then
             Me(indx).IsChecked = bool
             SortByChecked()
         End If
     End Sub
 
-    Public Sub SetSelected(ByVal indx As Integer, ByVal bool As Boolean)
+    Public Sub SetSelected(ByVal indx As Integer, ByVal bool As Boolean) Implements NAV4_DBAcc.IdispList.SetSelected
         If indx > 0 AndAlso indx < Count() Then
             Me(indx).IsSelected = bool
             SortBySelected()
@@ -222,7 +222,7 @@ Public Class dispMeds
     ''' Does the same stable move as PutChecks2Top, but through Me.Items, which raises no
     ''' CollectionChanged. A bound view needs a refresh to show it.
     ''' </summary>
-    Public Sub SortByChecked()
+    Public Sub SortByChecked() Implements NAV4_DBAcc.IdispList.SortByChecked
         Dim i As Integer, i2 As Integer = 0
         For i = 0 To Me.Items.Count - 1
             If Me.Items(i).IsChecked Then
@@ -237,7 +237,7 @@ Public Class dispMeds
     End Sub
 
     Public Sub SortByField(ByVal fldName As String,
-                           Optional ByVal noReverse As Boolean = False)
+                           Optional ByVal noReverse As Boolean = False) Implements NAV4_DBAcc.IdispList.SortByField
 
         ' Static locals in an instance method persist per collection between calls.
         Static lastFld As String = ""
@@ -372,7 +372,7 @@ Reverse_order:
     ''' <summary>
     ''' Does the same stable move as SortByChecked, for IsSelected entries.
     ''' </summary>
-    Public Sub SortBySelected()
+    Public Sub SortBySelected() Implements NAV4_DBAcc.IdispList.SortBySelected
 
         Dim i As Integer, i2 As Integer = 0
         For i = 0 To Me.Items.Count - 1

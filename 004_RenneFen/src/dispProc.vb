@@ -127,7 +127,7 @@ Public Class dispProc
         End Set
     End Property
 
-    Public Property Student_Key() As Integer Implements NAV4_DBAcc.IdispRec.Student_Key
+    Public Property Student_Key() As Integer
         Get
             Student_Key = lclStudent_Key
         End Get

@@ -77,11 +77,11 @@ Public Class dispProcDtls : Inherits ObservableCollection(Of dispProcDtl) : Impl
         End Set
     End Property
 
-    Public Overloads Function Count() As Integer
+    Public Overloads Function Count() As Integer Implements NAV4_DBAcc.IdispList.Count
         Return MyBase.Count()
     End Function
 
-    Public Function CountSelected() As Integer
+    Public Function CountSelected() As Integer Implements NAV4_DBAcc.IdispList.CountSelected
         Dim i As Integer
         Dim cnt As Integer = 0
         For i = 0 To (Count() - 1)
@@ -92,14 +92,14 @@ Public Class dispProcDtls : Inherits ObservableCollection(Of dispProcDtl) : Impl
         Return cnt
     End Function
 
-    Public Sub deSelectAll()
+    Public Sub deSelectAll() Implements NAV4_DBAcc.IdispList.deSelectAll
         Dim i As Integer
         For i = 0 To (Count() - 1)
             Me.Item(i).IsSelected = False
         Next
     End Sub
 
-    Public Sub deSelectAll(ByVal cbo As ComboBox)
+    Public Sub deSelectAll(ByVal cbo As ComboBox) Implements NAV4_DBAcc.IdispList.deSelectAll
         Dim i As Integer
         For i = 0 To (Count() - 1)
             Me.Item(i).IsSelected = False
@@ -107,14 +107,14 @@ Public Class dispProcDtls : Inherits ObservableCollection(Of dispProcDtl) : Impl
         cbo.Items.Refresh()
     End Sub
 
-    Public Sub deSelectAll(ByVal lv As ListView)
+    Public Sub deSelectAll(ByVal lv As ListView) Implements NAV4_DBAcc.IdispList.deSelectAll
         Dim i As Integer
         For i = 0 To (Count() - 1)
             Me.Item(i).IsSelected = False
         Next
         lv.Items.Refresh()
     End Sub
-    Public Function FirstSelectedIndex() As Integer
+    Public Function FirstSelectedIndex() As Integer Implements NAV4_DBAcc.IdispList.FirstSelectedIndex
         Dim i As Integer
         For i = 0 To (Count() - 1)
             If Me.Item(i).IsSelected Then
@@ -140,7 +140,7 @@ Public Class dispProcDtls : Inherits ObservableCollection(Of dispProcDtl) : Impl
     ''' Only the argument is trimmed, not the item Text. The match ignores case and culture, and the
     ''' first match wins.
     ''' </summary>
-    Public Function Get_Index(ByVal txt As String) As Integer
+    Public Function Get_Index(ByVal txt As String) As Integer Implements NAV4_DBAcc.IdispList.Get_Index
         txt = txt.Trim()
         Dim i As Integer
         For i = 0 To (Count() - 1)
@@ -195,7 +195,7 @@ Public Class dispProcDtls : Inherits ObservableCollection(Of dispProcDtl) : Impl
 
     End Sub
 
-    Public Sub PutChecks2Top()
+    Public Sub PutChecks2Top() Implements NAV4_DBAcc.IdispList.PutChecks2Top
         Dim nxtDest As Integer = 0
         Dim i As Integer
 
@@ -213,19 +213,19 @@ Public Class dispProcDtls : Inherits ObservableCollection(Of dispProcDtl) : Impl
         Next
     End Sub
 
-    Public Sub SetChecked(ByVal indx As Integer, ByVal bool As Boolean)
+    Public Sub SetChecked(ByVal indx As Integer, ByVal bool As Boolean) Implements NAV4_DBAcc.IdispList.SetChecked
         If (indx < 0) OrElse (indx >= Me.Count) Then Exit Sub
         Me.Item(indx).IsChecked = bool
         ' The list is reordered after the change, so indx may no longer point to the same item.
         Me.SortByChecked()
     End Sub
-    Public Sub SetSelected(ByVal indx As Integer, ByVal bool As Boolean)
+    Public Sub SetSelected(ByVal indx As Integer, ByVal bool As Boolean) Implements NAV4_DBAcc.IdispList.SetSelected
         If (indx < 0) OrElse (indx >= Me.Count) Then Exit Sub
         Me.Item(indx).IsSelected = bool
         Me.SortBySelected()
     End Sub
 
-    Public Sub SortByChecked()
+    Public Sub SortByChecked() Implements NAV4_DBAcc.IdispList.SortByChecked
 
         Dim nxtDest As Integer = 0
         Dim i As Integer
@@ -245,7 +245,7 @@ Public Class dispProcDtls : Inherits ObservableCollection(Of dispProcDtl) : Impl
 
     End Sub
 
-    Public Sub SortByField(ByVal fldName As String, Optional ByVal noReverse As Boolean = False)
+    Public Sub SortByField(ByVal fldName As String, Optional ByVal noReverse As Boolean = False) Implements NAV4_DBAcc.IdispList.SortByField
         ' Static locals belong to each list and persist between calls. Together they drive the
         ' reverse-on-repeat behaviour.
         Static lastSortedBy As String = ""
@@ -379,7 +379,7 @@ justReversit:
         End Try
     End Sub
 
-    Public Sub SortBySelected()
+    Public Sub SortBySelected() Implements NAV4_DBAcc.IdispList.SortBySelected
 
         Dim nxtDest As Integer = 0
         Dim i As Integer

@@ -16,7 +16,7 @@ Public Class dispProcs : Inherits ObservableCollection(Of dispProc)
 
 
 
-    Public Property LastFldSorted As String Implements IdispList.LastFldSorted
+    Public Property LastFldSorted As String
         Get
             Return lclLastFldSorted
         End Get
@@ -70,7 +70,7 @@ Public Class dispProcs : Inherits ObservableCollection(Of dispProc)
     End Sub
 
 
-    Public Overloads Property AllEnabled(cbo As ComboBox) As Boolean Implements IdispList.AllEnabled
+    Public Overloads Property AllEnabled(cbo As ComboBox) As Boolean
         Get
             ' An empty list counts as all enabled.
             Dim retVal As Boolean = True
@@ -91,7 +91,7 @@ Public Class dispProcs : Inherits ObservableCollection(Of dispProc)
         End Set
     End Property
 
-    Public Overloads Property AllEnabled(lv As ListView) As Boolean Implements IdispList.AllEnabled
+    Public Overloads Property AllEnabled(lv As ListView) As Boolean
         Get
             Dim retVal As Boolean = True
             For indx As Integer = 0 To Me.Count() - 1
@@ -149,7 +149,7 @@ Public Class dispProcs : Inherits ObservableCollection(Of dispProc)
         Call lv.Items.Refresh()
     End Sub
 
-    Public Function FirstSelectedIndex() As Integer
+    Public Function FirstSelectedIndex() As Integer Implements IdispList.FirstSelectedIndex
 
         For indx As Integer = 0 To Count() - 1
             If Me(indx).IsSelected Then Return indx
@@ -170,7 +170,7 @@ Public Class dispProcs : Inherits ObservableCollection(Of dispProc)
     ''' Moves checked items to the top and keeps their relative order. Inserting ahead of indx
     ''' leaves later items at the same positions, so the loop index stays valid.
     ''' </summary>
-    Public Sub PutChecks2Top()
+    Public Sub PutChecks2Top() Implements IdispList.PutChecks2Top
 
         Dim newInd As Integer = 0
         For indx As Integer = 0 To Count() - 1
@@ -186,14 +186,14 @@ Public Class dispProcs : Inherits ObservableCollection(Of dispProc)
         Next
     End Sub
 
-    Public Sub SetChecked(indx As Integer, bool As Boolean)
+    Public Sub SetChecked(indx As Integer, bool As Boolean) Implements IdispList.SetChecked
         If indx <= 0 OrElse indx >= Count() Then Return
         Me(indx).IsChecked = bool
         ' Re-sorts so checked items come first.
         Call SortByChecked()
     End Sub
 
-    Public Sub SetSelected(indx As Integer, bool As Boolean)
+    Public Sub SetSelected(indx As Integer, bool As Boolean) Implements IdispList.SetSelected
         If indx <= 0 OrElse indx >= Count() Then Return
         Me(indx).IsSelected = bool
         ' Re-sorts so selected items come first.

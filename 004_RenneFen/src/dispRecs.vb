@@ -241,10 +241,10 @@ Public Class dispAuxInfo
 
     End Set
   End Property
-  Public Function Count() As Integer
+  Public Function Count() As Integer Implements IdispList.Count
     Count = Me.Items.Count()
   End Function
-  Public Function CountSelected() As Integer
+  Public Function CountSelected() As Integer Implements IdispList.CountSelected
     CountSelected = 0
     For ix As Integer = 0 To Me.Count - 1
       If Me.Item(ix).IsSelected = True Then
@@ -252,24 +252,24 @@ Public Class dispAuxInfo
       End If
     Next
   End Function
-  Public Sub deSelectAll()
+  Public Sub deSelectAll() Implements IdispList.deSelectAll
     For ix As Integer = 0 To Me.Count - 1
       Me.Item(ix).IsSelected = False
     Next
   End Sub
-  Public Sub deSelectAll(cbo As ComboBox)
+  Public Sub deSelectAll(cbo As ComboBox) Implements IdispList.deSelectAll
     For ix As Integer = 0 To Me.Count - 1
       Me.Item(ix).IsSelected = False
     Next
     cbo.Items.Refresh()
   End Sub
-  Public Sub deSelectAll(lv As ListView)
+  Public Sub deSelectAll(lv As ListView) Implements IdispList.deSelectAll
     For ix As Integer = 0 To Me.Count - 1
       Me.Item(ix).IsSelected = False
     Next
     lv.Items.Refresh()
   End Sub
-  Public Function FirstSelectedIndex() As Integer
+  Public Function FirstSelectedIndex() As Integer Implements IdispList.FirstSelectedIndex
     For ix As Integer = 0 To Me.Count - 1
       If Me.Item(ix).IsSelected = True Then
         Return ix
@@ -281,7 +281,7 @@ Public Class dispAuxInfo
   ''' Compares the trimmed text, ignoring case, against each item's full "col0|col1|col2" Text.
   ''' Returns the first match, or -1 if none matches.
   ''' </summary>
-  Public Function Get_Index(txt As String) As Integer
+  Public Function Get_Index(txt As String) As Integer Implements IdispList.Get_Index
     txt = txt.Trim
     For ix As Integer = 0 To Me.Count - 1
       If String.Compare(txt, Me.Item(ix).Text, StringComparison.InvariantCultureIgnoreCase) = 0 Then
@@ -294,7 +294,7 @@ Public Class dispAuxInfo
   ''' Moves checked items to the front and keeps their relative order, with lclIX as the next slot
   ''' for a checked item. Unchecked A, checked B, unchecked C, checked D becomes B,D,A,C.
   ''' </summary>
-  Public Sub PutChecks2Top()
+  Public Sub PutChecks2Top() Implements IdispList.PutChecks2Top
     Dim lclIX As Integer = 0
     For ix As Integer = 0 To Me.Count - 1
       If Me.Item(ix).IsChecked = True Then
@@ -307,13 +307,13 @@ Public Class dispAuxInfo
       End If
     Next
   End Sub
-  Public Sub SetChecked(indx As Integer, bool As Boolean)
+  Public Sub SetChecked(indx As Integer, bool As Boolean) Implements IdispList.SetChecked
     ' An out-of-range index is ignored without error.
     If indx < 0 OrElse indx >= Me.Count Then Return
     Me.Item(indx).IsChecked = bool
 
   End Sub
-  Public Sub SetSelected(indx As Integer, bool As Boolean)
+  Public Sub SetSelected(indx As Integer, bool As Boolean) Implements IdispList.SetSelected
     If indx < 0 OrElse indx >= Me.Count Then Return
     Me.Item(indx).IsSelected = bool
   End Sub
@@ -321,7 +321,7 @@ Public Class dispAuxInfo
   ''' Does the same reordering as PutChecks2Top, but through Items, so bound views get no
   ''' CollectionChanged and need a refresh.
   ''' </summary>
-  Public Sub SortByChecked() 'NOT USED OFTEN IN THIS APP
+  Public Sub SortByChecked() Implements IdispList.SortByChecked 'NOT USED OFTEN IN THIS APP
     Dim lclIX As Integer = 0
     For ix As Integer = 0 To Me.Items.Count - 1   '<-- SORTS NON-CHECKED ITEMS TO BOTTOM
       If Me.Items(ix).IsChecked = True Then
@@ -334,7 +334,7 @@ Public Class dispAuxInfo
       End If
     Next
   End Sub
-  Public Sub SortByField(fldName As String, Optional noReverse As Boolean = False)
+  Public Sub SortByField(fldName As String, Optional noReverse As Boolean = False) Implements IdispList.SortByField
     'lv.Sort Not safe to use Me.Sort(lv.Sort is a void method)as WILL REVERSE if called 2x in a row
     Static prevFldName As String = ""
     Static reversed As Boolean = False
@@ -464,7 +464,7 @@ rvrse:
   ''' Works like SortByChecked but uses IsSelected, and also edits Items without change
   ''' notifications.
   ''' </summary>
-  Public Sub SortBySelected()
+  Public Sub SortBySelected() Implements IdispList.SortBySelected
     Dim lclIX As Integer = 0
     For ix As Integer = 0 To Me.Items.Count - 1   '<-- SORTS NON-SELECTED ITEMS TO BOTTOM
       If Me.Items(ix).IsSelected = True Then

@@ -696,7 +696,7 @@ Public Class dispScrnRec
     ''' <summary>
     ''' Column setters raise no PropertyChanged; only Text and the check-box flags do.
     ''' </summary>
-    Public Property Column1 As String Implements IdispRec.Column1
+    Public Property Column1 As String
         Get
             Return lclColumn1
         End Get
@@ -724,7 +724,7 @@ Public Class dispScrnRec
     End Property
 
     Private lclColumn2 As String
-    Public Property Column2 As String Implements IdispRec.Column2
+    Public Property Column2 As String
         Get
             Return lclColumn2
         End Get

@@ -66,7 +66,7 @@ Public Class dispSpinals
 
     End Sub
 
-    Public Function FirstSelectedIndex() As Integer
+    Public Function FirstSelectedIndex() As Integer Implements NAV4_DBAcc.IdispList.FirstSelectedIndex
         Return -1
     End Function
 

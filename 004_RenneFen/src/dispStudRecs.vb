@@ -21,12 +21,10 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
         frm_ControlPanel = CP_frm
     End Sub
 
-    Overloads Function AddItem(ByRef frm As StudentInfo, ByVal recKey As String) As Integer _
-    Implements IdispList.AddItem
+    Overloads Function AddItem(ByRef frm As StudentInfo, ByVal recKey As String) As Integer
         Return AddItem(frm, recKey, "")
     End Function
-    Overloads Function AddItem(ByRef frm As StudentInfo, ByVal recKey As String, ByVal displayText As String) As Integer _
-    Implements IdispList.AddItem
+    Overloads Function AddItem(ByRef frm As StudentInfo, ByVal recKey As String, ByVal displayText As String) As Integer
         'Return 0 if added ok; 1 if replace; -1 if error
         AddItem = 0
         Dim indx As Integer = GetIndex(frm)
@@ -54,13 +52,33 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
             AddItem = 1
         End If
     End Function
-    Overloads Function AddItem(ByRef frm As VisitDtl, ByVal recKey As String) As Integer _
-    Implements IdispList.AddItem
+    Overloads Function AddItem(ByRef frm As VisitDtl, ByVal recKey As String) As Integer
         Return AddItem(frm, recKey, "")
     End Function
+    Overloads Function AddItem(ByRef frm As VisitDtl, ByVal recKey As String, ByVal displayText As String) As Integer
+        'Return 0 if added ok; 1 if replace; -1 if error
+        AddItem = 0
+        Dim indx As Integer = GetIndex(frm)
+        If indx = -1 Then
+            Try
+                Me.Add(New dispStudRec(frm, recKey, displayText))
+                frm_ControlPanel.Change_WindowSize("VisitDtl", "+")
+                RefreshLists()
+            Catch ex As Exception
+                Share_Rpts.Put2LogFile("dispStudRecs.AddItem(VD): Error - " & ex.Message)
+                AddItem = -1
+            End Try
+        Else
+            With Me.Item(indx)
+                .RecordKey = recKey
+                .Text = displayText
+            End With
+            RefreshLists()
+            AddItem = 1
+        End If
+    End Function
 
-    Shadows Sub DeleteItem(ByRef frm As StudentInfo) _
-    Implements IdispList.DeleteItem
+    Shadows Sub DeleteItem(ByRef frm As StudentInfo)
         Dim Indx As Integer = GetIndex(frm)
         If Indx > -1 Then
             ' Removing through Items raises no collection change notification, so RefreshLists
@@ -70,8 +88,7 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
             RefreshLists()
         End If
     End Sub
-    Shadows Sub DeleteItem(ByRef frm As VisitDtl) _
-     Implements IdispList.DeleteItem
+    Shadows Sub DeleteItem(ByRef frm As VisitDtl)
         Dim Indx As Integer = GetIndex(frm)
         If Indx > -1 Then
             Items.RemoveAt(Indx)
@@ -119,8 +136,7 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
     ''' Default property: list(frm) reads or sets the key of that form's entry. Reading an
     ''' unlisted form gives "", and setting one is ignored. The value set is trimmed.
     ''' </summary>
-    Default Overloads Property ItemKey(ByVal frm As StudentInfo) As String _
-     Implements IdispList.ItemKey
+    Default Overloads Property ItemKey(ByVal frm As StudentInfo) As String
         Get
             Dim indx As Integer = GetIndex(frm)
             If indx > -1 Then
@@ -136,8 +152,7 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
             End If
         End Set
     End Property
-    Default Overloads Property ItemKey(ByVal frm As VisitDtl) As String _
-     Implements IdispList.ItemKey
+    Default Overloads Property ItemKey(ByVal frm As VisitDtl) As String
         Get
             Dim indx As Integer = GetIndex(frm)
             If indx > -1 Then
@@ -157,8 +172,7 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
     ''' <summary>
     ''' Uses the same lookup rules as ItemKey; the stored text is trimmed.
     ''' </summary>
-    Overloads Property ItemText(ByVal frm As StudentInfo) As String _
-        Implements IdispList.ItemText
+    Overloads Property ItemText(ByVal frm As StudentInfo) As String
         Get
             Dim indx As Integer = GetIndex(frm)
             If indx > -1 Then
@@ -174,8 +188,7 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
             End If
         End Set
     End Property
-    Overloads Property ItemText(ByVal frm As VisitDtl) As String _
-        Implements IdispList.ItemText
+    Overloads Property ItemText(ByVal frm As VisitDtl) As String
         Get
             Dim indx As Integer = GetIndex(frm)
             If indx > -1 Then
@@ -192,8 +205,7 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
         End Set
     End Property
 
-    Overloads Sub SetSelected(ByVal dsr As dispStudRec, ByVal bool As Boolean) _
-        Implements IdispList.SetSelected
+    Overloads Sub SetSelected(ByVal dsr As dispStudRec, ByVal bool As Boolean)
         ' Only entries that belong to this list are changed; anything else is ignored.
         If MyBase.Contains(dsr) Then
             dsr.IsSelected = bool
@@ -238,8 +250,7 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
         Return -1
     End Function
 
-    Overloads Property AllEnabled(ByVal cbo As ComboBox) As Boolean _
-      Implements IdispList.AllEnabled
+    Overloads Property AllEnabled(ByVal cbo As ComboBox) As Boolean
         Get
             For i As Integer = 0 To Count() - 1
                 If MyBase.Item(i).IsEnabled = False Then
@@ -255,8 +266,7 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
             cbo.Items.Refresh()
         End Set
     End Property
-    Overloads Property AllEnabled(ByVal lv As ListView) As Boolean _
-        Implements IdispList.AllEnabled
+    Overloads Property AllEnabled(ByVal lv As ListView) As Boolean
         Get
             For i As Integer = 0 To Count() - 1
                 If MyBase.Item(i).IsEnabled = False Then
@@ -310,7 +320,7 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
         lv.Items.Refresh()
     End Sub
 
-    Function FirstSelectedIndex() As Integer
+    Function FirstSelectedIndex() As Integer Implements IdispList.FirstSelectedIndex
         'returns index of 1st selected item or -1 if nothing found
         For i As Integer = 0 To Count() - 1
             If MyBase.Item(i).IsSelected Then
@@ -333,7 +343,7 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
         Return -1
     End Function
 
-    Sub PutChecks2Top()
+    Sub PutChecks2Top() Implements IdispList.PutChecks2Top
         'some lists (eg cbo_StudTo --> Create Attachment)
         '   ONLY want the checked items.
         Dim rowChkd As Integer = 0
@@ -350,7 +360,7 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
         Next
     End Sub
 
-    Sub SetChecked(ByVal indx As Integer, ByVal bool As Boolean)
+    Sub SetChecked(ByVal indx As Integer, ByVal bool As Boolean) Implements IdispList.SetChecked
         ' Only indexes 1 through Count-1 are accepted. The list is re-sorted afterwards, so an
         ' index held by the caller may no longer point at the same entry.
         If indx > 0 AndAlso indx < Count() Then
@@ -358,7 +368,7 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
             SortByChecked()
         End If
     End Sub
-    Overloads Sub SetSelected(ByVal indx As Integer, ByVal bool As Boolean)
+    Overloads Sub SetSelected(ByVal indx As Integer, ByVal bool As Boolean) Implements IdispList.SetSelected
         ' Uses the same index range as SetChecked. Selected entries move to the top
         ' afterwards, so held indexes can change.
         If indx > 0 AndAlso indx < Count() Then
@@ -367,7 +377,7 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
         End If
     End Sub
 
-    Sub SortByChecked()
+    Sub SortByChecked() Implements IdispList.SortByChecked
         'puts all checked visits(studs) at top of lists
         Dim topIndx As Integer = 0
         ' This works on Items, which raises no collection change notification. Callers showing
@@ -487,7 +497,7 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
         End Try
     End Sub
 
-    Sub SortBySelected()
+    Sub SortBySelected() Implements IdispList.SortBySelected
         'puts all selected visits(studs) at top of lists
         Dim topIndx As Integer = 0
         For i As Integer = 0 To Items.Count - 1

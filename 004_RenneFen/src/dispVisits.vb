@@ -21,11 +21,11 @@ Public Class dispVisits
         MyBase.New()
     End Sub
     'dispVisits Class Count() Function
-    Public Function Count() As Integer
+    Public Function Count() As Integer Implements IdispList.Count
         Return MyBase.Count
     End Function
     'dispVisits Class CountChecked() Function
-    Public Function CountChecked() As Integer Implements IdispList.Count_Checked
+    Public Function CountChecked() As Integer
         Dim cnt As Integer = 0
         For i As Integer = 0 To Count() - 1
             If Item(i).IsChecked Then cnt += 1
@@ -33,7 +33,7 @@ Public Class dispVisits
         Return cnt
     End Function
     'dispVisits Class CountSelected() Function
-    Public Function CountSelected() As Integer
+    Public Function CountSelected() As Integer Implements IdispList.CountSelected
         Dim cnt As Integer = 0
         For i As Integer = 0 To Count() - 1
             If Item(i).IsSelected Then cnt += 1
@@ -41,20 +41,20 @@ Public Class dispVisits
         Return cnt
     End Function
     'dispVisits Class deSelectAll() Procedure
-    Public Sub deSelectAll()
+    Public Sub deSelectAll() Implements IdispList.deSelectAll
         For i As Integer = 0 To Count() - 1
             Item(i).IsSelected = False
         Next
     End Sub
     'dispVisits Class deSelectAll(Combobox) Procedure
-    Public Sub deSelectAll(ByVal cbo As Windows.Controls.ComboBox)
+    Public Sub deSelectAll(ByVal cbo As System.Windows.Controls.ComboBox) Implements IdispList.deSelectAll
         For i As Integer = 0 To Count() - 1
             Item(i).IsSelected = False
         Next
         cbo.Items.Refresh()
     End Sub
     'dispVisits Class deSelectAll(ListView) Procedure
-    Public Sub deSelectAll(ByVal lv As Windows.Controls.ListView)
+    Public Sub deSelectAll(ByVal lv As System.Windows.Controls.ListView) Implements IdispList.deSelectAll
         For i As Integer = 0 To Count() - 1
             Item(i).IsSelected = False
         Next
@@ -72,21 +72,21 @@ Public Class dispVisits
         Return -1
     End Function
     'dispVisits Class FirstCheckedIndex() Function
-    Public Function FirstCheckedIndex() As Integer Implements IdispList.First_CheckedIndex
+    Public Function FirstCheckedIndex() As Integer
         For i As Integer = 0 To Count() - 1
             If Item(i).IsChecked Then Return i
         Next
         Return -1
     End Function
     'dispVisits Class FirstSelectedIndex() Function
-    Public Function FirstSelectedIndex() As Integer
+    Public Function FirstSelectedIndex() As Integer Implements IdispList.FirstSelectedIndex
         For i As Integer = 0 To Count() - 1
             If Item(i).IsSelected Then Return i
         Next
         Return -1
     End Function
     'dispVisits Class Get_Index(txt) Function
-    Public Function Get_Index(ByVal txt As String) As Integer Implements IdispList.Get_ItemIndex
+    Public Function Get_Index(ByVal txt As String) As Integer Implements IdispList.Get_Index
         ' Only txt is trimmed, not the item Text. The match ignores case using the invariant
         ' culture and returns the first hit, or -1.
         txt = txt.Trim
@@ -96,21 +96,21 @@ Public Class dispVisits
         Return -1
     End Function
     'dispVisits Class SetChecked(indx, bool) Procedure
-    Public Sub SetChecked(ByVal indx As Integer, ByVal [bool] As Boolean) Implements IdispList.setIsChecked
+    Public Sub SetChecked(ByVal indx As Integer, ByVal [bool] As Boolean) Implements IdispList.SetChecked
         If indx >= 0 AndAlso indx < Count() Then
             Item(indx).IsChecked = [bool]
             SortByChecked()
         End If
     End Sub
     'dispVisits Class SetSelected(indx, bool) Procedure
-    Public Sub SetSelected(ByVal indx As Integer, ByVal [bool] As Boolean)
+    Public Sub SetSelected(ByVal indx As Integer, ByVal [bool] As Boolean) Implements IdispList.SetSelected
         If indx >= 0 AndAlso indx < Count() Then
             Item(indx).IsSelected = [bool]
             SortBySelected()
         End If
     End Sub
     'dispVisits Class SortByChecked() Procedure
-    Public Sub SortByChecked() Implements IdispList.SortByCheck
+    Public Sub SortByChecked() Implements IdispList.SortByChecked
         ' Moves checked items to the front and keeps their relative order. insrt_At counts the
         ' checked items placed so far. Moving an item from i to an earlier slot only shifts the
         ' items in between, so i still points at the next unvisited item. Example: [A, B*, C, D*]
@@ -130,7 +130,7 @@ Public Class dispVisits
         Next
     End Sub
     'dispVisits Class SortBySelected() Procedure
-    Public Sub SortBySelected()
+    Public Sub SortBySelected() Implements IdispList.SortBySelected
         Dim insrt_At As Integer = 0
         For i As Integer = 0 To Items.Count - 1
             If Items(i).IsSelected Then
@@ -144,7 +144,7 @@ Public Class dispVisits
         Next
     End Sub
     'dispVisits Class PutChecks2Top() Procedure
-    Public Sub PutChecks2Top() Implements IdispList.Put_Checks2Top
+    Public Sub PutChecks2Top() Implements IdispList.PutChecks2Top
         Dim insrt_At As Integer = 0
         For i As Integer = 0 To Count() - 1
             If Item(i).IsChecked Then
@@ -159,7 +159,7 @@ Public Class dispVisits
     End Sub
     'dispVisits Set/Get Properties
     'AllEnabled Property
-    Public Property AllEnabled(ByVal cbo As Windows.Controls.ComboBox) As Boolean
+    Public Property AllEnabled(ByVal cbo As System.Windows.Controls.ComboBox) As Boolean
         Get
             ' An empty list reports True.
             Dim state As Boolean = True
@@ -179,7 +179,7 @@ Public Class dispVisits
             cbo.Items.Refresh()
         End Set
     End Property
-    Public Property AllEnabled(ByVal lv As Windows.Controls.ListView) As Boolean
+    Public Property AllEnabled(ByVal lv As System.Windows.Controls.ListView) As Boolean
         Get
             Dim state As Boolean = True
             For i As Integer = 0 To Count() - 1
@@ -201,7 +201,7 @@ Public Class dispVisits
 
 #Region "Sorting"
     'SortByField Procedure
-    Public Sub SortByField(ByVal fldName As String, Optional ByVal noReverse As Boolean = False)
+    Public Sub SortByField(ByVal fldName As String, Optional ByVal noReverse As Boolean = False) Implements IdispList.SortByField
         ' Static locals here are kept per collection instance, so each list remembers its own last
         ' sort field and direction between calls. doToggle True means the last sort on LastFld was
         ' ascending.

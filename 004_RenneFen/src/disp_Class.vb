@@ -208,32 +208,32 @@ Public Class disp3Cols
         End Set
     End Property
 
-    Public Shadows Function Count() As Integer
+    Public Shadows Function Count() As Integer Implements IdispList.Count
         Return Me.Items.Count
     End Function
 
-    Public Function CountSelected() As Integer
+    Public Function CountSelected() As Integer Implements IdispList.CountSelected
         Dim cnt As Integer = 0
         For x = 0 To Count() - 1 : If Me.Item(x).IsSelected Then cnt += 1
         Next
         Return cnt
     End Function
 
-    Public Sub deSelectAll()
+    Public Sub deSelectAll() Implements IdispList.deSelectAll
         For x = 0 To Count() - 1 : Me.Item(x).IsSelected = False : Next
     End Sub
 
-    Public Sub deSelectAll(cbo As System.Windows.Controls.ComboBox)
+    Public Sub deSelectAll(cbo As System.Windows.Controls.ComboBox) Implements IdispList.deSelectAll
         For x = 0 To Count() - 1 : Me.Item(x).IsSelected = False : Next
         cbo.Items.Refresh()
     End Sub
 
-    Public Sub deSelectAll(lv As System.Windows.Controls.ListView)
+    Public Sub deSelectAll(lv As System.Windows.Controls.ListView) Implements IdispList.deSelectAll
         For x = 0 To Count() - 1 : Me.Item(x).IsSelected = False : Next
         lv.Items.Refresh()
     End Sub
 
-    Public Function FirstSelectedIndex() As Integer
+    Public Function FirstSelectedIndex() As Integer Implements IdispList.FirstSelectedIndex
         For x = 0 To Count() - 1 : If Me.Item(x).IsSelected Then Return x
         Next
         Return -1
@@ -243,7 +243,7 @@ Public Class disp3Cols
     ''' Only the search text is trimmed. It is matched without case against each row's Text, which
     ''' reads back Ref_Key.
     ''' </summary>
-    Public Function Get_Index(ByVal txt As String) As Integer
+    Public Function Get_Index(ByVal txt As String) As Integer Implements IdispList.Get_Index
         txt = txt.Trim
         For x As Integer = 0 To Count() - 1
             If String.Compare(txt, Me.Item(x).Text, True) = 0 Then
@@ -258,7 +258,7 @@ Public Class disp3Cols
     ''' row is only ever moved to an index below x, so rows still to be visited stay where they are.
     ''' Example: a, B✓, c, D✓ becomes B, D, a, c.
     ''' </summary>
-    Public Sub PutChecks2Top()
+    Public Sub PutChecks2Top() Implements IdispList.PutChecks2Top
         Dim newPos As Integer = 0, x As Integer : Dim tmp As disp3Col
         For x = 0 To Count() - 1
             If Me.Item(x).IsChecked Then
@@ -269,15 +269,15 @@ Public Class disp3Cols
     End Sub
 
 
-    Public Sub SetChecked(ByVal indx As Integer, ByVal [bool] As Boolean)
+    Public Sub SetChecked(ByVal indx As Integer, ByVal [bool] As Boolean) Implements IdispList.SetChecked
 
     End Sub
 
-    Public Sub SetSelected(ByVal indx As Integer, ByVal [bool] As Boolean)
+    Public Sub SetSelected(ByVal indx As Integer, ByVal [bool] As Boolean) Implements IdispList.SetSelected
 
     End Sub
 
-    Public Sub SortByChecked()
+    Public Sub SortByChecked() Implements IdispList.SortByChecked
 
     End Sub
 
@@ -285,7 +285,7 @@ Public Class disp3Cols
     ''' prevFld and sortRev are Static, so this list remembers the last sort between calls. Field
     ''' names compare without case under Option Compare Text.
     ''' </summary>
-    Public Sub SortByField(fldName As String, Optional noReverse As Boolean = False)
+    Public Sub SortByField(fldName As String, Optional noReverse As Boolean = False) Implements IdispList.SortByField
         Static prevFld As String = "", sortRev As Boolean = False
         Dim cols As Integer
         Dim isPrev As Boolean = False
@@ -369,7 +369,7 @@ same2:
         End Try
     End Sub
 
-    Public Sub SortBySelected()
+    Public Sub SortBySelected() Implements IdispList.SortBySelected
 
     End Sub
 

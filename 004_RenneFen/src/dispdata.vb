@@ -67,10 +67,10 @@ Public Class dispPrivs
             lv.Items.Refresh()
         End Set
     End Property
-    Public Function Count() As Integer
+    Public Function Count() As Integer Implements NAV4_DBAcc.IdispList.Count
         Return MyBase.Count
     End Function
-    Public Function CountSelected() As Integer
+    Public Function CountSelected() As Integer Implements NAV4_DBAcc.IdispList.CountSelected
         Dim retval As Integer = 0
         For ndx As Integer = 0 To Me.Count() - 1
             If Me.Item(ndx).IsSelected Then
@@ -79,18 +79,18 @@ Public Class dispPrivs
         Next ndx
         Return retval
     End Function
-    Public Sub deSelectAll()
+    Public Sub deSelectAll() Implements NAV4_DBAcc.IdispList.deSelectAll
         For ndx As Integer = 0 To Me.Count() - 1
             Me.Item(ndx).IsSelected = False
         Next ndx
     End Sub
-    Public Sub deSelectAll(cbo As ComboBox)
+    Public Sub deSelectAll(cbo As ComboBox) Implements NAV4_DBAcc.IdispList.deSelectAll
         For ndx As Integer = 0 To Me.Count() - 1
             Me.Item(ndx).IsSelected = False
         Next ndx
         cbo.Items.Refresh()
     End Sub
-    Public Sub deSelectAll(lv As ListView)
+    Public Sub deSelectAll(lv As ListView) Implements NAV4_DBAcc.IdispList.deSelectAll
         For ndx As Integer = 0 To Me.Count() - 1
             Me.Item(ndx).IsSelected = False
         Next ndx
@@ -99,7 +99,7 @@ Public Class dispPrivs
     ''' <summary>
     ''' Returns -1 when nothing is selected.
     ''' </summary>
-    Public Function FirstSelectedIndex() As Integer
+    Public Function FirstSelectedIndex() As Integer Implements NAV4_DBAcc.IdispList.FirstSelectedIndex
         For ndx As Integer = 0 To Me.Count() - 1
             If Me.Item(ndx).IsSelected Then
                 Return ndx
@@ -111,7 +111,7 @@ Public Class dispPrivs
     ''' Trims the input and compares it to Text ignoring case; the first match wins, -1 when none. A
     ''' Nothing argument throws.
     ''' </summary>
-    Public Function Get_Index(txt As String) As Integer
+    Public Function Get_Index(txt As String) As Integer Implements NAV4_DBAcc.IdispList.Get_Index
         txt = txt.Trim
         For ndx As Integer = 0 To Me.Count() - 1
             If String.Compare(txt, Me.Item(ndx).Text, True) = 0 Then
@@ -120,7 +120,7 @@ Public Class dispPrivs
         Next ndx
         Return -1
     End Function
-    Public Sub PutChecks2Top()
+    Public Sub PutChecks2Top() Implements NAV4_DBAcc.IdispList.PutChecks2Top
         Dim ndx, oldndx As Integer
         Dim aPriv As dispPriv
 
@@ -139,7 +139,7 @@ Public Class dispPrivs
             End If
         Next oldndx
     End Sub
-    Public Sub SetChecked(indx As Integer, bool As Boolean)
+    Public Sub SetChecked(indx As Integer, bool As Boolean) Implements NAV4_DBAcc.IdispList.SetChecked
         If indx > 0 AndAlso indx < Me.Count() Then
             Me.Item(indx).IsChecked = bool
 
@@ -147,14 +147,14 @@ Public Class dispPrivs
         End If
     End Sub
 
-    Public Sub SetSelected(indx As Integer, bool As Boolean)
+    Public Sub SetSelected(indx As Integer, bool As Boolean) Implements NAV4_DBAcc.IdispList.SetSelected
         If indx > 0 AndAlso indx < Me.Count() Then
             Me.Item(indx).IsSelected = bool
 
             Me.SortBySelected()
         End If
     End Sub
-    Public Sub SortByChecked()
+    Public Sub SortByChecked() Implements NAV4_DBAcc.IdispList.SortByChecked
         Dim last, last2, ndx As Integer
         Dim aPriv As dispPriv
 
@@ -172,7 +172,7 @@ Public Class dispPrivs
             End If
         Next
     End Sub
-    Public Sub SortByField(fldName As String, Optional noReverse As Boolean = False)
+    Public Sub SortByField(fldName As String, Optional noReverse As Boolean = False) Implements NAV4_DBAcc.IdispList.SortByField
         ' Static locals in an instance method are kept per list, so each dispPrivs remembers its
         ' own last sort field and direction between calls.
         Static prevSort As String = ""
@@ -305,7 +305,7 @@ Re_Sort:
         End Try
     End Sub
 
-    Public Sub SortBySelected()
+    Public Sub SortBySelected() Implements NAV4_DBAcc.IdispList.SortBySelected
         Dim last, last2, ndx As Integer
         Dim aPriv As dispPriv
 
@@ -395,10 +395,10 @@ Public Class dispProcDtl
     Private lclFromDate As String = ""
     Private lclToDate As String = ""
     Private lclFrequency As String = ""
-    Private lclTime_of_DayColor As Windows.Media.SolidColorBrush
-    Private lclFromDateColor As Windows.Media.SolidColorBrush
-    Private lclToDateColor As Windows.Media.SolidColorBrush
-    Private lclFrequencyColor As Windows.Media.SolidColorBrush
+    Private lclTime_of_DayColor As System.Windows.Media.SolidColorBrush
+    Private lclFromDateColor As System.Windows.Media.SolidColorBrush
+    Private lclToDateColor As System.Windows.Media.SolidColorBrush
+    Private lclFrequencyColor As System.Windows.Media.SolidColorBrush
 
     Public Sub New()
         SetColors()
@@ -447,11 +447,11 @@ Public Class dispProcDtl
             Call SetColors()
         End Set
     End Property
-    Property FrequencyColor As Windows.Media.SolidColorBrush
+    Property FrequencyColor As System.Windows.Media.SolidColorBrush
         Get
             Return lclFrequencyColor
         End Get
-        Set(value As Windows.Media.SolidColorBrush)
+        Set(value As System.Windows.Media.SolidColorBrush)
             lclFrequencyColor = value
             NotifyPropertyChanged("FrequencyColor")
         End Set
@@ -472,11 +472,11 @@ Public Class dispProcDtl
             End If
         End Set
     End Property
-    Property FromDateColor As Windows.Media.SolidColorBrush
+    Property FromDateColor As System.Windows.Media.SolidColorBrush
         Get
             Return lclFromDateColor
         End Get
-        Set(value As Windows.Media.SolidColorBrush)
+        Set(value As System.Windows.Media.SolidColorBrush)
             lclFromDateColor = value
             NotifyPropertyChanged("FromDateColor")
         End Set
@@ -519,11 +519,11 @@ Public Class dispProcDtl
             Call SetColors()
         End Set
     End Property
-    Property Time_of_DayColor As Windows.Media.SolidColorBrush
+    Property Time_of_DayColor As System.Windows.Media.SolidColorBrush
         Get
             Return lclTime_of_DayColor
         End Get
-        Set(value As Windows.Media.SolidColorBrush)
+        Set(value As System.Windows.Media.SolidColorBrush)
             lclTime_of_DayColor = value
             NotifyPropertyChanged("Time_of_DayColor")
         End Set
@@ -547,17 +547,17 @@ Public Class dispProcDtl
             End If
         End Set
     End Property
-    Property ToDateColor As Windows.Media.SolidColorBrush
+    Property ToDateColor As System.Windows.Media.SolidColorBrush
         Get
             Return lclToDateColor
         End Get
-        Set(value As Windows.Media.SolidColorBrush)
+        Set(value As System.Windows.Media.SolidColorBrush)
             lclToDateColor = value
             NotifyPropertyChanged("ToDateColor")
         End Set
     End Property
 
-    Public Property Student_Key As Integer Implements NAV4_DBAcc.IdispRec.Student_Key
+    Public Property Student_Key As Integer
         Get
             Return lclStudent_Key
         End Get

@@ -604,7 +604,7 @@ Public Class uc_Docs
       lv_MedsProcs.MouseUp
       '
       Dim lView As ListView = CType(sender, ListView)
-      Dim pos As Windows.Point = e.GetPosition(lView)
+      Dim pos As System.Windows.Point = e.GetPosition(lView)
       Dim hitMe As Object = GetElementFromPoint(lView, pos)
       '
       If hitMe IsNot Nothing Then
@@ -722,7 +722,7 @@ Public Class uc_Docs
                         medRec.Doc_Seq_No = docIndex
                         dispItem.Tag = "M" & docIndex.ToString
 
-                        Me.lclParentForm.Set_Dirty("Medz") = True
+                        Me.lclParentForm.StudRecModified("Medz") = True
                         recChged = True
                      End If
                   Else
@@ -733,7 +733,7 @@ Public Class uc_Docs
                         medRec.Doc_Seq_No = 0
                         dispItem.Tag = "M0"
 
-                        Me.lclParentForm.Set_Dirty("Medz") = True
+                        Me.lclParentForm.StudRecModified("Medz") = True
                         recChged = True
                      End If
                   End If
@@ -750,7 +750,7 @@ Public Class uc_Docs
                         Proc.Doc_Seq_No = docIndex
                         dispItem.Tag = "P" & docIndex.ToString
 
-                        Me.lclParentForm.Set_Dirty("Procs") = True
+                        Me.lclParentForm.StudRecModified("Procs") = True
                         recChged = True
                      End If
                   Else
@@ -761,7 +761,7 @@ Public Class uc_Docs
                         Proc.Doc_Seq_No = 0
                         dispItem.Tag = "P0"
 
-                        Me.lclParentForm.Set_Dirty("Procs") = True
+                        Me.lclParentForm.StudRecModified("Procs") = True
                         recChged = True
                      End If
                   End If
@@ -771,8 +771,8 @@ Public Class uc_Docs
       Next
 
       ' The Student dirty flag is recomputed from the Medz and Procs flags.
-      Me.lclParentForm.Set_Dirty("Student") =
-         Me.lclParentForm.Set_Dirty("Medz") Or Me.lclParentForm.Set_Dirty("Procs")
+      Me.lclParentForm.StudRecModified("Student") =
+         Me.lclParentForm.StudRecModified("Medz") Or Me.lclParentForm.StudRecModified("Procs")
    End Sub
 
    ''' <summary>
@@ -1151,16 +1151,16 @@ Public Class uc_Docs
       For Each medRec As MedGeneral In Me.lclStudRec.Medz
          If medRec.Doc_Seq_No = k Then
             medRec.Doc_Seq_No = 0
-            Me.lclParentForm.Set_Dirty("Medz") = True
+            Me.lclParentForm.StudRecModified("Medz") = True
          End If
       Next
       For Each Proc As Procedure In Me.lclStudRec.Procs
          If Proc.Doc_Seq_No = k Then
             Proc.Doc_Seq_No = 0
-            Me.lclParentForm.Set_Dirty("Procs") = True
+            Me.lclParentForm.StudRecModified("Procs") = True
          End If
       Next
-      Me.lclParentForm.Set_Dirty("Student") = Me.lclParentForm.Set_Dirty("Medz") OrElse Me.lclParentForm.Set_Dirty("Procs")
+      Me.lclParentForm.StudRecModified("Student") = Me.lclParentForm.StudRecModified("Medz") OrElse Me.lclParentForm.StudRecModified("Procs")
       '
       Me.eDocs.RemoveAt(j)
       Me.disp_extDocs.Remove(dispVstRec)
