@@ -15,11 +15,6 @@ Public Module GenDB
       LengthVarChar = 32
    End Enum
 
-   ''' <summary>Lengths Prep_Fld cuts a text to: LengthVarChar is the width of the Lists name columns.</summary>
-   Public Enum Fld_Type As Short
-      LengthVarChar = 32
-   End Enum
-
    Public Function Build_ConnectionString(ByRef dbtyp As Short, ByRef IniFile As String) As String
 
       Return Build_ConnectionString(dbtyp, IniFile, "", "")
