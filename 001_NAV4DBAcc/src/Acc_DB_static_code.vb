@@ -22,6 +22,14 @@ Partial Public Class Acc_DB
 
     End Function
 
+    ''' <summary>
+    ''' The login window, made here so that EstablishConnection itself names no window type and
+    ''' runs where the WPF assemblies are absent (tests on Linux).
+    ''' </summary>
+    Private Shared Function NewLoginForm() As Object
+        Return New Acc_Lvl
+    End Function
+
     Public Sub EstablishConnection(ByRef cs_main As String)
         Call EstablishConnection(cs_main, "")
     End Sub
@@ -112,7 +120,7 @@ Partial Public Class Acc_DB
                         '--- This is a login failure - showing the login form allows next loop iteration
                         '         to run.
                         '---
-                        Dim DbLogin As New Acc_Lvl
+                        Dim DbLogin As Object = NewLoginForm()
 
                         ' Failure to obtain a connection because no login information was 
                         '   available otherwise - prompt for login information

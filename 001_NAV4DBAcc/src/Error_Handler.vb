@@ -310,7 +310,10 @@ Public Class Error_Handler
                 loc = 12
                 ' At most three error windows are open at once. Past that, the error is still
                 ' logged if asked for, but it is not shown.
-                If CountErrFormsInUse() < 3 Then Display()
+                ' A window needs a running WPF application; without one (tests, no WPF) nothing is shown.
+                Dim wpfApp As Type = Type.GetType("System.Windows.Application, PresentationFramework")
+                If wpfApp IsNot Nothing AndAlso wpfApp.GetProperty("Current").GetValue(Nothing) IsNot Nothing AndAlso
+                   CountErrFormsInUse() < 3 Then Display()
             End If
 
             loc = 13
@@ -329,7 +332,7 @@ Public Class Error_Handler
             ' The loc value tells which step failed. Nothing from inside is passed on to the
             ' caller: a failure ends in a message box and the function returns False.
             If dbaTrace Then logit.LogMulti("Error_Handler.HandleError: Error - " & exc.Message & " [Location=" & loc.ToString & "]")
-            MessageBox.Show("Error in Error Handler!" & CRLF & exc.Message, "Internal Error in Error Handler")
+            ShowMsg("Error in Error Handler!" & CRLF & exc.Message, "Internal Error in Error Handler")
         End Try
 
     End Function

@@ -89,8 +89,7 @@ Public Module GenDB
                   curServer &= "You may select another database in the 'Administrivia' forms," & CRLF
                   curServer &= "     'System Maint.' tab."
 
-                  MessageBox.Show(curServer, "Last Database not Found",
-                                  MessageBoxButton.OK, MessageBoxImage.Information, MessageBoxResult.OK)
+                  ShowMsg(curServer, "Last Database not Found")
                End If
 
                ' CurDB holds the full file path here, but only the catalog name in the SQL Server
@@ -294,7 +293,7 @@ Public Module GenDB
                         keyName = "UserIDs"
                         ' Here the user id comes from section "UserIDs", keyed by this computer's
                         ' name, so each workstation can map to its own login.
-                        iniTxt = SafeNativeMethods.Get_INI_Val(IniFile, keyName, New ServerComputer().Name)
+                        iniTxt = SafeNativeMethods.Get_INI_Val(IniFile, keyName, Environment.MachineName)
                      Else
                         iniTxt = userid
                      End If

@@ -9,6 +9,7 @@ Module Program
 
     Sub Main()
         Dim folder As String = AppContext.BaseDirectory
+        Environment.CurrentDirectory = folder      ' the program's log files go beside it
         Dim ini As String = Path.Combine(folder, "NursesAide.ini")
         File.WriteAllLines(ini, {"[Database]", "Database_Type=1",
                                  "[SQL-Express]", "Data_Source=" & folder, "Initial_Catalog=NursesAide_Example", "UserID=nurse"})
@@ -18,6 +19,7 @@ Module Program
         Acc_DB.Share_Globals = globs
         db.EstablishConnection(Build_ConnectionString(globs.DBType, ini))
         db.School_No = 1
+        Acc_DB.Share_TblsUpdated.Initials = "AB"   ' the nurse who logged in
 
         Dim kid As New Student With {.Last_Name = "Doe", .First_Name = "Jane", .Gender = "F", .Date_of_Birth = #3/4/2015#}
         Dim studs As New Students()
