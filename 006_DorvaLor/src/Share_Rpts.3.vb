@@ -476,7 +476,12 @@ Partial Public Module Share_Rpts
 
    Public Function GetDataDir(dflt As String) As String
       'determine a location where report write/read is permitted...
-      GetDataDir = SpecialDirectories.CurrentUserApplicationData
+      ' Where the system names no such folder, the fallbacks below apply.
+      Try
+         GetDataDir = SpecialDirectories.CurrentUserApplicationData
+      Catch ex As IO.DirectoryNotFoundException
+         GetDataDir = ""
+      End Try
       Dim dx = GetDataDir.IndexOf("\Application Data")
       If dx > -1 Then
          GetDataDir = GetDataDir.Substring(0, dx + 17)
