@@ -618,6 +618,138 @@ Module ProjStuf
     End Class
 #End Region
 
+#Region " Student export and import "
+    ''' <summary>
+    ''' Writes the students whose keys meet keyCond (" = 12", " IN(12, 40)") to the text file, each
+    ''' table that holds their records in turn (Students first): a line "#table", a line of column
+    ''' names, then one line a row (tab-separated; NULL as \N). mode "No" only exports, "Yes" then
+    ''' moves the students to the archive school (999), "Complete" then deletes them and all their
+    ''' records. True when at least one student was written.
+    ''' </summary>
+    Public Function Export_Students(ByVal keyCond As String, ByVal fileName As String, ByVal mode As String) As Boolean
+        Try
+            If keyCond.Trim.Length = 0 OrElse fileName.Trim.Length = 0 Then Return False
+            Dim tables As List(Of String) = Student_Tables()
+            Dim studs As Integer = 0
+            Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(fileName)))
+            Using conn As New SqlClient.SqlConnection(NA_Globals.ConnectionStringMain), wr As New StreamWriter(fileName, False)
+                conn.Open()
+                For Each tbl As String In tables
+                    Using cmd As New SqlClient.SqlCommand("Select * From " & tbl & " Where Student_Key" & keyCond, conn),
+                          rdr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+                        wr.WriteLine("#" & tbl)
+                        Dim cols As New List(Of String)
+                        For i As Integer = 0 To rdr.FieldCount - 1
+                            cols.Add(rdr.GetName(i))
+                        Next
+                        wr.WriteLine(String.Join(vbTab, cols))
+                        While rdr.Read()
+                            Dim vals As New List(Of String)
+                            For i As Integer = 0 To rdr.FieldCount - 1
+                                vals.Add(Export_Value(rdr.GetValue(i)))
+                            Next
+                            wr.WriteLine(String.Join(vbTab, vals))
+                            If tbl = "Students" Then studs += 1
+                        End While
+                    End Using
+                Next
+            End Using
+            If uiTrace Then Logit.LogMulti("ProjStuf.Export_Students: " & studs.ToString & " students written to " & fileName)
+            If studs = 0 Then Return False
+
+            If mode = "Yes" Then
+                DB_Access.Run_SQL_Cmd(NA_Globals.DBType, "Update Students Set Last_School_No = School_No, School_No = 999 Where Student_Key" & keyCond)
+            ElseIf mode = "Complete" Then
+                tables.Reverse()
+                For Each tbl As String In tables
+                    DB_Access.Run_SQL_Cmd(NA_Globals.DBType, "Delete From " & tbl & " Where Student_Key" & keyCond)
+                Next
+            End If
+            Return True
+        Catch ex As Exception
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235314, "Error exporting students to " & fileName & ".",
+                                          ex, "Check that the folder exists and may be written to.", "ProjStuf.Export_Students")
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Reads a file written by Export_Students back into the database; students already in it
+    ''' (same Student_Key) are left as they are, with their records. Returns the number of students
+    ''' added.
+    ''' </summary>
+    Public Function Import_Students(ByVal fileName As String) As Integer
+        Dim added As Integer = 0
+        Try
+            Dim skip As New HashSet(Of String)
+            Dim tbl As String = "", cols() As String = Nothing
+            Using conn As New SqlClient.SqlConnection(NA_Globals.ConnectionStringMain)
+                conn.Open()
+                For Each ln As String In File.ReadAllLines(fileName)
+                    If ln.StartsWith("#") Then
+                        tbl = ln.Substring(1).Trim : cols = Nothing
+                    ElseIf cols Is Nothing Then
+                        cols = ln.Split(CChar(vbTab))
+                    ElseIf ln.Length > 0 Then
+                        Dim vals() As String = ln.Split(CChar(vbTab))
+                        Dim ky As String = vals(Array.IndexOf(cols, "Student_Key"))
+                        If tbl = "Students" Then
+                            Using chk As New SqlClient.SqlCommand("Select Count(*) From Students Where Student_Key = @k", conn)
+                                chk.Parameters.AddWithValue("@k", CInt(ky))
+                                If CInt(chk.ExecuteScalar()) > 0 Then skip.Add(ky) Else added += 1
+                            End Using
+                        End If
+                        If skip.Contains(ky) Then Continue For
+                        Using cmd As New SqlClient.SqlCommand("Insert Into " & tbl & " (" & String.Join(", ", cols) & ") Values (@p" &
+                                                              String.Join(", @p", Enumerable.Range(0, cols.Length)) & ")", conn)
+                            For i As Integer = 0 To cols.Length - 1
+                                cmd.Parameters.AddWithValue("@p" & i.ToString, Import_Value(vals(i)))
+                            Next
+                            cmd.ExecuteNonQuery()
+                        End Using
+                    End If
+                Next
+            End Using
+            If uiTrace Then Logit.LogMulti("ProjStuf.Import_Students: " & added.ToString & " students added from " & fileName)
+        Catch ex As Exception
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235315, "Error importing students from " & fileName & ".",
+                                          ex, "Check that the file is one the program exported.", "ProjStuf.Import_Students")
+        End Try
+        Return added
+    End Function
+
+    ''' <summary>The database's tables that hold students' records, Students first.</summary>
+    Private Function Student_Tables() As List(Of String)
+        Dim rv As New List(Of String) From {"Students"}
+        Dim sql As String = "Select c.table_name From information_schema.columns c Inner Join information_schema.tables t" &
+                            " On t.table_name = c.table_name Where c.column_name = 'Student_Key' And t.table_type = 'BASE TABLE'"
+        Using conn As New SqlClient.SqlConnection(NA_Globals.ConnectionStringMain), cmd As New SqlClient.SqlCommand(sql, conn)
+            conn.Open()
+            Using rdr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+                While rdr.Read()
+                    If Not rv.Contains(rdr.GetString(0)) Then rv.Add(rdr.GetString(0))
+                End While
+            End Using
+        End Using
+        Return rv
+    End Function
+
+    ''' <summary>A value of a line of Export_Students's file as its column gets it.</summary>
+    Private Function Import_Value(ByVal s As String) As Object
+        If String.Equals(s, "\N", StringComparison.Ordinal) Then Return DBNull.Value
+        Return Text.RegularExpressions.Regex.Replace(s, "\\([\\tnr])",
+                   Function(m) If(m.Groups(1).Value = "t", vbTab, If(m.Groups(1).Value = "n", vbLf, If(m.Groups(1).Value = "r", vbCr, "\"))))
+    End Function
+
+    ''' <summary>A column value as Export_Students writes it.</summary>
+    Private Function Export_Value(ByVal v As Object) As String
+        If v Is Nothing OrElse IsDBNull(v) Then Return "\N"
+        If TypeOf v Is Date Then Return CDate(v).ToString("yyyy-MM-ddTHH:mm:ss")
+        If TypeOf v Is Boolean Then Return If(CBool(v), "1", "0")
+        Return Convert.ToString(v, Globalization.CultureInfo.InvariantCulture).Replace("\", "\\").Replace(vbTab, "\t").Replace(vbLf, "\n").Replace(vbCr, "\r")
+    End Function
+#End Region
+
 #Region " Schools of a login "
     ''' <summary>
     ''' Fills the check list with the schools of this SQL login ("Lists" entries "&gt;" + SQL ID):
@@ -795,6 +927,152 @@ Module ProjStuf
                                           ex, "Check that the back-up folder exists and that SQL Server may write to it.", "ProjStuf.SQLBackup")
             Return False
         End Try
+    End Function
+
+    ''' <summary>
+    ''' Restores the session's database from the back-up file (replacing it). True on success.
+    ''' </summary>
+    Public Function SQLRestore(ByVal fileName As String) As Boolean
+        Dim dbName As String = SharedFns.Get_ParmVal(NA_Globals.ConnectionStringMain, "Initial Catalog", ";")
+        Try
+            SqlClient.SqlConnection.ClearAllPools()
+            Using conn As New SqlClient.SqlConnection(Master_ConnStr(NA_Globals.ConnectionStringMain)),
+                  cmd As New SqlClient.SqlCommand("RESTORE DATABASE @db FROM DISK = @file WITH REPLACE", conn)
+                conn.Open()
+                cmd.CommandTimeout = 0
+                cmd.Parameters.AddWithValue("@db", dbName)
+                cmd.Parameters.AddWithValue("@file", fileName)
+                cmd.ExecuteNonQuery()
+            End Using
+            If uiTrace Then Logit.LogMulti("ProjStuf.SQLRestore: " & dbName & " restored from " & fileName)
+            Return True
+        Catch ex As Exception
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235316, "Error restoring database " & dbName & ".",
+                                          ex, "Check that the file is a back-up of this database and that no one else is using it.", "ProjStuf.SQLRestore")
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Detaches the database dbName of connStr from its server and copies its files to
+    ''' targetBase (data file with the extension targetExt, "mdf" when empty; log file as
+    ''' targetBase_log.ldf); with detach False it is attached again afterwards. 0 on success, -1
+    ''' when it failed (told to the user when verbose).
+    ''' </summary>
+    Public Function SQLCopy(ByRef connStr As String, ByVal dbName As String, ByRef targetBase As String, ByRef targetExt As String,
+                            ByVal detach As Boolean, ByVal verbose As Boolean) As Integer
+        Try
+            If connStr.Trim.Length = 0 OrElse dbName.Trim.Length = 0 Then Throw New InvalidOperationException("Only the database of a stand-alone computer can be detached.")
+            Dim files As New List(Of String)
+            SqlClient.SqlConnection.ClearAllPools()
+            Using conn As New SqlClient.SqlConnection(Master_ConnStr(connStr))
+                conn.Open()
+                Using cmd As New SqlClient.SqlCommand("Select physical_name From sys.master_files Where database_id = DB_ID(@db) Order By type", conn)
+                    cmd.Parameters.AddWithValue("@db", dbName)
+                    Using rdr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+                        While rdr.Read()
+                            files.Add(rdr.GetString(0))
+                        End While
+                    End Using
+                End Using
+                Using cmd As New SqlClient.SqlCommand("EXEC sp_detach_db @dbname = @db", conn)
+                    cmd.Parameters.AddWithValue("@db", dbName)
+                    cmd.ExecuteNonQuery()
+                End Using
+                For i As Integer = 0 To files.Count - 1
+                    If i = 0 Then
+                        File.Copy(files(i), targetBase & "." & If(targetExt.Trim.Length = 0, "mdf", targetExt.TrimStart("."c)), True)
+                    Else
+                        File.Copy(files(i), targetBase & "_log" & Path.GetExtension(files(i)), True)
+                    End If
+                Next
+                If Not detach Then Call Attach_Files(conn, dbName, files)
+            End Using
+            Return 0
+        Catch ex As Exception
+            If uiTrace Then Logit.LogMulti("ProjStuf.SQLCopy: Error - " & ex.Message)
+            If verbose Then rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235317, "Error detaching database " & dbName & ".",
+                                                          ex, "Check that no one is using the database and that the folder may be written to.", "ProjStuf.SQLCopy")
+            Return -1
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Attaches the database file (named after the file) to the server, logging in with uid/pwd
+    ''' (Windows log-in when uid is empty). 0 on success, -1 when it failed.
+    ''' </summary>
+    Public Function SQLAttachDatabase(ByVal server As String, ByVal mdfFile As String, ByVal uid As String, ByVal pwd As String, ByVal verbose As Boolean) As Integer
+        Dim dbName As String = Path.GetFileNameWithoutExtension(mdfFile)
+        Try
+            Dim csb As New SqlClient.SqlConnectionStringBuilder With {.DataSource = server, .InitialCatalog = "master"}
+            If uid.Trim.Length = 0 Then
+                csb.IntegratedSecurity = True
+            Else
+                csb.UserID = uid
+                csb.Password = pwd
+            End If
+            Using conn As New SqlClient.SqlConnection(csb.ConnectionString)
+                conn.Open()
+                Call Attach_Files(conn, dbName, New List(Of String) From {mdfFile})
+            End Using
+            Return 0
+        Catch ex As Exception
+            If uiTrace Then Logit.LogMulti("ProjStuf.SQLAttachDatabase: Error - " & ex.Message)
+            If verbose Then rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235318, "Error attaching database " & dbName & ".",
+                                                          ex, "Check the file and that the server may read it.", "ProjStuf.SQLAttachDatabase")
+            Return -1
+        End Try
+    End Function
+
+    Private Sub Attach_Files(ByVal conn As SqlClient.SqlConnection, ByVal dbName As String, ByVal files As List(Of String))
+        Using cmd As New SqlClient.SqlCommand("EXEC sp_attach_db @dbname = @db, @filename1 = @f1" & If(files.Count > 1, ", @filename2 = @f2", ""), conn)
+            cmd.Parameters.AddWithValue("@db", dbName)
+            cmd.Parameters.AddWithValue("@f1", files(0))
+            If files.Count > 1 Then cmd.Parameters.AddWithValue("@f2", files(1))
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' For a networked computer with a local back-up database: makes the local database (the
+    ''' .ini's type 1) a copy of the network one (type 2), table by table.
+    ''' </summary>
+    Public Sub Sync_DBs()
+        Dim lclType As Short = 1, netType As Short = 2, ini As String = NA_Globals.IniFile
+        Try
+            Dim tables As New List(Of String)
+            Using src As New SqlClient.SqlConnection(GenDB.Build_ConnectionString(netType, ini)),
+                  dst As New SqlClient.SqlConnection(GenDB.Build_ConnectionString(lclType, ini))
+                src.Open() : dst.Open()
+                Using cmd As New SqlClient.SqlCommand("Select table_name From information_schema.tables Where table_type = 'BASE TABLE'", src),
+                      rdr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+                    While rdr.Read()
+                        tables.Add(rdr.GetString(0))
+                    End While
+                End Using
+                For Each tbl As String In tables
+                    Using del As New SqlClient.SqlCommand("Delete From " & tbl, dst)
+                        del.ExecuteNonQuery()
+                    End Using
+                    Using cmd As New SqlClient.SqlCommand("Select * From " & tbl, src), rdr As SqlClient.SqlDataReader = cmd.ExecuteReader(),
+                          bc As New SqlClient.SqlBulkCopy(dst)
+                        bc.DestinationTableName = tbl
+                        bc.BulkCopyTimeout = 0
+                        bc.WriteToServer(rdr)
+                    End Using
+                Next
+            End Using
+            clsListParams.Value("Backup_SQL", "LastBackUp") = Date.Today.ToString("yyyy/MM/dd")
+            SharedFns.ShowMsg("The local database now holds a copy of the network database.", "Databases Synchronized")
+        Catch ex As Exception
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235319, "Error synchronizing the local database with the network database.",
+                                          ex, "Check that both databases can be reached.", "ProjStuf.Sync_DBs")
+        End Try
+    End Sub
+
+    ''' <summary>The connection string with master as its database.</summary>
+    Private Function Master_ConnStr(ByVal connStr As String) As String
+        Return New SqlClient.SqlConnectionStringBuilder(connStr) With {.InitialCatalog = "master"}.ConnectionString
     End Function
 #End Region
 
