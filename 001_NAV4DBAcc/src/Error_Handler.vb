@@ -309,11 +309,8 @@ Public Class Error_Handler
             If ((action And ErrActions.Display) = ErrActions.Display) Then
                 loc = 12
                 ' At most three error windows are open at once. Past that, the error is still
-                ' logged if asked for, but it is not shown.
-                ' A window needs a running WPF application; without one (tests, no WPF) nothing is shown.
-                Dim wpfApp As Type = Type.GetType("System.Windows.Application, PresentationFramework")
-                If wpfApp IsNot Nothing AndAlso wpfApp.GetProperty("Current").GetValue(Nothing) IsNot Nothing AndAlso
-                   CountErrFormsInUse() < 3 Then Display()
+                ' logged if asked for, but it is not shown; nor is it without a WPF application.
+                If HasWpfApp() AndAlso CountErrFormsInUse() < 3 Then Display()
             End If
 
             loc = 13
@@ -332,10 +329,31 @@ Public Class Error_Handler
             ' The loc value tells which step failed. Nothing from inside is passed on to the
             ' caller: a failure ends in a message box and the function returns False.
             If dbaTrace Then logit.LogMulti("Error_Handler.HandleError: Error - " & exc.Message & " [Location=" & loc.ToString & "]")
-            ShowMsg("Error in Error Handler!" & CRLF & exc.Message, "Internal Error in Error Handler")
+            If HasWpfApp() Then ShowInternalError(exc)
         End Try
 
     End Function
+
+    ''' <summary>
+    ''' True while a WPF Application runs. Windows are shown only then: a host without one (a
+    ''' service, a console, a test run, where PresentationFramework may not even load) gets the
+    ''' log and the rethrow flag alone.
+    ''' </summary>
+    Private Shared Function HasWpfApp() As Boolean
+        Try
+            Return WpfAppRunning()
+        Catch ex As IO.FileNotFoundException
+            Return False
+        End Try
+    End Function
+
+    Private Shared Function WpfAppRunning() As Boolean
+        Return Application.Current IsNot Nothing
+    End Function
+
+    Private Shared Sub ShowInternalError(exc As Exception)
+        MessageBox.Show("Error in Error Handler!" & CRLF & exc.Message, "Internal Error in Error Handler")
+    End Sub
 
     Public Function ListAll(ByVal withPath As Boolean) As String
         Dim msgAll As String = ""
