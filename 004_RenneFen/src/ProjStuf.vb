@@ -21,6 +21,10 @@ Module ProjStuf
     Public Const NavLog As String = "NAV4_RenneFen"     'Section of the trace log written by this program
     Public Const cIniFileName As String = "NursesAide.ini"
     Public Const cDfltAccessLevel As String = "App_2 CV_22110 SI_22211022211 ADM_22211112211 PDA_2"
+    Public Const GC_DT_PREHISTORIC As Date = #1/1/1900#  'The date an unset date field holds
+    Public Const FMT_DT_WOYR As Short = 1               'Date_Chk flags: a date, not left blank
+    Public Const cNEW_REC As String = "(new)"           'Date column text of a note not yet saved
+    Public Const ObsrvMaxNo As Integer = 15             'Most observations a screening's Y/N string holds
 #End Region
 
 #Region " Enumerations "
@@ -41,6 +45,108 @@ Module ProjStuf
         Administrator = 4
         SysAdmin = 4
         Clinic = 5
+    End Enum
+
+    ''' <summary>
+    ''' The pick lists, numbered as GetListName (Generic) and the list tags of Admin number them.
+    ''' </summary>
+    Public Enum SelectLists
+        Allergies = 1
+        CallReason = 2
+        Objective_Assess = 3
+        CustomList2 = 4
+        CustomList = 5
+        DetailedTypes = 6
+        Frequencies = 7
+        DetailedQty = 8
+        ReleaseTo = 9
+        PrivacyBreach = 10
+        PrivacyReason = 11
+        Exemptions = 12
+        VisitTypes = 13
+        Catheter_Size = 14
+        Eye_Chart = 15
+        SBHC_Release = 16
+        SchedMedMissed = 17
+        Screenings = 18
+        Vision_Acuity = 19
+        Complaints = 20
+        CustomList3 = 21
+        OxTher_Calibrate = 22
+        Cath_Size = 23
+        Cath_Types = 24
+        Feedings = 25
+        Flush_Types = 26
+        Treatments = 27
+        Ostomy_Types = 28
+        Med_Delivery = 29
+        Oxygen_Types = 30
+        NAProc_Locs = 31
+        NAProc_Position = 32
+        Suction_Types = 33
+        NAProc_SupLocs = 34
+        Trach_Types = 35
+        Tube_Types = 36
+        User_Position = 37
+        Visit_Contacted = 38
+        Med_Brought_By = 39
+        Pain_Scale = 40
+        Proc_CuffSize = 41
+        Proc_Bp_Sites = 42
+        AdminTasks = 43
+        ScrnRefOutc = 44
+        Hygiene_Supps = 45
+        Visit_Results = 46
+        MedDispensed = 47
+        Custom3_List = 48
+        DrugReasons = 49
+        DrugResult = 50
+        Alert_Type = 51
+        Temp_Taken = 52
+        ToDo_List = 53
+        Med_Route = 54
+        Observe_Dentition = 55
+        UrineColor = 56
+        UrineClarity = 57
+        BM_Type = 58
+        BM_Other = 59
+        BM_Volume = 60
+        Referred_By = 61
+        SignsSymptoms = 62
+        BPSupLevel = 63
+        Screener = 64
+        Ketone_Blood = 65
+        BGProcSupInt = 66
+        Preferences = 67
+    End Enum
+
+    ''' <summary>Screening types, in the order of StudentInfo's screening tabs.</summary>
+    Public Enum Screen_Types
+        Vision = 0
+        Hearing = 1
+        Spinal = 2
+        HtWt = 3
+        Acanthosis = 4
+        Dental = 5
+        HeadLice = 6
+        BloodPress = 7
+        Drug = 8
+    End Enum
+
+    ''' <summary>Access levels clsPgmAccs.GetAccess answers with.</summary>
+    Public Class NA3_Util
+        Public Enum UserAccess_Type
+            NONE = 0
+            READ = 1
+            WRITE = 2
+        End Enum
+    End Class
+
+    ''' <summary>Database kinds as AdminCP names them (NA_Globals.DBType).</summary>
+    Public Enum eDBType As Short
+        AccDB = 1
+        SQLsr = 2
+        SQLsr_Ex = 3
     End Enum
 #End Region
 
@@ -103,6 +209,14 @@ Module ProjStuf
     Public dflt_chart As String = ""            'Vision eye chart
     Public ProcsLst_All As List(Of TxtNum)
     Public Stdnts As New Students
+    Public IHPsLst_All As List(Of TxtNum)           'IHP numbers and names ("IHPs" Lists entries)
+    Public disp_SL_Dental As New dispSimpleList     'Dental screening observations ("Observe_Dental")
+    Public disp_SL_HeadLice As New dispSimpleList   'Head lice screening observations ("Observe_HeadLice")
+    Public dflt_Hearing_Pass_Level As Integer = 1   'Failed hearing tests that make a screening abnormal
+    ' Spinal screening observations: the six paired (left/right) ones, then the three single ones.
+    Public ObsrvSpinal() As String = {"Shoulder elevated", "Shoulder blade prominent", "Arm-body space increased",
+                                      "Hip elevated", "Ribs elevated", "Lumbar area elevated",
+                                      "Rib hump on forward bend", "Lumbar hump on forward bend", "Rounded back (kyphosis)"}
 #End Region
 
 #Region " Start "
@@ -163,6 +277,7 @@ Module ProjStuf
 
         Dim connStr As String = GenDB.Build_ConnectionString(NA_Globals.DBType, NA_Globals.IniFile)
         DB_Access.EstablishConnection(connStr)
+        NA_Globals.DBTables = CShort(DB_Access.DB_VersionNo \ 10000)
         If NA_Globals.ConnectionStringMain.Trim.Length = 0 Then
             If uiTrace Then Logit.LogMulti("ProjStuf:Init_DB-No database connection")
             Return False
@@ -301,6 +416,13 @@ Module ProjStuf
             Immunz_All = New St_Immunz
             Immunz_All.Load_col("", NA_Globals.DBType)
             ProcsLst_All = SharedFns.Get_ProcsList(NA_Globals.DBType)
+            IHPsLst_All = New List(Of TxtNum)
+            Dim ihps As New Ini_Data()
+            If ihps.Get_INI(NA_Globals.DBType, "IHPs") > 0 Then
+                For Each itm As IniDatum In ihps
+                    IHPsLst_All.Add(New TxtNum(itm.Key_Value.Trim, SharedFns.ParseInt(itm.Key_Name, 0)))
+                Next
+            End If
             Gradelst_All = Generic.GetAllGrades()
             To_Do_Types = New Collection(Of String)
             Share_Rpts.col_Load_from_INI(INILists.GetSource("To_Do_Types"), To_Do_Types, "To_Do_Types")
@@ -352,6 +474,9 @@ Module ProjStuf
         dflt_acuity = clsListParams.Value("Global", "Vision_Acuity").Trim
         dflt_dblvl = clsListParams.Value("Global", "db_Level").Trim
         dflt_chart = clsListParams.Value("Global", "Eye_Chart").Trim
+        dflt_Hearing_Pass_Level = SharedFns.ParseInt(clsListParams.Value("Abnormal_Screen", "Hearing"), 1)
+        CntrlHelpers.sl_Load_from_INI(INILists.GetSource("Observe_Dental"), disp_SL_Dental, "Observe_Dental")
+        CntrlHelpers.sl_Load_from_INI(INILists.GetSource("Observe_HeadLice"), disp_SL_HeadLice, "Observe_HeadLice")
         hearingHzLvls = New List(Of Integer)
         For i As Integer = 0 To 4
             hearingHzLvls.Add(SharedFns.ParseInt(clsListParams.Value("HearingHzLevel", "ListItem_" & i.ToString), 0))
@@ -377,6 +502,251 @@ Module ProjStuf
 
     Private Function IsYes(ByVal v As String) As Boolean
         Return "YT1".Contains((v.Trim & " ").Substring(0, 1).ToUpper)
+    End Function
+#End Region
+
+#Region " Screenings "
+    ''' <summary>
+    ''' The average peak expiratory flow (L/min) of a child of this height in inches (43 to 67,
+    ''' 13 1/3 L/min an inch from 147 at 43"); 0 outside the table.
+    ''' </summary>
+    Public Function Get_Avg_Peak(ByVal heightInches As Integer) As Integer
+        Dim peaks() As Integer = {147, 160, 173, 187, 200, 214, 227, 240, 254, 267, 280, 293, 307,
+                                  320, 334, 347, 360, 373, 387, 400, 413, 427, 440, 454, 467}
+        If heightInches < 43 OrElse heightInches > 67 Then Return 0
+        Return peaks(heightInches - 43)
+    End Function
+
+    ''' <summary>
+    ''' Turns a spinal screening's observations in the older form, one Y/N per ObsrvSpinal entry,
+    ''' into the 15-character form: a pair of flags for each of the six paired observations (the
+    ''' old flag goes to the first of the pair), then the three single ones.
+    ''' </summary>
+    Public Function Map_Spinal_Obs(ByVal oldObs As String) As String
+        Dim old As String = (If(oldObs, "").Trim & New String("N"c, 9)).Substring(0, 9)
+        Dim rv As String = ""
+        For i As Integer = 0 To 5
+            rv &= old.Substring(i, 1) & "N"
+        Next
+        Return rv & old.Substring(6, 3)
+    End Function
+#End Region
+
+#Region " Users and windows "
+    ''' <summary>
+    ''' Lets another nurse log on (NA_GainAccess) without leaving the program and makes him or her
+    ''' the session's user; returns the new index in NA_Users (unchanged when cancelled).
+    ''' </summary>
+    Public Function ChangeInitials() As Integer
+        Pass_Data = NA_Globals.NursesInitials
+        Dim ga As New NA_GainAccess
+        ga.SQLID = allSchls.SQLID
+        ga.ShowDialog()
+        If Pass_Data.StartsWith("1 ") OrElse Pass_Data.StartsWith("3 ") Then
+            Call SetUserData(NA_Globals.ConnectionStringMain, Lcl_School.School_No, Pass_Data.Substring(2).Trim, False)
+        End If
+        Return curUser
+    End Function
+
+    ''' <summary>
+    ''' Shows the student's picture for the given number of seconds (StudPict).
+    ''' </summary>
+    Public Sub ShowStudPict(ByVal studKey As Integer, ByVal seconds As Integer)
+        Dim studs As New Students
+        If studs.Get_Students(studKey) < 1 Then Exit Sub
+        Dim sp As New StudPict
+        sp.StudRec = studs(0)
+        sp.DisplayTime = seconds
+        sp.Show()
+    End Sub
+
+    ''' <summary>
+    ''' True when a window other than the menus (Admin, AdminCP, ControlPanel) and the to-do clock
+    ''' is open, i.e. a form that may hold student data.
+    ''' </summary>
+    Public Function Check4OpenForms() As Boolean
+        Return GenTools.Chk4OpenForms(New Collection(Of String) From {"Admin", "AdminCP", "ControlPanel", "ToDo_Clock"})
+    End Function
+#End Region
+
+#Region " Students "
+    ''' <summary>
+    ''' The students of the session's schools in a grade (-9 = all grades) as a key condition,
+    ''' " IN(12, 40)"; "" (with a message when showMsg) when there are none.
+    ''' </summary>
+    Public Function Student_List_in_Grade(ByVal grade As Short, Optional ByVal showMsg As Boolean = True) As String
+        Dim keys As New List(Of String)
+        Dim whr As String = allSchls.SQL_WhichSchool()
+        Using conn As New SqlClient.SqlConnection(NA_Globals.ConnectionStringMain)
+            conn.Open()
+            Using cmd As New SqlClient.SqlCommand("Select Student_Key From Students", conn)
+                If grade <> -9 Then
+                    whr &= If(whr.Length > 0, " And ", "") & "Yr_Started_K = @yr"
+                    cmd.Parameters.AddWithValue("@yr", SharedFns.Get_Yr_Started_K(grade))
+                End If
+                If whr.Length > 0 Then cmd.CommandText &= " Where " & whr
+                Using rdr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+                    While rdr.Read()
+                        keys.Add(rdr.GetInt32(0).ToString)
+                    End While
+                End Using
+            End Using
+        End Using
+        If keys.Count = 0 Then
+            If showMsg Then SharedFns.ShowMsg("There are no students in this grade.", "No Students Found")
+            Return ""
+        End If
+        Return " IN(" & String.Join(", ", keys) & ")"
+    End Function
+
+    ''' <summary>
+    ''' The zip codes entered with each city ("CityAndZip" Lists entries of the school), so that a
+    ''' contact's zip can be filled in from the city.
+    ''' </summary>
+    Public Class CityAndZip
+        ''' <summary>The zip last entered with this city, "" if none.</summary>
+        Public Shared Function Get_Zip(ByVal city As String) As String
+            If city.Trim.Length = 0 Then Return ""
+            Return DB_Access.Get_from_Lists(NA_Globals.DBType, "CityAndZip", city.Trim, "").Trim
+        End Function
+
+        ''' <summary>Records the zip for the city.</summary>
+        Public Shared Sub Update(ByVal city As String, ByVal zip As String)
+            If city.Trim.Length = 0 OrElse zip.Trim.Length = 0 Then Exit Sub
+            DB_Access.Put_to_Lists(NA_Globals.DBType, "CityAndZip", city.Trim, zip.Trim)
+        End Sub
+    End Class
+#End Region
+
+#Region " Student export and import "
+    ''' <summary>
+    ''' Writes the students whose keys meet keyCond (" = 12", " IN(12, 40)") to the text file, each
+    ''' table that holds their records in turn (Students first): a line "#table", a line of column
+    ''' names, then one line a row (tab-separated; NULL as \N). mode "No" only exports, "Yes" then
+    ''' moves the students to the archive school (999), "Complete" then deletes them and all their
+    ''' records. True when at least one student was written.
+    ''' </summary>
+    Public Function Export_Students(ByVal keyCond As String, ByVal fileName As String, ByVal mode As String) As Boolean
+        Try
+            If keyCond.Trim.Length = 0 OrElse fileName.Trim.Length = 0 Then Return False
+            Dim tables As List(Of String) = Student_Tables()
+            Dim studs As Integer = 0
+            Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(fileName)))
+            Using conn As New SqlClient.SqlConnection(NA_Globals.ConnectionStringMain), wr As New StreamWriter(fileName, False)
+                conn.Open()
+                For Each tbl As String In tables
+                    Using cmd As New SqlClient.SqlCommand("Select * From " & tbl & " Where Student_Key" & keyCond, conn),
+                          rdr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+                        wr.WriteLine("#" & tbl)
+                        Dim cols As New List(Of String)
+                        For i As Integer = 0 To rdr.FieldCount - 1
+                            cols.Add(rdr.GetName(i))
+                        Next
+                        wr.WriteLine(String.Join(vbTab, cols))
+                        While rdr.Read()
+                            Dim vals As New List(Of String)
+                            For i As Integer = 0 To rdr.FieldCount - 1
+                                vals.Add(Export_Value(rdr.GetValue(i)))
+                            Next
+                            wr.WriteLine(String.Join(vbTab, vals))
+                            If tbl = "Students" Then studs += 1
+                        End While
+                    End Using
+                Next
+            End Using
+            If uiTrace Then Logit.LogMulti("ProjStuf.Export_Students: " & studs.ToString & " students written to " & fileName)
+            If studs = 0 Then Return False
+
+            If mode = "Yes" Then
+                DB_Access.Run_SQL_Cmd(NA_Globals.DBType, "Update Students Set Last_School_No = School_No, School_No = 999 Where Student_Key" & keyCond)
+            ElseIf mode = "Complete" Then
+                tables.Reverse()
+                For Each tbl As String In tables
+                    DB_Access.Run_SQL_Cmd(NA_Globals.DBType, "Delete From " & tbl & " Where Student_Key" & keyCond)
+                Next
+            End If
+            Return True
+        Catch ex As Exception
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235314, "Error exporting students to " & fileName & ".",
+                                          ex, "Check that the folder exists and may be written to.", "ProjStuf.Export_Students")
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Reads a file written by Export_Students back into the database; students already in it
+    ''' (same Student_Key) are left as they are, with their records. Returns the number of students
+    ''' added.
+    ''' </summary>
+    Public Function Import_Students(ByVal fileName As String) As Integer
+        Dim added As Integer = 0
+        Try
+            Dim skip As New HashSet(Of String)
+            Dim tbl As String = "", cols() As String = Nothing
+            Using conn As New SqlClient.SqlConnection(NA_Globals.ConnectionStringMain)
+                conn.Open()
+                For Each ln As String In File.ReadAllLines(fileName)
+                    If ln.StartsWith("#") Then
+                        tbl = ln.Substring(1).Trim : cols = Nothing
+                    ElseIf cols Is Nothing Then
+                        cols = ln.Split(CChar(vbTab))
+                    ElseIf ln.Length > 0 Then
+                        Dim vals() As String = ln.Split(CChar(vbTab))
+                        Dim ky As String = vals(Array.IndexOf(cols, "Student_Key"))
+                        If tbl = "Students" Then
+                            Using chk As New SqlClient.SqlCommand("Select Count(*) From Students Where Student_Key = @k", conn)
+                                chk.Parameters.AddWithValue("@k", CInt(ky))
+                                If CInt(chk.ExecuteScalar()) > 0 Then skip.Add(ky) Else added += 1
+                            End Using
+                        End If
+                        If skip.Contains(ky) Then Continue For
+                        Using cmd As New SqlClient.SqlCommand("Insert Into " & tbl & " (" & String.Join(", ", cols) & ") Values (@p" &
+                                                              String.Join(", @p", Enumerable.Range(0, cols.Length)) & ")", conn)
+                            For i As Integer = 0 To cols.Length - 1
+                                cmd.Parameters.AddWithValue("@p" & i.ToString, Import_Value(vals(i)))
+                            Next
+                            cmd.ExecuteNonQuery()
+                        End Using
+                    End If
+                Next
+            End Using
+            If uiTrace Then Logit.LogMulti("ProjStuf.Import_Students: " & added.ToString & " students added from " & fileName)
+        Catch ex As Exception
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235315, "Error importing students from " & fileName & ".",
+                                          ex, "Check that the file is one the program exported.", "ProjStuf.Import_Students")
+        End Try
+        Return added
+    End Function
+
+    ''' <summary>The database's tables that hold students' records, Students first.</summary>
+    Private Function Student_Tables() As List(Of String)
+        Dim rv As New List(Of String) From {"Students"}
+        Dim sql As String = "Select c.table_name From information_schema.columns c Inner Join information_schema.tables t" &
+                            " On t.table_name = c.table_name Where c.column_name = 'Student_Key' And t.table_type = 'BASE TABLE'"
+        Using conn As New SqlClient.SqlConnection(NA_Globals.ConnectionStringMain), cmd As New SqlClient.SqlCommand(sql, conn)
+            conn.Open()
+            Using rdr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+                While rdr.Read()
+                    If Not rv.Contains(rdr.GetString(0)) Then rv.Add(rdr.GetString(0))
+                End While
+            End Using
+        End Using
+        Return rv
+    End Function
+
+    ''' <summary>A value of a line of Export_Students's file as its column gets it.</summary>
+    Private Function Import_Value(ByVal s As String) As Object
+        If String.Equals(s, "\N", StringComparison.Ordinal) Then Return DBNull.Value
+        Return Text.RegularExpressions.Regex.Replace(s, "\\([\\tnr])",
+                   Function(m) If(m.Groups(1).Value = "t", vbTab, If(m.Groups(1).Value = "n", vbLf, If(m.Groups(1).Value = "r", vbCr, "\"))))
+    End Function
+
+    ''' <summary>A column value as Export_Students writes it.</summary>
+    Private Function Export_Value(ByVal v As Object) As String
+        If v Is Nothing OrElse IsDBNull(v) Then Return "\N"
+        If TypeOf v Is Date Then Return CDate(v).ToString("yyyy-MM-ddTHH:mm:ss")
+        If TypeOf v Is Boolean Then Return If(CBool(v), "1", "0")
+        Return Convert.ToString(v, Globalization.CultureInfo.InvariantCulture).Replace("\", "\\").Replace(vbTab, "\t").Replace(vbLf, "\n").Replace(vbCr, "\r")
     End Function
 #End Region
 
@@ -557,6 +927,152 @@ Module ProjStuf
                                           ex, "Check that the back-up folder exists and that SQL Server may write to it.", "ProjStuf.SQLBackup")
             Return False
         End Try
+    End Function
+
+    ''' <summary>
+    ''' Restores the session's database from the back-up file (replacing it). True on success.
+    ''' </summary>
+    Public Function SQLRestore(ByVal fileName As String) As Boolean
+        Dim dbName As String = SharedFns.Get_ParmVal(NA_Globals.ConnectionStringMain, "Initial Catalog", ";")
+        Try
+            SqlClient.SqlConnection.ClearAllPools()
+            Using conn As New SqlClient.SqlConnection(Master_ConnStr(NA_Globals.ConnectionStringMain)),
+                  cmd As New SqlClient.SqlCommand("RESTORE DATABASE @db FROM DISK = @file WITH REPLACE", conn)
+                conn.Open()
+                cmd.CommandTimeout = 0
+                cmd.Parameters.AddWithValue("@db", dbName)
+                cmd.Parameters.AddWithValue("@file", fileName)
+                cmd.ExecuteNonQuery()
+            End Using
+            If uiTrace Then Logit.LogMulti("ProjStuf.SQLRestore: " & dbName & " restored from " & fileName)
+            Return True
+        Catch ex As Exception
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235316, "Error restoring database " & dbName & ".",
+                                          ex, "Check that the file is a back-up of this database and that no one else is using it.", "ProjStuf.SQLRestore")
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Detaches the database dbName of connStr from its server and copies its files to
+    ''' targetBase (data file with the extension targetExt, "mdf" when empty; log file as
+    ''' targetBase_log.ldf); with detach False it is attached again afterwards. 0 on success, -1
+    ''' when it failed (told to the user when verbose).
+    ''' </summary>
+    Public Function SQLCopy(ByRef connStr As String, ByVal dbName As String, ByRef targetBase As String, ByRef targetExt As String,
+                            ByVal detach As Boolean, ByVal verbose As Boolean) As Integer
+        Try
+            If connStr.Trim.Length = 0 OrElse dbName.Trim.Length = 0 Then Throw New InvalidOperationException("Only the database of a stand-alone computer can be detached.")
+            Dim files As New List(Of String)
+            SqlClient.SqlConnection.ClearAllPools()
+            Using conn As New SqlClient.SqlConnection(Master_ConnStr(connStr))
+                conn.Open()
+                Using cmd As New SqlClient.SqlCommand("Select physical_name From sys.master_files Where database_id = DB_ID(@db) Order By type", conn)
+                    cmd.Parameters.AddWithValue("@db", dbName)
+                    Using rdr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+                        While rdr.Read()
+                            files.Add(rdr.GetString(0))
+                        End While
+                    End Using
+                End Using
+                Using cmd As New SqlClient.SqlCommand("EXEC sp_detach_db @dbname = @db", conn)
+                    cmd.Parameters.AddWithValue("@db", dbName)
+                    cmd.ExecuteNonQuery()
+                End Using
+                For i As Integer = 0 To files.Count - 1
+                    If i = 0 Then
+                        File.Copy(files(i), targetBase & "." & If(targetExt.Trim.Length = 0, "mdf", targetExt.TrimStart("."c)), True)
+                    Else
+                        File.Copy(files(i), targetBase & "_log" & Path.GetExtension(files(i)), True)
+                    End If
+                Next
+                If Not detach Then Call Attach_Files(conn, dbName, files)
+            End Using
+            Return 0
+        Catch ex As Exception
+            If uiTrace Then Logit.LogMulti("ProjStuf.SQLCopy: Error - " & ex.Message)
+            If verbose Then rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235317, "Error detaching database " & dbName & ".",
+                                                          ex, "Check that no one is using the database and that the folder may be written to.", "ProjStuf.SQLCopy")
+            Return -1
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Attaches the database file (named after the file) to the server, logging in with uid/pwd
+    ''' (Windows log-in when uid is empty). 0 on success, -1 when it failed.
+    ''' </summary>
+    Public Function SQLAttachDatabase(ByVal server As String, ByVal mdfFile As String, ByVal uid As String, ByVal pwd As String, ByVal verbose As Boolean) As Integer
+        Dim dbName As String = Path.GetFileNameWithoutExtension(mdfFile)
+        Try
+            Dim csb As New SqlClient.SqlConnectionStringBuilder With {.DataSource = server, .InitialCatalog = "master"}
+            If uid.Trim.Length = 0 Then
+                csb.IntegratedSecurity = True
+            Else
+                csb.UserID = uid
+                csb.Password = pwd
+            End If
+            Using conn As New SqlClient.SqlConnection(csb.ConnectionString)
+                conn.Open()
+                Call Attach_Files(conn, dbName, New List(Of String) From {mdfFile})
+            End Using
+            Return 0
+        Catch ex As Exception
+            If uiTrace Then Logit.LogMulti("ProjStuf.SQLAttachDatabase: Error - " & ex.Message)
+            If verbose Then rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235318, "Error attaching database " & dbName & ".",
+                                                          ex, "Check the file and that the server may read it.", "ProjStuf.SQLAttachDatabase")
+            Return -1
+        End Try
+    End Function
+
+    Private Sub Attach_Files(ByVal conn As SqlClient.SqlConnection, ByVal dbName As String, ByVal files As List(Of String))
+        Using cmd As New SqlClient.SqlCommand("EXEC sp_attach_db @dbname = @db, @filename1 = @f1" & If(files.Count > 1, ", @filename2 = @f2", ""), conn)
+            cmd.Parameters.AddWithValue("@db", dbName)
+            cmd.Parameters.AddWithValue("@f1", files(0))
+            If files.Count > 1 Then cmd.Parameters.AddWithValue("@f2", files(1))
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' For a networked computer with a local back-up database: makes the local database (the
+    ''' .ini's type 1) a copy of the network one (type 2), table by table.
+    ''' </summary>
+    Public Sub Sync_DBs()
+        Dim lclType As Short = 1, netType As Short = 2, ini As String = NA_Globals.IniFile
+        Try
+            Dim tables As New List(Of String)
+            Using src As New SqlClient.SqlConnection(GenDB.Build_ConnectionString(netType, ini)),
+                  dst As New SqlClient.SqlConnection(GenDB.Build_ConnectionString(lclType, ini))
+                src.Open() : dst.Open()
+                Using cmd As New SqlClient.SqlCommand("Select table_name From information_schema.tables Where table_type = 'BASE TABLE'", src),
+                      rdr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+                    While rdr.Read()
+                        tables.Add(rdr.GetString(0))
+                    End While
+                End Using
+                For Each tbl As String In tables
+                    Using del As New SqlClient.SqlCommand("Delete From " & tbl, dst)
+                        del.ExecuteNonQuery()
+                    End Using
+                    Using cmd As New SqlClient.SqlCommand("Select * From " & tbl, src), rdr As SqlClient.SqlDataReader = cmd.ExecuteReader(),
+                          bc As New SqlClient.SqlBulkCopy(dst)
+                        bc.DestinationTableName = tbl
+                        bc.BulkCopyTimeout = 0
+                        bc.WriteToServer(rdr)
+                    End Using
+                Next
+            End Using
+            clsListParams.Value("Backup_SQL", "LastBackUp") = Date.Today.ToString("yyyy/MM/dd")
+            SharedFns.ShowMsg("The local database now holds a copy of the network database.", "Databases Synchronized")
+        Catch ex As Exception
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235319, "Error synchronizing the local database with the network database.",
+                                          ex, "Check that both databases can be reached.", "ProjStuf.Sync_DBs")
+        End Try
+    End Sub
+
+    ''' <summary>The connection string with master as its database.</summary>
+    Private Function Master_ConnStr(ByVal connStr As String) As String
+        Return New SqlClient.SqlConnectionStringBuilder(connStr) With {.InitialCatalog = "master"}.ConnectionString
     End Function
 #End Region
 

@@ -32,7 +32,6 @@ Partial Public Class StudentInfo
         studHdlr.TargetComboBox = cbo_Students
         studHdlr.CallingForm = Me
         tmr_Alerts = New DispatcherTimer()
-        AddHandler tmr_Alerts.Tick, AddressOf tmr_Alerts_Tick
         tmr_Alerts.Interval = New TimeSpan(0, 0, 5)
         ' This must stay before the disp_ScrnRecs line, which is handed this same Student object.
         cur_stud = New Student()
@@ -143,7 +142,7 @@ Partial Public Class StudentInfo
                 ' Only non-administrators have this window removed from the main menu's
                 ' open-record list.
                 If Not ProjStuf.NA_Globals.IsAdministrator Then
-                    MainMenu.disp_StudRecs.DeleteItem(Me)
+                    ControlPanel.disp_StudRecs.DeleteItem(Me)
                 End If
                 Generic.SetWindowValues("StudentInfo", lastHt, lastWid, lastTop, lastLeft)
                 For idx As Integer = 0 To My.Application.Windows.Count - 1
