@@ -10,8 +10,7 @@ Imports System.Windows
 Imports Microsoft.VisualBasic.Devices
 
 Public Module GenDB
-
-   ''' <summary>Lengths Prep_Fld cuts a text to: LengthVarChar is the width of the Lists name columns.</summary>
+   ''' <summary>Field lengths for Prep_Fld(datum, leng)</summary>
    Public Enum Fld_Type As Short
       LengthVarChar = 32
    End Enum
@@ -94,8 +93,7 @@ Public Module GenDB
                   curServer &= "You may select another database in the 'Administrivia' forms," & CRLF
                   curServer &= "     'System Maint.' tab."
 
-                  MessageBox.Show(curServer, "Last Database not Found",
-                                  MessageBoxButton.OK, MessageBoxImage.Information, MessageBoxResult.OK)
+                  ShowMsg(curServer, "Last Database not Found")
                End If
 
                ' CurDB holds the full file path here, but only the catalog name in the SQL Server
@@ -299,7 +297,7 @@ Public Module GenDB
                         keyName = "UserIDs"
                         ' Here the user id comes from section "UserIDs", keyed by this computer's
                         ' name, so each workstation can map to its own login.
-                        iniTxt = SafeNativeMethods.Get_INI_Val(IniFile, keyName, New ServerComputer().Name)
+                        iniTxt = SafeNativeMethods.Get_INI_Val(IniFile, keyName, Environment.MachineName)
                      Else
                         iniTxt = userid
                      End If
