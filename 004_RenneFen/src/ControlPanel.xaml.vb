@@ -35,7 +35,7 @@ Partial Public Class ControlPanel
     Public Shared disp_VisitRecs As dispStudRecs = Nothing
 
     Private is_Active As Boolean
-    Private shadowImg As Bitmap
+    Private shadowImg As ColourMap
     Private lb_ItemHeight As Double
     Private lastTop As Integer
     Private lastLeft As Integer
@@ -196,9 +196,7 @@ Partial Public Class ControlPanel
                         ' shadowImg stays Nothing and TrackMouse ignores the picture.
                         fn = fn & "_cm.bmp"
                         If System.IO.File.Exists(fn) Then
-                            ' Bitmap.FromFile keeps the file open while the bitmap exists, so the
-                            ' map stays locked for the life of this window.
-                            Me.shadowImg = CType(Bitmap.FromFile(fn), Bitmap)
+                            Me.shadowImg = New ColourMap(fn)
                         End If
                     End If
                 End If
@@ -968,5 +966,33 @@ Partial Public Class ControlPanel
     End Sub
 
 #End Region
+
+    ''' <summary>
+    ''' The office picture's click-area map, read once into memory (WPF imaging: System.Drawing's
+    ''' Bitmap stays out of the compile, see RenneFen.vbproj): its size and the colour of a pixel.
+    ''' </summary>
+    Private Class ColourMap
+        Private ReadOnly pixels() As Byte
+        Public ReadOnly Width As Integer
+        Public ReadOnly Height As Integer
+
+        Public Sub New(ByVal fileName As String)
+            Dim src As New BitmapImage()
+            src.BeginInit()
+            src.CacheOption = BitmapCacheOption.OnLoad
+            src.UriSource = New Uri(fileName)
+            src.EndInit()
+            Dim bgra As New FormatConvertedBitmap(src, PixelFormats.Bgra32, Nothing, 0)
+            Width = bgra.PixelWidth
+            Height = bgra.PixelHeight
+            ReDim pixels(Width * Height * 4 - 1)
+            bgra.CopyPixels(pixels, Width * 4, 0)
+        End Sub
+
+        Public Function GetPixel(ByVal x As Integer, ByVal y As Integer) As System.Drawing.Color
+            Dim i As Integer = (y * Width + x) * 4
+            Return System.Drawing.Color.FromArgb(pixels(i + 3), pixels(i + 2), pixels(i + 1), pixels(i))
+        End Function
+    End Class
 
 End Class
