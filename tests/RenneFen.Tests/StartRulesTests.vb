@@ -21,6 +21,21 @@ Public Class StartRulesTests
         Assert.Equal("1.00.00", ProjStuf.ShowVersionNo("1.0.0"))
     End Sub
 
+    <Fact>
+    Public Sub SpinalObservations_InTheOlderForm_BecomePairsThenSingles()
+        Assert.Equal("YNNNNNNNNNYNNNY", ProjStuf.Map_Spinal_Obs("YNNNNYNNY"))
+        Assert.Equal(New String("N"c, 15), ProjStuf.Map_Spinal_Obs(""))
+    End Sub
+
+    <Fact>
+    Public Sub AveragePeakFlow_IsLookedUpByHeight_ZeroOutsideTheTable()
+        Assert.Equal(147, ProjStuf.Get_Avg_Peak(43))
+        Assert.Equal(240, ProjStuf.Get_Avg_Peak(50))
+        Assert.Equal(467, ProjStuf.Get_Avg_Peak(67))
+        Assert.Equal(0, ProjStuf.Get_Avg_Peak(42))
+        Assert.Equal(0, ProjStuf.Get_Avg_Peak(68))
+    End Sub
+
     <Theory>
     <InlineData("None", 0, "2024-01-01", "2024-06-12", False)>
     <InlineData("Daily", 0, "2024-06-11", "2024-06-12", True)>
