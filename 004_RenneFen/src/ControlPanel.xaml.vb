@@ -35,7 +35,7 @@ Partial Public Class ControlPanel
     Public Shared disp_VisitRecs As dispStudRecs = Nothing
 
     Private is_Active As Boolean
-    Private shadowImg As Bitmap
+    Private shadowImg As BitmapSource
     Private lb_ItemHeight As Double
     Private lastTop As Integer
     Private lastLeft As Integer
@@ -196,9 +196,8 @@ Partial Public Class ControlPanel
                         ' shadowImg stays Nothing and TrackMouse ignores the picture.
                         fn = fn & "_cm.bmp"
                         If System.IO.File.Exists(fn) Then
-                            ' Bitmap.FromFile keeps the file open while the bitmap exists, so the
-                            ' map stays locked for the life of this window.
-                            Me.shadowImg = CType(Bitmap.FromFile(fn), Bitmap)
+                            ' Read as 32-bit blue-green-red-alpha pixels, which TrackMouse samples.
+                            Me.shadowImg = New FormatConvertedBitmap(New BitmapImage(New Uri(fn)), PixelFormats.Bgra32, Nothing, 0)
                         End If
                     End If
                 End If
@@ -774,7 +773,7 @@ Partial Public Class ControlPanel
             ' Without a colour map, the picture has no click areas.
             If shadowImg Is Nothing Then Exit Sub
             Dim w_wid As Double = vb_NurseOffice.ActualWidth
-            Dim img_wid As Double = shadowImg.Width
+            Dim img_wid As Double = shadowImg.PixelWidth
             ' Scale from map pixels to the displayed picture, one factor per axis. A 600-wide
             ' Viewbox over a 1200-wide map gives d 0.5, so X 300 reads map column 600. Below 0.05
             ' the view is treated as collapsed.
@@ -788,28 +787,30 @@ Partial Public Class ControlPanel
             If d < 0.05 Then Exit Sub
 
             ' Scale of the displayed image height to the shadow image height
-            w = vb_NurseOffice.ActualHeight / shadowImg.Height
+            w = vb_NurseOffice.ActualHeight / shadowImg.PixelHeight
             If w < 0.05 Then Exit Sub
 
             ' Convert the X coordinate to the shadow image
             x_axis = CInt(pt.X / d)
-            ' Coordinates are clamped to 1..size-1, so GetPixel stays in range and row and column
+            ' Coordinates are clamped to 1..size-1, so the sampled pixel stays in range and row and column
             ' 0 are never sampled.
             If x_axis < 1 Then
                 x_axis = 1
-            ElseIf x_axis >= shadowImg.Width Then
-                x_axis = shadowImg.Width - 1
+            ElseIf x_axis >= shadowImg.PixelWidth Then
+                x_axis = shadowImg.PixelWidth - 1
             End If
             ' Convert the Y coordinate to the shadow image
             y_axis = CInt(pt.Y / w)
             If y_axis < 1 Then
                 y_axis = 1
-            ElseIf y_axis >= shadowImg.Height Then
-                y_axis = shadowImg.Height - 1
+            ElseIf y_axis >= shadowImg.PixelHeight Then
+                y_axis = shadowImg.PixelHeight - 1
             End If
 
             ' Need to identify what pixel is being represented at this location.
-            px_clr = shadowImg.GetPixel(x_axis, y_axis)
+            Dim px(3) As Byte
+            shadowImg.CopyPixels(New Int32Rect(x_axis, y_axis, 1, 1), px, 4, 0)
+            px_clr = System.Drawing.Color.FromArgb(px(2), px(1), px(0))
             px_num = Clr2Number(px_clr)
 
             ' Hovering shows a hint and makes the matching button the default, so Enter activates
