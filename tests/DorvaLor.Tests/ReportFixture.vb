@@ -59,11 +59,38 @@ Public Class ReportFixture
             Exec("INSERT INTO Students (Student_Key, School_No, Student_ID, Last_Name, First_Name, Middle_Initial, Date_of_Birth, Gender, Yr_Started_K, Teacher_Key, Enrolled) VALUES (@p0, 1, @p1, @p2, @p3, '', @p4, @p5, @p6, 7, @p7)",
                  s(0), "ID" & s(0).ToString, s(1), s(2), s(4), s(3), yrK, #8/20/2021#)
         Next
+        ' Jane's mother; an alert and an allergy
+        Exec("INSERT INTO Contacts (Contact_Key, Last_Name, First_Name, LivesWith, Address1, City, Zip, Home_Phone, Notes) VALUES (@p0, @p1, @p2, 1, @p3, @p4, @p5, @p6, '')",
+             501, "Doe", "Mary", "2 Elm St", "Salem", "97302", "555-0101")
+        Exec("INSERT INTO Contact_Keys (Source_Key, Source_Type, Contact_Type, Contact_Key) VALUES (@p0, 'S', 'Mother', @p1)", 101, 501)
+        Exec("INSERT INTO AlertGeneral (Student_Key, Alert_No, Alert_Type, AlertAllergy, StartDate, EndDate, PE_Excused) VALUES (@p0, 1, 'Allergy', @p1, @p2, @p3, 0)",
+             101, "Peanuts", #9/1/2022#, #12/31/2099#)
+        Exec("INSERT INTO AlertNotes (Student_Key, Alert_No, Seq_No, School_No, Confidential, NurseInitials, DateOfEntry, Notes) VALUES (@p0, 1, 1, 1, 0, 'NN', @p1, @p2)",
+             101, #9/1/2022#, "Carries an epinephrine pen")
+        ' a medication and a procedure for Rick
+        Exec("INSERT INTO MedsList (Med_Key, Med_Code, Description, Prescription, Presentation_Order) VALUES (@p0, @p1, @p2, 1, 1)", 11, "ALB", "Albuterol inhaler")
+        Exec("INSERT INTO MedGeneral (Student_Key, Med_Key, Med_No, Strength, Phys_Sig, Parent_Sig, Student_Take_Home, Instructions, SHARS_Reimb) VALUES (@p0, @p1, 1, '90 mcg', 1, 1, 0, @p2, 0)",
+             102, 11, "Two puffs before recess")
+        Exec("INSERT INTO Procedures (Student_Key, Proc_No, Seq_No, Time_Of_Day, FromDate, ToDate, Frequency, Notes, SubType) VALUES (@p0, 3, 1, 1130, @p1, @p2, 'Daily', @p3, '')",
+             102, Date.Today.AddMonths(-1), Date.Today.AddMonths(6), "Check peak flow")
+        ' visits
+        Exec("INSERT INTO Visit_Log (Student_Key, Visit_No, Revision_No, Visit_Type, On_Going, Visit_Date, Time_In, Time_Out, Admitted_By, ReleaseTo, Student_Explanation, Notes, SentFrom, School_No, ShortDescrip, VisitResult) VALUES (@p0, 1, 0, 'Illness', 0, @p1, 930, 945, 'NN', 'Class', @p2, @p3, 'Tanner', 1, @p4, 'Returned to class')",
+             101, Date.Today.AddDays(-3), "Headache", "Rested fifteen minutes", "Headache")
+        Exec("INSERT INTO Visit_Log (Student_Key, Visit_No, Revision_No, Visit_Type, On_Going, Visit_Date, Time_In, Time_Out, Admitted_By, ReleaseTo, Student_Explanation, Notes, SentFrom, School_No, ShortDescrip, VisitResult) VALUES (@p0, 1, 0, 'Injury', 0, @p1, 1100, 1120, 'NN', 'Parent', @p2, @p3, 'Tanner', 1, @p4, 'Sent home')",
+             102, Date.Today.AddDays(-2), "Scraped knee", "Cleaned and bandaged", "Scraped knee")
+        ' screenings
+        Exec("INSERT INTO Screenings (Student_Key, Screening_Type, Screening_Date, Screening_Measure, Screening_Value, Referred, Under_Care, Completed, Administered_By, Notes, Result, School_No, ReScreen) VALUES (@p0, 'Vision', @p1, 'Right', '20/20', 0, '', 1, 'NN', '', 'Pass', 1, 0)",
+             101, Date.Today.AddMonths(-1))
+        Exec("INSERT INTO Screenings (Student_Key, Screening_Type, Screening_Date, Screening_Measure, Screening_Value, Referred, Under_Care, Completed, Administered_By, Notes, Result, School_No, ReScreen) VALUES (@p0, 'Vision', @p1, 'Right', '20/200', 1, '', 0, 'NN', @p2, 'Fail', 1, 0)",
+             102, Date.Today.AddMonths(-1), "Referred to eye doctor")
+        ' immunizations: DTaP required in five doses; Jane has one
+        Exec("INSERT INTO State_Immunizations (Immuniz_Code, Immuniz_Name, Required, Series, By_Age, Presentation_Order) VALUES (@p0, @p1, 1, 5, 0, 1)", 1001, "DTaP")
+        Exec("INSERT INTO Immunizations (Student_Key, Immuniz_Code, Treatment_No, Exemption, Immunized_On, Imm_Result) VALUES (@p0, @p1, 1, '', @p2, '')", 101, 1001, #5/4/2015#)
     End Sub
 
     ''' <summary>
     ''' Fills the report's clauses from the criteria as the program's PrepareReport does, runs it
-    ''' to HTML through RunReport and returns the file's text.
+    ''' to HTML through RunReport and returns the text of its pages.
     ''' </summary>
     Public Function Run(rpt As GenericReport, Optional crit As sqlItems = Nothing) As String
         If crit Is Nothing Then crit = New sqlItems
@@ -78,7 +105,9 @@ Public Class ReportFixture
         rpt.FileName = fn
         Reports.Add(rpt)
         RunReport(rpt, New Caller, False, "")
-        Return If(File.Exists(fn), File.ReadAllText(fn), "")
+        ' The page's text: tags (and the line breaks of wrapped text) become single spaces.
+        Dim html As String = If(File.Exists(fn), File.ReadAllText(fn), "")
+        Return Text.RegularExpressions.Regex.Replace(Text.RegularExpressions.Regex.Replace(html, "<[^>]*>", " "), "\s+", " ")
     End Function
 
     Public Function Run(name As String, Optional crit As sqlItems = Nothing) As String
