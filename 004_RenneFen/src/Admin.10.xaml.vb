@@ -14,7 +14,7 @@ Imports System.Data.SqlClient
 Imports System.Drawing.Printing
 Imports System.Windows.Markup
 
-Partial Public Class b
+Partial Public Class Admin
     Inherits System.Windows.Window
 
 #Region " Listview Handlers "
@@ -470,7 +470,7 @@ Partial Public Class b
                         End If
                     End If
                 End If
-                disp_FldsList.set_AllEnabled(lv_FldsList, True)
+                disp_FldsList.AllEnabled(lv_FldsList) = True
 
             Else
                 ' NOTE: Field list items still appear, but are greyed-out

@@ -67,7 +67,7 @@ Partial Public Class Admin
                     i2 = userfile.Get_Users(schl)
                     If i2 = 0 Then
                         schl = 999
-                        i2 = userfile.Get_Users(999)
+                        i2 = userfile.Get_Users(CShort(999))
                     End If
                     Call Generic.Load_NurseInits(cbo_NurseInits, userfile, False, False)
                     Call Generic.Set_NurseInitials(cbo_NurseInits, userfile, schl, cmd)
@@ -460,7 +460,7 @@ Partial Public Class Admin
         End Try
     End Sub
 
-    Private rpt_SelFlds As sqlItems = New RptCriteria, selFlds As sqlItem = Nothing
+    Private rpt_SelFlds As sqlItems = New RptCriteria
     Private customs As List(Of String) = New List(Of String)
 
     Private Sub cmd_Clear_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles cmd_Clear.Click      'Reset criteria to defaults

@@ -2,25 +2,15 @@ Option Compare Text
 Option Explicit On
 Imports System.Collections.ObjectModel
 Imports NAV4_DBAcc.SharedFns
-Imports NAV4_DBAcc.INAReport
 Imports NAV4_DBAcc.CntrlHelpers
 Imports Microsoft.VisualBasic.FileIO
 Imports NA_rtfEditor
 Imports System.Windows
 Imports System.Windows.Controls.Primitives
-Partial Public Class b
+Partial Public Class Admin
     Inherits System.Windows.Window
 
-    Private prog_ctrl As Boolean
 
-    Friend WithEvents DisplayInfo As System.Windows.Controls.TextBlock
-    Friend WithEvents opt_RptFor_5 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_RptFor_3 As System.Windows.Controls.RadioButton
-    Friend WithEvents cbo_FormLtrTypes As System.Windows.Controls.ComboBox
-    Friend WithEvents cmd_DelLetter As System.Windows.Controls.Button
-    Friend WithEvents cmd_SaveLetter As System.Windows.Controls.Button
-    Friend WithEvents txt_LetterName As System.Windows.Controls.TextBox
-    Friend WithEvents rtb_Letter As NA_rtfEditor.NA_rtfEditor.RTFBox
 
     Private Sub cbo_ScreeningType_GotFocus(eventSender As Object, eventArgs As EventArgs) Handles cbo_ScreeningType.GotFocus,
                                          cbo_FormLtrTypes.GotFocus
@@ -57,7 +47,7 @@ Partial Public Class b
 
             ScreeningType = CInt(GetScreeningType)
 
-            RptList = Open_IRpts.Get_RptList(TabType.Screening, ScreeningType)
+            RptList = Open_IRpts.Get_RptList(INAReport.INARptType.naScreening, ScreeningType)
             RptList = sortCol(RptList, ">")
 
             LoadReportsLB(RptList)
@@ -66,8 +56,8 @@ Partial Public Class b
 
             FormLetter_Type = ""
 
-            rtb_Letter.Visibility = Windows.Visibility.Visible
-            RptList = Open_IRpts.Get_RptList(TabType.FormLetter_Type)
+            rtb_Letter.Visibility = System.Windows.Visibility.Visible
+            RptList = Open_IRpts.Get_RptList(INAReport.INARptType.naFormLetter)
 
             RtnStc = Get_cbo_SelectedText(cbo_FormLtrTypes)
 
