@@ -559,46 +559,9 @@ Module ProjStuf
         sp.DisplayTime = seconds
         sp.Show()
     End Sub
-
-    ''' <summary>
-    ''' True when a window other than the menus (Admin, AdminCP, ControlPanel) and the to-do clock
-    ''' is open, i.e. a form that may hold student data.
-    ''' </summary>
-    Public Function Check4OpenForms() As Boolean
-        Return GenTools.Chk4OpenForms(New Collection(Of String) From {"Admin", "AdminCP", "ControlPanel", "ToDo_Clock"})
-    End Function
 #End Region
 
 #Region " Students "
-    ''' <summary>
-    ''' The students of the session's schools in a grade (-9 = all grades) as a key condition,
-    ''' " IN(12, 40)"; "" (with a message when showMsg) when there are none.
-    ''' </summary>
-    Public Function Student_List_in_Grade(ByVal grade As Short, Optional ByVal showMsg As Boolean = True) As String
-        Dim keys As New List(Of String)
-        Dim whr As String = allSchls.SQL_WhichSchool()
-        Using conn As New SqlClient.SqlConnection(NA_Globals.ConnectionStringMain)
-            conn.Open()
-            Using cmd As New SqlClient.SqlCommand("Select Student_Key From Students", conn)
-                If grade <> -9 Then
-                    whr &= If(whr.Length > 0, " And ", "") & "Yr_Started_K = @yr"
-                    cmd.Parameters.AddWithValue("@yr", SharedFns.Get_Yr_Started_K(grade))
-                End If
-                If whr.Length > 0 Then cmd.CommandText &= " Where " & whr
-                Using rdr As SqlClient.SqlDataReader = cmd.ExecuteReader()
-                    While rdr.Read()
-                        keys.Add(rdr.GetInt32(0).ToString)
-                    End While
-                End Using
-            End Using
-        End Using
-        If keys.Count = 0 Then
-            If showMsg Then SharedFns.ShowMsg("There are no students in this grade.", "No Students Found")
-            Return ""
-        End If
-        Return " IN(" & String.Join(", ", keys) & ")"
-    End Function
-
     ''' <summary>
     ''' The zip codes entered with each city ("CityAndZip" Lists entries of the school), so that a
     ''' contact's zip can be filled in from the city.
