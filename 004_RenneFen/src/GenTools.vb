@@ -9,6 +9,11 @@ Imports DorvaLor
 <System.Runtime.InteropServices.ComVisible(False)>
 Module GenTools
 
+    ''' <summary>Date_Chk's check flags: odd checks a date, even a time; MDY4 is a date written M/dd/yyyy.</summary>
+    Public Enum chkDate As Short
+        MDY4 = 1
+    End Enum
+
 #Region "Code for Check for Open Forms"
 
     ''' <summary>

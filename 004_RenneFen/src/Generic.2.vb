@@ -134,7 +134,8 @@ Partial Module Generic
     Public Sub EnterTextViaSpeech(ByRef txtBox As TextBox)
 
         Dim new_su As New clsSpeech2Txt
-        new_su.MaxLength = txtBox.MaxLength
+        ' A TextBox's MaxLength of 0 means no limit, which the dialog takes as its largest length.
+        new_su.MaxLength = If(txtBox.MaxLength = 0, 32768, txtBox.MaxLength)
         new_su.Text = txtBox.Text
         new_su.caretLocation = txtBox.SelectionStart
 

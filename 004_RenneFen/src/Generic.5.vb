@@ -481,6 +481,11 @@ Partial Module Generic
 
     Public Sub Send2Clock(cmd As String, code1 As String, code2 As String)
         If code1.Trim.Length = 0 AndAlso code2.Trim.Length = 0 Then Exit Sub
+        ' The command goes to the open To-Do clock as "<code1>|<code2>" (e.g. "RemScrn" with
+        ' "S123|"); with no clock open there is no entry to change.
+        Dim formLoc As Integer = CntrlHelpers.Get_Form_Index("ToDo_Clock")
+        If formLoc = -1 Then Exit Sub
+        CType(My.Application.Windows(formLoc), ToDo_Clock)(cmd) = code1 & "|" & code2
     End Sub
 
     Public Sub Send2Detail(ky As Integer, dispno As Integer)

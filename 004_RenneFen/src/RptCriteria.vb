@@ -736,7 +736,7 @@ Public Class RptCriteria
         si.Type = DorvaLor.sqlItem.sqlItemType.SQL : si.Level = 1 : si.DataType = DorvaLor.sqlItem.sqlItemDataType.yesNo
         ' This reads Med_OrdersOnFile, the same column name that the IHP "Med orders on file" item
         ' uses on IHPs.
-        si.DisplayText = "Physician's signature is in file" : si.TableName = "Procedure Orders On File" : si.ColumnName = "Med_OrdersOnFile"
+        si.DisplayText = "Physician's signature is in file" : si.TableName = "Procedures" : si.ColumnName = "Med_OrdersOnFile"
         si.Comparators = "=^&|"
         si.Translate = False
         Me.Add(si)

@@ -179,7 +179,7 @@ Public Class Speech2Txt
 
         For Each lclstr As String In str.Split({" "c})
             str = lclstr
-            If lclMaxLength < strLen + str.Length Then
+            If lclMaxLength < txt_Input.Text.Length + str.Length Then
                 SharedFns.SoundBeep()
                 Exit Sub
             End If
