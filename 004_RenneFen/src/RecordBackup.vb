@@ -12,7 +12,7 @@ Imports DorvaLor
 ''' deleted.
 ''' </summary>
 Public Class RecordBackup
-	Private lclBackupFolder As String = Directory.GetCurrentDirectory() & "\"
+	Private lclBackupFolder As String = Directory.GetCurrentDirectory() & Path.DirectorySeparatorChar
 	Private lclLastErrorText As String = ""
 	''' <summary>
 	''' fldDelim separates fields within a piece and recDelim separates pieces. A field
@@ -44,11 +44,11 @@ Public Class RecordBackup
 			' A blank or missing folder falls back to the current directory. The value always
 			' ends in "\" because file names are appended to it directly.
 			If val.Trim.Length = 0 Then
-				val = Directory.GetCurrentDirectory() & "\"
+				val = Directory.GetCurrentDirectory() & Path.DirectorySeparatorChar
 			Else
-				If Not val.EndsWith("\") Then val &= "\"
+				If Not val.EndsWith(Path.DirectorySeparatorChar) Then val &= Path.DirectorySeparatorChar
 				If Not Directory.Exists(val) Then
-					val = Directory.GetCurrentDirectory() & "\"
+					val = Directory.GetCurrentDirectory() & Path.DirectorySeparatorChar
 				End If
 			End If
 			lclBackupFolder = val
@@ -547,11 +547,6 @@ Public Class RecordBackup
 								End If
 								studRec.Modified("Medz") = True
 							End If
-							'Word backup may not work as planned but for now
-							'just add it to last med record.
-							If studRec.Medz.Count > 0 Then
-								studRec.Medz(studRec.Medz.Count - 1).Tracking.Add(mdT)
-							End If
 
 						ElseIf ln.StartsWith("Alert:") Then
 							ln = ln.Substring(6)
@@ -929,9 +924,9 @@ Public Class RecordBackup
 		Dim e As String = ""
 
 		Try
-			' A name without ":\" is taken as relative to the backup folder. GetFileList
+			' A name without a root is taken as relative to the backup folder. GetFileList
 			' returns full paths, which pass through unchanged.
-			If Not fn.Contains(":\") Then fn = lclBackupFolder & fn
+			If Not Path.IsPathRooted(fn) Then fn = lclBackupFolder & fn
 
 			e = File.ReadAllText(fn)
 			' An empty file is not decrypted and yields "". Any read or decrypt error also

@@ -1,0 +1,209 @@
+Imports System.Data.SqlClient
+Imports System.IO
+Imports NAV4_DBAcc
+Imports Xunit
+
+' The tests here and the other classes of this project set the program's shared state (ProjStuf and
+' NAV4_DBAcc's globals), so they run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The crash backups of an open student or visit record: written encrypted beside the data,
+''' read back into the record the window reopens, and removed once the record is saved.
+''' </summary>
+Public Class RecordBackupTests
+
+    <Fact>
+    Public Sub StudentBackup_IsEncrypted_AndRestoresTheRecordWithItsMedTrackingOnce()
+        Dim bu As New RecordBackup With {.BackupFolder = NewFolder()}
+        Dim stud As New Student With {.Student_Key = 42, .Last_Name = "Doe", .First_Name = "Jane"}
+        Dim med As New MedGeneral With {.Student_Key = 42, .Med_Key = 5, .Med_No = 1, .Strength = "10 mg"}
+        med.Tracking.Add(New MedTrack With {.Student_Key = 42, .Med_Key = 5, .Med_No = 1, .Seq_No = 1, .Brought_By = "Mother"})
+        stud.Medz.Add(med)
+        stud.Modified("Student") = True
+        stud.Modified("Medz") = True
+        bu.Student_Rec = stud
+        bu.Backup("SI", "")
+
+        Dim files() As String = bu.GetFileList(42)
+        Assert.Single(files)
+        Assert.Matches("RcdBU_42_SI_\d{6}_\d{6}\.txt$", files(0))
+        Assert.DoesNotContain("Doe", File.ReadAllText(files(0)))
+
+        Dim back As New Student
+        Assert.True(bu.Restore(files(0), back))
+        Assert.Equal(42, back.Student_Key)
+        Assert.Equal("Doe", back.Last_Name)
+        Assert.True(back.Modified("Medz"))
+        Assert.Equal("10 mg", Assert.Single(back.Medz).Strength)
+        Assert.Equal("Mother", Assert.Single(back.Medz(0).Tracking).Brought_By)
+
+        Assert.True(bu.Delete(42, "SI", ""))
+        Assert.Empty(bu.GetFileList(42))
+    End Sub
+
+    <Fact>
+    Public Sub VisitBackup_WritesOnlyTheChangedParts_AndRestoreNamesThem()
+        Dim bu As New RecordBackup With {.BackupFolder = NewFolder()}
+        bu.VisitLog_Rec = New Visit_Log With {.Student_Key = 7, .Visit_No = 3, .Notes = "Headache"}
+        bu.VisitMed_Rec.Add(New Visit_Med With {.Student_Key = 7, .Visit_No = 3, .Med_Key = 2, .Med_No = 1})
+        bu.VisitProc_Rec.Add(New Visit_Proc With {.Student_Key = 7, .Visit_No = 3, .Proc_No = 4})
+        bu.Backup("VL", "LM")
+
+        Dim file As String = Assert.Single(bu.GetFileList(7))
+        Assert.Matches("RcdBU_7-3_VL_", file)
+        Dim vst As New Visit_Log, meds As New Visit_Meds, procs As New Visit_Procs
+        Dim chngd As String = ""
+        Assert.True(bu.Restore(file, vst, meds, procs, New Visit_Spcls, New Visit_ImpAsses, chngd))
+        Assert.Equal("LM", chngd)
+        Assert.Equal("Headache", vst.Notes)
+        Assert.Equal(2S, Assert.Single(meds).Med_Key)
+        Assert.Empty(procs)
+    End Sub
+
+    Private Shared Function NewFolder() As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "RenneFenBU_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(folder)
+        Return folder
+    End Function
+End Class
+
+''' <summary>
+''' The access rules a nurse's level string sets: a page never above its group, a group never above
+''' the program level, and a lowered group lowering its pages.
+''' </summary>
+Public Class AccessRuleTests
+
+    <Fact>
+    Public Sub SetAccess_KeepsPagesWithinTheirGroup_AndGroupsWithinTheProgram()
+        Dim acc As New clsPgmAccs
+        acc.AccessLevel = "App_2 CV_21110 SI_222110222110 ADM_00000000000 PDA_0"
+
+        acc.SetAccess("tCV_Today", 2)
+        Assert.Equal(2, acc.GetAccess("tCV_Today"))
+        acc.SetAccess("tADM", 3)
+        Assert.Equal(0, acc.GetAccess("tADM"))
+
+        acc.SetAccess("tSI", 1)
+        Assert.Equal(1, acc.GetAccess("tSI_General"))
+        Assert.Equal(0, acc.GetAccess("tSI_Alerts"))
+        acc.SetAccess("tSI_General", 2)
+        Assert.Equal(1, acc.GetAccess("tSI_General"))
+        Assert.Equal(2, acc.GetHighestLevel("tCV"))
+
+        acc.SetAccess("tApp", 1)
+        Assert.Equal(1, acc.GetAccess("tCV"))
+        Assert.Equal(1, acc.GetAccess("tCV_Today"))
+    End Sub
+
+    <Fact>
+    Public Sub AccessLevel_GivesPagesMissingFromAnOlderString_TheLevelOfThePageTheyCameFrom()
+        Dim acc As New clsPgmAccs
+        acc.AccessLevel = "App_2 SI_221120210"
+        Assert.Equal(2, acc.GetAccess("tSI_Procedures"))
+        Assert.Equal(2, acc.GetAccess("tSI_IHPs"))
+        Assert.Equal(0, acc.GetAccess("tSI_Comments"))
+        Assert.Contains(" SI_221120210220 ", acc.AccessLevel)
+    End Sub
+End Class
+
+''' <summary>The checks behind the windows' number boxes.</summary>
+Public Class FieldRuleTests
+
+    <Fact>
+    Public Sub RealRange_AcceptsANumberInRange_AndABlankWhereAllowed()
+        Assert.True(FldValidation.Chk_Real_Range("98.6", 90, 110, False))
+        Assert.True(FldValidation.Chk_Real_Range("  ", 0, 10, True))
+    End Sub
+
+    <Fact>
+    Public Sub FirstValidNos_KeepsTheLongestLeadingNumber()
+        Assert.Equal("12", FldValidation.FirstValidNos("12a3"))
+        Assert.Equal("2.5", FldValidation.FirstValidNos("2.5 units"))
+        Assert.Equal("0", FldValidation.FirstValidNos("x"))
+    End Sub
+End Class
+
+''' <summary>Sorting a record list by a column heading, as the lists of visits do.</summary>
+Public Class DispSortTests
+
+    <Fact>
+    Public Sub Visits_SortByDate_BlankFirst_ThenReverseOnTheSecondClick_AndCheckedToTop()
+        Dim lst As New dispVisits
+        lst.Add(New dispVisit With {.Visit_Date = "3/5/2024", .Name = "C"})
+        lst.Add(New dispVisit With {.Visit_Date = "", .Name = "A"})
+        lst.Add(New dispVisit With {.Visit_Date = "12/1/2023", .Name = "B"})
+
+        lst.SortByField("Visit_Date")
+        Assert.Equal({"A", "B", "C"}, lst.Select(Function(v) v.Name))
+        lst.SortByField("Visit_Date")
+        Assert.Equal({"C", "B", "A"}, lst.Select(Function(v) v.Name))
+
+        lst(1).IsChecked = True
+        lst.SortByField("Put_Checks2Top")
+        Assert.Equal({"B", "C", "A"}, lst.Select(Function(v) v.Name))
+    End Sub
+End Class
+
+''' <summary>
+''' Jobs that read the database, run on the SQL Server stand-in: the insulin sliding-scale look-up
+''' behind a dose, and the report criteria whose columns the reports' SQL selects.
+''' </summary>
+Public Class RestDatabaseTests
+
+    <Fact>
+    Public Sub CalcSlidingScale_FindsTheDosesScale_PumpCalculatedGivesMinus2_UnknownMedMinus1()
+        Dim connStr As String = StartOnDb("RenneFen_Slide")
+        Exec(connStr, "INSERT INTO MedGeneral (Student_Key, Med_Key, Med_No, Strength) VALUES (1, 5, 1, 'Humalog')")
+        Exec(connStr, "INSERT INTO MedDoses (Student_Key, Med_Key, Med_No, DoseTime_No, Seq_No, Dose_No, Dosage) VALUES (1, 5, 1, 0, 12, 10012, '[BG]')")
+        Exec(connStr, "INSERT INTO SlidingScales (Student_Key, Seq_No, Ref_Key, Ref_No, Ref_Seq_No, Range_Amts, AutoCalc) VALUES (1, 1, 5, 1, 12, '70-150>2', 1)")
+
+        Assert.Equal(-2.0, Generic.CalcSlidingScale(1, 5, 1, 12, 930, 180, 0))
+        Assert.Equal(-1.0, Generic.CalcSlidingScale(1, 6, 1, 12, 930, 180, 0))
+    End Sub
+
+    <Fact>
+    Public Sub ReportCriteria_EveryFieldSelectsAColumnOfItsTable()
+        Dim connStr As String = StartOnDb("RenneFen_Crit")
+        Dim crit As New RptCriteria(0)
+        Assert.True(crit.Count > 100)
+        Using cn As New SqlConnection(connStr)
+            cn.Open()
+            For Each si As DorvaLor.sqlItem In crit
+                If si.Type <> DorvaLor.sqlItem.sqlItemType.SQL Then Continue For
+                Using cmd As New SqlCommand("SELECT " & si.ColumnName & " FROM " & si.TableName & " WHERE 1 = 0", cn)
+                    Dim ex As Exception = Record.Exception(Sub() cmd.ExecuteReader().Close())
+                    Assert.True(ex Is Nothing, si.DisplayText & ": " & si.TableName & "." & si.ColumnName)
+                End Using
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>A new database with one school, opened the way NA_Start opens it.</summary>
+    Private Shared Function StartOnDb(ByVal dbName As String) As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), dbName & "_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim ini As String = Path.Combine(folder, "NursesAide.ini")
+        File.WriteAllLines(ini, {"[Database]", "Database_Type=1",
+                                 "[SQL-Express]", "Data_Source=" & folder, "Initial_Catalog=" & dbName, "UserID=nurse"})
+        Dim globs As New clsGlobals With {.IniFile = ini}
+        Dim db As New Acc_DB()
+        Acc_DB.Share_Globals = globs
+        db.EstablishConnection(GenDB.Build_ConnectionString(globs.DBType, ini))
+        db.School_No = 1
+        Call New Schools().DB_AddRec(New School With {.School_No = 1, .School_Name = "Lincoln", .State = "TX", .Nurse_Initials = "AB"})
+
+        ProjStuf.uiAppPath_data = folder & Path.DirectorySeparatorChar
+        Assert.True(ProjStuf.Init_DB("/F " & ini))
+        Return ProjStuf.NA_Globals.ConnectionStringMain
+    End Function
+
+    Private Shared Sub Exec(ByVal connStr As String, ByVal sql As String)
+        Using cn As New SqlConnection(connStr)
+            cn.Open()
+            Using cmd As New SqlCommand(sql, cn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+End Class
