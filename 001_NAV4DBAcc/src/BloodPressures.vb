@@ -341,30 +341,31 @@ Public Class BloodPressures
     End Function
 
     ''' <summary>
-    ''' Fixed adult bands. Systolic below 120, 120-139, 140-159, and 160 or above gives 50000,
-    ''' 90000, 95000 or 99000. Diastolic below 80, 80-89, 90-99, and 100 or above adds 50, 90, 95 or
-    ''' 99. For example, 130/85 gives 90090.
+    ''' Fixed adult bands, coded on the child scale so Assessment_No rates them alike. Systolic below
+    ''' 120, 120-139, 140-159, and 160 or above gives 5000000, 9500000, 9900000 or 10000000. Diastolic
+    ''' below 80, 80-89, 90-99, and 100 or above adds 500, 950, 990 or 1000. For example, 130/85 gives
+    ''' 9500950 (prehypertensive).
     ''' </summary>
     Public Function Assessment_Percentiles_Adult(sys As Integer, dia As Integer) As Integer
         Dim pct As Integer = 0
 
         If (sys < 120) Then
-            pct = 50000
+            pct = 5000000
         ElseIf (sys > 119 AndAlso sys < 140) Then
-            pct = 90000
+            pct = 9500000
         ElseIf (sys > 139 AndAlso sys < 160) Then
-            pct = 95000
+            pct = 9900000
         Else
-            pct = 99000
+            pct = 10000000
         End If
         If (dia < 80) Then
-            pct += 50
+            pct += 500
         ElseIf (dia > 79 AndAlso dia < 90) Then
-            pct += 90
+            pct += 950
         ElseIf (dia > 89 AndAlso dia < 100) Then
-            pct += 95
+            pct += 990
         Else
-            pct += 99
+            pct += 1000
         End If
 
         Return pct

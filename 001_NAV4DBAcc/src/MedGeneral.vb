@@ -378,10 +378,10 @@ Public Class MedGeneral
 
         'look to see if there is any active tracking.
         For Each trk As MedTrack In Tracking
-            ' Any date before 1/1/1900 is treated as unset throughout this class and counts as
-            ' a date that has not passed.
+            ' An empty date is stored and read back as 1/1/1900; anything before 1/3/1900 is
+            ' treated as unset throughout this class and counts as a date that has not passed.
             If trk.Expiration_Date >= byDate OrElse _
-                    trk.Expiration_Date < #1/1/1900# Then
+                    trk.Expiration_Date < #1/3/1900# Then
                 sts = 2
                 Exit For
             End If
@@ -395,7 +395,7 @@ Public Class MedGeneral
         If sts <> 1 Then
             For Each dos As MedDose In Doses
                 If dos.EndDate >= byDate OrElse _
-                        dos.EndDate < #1/1/1900# Then
+                        dos.EndDate < #1/3/1900# Then
                     sts = 2
                     Exit For
                 End If
@@ -502,7 +502,7 @@ Public Class MedGeneral
         For Each trk As MedTrack In Tracking
             If trk.Brought_Date <= byDate Then
                 If trk.Expiration_Date >= byDate OrElse _
-                        trk.Expiration_Date < #1/1/1900# Then
+                        trk.Expiration_Date < #1/3/1900# Then
                     sts = True
                     Exit For
                 End If
@@ -514,7 +514,7 @@ Public Class MedGeneral
             For Each dos As MedDose In Doses
                 If dos.StartDate <= byDate Then
                     If dos.EndDate >= byDate OrElse _
-                            dos.EndDate < #1/1/1900# Then
+                            dos.EndDate < #1/3/1900# Then
                         sts = True
                         Exit For
                     End If
@@ -557,7 +557,7 @@ Public Class MedGeneral
         For Each trk As MedTrack In Tracking
             If trk.Brought_Date <= TodayDate Then
                 If trk.Expiration_Date >= TodayDate OrElse _
-                        trk.Expiration_Date < #1/1/1900# Then
+                        trk.Expiration_Date < #1/3/1900# Then
                     'ok, this is the good one.  make sure that
                     '  the med is actually used/counted.
                     If trk.Start_Level <= 0 Then

@@ -687,9 +687,9 @@ Public Class MedGenerals : Inherits GenericDBTable(Of MedGeneral)
             ' Activated by whether or not any of the doses are active
             Dim actv As Boolean = False
             For i As Integer = 0 To cur_med.Doses.Count - 1
-                ' A dose counts as active when its end date is unset (before 1900) or today or
+                ' A dose counts as active when its end date is unset (stored as 1/1/1900) or today or
                 ' later.
-                If cur_med.Doses(i).EndDate < New Date(1900, 1, 1) _
+                If cur_med.Doses(i).EndDate < New Date(1900, 1, 3) _
                             OrElse cur_med.Doses(i).EndDate >= Date.Today Then
                     actv = True
                     Exit For
@@ -717,7 +717,7 @@ Public Class MedGenerals : Inherits GenericDBTable(Of MedGeneral)
             For i As Integer = 0 To cur_med.Tracking.Count - 1
                 ' Same rule for tracking: an unset expiration, or one of today or later, counts as
                 ' active.
-                If cur_med.Tracking(i).Expiration_Date < New Date(1900, 1, 1) _
+                If cur_med.Tracking(i).Expiration_Date < New Date(1900, 1, 3) _
                     OrElse cur_med.Tracking(i).Expiration_Date >= Date.Today Then
                     actv = True
                     Exit For

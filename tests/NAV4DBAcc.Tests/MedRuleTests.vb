@@ -29,7 +29,8 @@ Public Class MedRuleTests
         Dim med As New MedGeneral
         med.Tracking.Add(New MedTrack With {.Brought_Date = Today.AddDays(-10), .Seq_No = 1, .Start_Level = 30, .Current_Level = 10,
                                            .Expiration_Date = Today.AddDays(100)})
-        med.Tracking.Add(New MedTrack With {.Start_Level = -1, .AssociatedSeqNo = 1, .Current_Level = 2})
+        med.Tracking.Add(New MedTrack With {.Start_Level = -1, .AssociatedSeqNo = 1, .Current_Level = 2,
+                                           .Expiration_Date = Today.AddDays(-1)})
         med.Tracking.Add(New MedTrack With {.Brought_Date = Today.AddDays(-40), .Seq_No = 2, .Start_Level = 20, .Current_Level = 5,
                                            .Expiration_Date = Today.AddDays(-1)})
         Assert.Equal(12D, med.Tracking.Adjusted_Current_Level(0))
@@ -38,6 +39,9 @@ Public Class MedRuleTests
         Assert.Equal(12.0, SharedFns.CalcMedsRemainingSub(med, starting))
         Assert.Equal(30.0, starting)
         Assert.Equal(10D, med.MedCount())
+        ' A supply with no expiry (stored as 1/1/1900) is still on hand.
+        med.Tracking.Add(New MedTrack With {.Brought_Date = Today.AddDays(-5), .Seq_No = 4, .Start_Level = 8, .Current_Level = 8})
+        Assert.Equal(18D, med.MedCount())
         med.Tracking.Add(New MedTrack With {.Brought_Date = Today.AddDays(-1), .Seq_No = 3, .Start_Level = 0,
                                            .Expiration_Date = Today.AddDays(100)})
         Assert.Equal(-1D, med.MedCount())
@@ -59,6 +63,20 @@ Public Class MedRuleTests
         Assert.True(med(#12/1/2024#, #6/1/2025#).isAvailable(byDate))
         Assert.False(med(#9/5/2024#, #6/1/2025#).isAvailable(byDate))
         Assert.False(med(#12/1/2024#, #6/1/2024#).isAvailable(byDate))
+        ' An empty expiry or end date is stored and read back as 1/1/1900: it never runs out.
+        Assert.Equal(2, med(#1/1/1900#, #1/1/1900#).hasExpired(byDate))
+        Assert.True(med(#1/1/1900#, #1/1/1900#).isAvailable(byDate))
+        ' Made current while its supply and dose only start later: an undated supply and dose
+        ' already count as active, so none is added.
+        Dim meds As New MedGenerals
+        Dim later As MedGeneral = med(#1/1/1900#, #1/1/1900#)
+        later.Strength = "10 mg"
+        later.Tracking(0).Brought_Date = Today.AddDays(5)
+        later.Doses(0).StartDate = Today.AddDays(5)
+        meds.Add(later)
+        meds.SubstituteMed(later, "10 mg", True)
+        Assert.Equal(1, later.Tracking.Count)
+        Assert.Equal(1, later.Doses.Count)
     End Sub
 
 End Class

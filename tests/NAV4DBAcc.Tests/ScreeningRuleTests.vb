@@ -127,6 +127,13 @@ Public Class GrowthAndBloodPressureTests
         Assert.Equal(0, bp.Assessment_Percentiles("M", 10, 20, 120, 80))
         Assert.Equal(0, bp.Assessment_Percentiles("M", 10, Ht50, 40, 40))
 
+        ' Over 17, fixed adult bands are rated on the same scale.
+        Dim adult = Function(sys As Integer, dia As Integer) bp.Assessment_Text(bp.Assessment_Percentiles("F", 30, 0, sys, dia))
+        Assert.Equal("Normal", adult(110, 70))
+        Assert.Equal("Prehypertensive", adult(130, 85))
+        Assert.Equal("Stage 1 hypertensive", adult(150, 70))
+        Assert.Equal("Stage 2 hypertensive", adult(110, 105))
+
         Dim scr As New Screening With {.Screening_Type = "Blood Press", .Screening_Value = "125/85", .ExtraInfo = "|54.33:70"}
         Dim gndr As String = "M", age As Integer = 10
         Assert.Equal(3, scr.Is_Abnormal(gndr, age))
