@@ -1565,6 +1565,7 @@ Public Module CntrlHelpers
     ''' Returns "" for an index out of range, an item that is not a ListBoxItem, or Content that is
     ''' Nothing.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Get_lst_ItemText(ByRef lb As ListBox, indx As Integer) As String
         ' OBJECTIVE: Get the text from the identified item from a ListBox.
         '------------------------------------------------------------------
@@ -1582,6 +1583,7 @@ Public Module CntrlHelpers
     ''' Builds "[Red][Blue]" from the selected items in list order, with each text trimmed. Blank
     ''' texts are left out. Every item must be a ListBoxItem with Content.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Get_lst_ItemsSelected(ByRef lv As ListBox) As String
         ' OBJECTIVE: Creates a string containing all items currently selected
         '            from a ListBox.
@@ -2536,18 +2538,22 @@ Public Module CntrlHelpers
     End Sub
 #End Region
 #Region "Insert_lst_Item"
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub Insert_lst_Item(ByRef lb As ListBox, locn As Integer, txt As String)
         Insert_lst_Item(lb, locn, txt, -999, False)
     End Sub
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub Insert_lst_Item(ByRef lb As ListBox, locn As Integer, txt As String, slctd As Boolean)
         Insert_lst_Item(lb, locn, txt, -999, slctd)
     End Sub
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub Insert_lst_Item(ByRef lb As ListBox, locn As Integer, txt As String, ky As Integer)
         Insert_lst_Item(lb, locn, txt, ky, False)
     End Sub
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub Insert_lst_Item(ByRef lb As ListBox, locn As Integer, txt As String, ky As Integer, slctd As Boolean)
         Dim lbi As New ListBoxItem With {
             .Content = txt,
@@ -2986,9 +2992,11 @@ Public Module CntrlHelpers
     ''' <summary>
     ''' Always splits on "~".
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub lv_SelectItems(ByRef dispCol As dispClrList, lst As String)
         lv_CheckItems(dispCol, lst, "~")
     End Sub
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub lv_SelectItems(ByRef dispCol As dispSimpleList, lst As String)
         lv_CheckItems(dispCol, lst, "~")
     End Sub

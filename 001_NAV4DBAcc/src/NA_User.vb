@@ -264,3 +264,8 @@ Public Class NA_User
         Return Initials & " - " & User_Name
     End Function
 End Class
+
+''' <summary>A user's level in one program area, as the program's access list gives it (0 none, 1 view).</summary>
+Public Enum AccessPermissions
+    Update = 2
+End Enum
