@@ -495,12 +495,17 @@ Public Class Student
                 ' Any error from the control is discarded, so the flags are still changed even if
                 ' the control can't be updated.
                 Try
-                    If Not updControl Is Nothing Then updControl.IsEnabled = enableIt
+                    EnableUpdControl(enableIt)
                 Catch ex As Exception
                 End Try
             End If
         End Set
     End Property
+
+    ' Apart from Modified, so that Modified runs where the WPF assemblies are absent (tests on Linux).
+    Private Sub EnableUpdControl(enableIt As Boolean)
+        If Not updControl Is Nothing Then updControl.IsEnabled = enableIt
+    End Sub
 
     Public Property Notes() As String
         Get

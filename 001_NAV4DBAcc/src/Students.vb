@@ -200,7 +200,7 @@ Public Class Students
             dr = StartDB.DB_Access.Run_SQL_Select(StartDB.NA_Globals.DBType, sql)
             If dr.HasRows Then
                 Do While dr.Read
-                    If Not IsDBNull(CatchNullS(dr, 0)) Then
+                    If Not IsDBNull(CatchNullI(dr, 0)) Then
                         If found_it = 0 Then
                             stdnt_ky = CatchNullI(dr, 0)
                             If stdnt_ky < 1 Then stdnt_ky = -1

@@ -152,13 +152,18 @@ Public Class Visit_Log
             ' a change never throws.
             If value Then
                 Try
-                    updControl.Background = Brushes.LightBlue
-                    updControl.Foreground = Brushes.DarkGray
+                    ColourUpdControl()
                 Catch ex As Exception
                 End Try
             End If
         End Set
     End Property
+
+    ' Apart from Modified, so that Modified runs where the WPF assemblies are absent (tests on Linux).
+    Private Sub ColourUpdControl()
+        updControl.Background = Brushes.LightBlue
+        updControl.Foreground = Brushes.DarkGray
+    End Sub
 
     Public Property Notes() As String
         Get

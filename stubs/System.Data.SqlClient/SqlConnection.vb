@@ -129,6 +129,14 @@ Public NotInheritable Class SqlConnection
         If Inner IsNot Nothing Then Inner.Close()
     End Sub
 
+    Public Shared Sub ClearAllPools()
+        SqliteConnection.ClearAllPools()
+    End Sub
+
+    Public Shadows Function BeginTransaction() As SqlTransaction
+        Return New SqlTransaction(Me, Inner.BeginTransaction())
+    End Function
+
     Public Shadows Function BeginTransaction(transactionName As String) As SqlTransaction
         Return New SqlTransaction(Me, Inner.BeginTransaction())
     End Function

@@ -4,6 +4,13 @@ Imports System.Data.Common
 Public NotInheritable Class SqlConnectionStringBuilder
     Inherits DbConnectionStringBuilder
 
+    Public Sub New()
+    End Sub
+
+    Public Sub New(connectionString As String)
+        Me.ConnectionString = connectionString
+    End Sub
+
     Private Function Setting(key As String, dflt As Object) As Object
         Dim v As Object = Nothing
         Return If(TryGetValue(key, v), v, dflt)

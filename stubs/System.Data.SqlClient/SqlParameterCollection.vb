@@ -21,6 +21,12 @@ Public NotInheritable Class SqlParameterCollection
         Return p
     End Function
 
+    Public Function AddWithValue(parameterName As String, value As Object) As SqlParameter
+        Dim p As New SqlParameter(parameterName, SqlDbType.Variant, 0) With {.Value = value}
+        _items.Add(p)
+        Return p
+    End Function
+
     Public Overrides ReadOnly Property Count As Integer
         Get
             Return _items.Count
