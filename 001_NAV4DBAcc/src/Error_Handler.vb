@@ -529,7 +529,6 @@ Public Class Error_Handler
         ' Log only.
         act_LogIgnore = Log
         act_LogPermIgnore = Log
-        act_LogPermSQLIgnore = Log
         act_LogTempIgnore = Log
         AddToLog = Log
         CheckandContinue = Log
@@ -612,6 +611,9 @@ Public Class Error_Handler
         ' Log and rethrow.
         act_LogPerm = Log Or ReThrow
         act_LogPermSQL = Log Or ReThrow
+        ' Run_SQL_Cmd's last word on a duplicate key: the callers' own catches turn it into an update
+        ' (DB_AddRec, Put_to_Lists), unless bit 2 of its flgs holds the rethrow back (DB_UpdRec).
+        act_LogPermSQLIgnore = Log Or ReThrow
         ' Log, display and rethrow: the action stops.
         Abort = Log Or Display Or ReThrow
         AllStop = Log Or Display Or ReThrow

@@ -51,7 +51,7 @@ Public Class DataJobsConnectTests
         Dim db As Acc_DB = DataJobsDb.Join()
         Dim rc As Integer
         db.Run_SQL_Cmd(1, "Insert Into Lists Values (1, 'Dup', 'Key', 'a')", rc)
-        db.Run_SQL_Cmd(1, "Insert Into Lists Values (1, 'Dup', 'Key', 'b')", rc)
+        Assert.Throws(Of SqlException)(Sub() db.Run_SQL_Cmd(1, "Insert Into Lists Values (1, 'Dup', 'Key', 'b')", rc))
         Assert.Equal(2627, rc)
         Assert.True(GenDB.Is_DupKey_Err(rc))
         Assert.Equal("a", db.ScalarResult(1, "Select Key_Value From Lists Where Section_Name = 'Dup'"))
