@@ -1,6 +1,6 @@
 ' Stand-in for SQL Server: turns the T-SQL that the program sends into SQLite where the two differ,
 ' and adds the T-SQL functions the program's SQL calls (Left, Right, PatIndex, DateAdd, DatePart,
-' GetDate, Convert with a style) to each SQLite connection.
+' GetDate, Convert with a style, Object_ID, ObjectProperty) to each SQLite connection.
 Imports System.Globalization
 Imports System.IO
 Imports System.Text
@@ -220,6 +220,19 @@ Friend Module TSql
                         End If
                         textual = TextualAt(i, b)
                         i = c + 1 : lastTextual = textual : Continue Do
+                    ElseIf w = "sysobjects" Then
+                        sb.Append("(SELECT rowid AS id, name, type AS xtype FROM sqlite_master)")
+                    ElseIf w = "object_id" AndAlso IsText(p, "(") Then
+                        Dim c As Integer = Closing(p)
+                        sb.Append("(SELECT rowid FROM sqlite_master WHERE name = tsql_objname(" & Emit(p + 1, c) & "))")
+                        i = c + 1 : lastTextual = False : Continue Do
+                    ElseIf w = "objectproperty" AndAlso IsText(p, "(") Then
+                        Dim c As Integer = Closing(p)
+                        Dim parts As List(Of Integer()) = Args(p + 1, c)
+                        sb.Append("(SELECT CASE " & Emit(parts(1)(0), parts(1)(1)) & " WHEN 'IsUserTable' THEN type = 'table'" &
+                                  " WHEN 'IsView' THEN type = 'view' ELSE 0 END FROM sqlite_master WHERE rowid = (" &
+                                  Emit(parts(0)(0), parts(0)(1)) & "))")
+                        i = c + 1 : lastTextual = False : Continue Do
                     ElseIf (w = "dateadd" OrElse w = "datepart" OrElse w = "datediff") AndAlso IsText(p, "(") Then
                         ' The date part is a keyword in T-SQL; the function takes it as text.
                         Dim c As Integer = Closing(p)
@@ -275,6 +288,7 @@ Friend Module TSql
         conn.CreateFunction(Of String, Integer, Object, String)("dateadd", AddressOf DateAdd)
         conn.CreateFunction(Of String, Object, Object)("datepart", AddressOf DatePart)
         conn.CreateFunction(Of Object, Integer, Integer, String)("tsql_convert", AddressOf ConvertStyle)
+        conn.CreateFunction(Of String, String)("tsql_objname", Function(n) If(n, "").Replace("[", "").Replace("]", "").Split("."c).Last())
     End Sub
 
     ''' <summary>Dates are stored as the program writes them: yyyy/MM/dd, with the time when it has one.</summary>
