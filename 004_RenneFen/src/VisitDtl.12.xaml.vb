@@ -159,7 +159,7 @@ Partial Public Class VisitDtl
         lbl_PFR_Click(index)
     End Sub
 
-    Private Sub lbl_Student_MouseDoubleClick(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+    Private Sub lbl_Student_MouseDoubleClick(sender As Object, e As System.Windows.Input.MouseButtonEventArgs) Handles lbl_Student.MouseDoubleClick
         Update_Visit_Recs(False)
     End Sub
 

@@ -6,7 +6,6 @@ Imports NA_rtfEditor
 Imports DorvaLor
 Imports System.Windows.Threading
 
-<Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class VisitDtl
     Inherits System.Windows.Window
 
@@ -126,10 +125,10 @@ Partial Public Class VisitDtl
     ''' </summary>
     Private cur_tchr As Teacher
     Private visit_lst As Visit_Logs
-    Private cur_visit As Visit_Log
+    Public Property cur_visit As Visit_Log      ' Public, so that VisitDtl.xaml's bindings reach it
     Private meds_lst As Visit_Meds
     Private procs_lst As Visit_Procs
-    Private spcls_lst As Visit_Spcls
+    Public Property spcls_lst As Visit_Spcls
     Private impAss_lst As Visit_ImpAsses
     Private IHPz As IHPs
     Private NoticesSent As ImmuNots
@@ -186,199 +185,6 @@ Partial Public Class VisitDtl
     '
     '   Force Update Notices to be done anytime that you change ANY data for the
     '   Visit, if the parents have already been sent a notice.
-    Friend WithEvents DisplayInfo As TextBlock
-    ''' <summary>
-    ''' These are declared WithEvents so handlers can attach through Handles clauses. Assigning a
-    ''' different control to one of these fields moves every such handler from the old control to
-    ''' the new one.
-    ''' </summary>
-    Friend WithEvents lbl_Student As Label
-    Friend WithEvents txt_Student As TextBox
-    Friend WithEvents img_Student As Image
-    Friend WithEvents lbl_Grade As Label
-    Friend WithEvents cmd_ControlPanel As Button
-    Friend WithEvents cmd_Cancel As Button
-    Friend WithEvents cmd_StudenInfo As Button
-    Friend WithEvents cmd_Finished As Button
-    Friend WithEvents cmd_Print As Button
-    Friend WithEvents cbo_Reports As ComboBox
-    Friend WithEvents tab_VisDtl As TabControl
-    Friend WithEvents tab_VisDtl_General As TabItem
-    Friend WithEvents grd_General As Grid
-    Friend WithEvents dp_Templates As DockPanel
-    Friend WithEvents cbo_Templates As ComboBox
-    Friend WithEvents cmd_TemplateSave As Button
-    Friend WithEvents cmd_TemplateDelete As Button
-    Friend WithEvents txt_TemplateName As TextBox
-    Friend WithEvents dp_Date As DockPanel
-    Friend WithEvents txt_VisitDate As TextBox
-    Friend WithEvents cbo_VisitDate As ComboBox
-    Friend WithEvents dp_TimeIn As DockPanel
-    Friend WithEvents txt_AdmitTimes_0 As TextBox
-    Friend WithEvents dp_TimeOut As DockPanel
-    Friend WithEvents txt_AdmitTimes_1 As TextBox
-    Friend WithEvents dp_SeenBy As DockPanel
-    Friend WithEvents cbo_NurseInitials As ComboBox
-    Friend WithEvents lbl_VisitType As Label
-    Friend WithEvents cbo_VisitType As ComboBox
-    Friend WithEvents lbl_ReleaseTo As Label
-    Friend WithEvents cbo_ReleaseTo As ComboBox
-    Friend WithEvents lbl_Contacted As Label
-    Friend WithEvents cbo_Contacted As ComboBox
-    Friend WithEvents dp_ReferredBy As DockPanel
-    Friend WithEvents lbl_Teacher As Label
-    Friend WithEvents cbo_Teacher As ComboBox
-    Friend WithEvents lv_VisitRes As ListView
-    Friend WithEvents gv_VisitRes As GridView
-    Friend WithEvents gv_VisitRes_Hdr As GridViewColumn
-    Friend WithEvents txt_ShortDescrip As TextBox
-    Friend WithEvents grd_Complaints_1 As Grid
-    Friend WithEvents lv_Complaints_1 As ListView
-    Friend WithEvents gv_Complaints_1 As GridView
-    Friend WithEvents gv_Complaints_1_Hdr As GridViewColumn
-    Friend WithEvents txt_Explained_1 As TextBox
-    Friend WithEvents gb_DisplayInfo As GroupBox
-    Friend WithEvents opt_Type_0 As RadioButton
-    Friend WithEvents opt_Type_3 As RadioButton
-    Friend WithEvents opt_Type_2 As RadioButton
-    Friend WithEvents opt_Type_4 As RadioButton
-    Friend WithEvents opt_Type_1 As RadioButton
-    Friend WithEvents lv_Type As ListView
-    Friend WithEvents gv_Type As GridView
-    Friend WithEvents lv_Type_Col0 As GridViewColumn
-    Friend WithEvents lv_Type_Col1 As GridViewColumn
-    Friend WithEvents lv_Type_Col2 As GridViewColumn
-    Friend WithEvents tab_VisDtl_Assess As TabItem
-    Friend WithEvents grd_Complaints_0 As Grid
-    Friend WithEvents lv_Complaints_0 As ListView
-    Friend WithEvents gv_Complaints_0 As GridView
-    Friend WithEvents txt_Explained_0 As TextBox
-    Friend WithEvents tab_Assessments As TabControl
-    Friend WithEvents tabPg_Vitals As TabItem
-    Friend WithEvents lbl_Temperature_0 As Label
-    Friend WithEvents txt_Temperature_0 As TextBox
-    Friend WithEvents cbo_Temp_HowTaken_0 As ComboBox
-    Friend WithEvents lbl_Temperature_1 As Label
-    Friend WithEvents txt_Temperature_1 As TextBox
-    Friend WithEvents cbo_Temp_HowTaken_1 As ComboBox
-    Friend WithEvents lbl_PainLevel_0 As Label
-    Friend WithEvents cbo_PainLevel_0 As ComboBox
-    Friend WithEvents lbl_PainLevel_1 As Label
-    Friend WithEvents cbo_PainLevel_1 As ComboBox
-    Friend WithEvents txt_BloodPressure_0 As TextBox
-    Friend WithEvents txt_BloodPressure_1 As TextBox
-    Friend WithEvents txt_BPResp As TextBox
-    Friend WithEvents txt_BPPulse As TextBox
-    Friend WithEvents txt_BPWeight As TextBox
-    Friend WithEvents txt_VitalsNotes As TextBox
-    Friend WithEvents tabPg_Flow As TabItem
-    Friend WithEvents txt_PeakFlow_0 As TextBox
-    Friend WithEvents txt_PeakFlow_1 As TextBox
-    Friend WithEvents txt_PeakFlow_2 As TextBox
-    Friend WithEvents txt_PeakFlow_3 As TextBox
-    Friend WithEvents lbl_PFR_0 As Label
-    Friend WithEvents lbl_PFR_1 As Label
-    Friend WithEvents lbl_PFR_2 As Label
-    Friend WithEvents txt_PeakFlow_4 As TextBox
-    Friend WithEvents txt_FlowNotes As TextBox
-    Friend WithEvents tabPg_Gluco As TabItem
-    Friend WithEvents txt_BloodSugar_0 As TextBox
-    Friend WithEvents txt_BloodSugar_1 As TextBox
-    Friend WithEvents cbo_Ketones As ComboBox
-    Friend WithEvents txt_CarbCount As TextBox
-    Friend WithEvents txt_DiabetesInstr As TextBox
-    Friend WithEvents tabPg_PO As TabItem
-    Friend WithEvents txt_PulseOx_1 As TextBox
-    Friend WithEvents txt_PulseOx_2 As TextBox
-    Friend WithEvents txt_POResp As TextBox
-    Friend WithEvents txt_PulseOx_0 As TextBox
-    Friend WithEvents txt_PulseOxNotes As TextBox
-    Friend WithEvents tabPg_Output As TabItem
-    Friend WithEvents gb_Outputs As GroupBox
-    Friend WithEvents opt_OutputType_0 As RadioButton
-    Friend WithEvents opt_OutputType_1 As RadioButton
-    Friend WithEvents chk_Urine_0 As CheckBox
-    Friend WithEvents chk_Urine_1 As CheckBox
-    Friend WithEvents chk_Bowel_0 As CheckBox
-    Friend WithEvents chk_Bowel_1 As CheckBox
-    Friend WithEvents chk_Bowel_2 As CheckBox
-    Friend WithEvents grd_Output As Grid
-    Friend WithEvents txt_UrineAmt As TextBox
-    Friend WithEvents cbo_BowelAmt As ComboBox
-    Friend WithEvents cbo_UrineColor As ComboBox
-    Friend WithEvents cbo_BowelColor As ComboBox
-    Friend WithEvents cbo_UrineClarity As ComboBox
-    Friend WithEvents cbo_BowelConsist As ComboBox
-    Friend WithEvents cbo_BowelOther As ComboBox
-    Friend WithEvents txt_OutputNotes As TextBox
-    Friend WithEvents tabPg_Imp As TabItem
-    Friend WithEvents lbl_ImpAss_RefBy As Label
-    Friend WithEvents lbl_ImpAss_RefReason As Label
-    Friend WithEvents lbl_ImpAss_GenAss As Label
-    Friend WithEvents lbl_ImpAss_EyeExams As Label
-    Friend WithEvents lbl_ImpAss_DivAtt As Label
-    Friend WithEvents lbl_ImpAss_Clinic As Label
-    Friend WithEvents lbl_ImpAss_DispStud As Label
-    Friend WithEvents lbl_ImpAss_DispMedStable As Label
-    Friend WithEvents cmd_ImpairAssess As Button
-    Friend WithEvents tab_VisDtl_Intervs As TabItem
-    Friend WithEvents grd_Interventions As Grid
-    Friend WithEvents lv_Interventions As ListView
-    Friend WithEvents gv_Interventions As GridView
-    Friend WithEvents txt_Interventions As TextBox
-    Friend WithEvents chk_OnGoing As CheckBox
-    Friend WithEvents lbl_MedCode As Label
-    Friend WithEvents cbo_MedCode As ComboBox
-    Friend WithEvents grd_IntervLower As Grid
-    Friend WithEvents cbo_FormLetter As ComboBox
-    Friend WithEvents cmd_Print_FL As Button
-    Friend WithEvents cbo_FormLettersSent As ComboBox
-    Friend WithEvents rtb_Msg As NA_rtfEditor.NA_rtfEditor.RTFBox
-    Friend WithEvents tab_VisDtl_Meds As TabItem
-    Friend WithEvents grd_Meds As Grid
-    Friend WithEvents lv_Medication As ListView
-    Friend WithEvents gv_Medication As GridView
-    Friend WithEvents txt_AdminTime As TextBox
-    Friend WithEvents txt_Str_Dos As TextBox
-    Friend WithEvents cbo_MedGivenTo As ComboBox
-    Friend WithEvents cmd_Med_Ass As Button
-    Friend WithEvents txt_Med_Notes As TextBox
-    Friend WithEvents lbl_MedDiscont As Label
-    Friend WithEvents txt_MedNotes As TextBox
-    Friend WithEvents cbo_ProcAssisted As ComboBox
-    Friend WithEvents lv_Procedure As ListView
-    Friend WithEvents gv_Procedure As GridView
-    Friend WithEvents txt_ProcStart As TextBox
-    Friend WithEvents txt_ProcEnd As TextBox
-    Friend WithEvents cbo_ProcPerformer As ComboBox
-    Friend WithEvents cmd_Proc_Ass As Button
-    Friend WithEvents txt_Proc_Notes As TextBox
-    Friend WithEvents lbl_ProcDiscont As Label
-    Friend WithEvents txt_Proc_Descrip As TextBox
-    Friend WithEvents tab_VisDtl_Documents As TabItem
-    Friend WithEvents tab_VisDtl_IHPs As TabItem
-    Friend WithEvents cmd_IHPDisplay As Button
-    Friend WithEvents lv_IHPsList As ListView
-    Friend WithEvents gv_IHPsList As GridView
-    Friend WithEvents lv_IHPsList_Col0 As GridViewColumn
-    Friend WithEvents lv_IHPsList_Col1 As GridViewColumn
-    Friend WithEvents lv_IHPsList_Col2 As GridViewColumn
-    Friend WithEvents tab_VisDtl_Privacy As TabItem
-    Friend WithEvents lv_PrivDoc_0 As ListView
-    Friend WithEvents gv_PrivDoc_0 As GridView
-    Friend WithEvents txt_PrivDoc_0 As TextBox
-    Friend WithEvents lv_PrivDoc_1 As ListView
-    Friend WithEvents gv_PrivDoc_1 As GridView
-    Friend WithEvents txt_PrivDoc_1 As TextBox
-    Friend WithEvents lv_PrivRecs As ListView
-    Friend WithEvents gv_PrivRecs As GridView
-    Friend WithEvents lv_PrivRecs_Col0 As GridViewColumn
-    Friend WithEvents lv_PrivRecs_Col1 As GridViewColumn
-    Friend WithEvents lv_PrivRecs_Col2 As GridViewColumn
-    Friend WithEvents lv_PrivRecs_Col3 As GridViewColumn
-    Friend WithEvents lv_PrivRecs_Col4 As GridViewColumn
-    Friend WithEvents cmd_Continue As Button
-    Friend WithEvents cmd_PrivCancel As Button
 #End Region
 
 End Class
