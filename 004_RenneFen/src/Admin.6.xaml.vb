@@ -14,22 +14,14 @@ Imports NAV4_DBAcc.Error_Handler
 Imports NAV4_DBAcc.clsGlobals
 Imports Microsoft.Win32
 
-Partial Public Class b
+Partial Public Class Admin
     Inherits System.Windows.Window
 
-    Friend WithEvents opt_Databases_0 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Databases_1 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Databases_2 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Databases_3 As System.Windows.Controls.RadioButton
-    Friend WithEvents opt_Databases_4 As System.Windows.Controls.RadioButton
-    Friend WithEvents cbo_DB_Loc As System.Windows.Controls.ComboBox
-    Friend WithEvents txt_SourceFile_0 As System.Windows.Controls.TextBox
 
     ''' <summary>
     ''' Recent database locations shared by all options, but only a successful backup saves it,
     ''' under the DBs_Backup key.
     ''' </summary>
-    Private lst_DB_Loc As clsOrderedList
 
     Private Sub cmd_Browse_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles cmd_Browse0.Click
         Dim ffilter As String
@@ -559,7 +551,7 @@ Partial Public Class b
                 src = NA_Globals.ConnectionStringMain
                 ' The 2 passed here is the same value written as Database_Type at the INI step
                 ' below, so the connection tested is the one the program will use after a restart.
-                UserStr = GenDB.Build_ConnectionString(2, NA_Globals.IniFile)
+                UserStr = GenDB.Build_ConnectionString(CShort(2), NA_Globals.IniFile)
                 Try
                     DB_Access.EstablishConnection(UserStr)
                 Catch ex As Exception
@@ -581,7 +573,7 @@ Partial Public Class b
                             dbs_cnt = CntrlHelpers.Get_Form_Index("ControlPanel")
                             ' Get_Form_Index returns -1 when no ControlPanel window is open, and
                             ' then nothing is signalled.
-                            If dbs_cnt > -1 Then CType(My.Application.Windows.Item(dbs_cnt), c)("Restart") = ""
+                            If dbs_cnt > -1 Then CType(My.Application.Windows.Item(dbs_cnt), ControlPanel)("Restart") = ""
                         End With
                     End If
                 End If
@@ -597,6 +589,20 @@ Partial Public Class b
         End Try
 
 
+    End Sub
+
+    ''' <summary>
+    ''' Network install with a local back-up: copies the network database into the local one
+    ''' (the connection strings of database types 2 and 1 of the .ini file).
+    ''' </summary>
+    Private Sub Sync_DBs()
+        Dim netConn As String = GenDB.Build_ConnectionString(CShort(2), NA_Globals.IniFile)
+        Dim lclConn As String = GenDB.Build_ConnectionString(CShort(1), NA_Globals.IniFile)
+        If netConn.Length = 0 OrElse lclConn.Length = 0 Then
+            ShowMsg("The network and local databases must both be set up in the configuration file.", "Cannot Synchronize")
+            Return
+        End If
+        If Copy_DB(netConn, lclConn, False) Then ShowMsg("The local database now holds the network data.", "Database Synchronized")
     End Sub
 
 End Class
