@@ -193,8 +193,6 @@ End Interface
 ''' deSelectAll also has overloads that act on a given ComboBox or ListView.
 ''' </summary>
 Public Interface IdispList
-    Property AllEnabled(cbo As ComboBox) As Boolean
-    Property AllEnabled(lv As ListView) As Boolean
     Function Count() As Integer
     Function CountSelected() As Integer
     Sub deSelectAll()

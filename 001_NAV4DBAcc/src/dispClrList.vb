@@ -45,7 +45,7 @@ Public Class dispClrList
 		End If
 	End Sub
 
-	Public Shadows Property AllEnabled(cbo As ComboBox) As Boolean Implements IdispList.AllEnabled
+	Public Shadows Property AllEnabled(cbo As ComboBox) As Boolean
 		Get
 			Dim BB As Boolean = True
 			For idx As Integer = 0 To Count() - 1
@@ -65,7 +65,7 @@ Public Class dispClrList
 			cbo.Items().Refresh()
 		End Set
 	End Property
-    Public Shadows Property AllEnabled(lv As ListView) As Boolean Implements IdispList.AllEnabled 'change in allEnabled will effect ALL records
+    Public Shadows Property AllEnabled(lv As ListView) As Boolean 'change in allEnabled will effect ALL records
         Get
             Dim BB As Boolean = True
             For idx As Integer = 0 To Count() - 1

@@ -55,7 +55,7 @@ Public Class dispSimpleList
     'Note: "ByVal cbo As ComboBox" parameter is only added for cbo controls (and is not used, is just present to identify the type of control)
     '      but it still requires an added call parameter from main program; this is also required for passing an enumerated type
 
-    Public Property AllEnabled(ByVal cbo As ComboBox) As Boolean Implements IdispList.AllEnabled
+    Public Property AllEnabled(ByVal cbo As ComboBox) As Boolean
 
         Get
             ' Returns True for an empty list. The control only picks the overload in the
@@ -91,7 +91,7 @@ Public Class dispSimpleList
     'Note: "ByVal lv As ListView" parameter is only added for lv controls (and is not used, is just present to identify the type of control)
     '      but it still requires an added call parameter from main program; this is also required for passing an enumerated type
 
-    Public Property AllEnabled(ByVal lv As ListView) As Boolean Implements IdispList.AllEnabled
+    Public Property AllEnabled(ByVal lv As ListView) As Boolean
 
         Get
             Dim b As Boolean = True
