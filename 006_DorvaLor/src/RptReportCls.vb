@@ -188,7 +188,7 @@ Public Class clsIImmExceptsExemp
     Me.TableList.Add("Immunizations") : Me.TableList.Add("State_Immunizations") : Me.TableList.Add("Teachers")
     Me.Select_String = "0.Student_Key, 0.Last_Name, 0.First_Name, 0.Middle_Initial, " &
             "0.Student_ID, 0.Yr_Started_K, 0.Date_of_Birth, 0.School_No, " & "3.Last_Name as TLast_Name, 3.First_Name as TFirst_Name, 3.Middle_Initial as TMiddle_Initial, " &
-            "2.Immuniz_Name, 1.Immuniz_Code, 1.Deferral_Date, 1.Exemption"
+            "2.Immuniz_Name, 1.Immuniz_Code, 1.Deferral_Date, 1.Exemption, 1.Exemption_Date"
     Me.FileName = AppPath_data & "Reports\rptImmExceptsExemp.htm"
 
     Me.ReviewFlag = 1

@@ -679,7 +679,7 @@ Public Class clsIVisit_Attendance : Inherits GenericReport
         If cmdStr.Length = 0 Then
             ' The filter is built before the sub-select test, so it is appended to every form
             ' cmdStr takes.
-            cmdStr = tmp
+            cmdStr = "Where " & tmp
         Else
             cmdStr &= " And " & tmp
         End If

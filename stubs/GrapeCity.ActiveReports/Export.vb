@@ -28,8 +28,13 @@ Namespace Export
                     lines.Add(line)
                 Next
             Next
+            Return ByRows(lines)
+        End Function
+
+        ''' <summary>Items in rows, top to bottom (tops within 0.08 inch share a row), each row left to right.</summary>
+        Friend Function ByRows(items As IEnumerable(Of PageItem)) As List(Of List(Of PageItem))
             Dim result As New List(Of List(Of PageItem))
-            For Each line As PageItem In lines.OrderBy(Function(l) l.Y)
+            For Each line As PageItem In items.OrderBy(Function(l) l.Y)
                 If result.Count = 0 OrElse line.Y - result.Last()(0).Y > 0.08F Then result.Add(New List(Of PageItem))
                 result.Last().Add(line)
             Next
@@ -116,7 +121,8 @@ Namespace Export.Html.Section
                     End Select
                 Next
                 sb.Append("</svg>")
-                For Each it As PageItem In page.Items
+                ' Texts and pictures go in reading order, so the page reads as it prints ("Page 1 of 2").
+                For Each it As PageItem In PageText.ByRows(page.Items.Where(Function(i) i.Kind = ItemKind.Text OrElse i.Kind = ItemKind.Picture)).SelectMany(Function(r) r)
                     Dim box As String = F("left:{0}px;top:{1}px;width:{2}px;height:{3}px", it.X * Px, it.Y * Px, it.Width * Px, it.Height * Px)
                     If it.Kind = ItemKind.Picture Then
                         sb.Append("<img style=""").Append(box).Append(""" src=""data:image;base64,").Append(Convert.ToBase64String(it.Image)).Append(""">")

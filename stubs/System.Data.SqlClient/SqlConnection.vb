@@ -115,6 +115,7 @@ Public NotInheritable Class SqlConnection
         IO.File.Delete(tmp)
         Using conn As New SqliteConnection(New SqliteConnectionStringBuilder With {.DataSource = tmp, .Pooling = False}.ToString)
             conn.Open()
+            TSql.AddFunctions(conn)
             Using tx As SqliteTransaction = conn.BeginTransaction(), cmd As SqliteCommand = conn.CreateCommand()
                 cmd.Transaction = tx
                 cmd.CommandText = TSql.ToSqlite(IO.File.ReadAllText(script), Folder)

@@ -89,7 +89,13 @@ Public NotInheritable Class SqlDataReader
         Return _rdr.GetName(ordinal)
     End Function
 
+    ''' <summary>The first column of that name, as SQL Server gives it when a join repeats a name (SQLite gives the last).</summary>
     Public Overrides Function GetOrdinal(name As String) As Integer
+        For Each cmp As StringComparison In {StringComparison.Ordinal, StringComparison.OrdinalIgnoreCase}
+            For i As Integer = 0 To _rdr.FieldCount - 1
+                If String.Equals(_rdr.GetName(i), name, cmp) Then Return i
+            Next
+        Next
         Return _rdr.GetOrdinal(name)
     End Function
 

@@ -77,6 +77,8 @@ Friend Module TSql
             ElseIf Char.IsDigit(c) Then
                 Do While j < sql.Length AndAlso (Char.IsDigit(sql(j)) OrElse sql(j) = "."c) : j += 1 : Loop
                 toks.Add(New Tok(TokKind.Num, sql.Substring(i, j - i)))
+                ' SQL Server ends a number where a word starts ("= 0Order By"); SQLite needs a space.
+                If j < sql.Length AndAlso Char.IsLetter(sql(j)) Then toks.Add(New Tok(TokKind.Space, " "))
             Else
                 toks.Add(New Tok(TokKind.Punct, c.ToString))
             End If
@@ -175,11 +177,27 @@ Friend Module TSql
         Public Function Emit(a As Integer, b As Integer) As String
             Dim sb As New StringBuilder
             Dim limit As String = ""
+            Dim inSelect As Boolean = False, itemStart As Boolean = False
             Dim i As Integer = a
             Do While i < b
                 Dim t As Tok = Toks(i)
                 Dim p As Integer = Nxt(i, b)
                 Dim textual As Boolean = False
+                If t.Kind <> TokKind.Space Then
+                    Dim w As String = t.Text.ToLowerInvariant
+                    If itemStart AndAlso t.Kind = TokKind.Word AndAlso Not w.StartsWith("@") AndAlso IsText(p, "=") Then
+                        ' A select item "alias = expression" is "expression AS alias".
+                        Dim e As Integer = Nxt(p, b)
+                        Do While e < b AndAlso Not IsText(e, ",") AndAlso Not IsWord(e, "from", "into")
+                            e = If(IsText(e, "("), Closing(e), e) + 1
+                        Loop
+                        sb.Append(Emit(Nxt(p, b), Math.Min(e, b)) & " AS " & t.Text & " ")
+                        i = e : itemStart = False : Continue Do
+                    End If
+                    If w = "select" Then inSelect = True
+                    If inSelect AndAlso (w = "from" OrElse w = "into" OrElse w = "where") Then inSelect = False
+                    itemStart = inSelect AndAlso (w = "select" OrElse w = "distinct" OrElse w = ",")
+                End If
                 If t.Kind = TokKind.Word Then
                     Dim w As String = t.Text.ToLowerInvariant
                     If w = "with" AndAlso IsText(p, "(") AndAlso IsWord(Nxt(p, b), "nolock") Then
@@ -204,7 +222,7 @@ Friend Module TSql
                         Else
                             limit = " LIMIT " & Toks(n).Text
                         End If
-                        i = n + 1 : Continue Do
+                        i = n + 1 : itemStart = True : Continue Do
                     ElseIf w = "convert" AndAlso IsText(p, "(") Then
                         ' CONVERT(type, expr[, style]) is CAST(expr AS type); a style formats dates.
                         Dim c As Integer = Closing(p)
@@ -230,9 +248,9 @@ Friend Module TSql
                         sb.Append(t.Text)
                         If w = "create" AndAlso IsWord(p, "table") Then inCreateTable = True
                         If inCreateTable AndAlso CharTypes.Contains(w) Then
-                            ' SQL Server compares text without regard to case.
+                            ' SQL Server compares text without regard to case or trailing spaces.
                             If IsText(p, "(") AndAlso Not IsHint(p) Then sb.Append(Emit(p, Closing(p) + 1)) : i = Closing(p)
-                            sb.Append(" COLLATE NOCASE")
+                            sb.Append(" COLLATE TSQL")
                         ElseIf IsText(p, "(") AndAlso Not IsHint(p) Then
                             ' A call or a parenthesised list after a word.
                             textual = TextualAt(i, b)
@@ -268,6 +286,7 @@ Friend Module TSql
 #Region " Functions added to each connection "
 
     Friend Sub AddFunctions(conn As SqliteConnection)
+        conn.CreateCollation("TSQL", Function(x, y) String.Compare(x.TrimEnd(" "c), y.TrimEnd(" "c), StringComparison.OrdinalIgnoreCase))
         conn.CreateFunction(Of String, Integer, String)("left", Function(s, n) If(s Is Nothing, Nothing, s.Substring(0, Math.Max(0, Math.Min(n, s.Length)))))
         conn.CreateFunction(Of String, Integer, String)("right", Function(s, n) If(s Is Nothing, Nothing, s.Substring(Math.Max(0, s.Length - Math.Max(0, n)))))
         conn.CreateFunction(Of String, String, Integer)("patindex", AddressOf PatIndex)
