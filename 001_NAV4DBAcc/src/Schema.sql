@@ -619,6 +619,12 @@ CREATE TABLE NOC_Scales (
     CONSTRAINT PK_NOC_Scales PRIMARY KEY (Scale_Name)
 );
 
+CREATE TABLE Med_Codes (
+    Med_Code varchar(255) NOT NULL,
+    Description varchar(255),
+    CONSTRAINT PK_Med_Codes PRIMARY KEY (Med_Code)
+);
+
 -- The highest revision of each visit.
 CREATE VIEW vwHighest_RevNo AS
     SELECT Student_Key AS Stud_Key, Visit_No AS Vst_No, Max(Revision_No) AS Rev_No

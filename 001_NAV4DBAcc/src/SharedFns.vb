@@ -600,12 +600,13 @@ Public Module SharedFns
 
             Select Case upr - lwr
                 Case 0 'already sorted if one item  
-                ' With two items, only inds is swapped and strs stays unsorted, so order must be
-                ' read from inds.
                 Case 1 'if two items out of order
                     If strs(lwr) > strs(upr) Then
                         inds(lwr) = upr
                         inds(upr) = lwr
+                        Dim swap_str As String = strs(lwr)
+                        strs(lwr) = strs(upr)
+                        strs(upr) = swap_str
                     End If
                 Case Else 'anything more than 2 items needs sorting  
                     QSort_str(strs, inds, lwr, upr)

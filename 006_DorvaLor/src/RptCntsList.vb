@@ -231,7 +231,7 @@ Public Class RptCntsList
                     Me.hasDelim = True
                 Else
                     cptn = "Alerts"
-                    Me.sqlStmt = "Select AlertAllergy as lstItems From Alerts (Nolock)"
+                    Me.sqlStmt = "Select AlertAllergy as lstItems From AlertGeneral (Nolock)"
                     Me.sqlStmt &= " Where Student_Key = XXX And Alert_Type = 'Alert'"
                     Me.hasDelim = False
                 End If

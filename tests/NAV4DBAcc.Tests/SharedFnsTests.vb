@@ -89,8 +89,11 @@ Public Class SharedFnsTests
         SharedFns.Sort_strs({"b", "c", "a", "B"}, inds)
         Assert.Equal(2, inds(0))
         Assert.Equal(1, inds(3))
-        SharedFns.Sort_strs({"z", "y"}, inds)
+        ' Two texts come back sorted as more do, with their original positions.
+        Dim two() As String = {"z", "y"}
+        SharedFns.Sort_strs(two, inds)
         Assert.Equal({1, 0}, inds)
+        Assert.Equal({"y", "z"}, two)
         Dim col As New ObjectModel.Collection(Of String) From {"1>Zeta", "2>Alpha", "3>Mid"}
         Assert.Equal({"2>Alpha", "3>Mid", "1>Zeta"}, SharedFns.sortCol(col).ToArray)
     End Sub
