@@ -242,7 +242,7 @@ Public Class DaysMedsProcs
             .ColumnName = "School_No"
             .Translate = False
             .SortOrder = 0   '-no Sorting
-            If CurrentUser = NA_Enums.UserRole.NurseAdmin Then
+            If CurrentUser = UserType.Administrator Then
                '-get the schools in the month to date report
                Dim nDx As Integer = Get_Form_Index("AdminCP")
                If nDx > -1 Then

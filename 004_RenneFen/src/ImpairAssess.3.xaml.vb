@@ -516,7 +516,7 @@ Partial Public Class ImpairAssess
         Set_YN(lclName)
     End Sub
 
-    Private Sub lbl_Student_MouseDoubleClick(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+    Private Sub lbl_Student_MouseDoubleClick(sender As Object, e As System.Windows.Input.MouseButtonEventArgs) Handles lbl_Student.MouseDoubleClick
 
         Update_Rec()
 

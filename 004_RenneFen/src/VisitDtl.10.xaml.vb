@@ -139,7 +139,7 @@ Partial Public Class VisitDtl
                             Item.AdminTime = ""                         'blank something out to indicate something is different in the entry
                             New_Med.Med_Time = 0
                             txt_AdminTime.Text = ""
-                            AllowSave("Med") = True
+                            VstRecModified("Med") = True
                         End If
 
                     Catch ex As Exception
@@ -151,7 +151,7 @@ Partial Public Class VisitDtl
                     Exit Sub
                 Else
                     Item.AdminTime = ""
-                    AllowSave("Med") = True
+                    VstRecModified("Med") = True
                     Set_Buttons()
                     txt_AdminTime.IsReadOnly = True                 'can't edit while no meds selected
                     txt_Med_Notes.IsReadOnly = True
@@ -245,7 +245,7 @@ SkipDel:
                         End If
                     End If
 
-                    AllowSave("Med") = True
+                    VstRecModified("Med") = True
                     Set_Buttons()
                     Set_MedsAdmined(New_Med, False)
                     Cur_Med = New_Med                                           'copy these to the current values
@@ -806,7 +806,7 @@ Good_Day:
 
                     New_Med = Nothing                   'get it from the collection
                     New_Med = meds_lst(0)
-                    AllowSave("Med") = True
+                    VstRecModified("Med") = True
                     Set_Buttons()
 
                 End If

@@ -874,7 +874,7 @@ Partial Public Class VisitDtl
         Try
             ' This runs before lastType is updated in the Finally, so it still sees the previously
             ' shown type.
-            tmp = saveTypeConfig()
+            saveTypeConfig()
 
             ' clear the initial info directory, and
             ' set up the data to fill...

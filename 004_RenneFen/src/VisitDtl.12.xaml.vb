@@ -533,7 +533,7 @@ Partial Public Class VisitDtl
                     Me.visit_key < 1 Then
                     cbo_ReleaseTo.SelectedIndex = 0
                 End If
-                Me.disp_SL_VisitResult.lv_SelectItems(.VisitResult)
+                lv_SelectItems(Me.disp_SL_VisitResult, .VisitResult)
                 Me.disp_SL_VisitResult.SortBySelected()
 
                 lv_Sort(Me.lv_VisitRes, "Put_Checks2Top")

@@ -53,16 +53,16 @@ Partial Public Class VisitDtl
 
         cbo_IsReadOnly(cbo_NurseInitials, IIf(vstr_typ = 3, False, IIf(bool = True OrElse vstr_typ = 2, True, False)))
 
-        disp_SL_Subjective.set_AllEnabled(lv_Complaints_1, IIf(vstr_typ = 3, True, Not bool))
+        disp_SL_Subjective.AllEnabled(lv_Complaints_1) = IIf(vstr_typ = 3, True, Not bool)
         txt_Explained_1.IsReadOnly = IIf(vstr_typ = 3, False, IIf(bool = True OrElse vstr_typ = 2, True, False))
 
         cbo_IsReadOnly(cbo_ReleaseTo, IIf(vstr_typ = 3, False, IIf(bool = True OrElse vstr_typ = 2, True, False)))
         cbo_IsReadOnly(cbo_Contacted, IIf(vstr_typ = 3, False, IIf(bool = True OrElse vstr_typ = 2, True, False)))
 
-        disp_SL_VisitResult.set_AllEnabled(lv_VisitRes, IIf(vstr_typ = 3, True, Not bool))
+        disp_SL_VisitResult.AllEnabled(lv_VisitRes) = IIf(vstr_typ = 3, True, Not bool)
         txt_ShortDescrip.IsReadOnly = IIf(vstr_typ = 3, False, bool)
 
-        disp_SL_Objective.set_AllEnabled(lv_Complaints_0, IIf(vstr_typ = 3, True, Not bool))
+        disp_SL_Objective.AllEnabled(lv_Complaints_0) = IIf(vstr_typ = 3, True, Not bool)
         txt_Explained_0.IsReadOnly = IIf(bool = True AndAlso vstr_typ <> 3, True, False)
 
         txt_Temperature_0.IsReadOnly = IIf(bool = True OrElse vstr_typ = 2, True, False)
@@ -120,7 +120,7 @@ Partial Public Class VisitDtl
 
         cbo_IsReadOnly(cbo_MedCode, IIf(vstr_typ <> 3 AndAlso bool = True, True, False))
 
-        disp_SL_Interventions.set_AllEnabled(lv_Interventions, IIf(vstr_typ = 3, True, Not bool))
+        disp_SL_Interventions.AllEnabled(lv_Interventions) = IIf(vstr_typ = 3, True, Not bool)
         txt_Interventions.IsReadOnly = IIf(bool = True AndAlso vstr_typ <> 3, True, False)
 
         cbo_IsReadOnly(cbo_FormLetter, bool)
@@ -128,14 +128,14 @@ Partial Public Class VisitDtl
         '### Last_Visit in cbo_StudCodes is not locked
         rtb_Msg.IsReadonly = bool
 
-        disp_MedDoses.set_AllEnabled(lv_Medication, Not bool)
+        disp_MedDoses.AllEnabled(lv_Medication) = Not bool
         Dim jj As Integer = Get_Selected_Med_Proc(0)
         ' Admin time and notes are read-only when locked, for teacher visits (type 1), or when the
         ' medication lookup returns -1.
         txt_AdminTime.IsReadOnly = IIf(bool = True OrElse vstr_typ = 1 OrElse jj = -1, True, False)
         txt_Med_Notes.IsReadOnly = txt_AdminTime.IsReadOnly
 
-        disp_ProcDtls.set_AllEnabled(lv_Procedure, Not bool)
+        disp_ProcDtls.AllEnabled(lv_Procedure) = Not bool
         ' The procedure detail fields follow the same rule as the medication ones, keyed on the
         ' procedure selection.
         jj = Get_Selected_Med_Proc(1)

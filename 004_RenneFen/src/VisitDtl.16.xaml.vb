@@ -612,7 +612,7 @@ Partial Class VisitDtl
          .Visit_No = 0
       End With
 
-      Return TmpVisit.get_Text(tbyt) & rbyt & TmpMeds.get_Text(tbyt)
+      Return TmpVisit.Text(tbyt) & rbyt & TmpMeds.Text(tbyt)
    End Function
 
    ''' <summary>

@@ -92,7 +92,7 @@ Partial Public Class VisitDtl
             If vm_tmplt.Interventions.Trim.Length > 0 OrElse vm_tmplt.Spec_Code.Trim.Length > 0 Then
                 meds_lst.Add(New Visit_Med)
                 With meds_lst.Item(0)
-                    .Administer_By = NursesInitials
+                    .Administer_By = NA_Globals.NursesInitials
                     .Student_Key = Lcl_School.School_No
                     .Visit_No = 1
                 End With

@@ -49,7 +49,7 @@ Partial Public Class VisitDtl
             sHow = tempData.Substring(j + 1)
         End If
 
-        cbo_Value(fill_cbo) = sHow
+        set_cbo_Value(fill_cbo, sHow)
     End Sub
 #End Region
 #Region "Used only on Blood Pressure tab...    Impairments:"

@@ -148,19 +148,19 @@ Partial Public Class VisitDtl
 						' not changed in this session.
 						If Not PrivChanged Then s &= "*"
 						Try
-							revs.DB_AddRec_Vals(Student_Key:=cur_visit.Student_Key,
-												Visit_No:=cur_visit.Visit_No,
-												Date_Modified:=Now,
-												Modification_Type:="Close",
-												Changed_By:=NA_Globals.NursesInitials,
-												Changes:=s, OldVals:=sa, School_No:=cur_stud.School_No)
+							revs.DB_AddRec_Vals(Stud_Key:=cur_visit.Student_Key,
+												VstNo:=cur_visit.Visit_No,
+												DatTim:=Now,
+												Action:="Close",
+												Inits:=NA_Globals.NursesInitials,
+												ForWhm:=s, Reson:=sa, SchlNo:=cur_stud.School_No)
 						Catch exque As Exception
 							rethrow = errhdlr.HandleError(NAV4_DBAcc.Error_Handler.ErrActions.Pseudo_MsgBox,
-									  ecode:=235376,
-									  message:="Error saving visit review audit data.",
+									  errNum:=235376,
+									  msg:="Error saving visit review audit data.",
 									  ex:=exque,
 									  remedy:="No remedy is available.",
-									  procName:="VisitDtl:VisitDtl_FormClosing")
+									  codeLoc:="VisitDtl:VisitDtl_FormClosing")
 							If rethrow Then Throw
 						End Try
 					End If
@@ -249,9 +249,9 @@ Partial Public Class VisitDtl
 					If uiTrace Then Logit.LogMulti("VisitDtl:VisitDtl_FormClosing-Unload this VisitDtl form")
 				Catch exrtn As Exception
 					rethrow = errhdlr.HandleError(NAV4_DBAcc.Error_Handler.ErrActions.Pseudo_MsgBox,
-												  ecode:=235377, message:="Error closing the Clinic Visit Detail form.",
+												  errNum:=235377, msg:="Error closing the Clinic Visit Detail form.",
 												  ex:=exrtn, remedy:="No remedy is available.",
-												  procName:="VisitDtl:VisitDtl_FormClosing")
+												  codeLoc:="VisitDtl:VisitDtl_FormClosing")
 					If rethrow Then Throw
 				End Try
 			Finally
@@ -375,7 +375,7 @@ Partial Public Class VisitDtl
 		End Get
 	End Property
 
-	Private Property VstRecModified(ByVal typ As String) As Boolean
+	Default Friend Property VstRecModified(ByVal typ As String) As Boolean
 		Get
 			' The type is case-insensitive. An unknown type reads as not modified.
 			Select Case typ.Trim.ToUpper

@@ -52,7 +52,7 @@ Partial Public Class VisitDtl
             For indx = 0 To delLst.Count - 1
                 meds_lst.RemoveAt(delLst(indx))
                 ' Each dropped placeholder marks the medication list as changed.
-                TrackChgs("Med") = True
+                VstRecModified("Med") = True
             Next
         End If
 
@@ -234,7 +234,7 @@ Partial Public Class VisitDtl
                                 ' viewing an unchanged item leaves the form clean.
                                 If currmed.Instructions <> stDose Then
                                     currmed.Instructions = stDose
-                                    TrackChgs("Med") = True
+                                    VstRecModified("Med") = True
                                     Set_Buttons()
                                 End If
                             End If
@@ -367,7 +367,7 @@ Partial Public Class VisitDtl
                                     stDescrip = Share_Rpts.BuildProcDescrip(cur_stud.Procs(prcOnVisIndex))
                                     If .Instructions <> stDescrip Then
                                         .Instructions = stDescrip
-                                        TrackChgs("Proc") = True
+                                        VstRecModified("Proc") = True
                                         Set_Buttons()
                                     End If
                                 End If

@@ -114,7 +114,7 @@ Private Sub cmd_Cancel_Click(sender As Object, e As RoutedEventArgs) _
 			End If
 
 		ElseIf vstr_typ = 3 Then
-			If changes_found("Med") OrElse changes_found("Log") Then
+			If VstRecModified("Med") OrElse VstRecModified("Log") Then
 				Msg = "Changes have been made to this template." & CRLF
 				Msg &= "Would you like to save these changes before exiting?"
 				Dim ans As MessageBoxResult = MessageBox.Show(Msg, "Save Before Exiting?",
@@ -223,7 +223,7 @@ Private Sub cmd_Finished_Click(sender As Object, e As RoutedEventArgs) _
 						cur_visit.Time_Out = Get_CurTime()
 						iTime = FmtTime(cur_visit.Time_Out)
 						txt_AdmitTimes_1.Text = iTime
-						changes_found("Log") = True
+						VstRecModified("Log") = True
 						Call Set_Buttons()
 
 					End If
@@ -516,7 +516,7 @@ Private Sub cmd_StudenInfo_Click(sender As Object, e As RoutedEventArgs) _
 	Try
 		InProc = True
 
-		Dim frmSI As Students = Find_Open_StudentForm(vstr_key)
+		Dim frmSI As StudentInfo = Find_Open_StudentForm(vstr_key)
 		' The student form is shown and sent a "Slct" command only when Remote_Cmd is empty or
 		' "-1". Otherwise it is just brought to the front.
 		If 0 = frmSI.Remote_Cmd.Length OrElse frmSI.Remote_Cmd = "-1" Then

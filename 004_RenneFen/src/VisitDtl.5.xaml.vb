@@ -329,7 +329,7 @@ Partial Public Class VisitDtl
             Set_Buttons()
 
         Catch ex As Exception
-            rethrow = ErrHndlr.HandleError(Error_Handler.ErrActions.Log_And_Display, 235383, "Error validating visit date.", ex, _
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.Log_And_Display, 235383, "Error validating visit date.", ex, _
                 "No remedy is available.", "VisitDtl:txt_VisitDate_PreviewLostKeyboardFocus")
             If rethrow Then Throw
         Finally

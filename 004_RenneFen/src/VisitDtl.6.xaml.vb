@@ -670,7 +670,7 @@ Partial Public Class VisitDtl
             ' A failed PRN interval check unchecks the dose and clears the time.
             If Not SharedFns.PRN_TimeFrame_OK(disp_MedDoses(lstIndex).Frequency, cur_visit.Student_Key _
                    , cur_visit.Visit_Date, CInt(cur_visit.Visit_No), CInt(vMed.Med_Key), vMed.Med_No, i _
-                   , cur_stud.get_FullName(True), True) Then
+                   , cur_stud.FullName(True), True) Then
                 disp_MedDoses(lstIndex).IsChecked = False
                 txt_AdminTime.Text = ""
                 Exit Sub

@@ -183,6 +183,20 @@ Partial Public Class VisitDtl
     '   changes/deletions...?"
     Private docs2BDeleted As List(Of String)
     '
+    '   The privacy reviews of this visit (Fill_PrivacyHistory); closing a reviewed record adds one.
+    Private revs As Visit_Reviews
+    '
+    '   The kinds of visit held in vstr_typ: a student's visit, a staff member's, an administrative task.
+    Private Enum VisitStr As Short
+        Appt = 0
+        Staff = 1
+        Group = 2
+    End Enum
+    '
+    '   Set while the handler that owns it runs, so that the changes it makes don't run it again.
+    Private pw, px, py, pz, qa, qb, qc, qd, qe, qf, qg, qh, qi As Boolean
+    Private proc_med_check_chg, is_busy, is_printing As Boolean
+    '
     '   Force Update Notices to be done anytime that you change ANY data for the
     '   Visit, if the parents have already been sent a notice.
 #End Region

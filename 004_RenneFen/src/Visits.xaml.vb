@@ -18,6 +18,12 @@ Partial Public Class Visits
 
     Private WithEvents tmr_TodaysVisits As System.Windows.Threading.DispatcherTimer
 
+    ' Kinds of field: a date for Share_Rpts.Date_Chk (1: a date, no blank), a text for Prep_Fld (its length).
+    Private Enum FType As Short
+        FldDate = 1
+        FldChar = GenDB.Fld_Type.LengthVarChar
+    End Enum
+
     ' Next several variables are initialized when screen is loaded ...
     Private lastTop, lastLeft, lastHt, lastWid As Integer
     Private proc_lst As ArrayList                   ' (Recycled) List of Procedures given to current student
@@ -55,7 +61,7 @@ Partial Public Class Visits
         ' Index 0 of the shared list is the blank teacher, and it is dropped from this copy only.
         ' Teacherlst_All itself is left as it was.
         If tchrLst_cur.Count > 0 Then tchrLst_cur.RemoveAt(0)  ' remove blank teacher
-        grdLst_cur = CloneList(Of String)(Gradelst_All)
+        grdLst_cur = CloneList(Gradelst_All)
         ' The first grade entry is dropped the same way.
         If grdLst_cur.Count > 0 Then grdLst_cur.RemoveAt(0)
 
