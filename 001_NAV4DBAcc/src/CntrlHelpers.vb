@@ -2992,9 +2992,11 @@ Public Module CntrlHelpers
     ''' <summary>
     ''' Always splits on "~".
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub lv_SelectItems(ByRef dispCol As dispClrList, lst As String)
         lv_CheckItems(dispCol, lst, "~")
     End Sub
+    <System.Runtime.CompilerServices.Extension()>
     Public Sub lv_SelectItems(ByRef dispCol As dispSimpleList, lst As String)
         lv_CheckItems(dispCol, lst, "~")
     End Sub

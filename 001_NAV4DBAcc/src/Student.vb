@@ -502,8 +502,8 @@ Public Class Student
         End Set
     End Property
 
-    ''' <summary>Kept apart from Modified, so that setting a flag runs where the WPF types can't be loaded (the tests).</summary>
-    Private Sub EnableUpdControl(ByVal enableIt As Boolean)
+    ' Apart from Modified, so that Modified runs where the WPF assemblies are absent (tests on Linux).
+    Private Sub EnableUpdControl(enableIt As Boolean)
         If Not updControl Is Nothing Then updControl.IsEnabled = enableIt
     End Sub
 
