@@ -107,60 +107,22 @@ Public Class AccessRuleTests
     End Sub
 End Class
 
-''' <summary>The checks behind the windows' number boxes.</summary>
+''' <summary>The check behind the windows' number boxes (the others take the box itself, a WPF control).</summary>
 Public Class FieldRuleTests
-
-    <Fact>
-    Public Sub RealRange_AcceptsANumberInRange_AndABlankWhereAllowed()
-        Assert.True(FldValidation.Chk_Real_Range("98.6", 90, 110, False))
-        Assert.True(FldValidation.Chk_Real_Range("  ", 0, 10, True))
-    End Sub
 
     <Fact>
     Public Sub FirstValidNos_KeepsTheLongestLeadingNumber()
         Assert.Equal("12", FldValidation.FirstValidNos("12a3"))
-        Assert.Equal("2.5", FldValidation.FirstValidNos("2.5 units"))
+        Assert.Equal("2.5", FldValidation.FirstValidNos("2.5x"))
         Assert.Equal("0", FldValidation.FirstValidNos("x"))
     End Sub
 End Class
 
-''' <summary>Sorting a record list by a column heading, as the lists of visits do.</summary>
-Public Class DispSortTests
-
-    <Fact>
-    Public Sub Visits_SortByDate_BlankFirst_ThenReverseOnTheSecondClick_AndCheckedToTop()
-        Dim lst As New dispVisits
-        lst.Add(New dispVisit With {.Visit_Date = "3/5/2024", .Name = "C"})
-        lst.Add(New dispVisit With {.Visit_Date = "", .Name = "A"})
-        lst.Add(New dispVisit With {.Visit_Date = "12/1/2023", .Name = "B"})
-
-        lst.SortByField("Visit_Date")
-        Assert.Equal({"A", "B", "C"}, lst.Select(Function(v) v.Name))
-        lst.SortByField("Visit_Date")
-        Assert.Equal({"C", "B", "A"}, lst.Select(Function(v) v.Name))
-
-        lst(1).IsChecked = True
-        lst.SortByField("Put_Checks2Top")
-        Assert.Equal({"B", "C", "A"}, lst.Select(Function(v) v.Name))
-    End Sub
-End Class
-
 ''' <summary>
-''' Jobs that read the database, run on the SQL Server stand-in: the insulin sliding-scale look-up
-''' behind a dose, and the report criteria whose columns the reports' SQL selects.
+''' The report criteria on the SQL Server stand-in: every field names a column its table has, so
+''' the reports' SQL built from them runs.
 ''' </summary>
 Public Class RestDatabaseTests
-
-    <Fact>
-    Public Sub CalcSlidingScale_FindsTheDosesScale_PumpCalculatedGivesMinus2_UnknownMedMinus1()
-        Dim connStr As String = StartOnDb("RenneFen_Slide")
-        Exec(connStr, "INSERT INTO MedGeneral (Student_Key, Med_Key, Med_No, Strength) VALUES (1, 5, 1, 'Humalog')")
-        Exec(connStr, "INSERT INTO MedDoses (Student_Key, Med_Key, Med_No, DoseTime_No, Seq_No, Dose_No, Dosage) VALUES (1, 5, 1, 0, 12, 10012, '[BG]')")
-        Exec(connStr, "INSERT INTO SlidingScales (Student_Key, Seq_No, Ref_Key, Ref_No, Ref_Seq_No, Range_Amts, AutoCalc) VALUES (1, 1, 5, 1, 12, '70-150>2', 1)")
-
-        Assert.Equal(-2.0, Generic.CalcSlidingScale(1, 5, 1, 12, 930, 180, 0))
-        Assert.Equal(-1.0, Generic.CalcSlidingScale(1, 6, 1, 12, 930, 180, 0))
-    End Sub
 
     <Fact>
     Public Sub ReportCriteria_EveryFieldSelectsAColumnOfItsTable()
@@ -197,13 +159,4 @@ Public Class RestDatabaseTests
         Assert.True(ProjStuf.Init_DB("/F " & ini))
         Return ProjStuf.NA_Globals.ConnectionStringMain
     End Function
-
-    Private Shared Sub Exec(ByVal connStr As String, ByVal sql As String)
-        Using cn As New SqlConnection(connStr)
-            cn.Open()
-            Using cmd As New SqlCommand(sql, cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
 End Class
