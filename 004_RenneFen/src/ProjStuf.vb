@@ -28,6 +28,11 @@ Module ProjStuf
 #End Region
 
 #Region " Enumerations "
+    ''' <summary>Values of NA_Globals.UserLevel (SummaryInfo: a view-only user changes no alert).</summary>
+    Public Enum AccessLevel As Short
+        ViewOnly = 1
+    End Enum
+
     ''' <summary>
     ''' How this computer reaches its data: 0 = not (yet) known, a stand-alone computer with its own
     ''' database, a client on a network (with or without a local back-up database), or the

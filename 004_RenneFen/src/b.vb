@@ -224,7 +224,7 @@ Partial Public Class Admin
         End Select
 
         ' A report whose AllowedSorts is None never sorts, whatever the table.
-        Return ans AndAlso rptdat.AllowedSorts <> INAReport.INASortsAllowed.None
+        Return ans AndAlso rptdat.AllowedSorts <> INAReport.INASrtOrder.None
 
     End Function
 

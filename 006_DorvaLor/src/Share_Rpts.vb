@@ -316,6 +316,12 @@ Partial Public Module Share_Rpts
         cntrl.BackColor = System.Drawing.SystemColors.Info
     End Sub
 
+    ''' <summary>flgs of Date_Chk: an odd value checks a date, an even one a time.</summary>
+    Public Enum Enum_Date_Time_Type As Short
+        dt_wDOW = 1
+        tm_wAMPM = 2
+    End Enum
+
     ''' <summary>
     ''' txt is ByRef and is always trimmed. With a non-empty fmt it is rewritten in that format, and
     ''' in time mode it is reformatted before validation finishes.
