@@ -15,6 +15,7 @@ Public Class RecordBackupTests
 
     <Fact>
     Public Sub StudentBackup_IsEncrypted_AndRestoresTheRecordWithItsMedTrackingOnce()
+        StartOnDb("RenneFen_BU")
         Dim bu As New RecordBackup With {.BackupFolder = NewFolder()}
         Dim stud As New Student With {.Student_Key = 42, .Last_Name = "Doe", .First_Name = "Jane"}
         Dim med As New MedGeneral With {.Student_Key = 42, .Med_Key = 5, .Med_No = 1, .Strength = "10 mg"}
@@ -44,6 +45,7 @@ Public Class RecordBackupTests
 
     <Fact>
     Public Sub VisitBackup_WritesOnlyTheChangedParts_AndRestoreNamesThem()
+        StartOnDb("RenneFen_BU")
         Dim bu As New RecordBackup With {.BackupFolder = NewFolder()}
         bu.VisitLog_Rec = New Visit_Log With {.Student_Key = 7, .Visit_No = 3, .Notes = "Headache"}
         bu.VisitMed_Rec.Add(New Visit_Med With {.Student_Key = 7, .Visit_No = 3, .Med_Key = 2, .Med_No = 1})
@@ -140,9 +142,13 @@ Public Class RestDatabaseTests
             Next
         End Using
     End Sub
+End Class
+
+''' <summary>The database the tests here start the program on.</summary>
+Friend Module RestTestDb
 
     ''' <summary>A new database with one school, opened the way NA_Start opens it.</summary>
-    Private Shared Function StartOnDb(ByVal dbName As String) As String
+    Friend Function StartOnDb(ByVal dbName As String) As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), dbName & "_" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(folder)
         Dim ini As String = Path.Combine(folder, "NursesAide.ini")
@@ -159,4 +165,4 @@ Public Class RestDatabaseTests
         Assert.True(ProjStuf.Init_DB("/F " & ini))
         Return ProjStuf.NA_Globals.ConnectionStringMain
     End Function
-End Class
+End Module
