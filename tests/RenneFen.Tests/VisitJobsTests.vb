@@ -1,0 +1,35 @@
+Imports Xunit
+Imports NAV4_DBAcc
+
+''' <summary>
+''' The rules under the clinic-visit jobs that sit outside the windows (Generic): how much a given
+''' dose takes from a student's supply (VisitDtl, DaysMedsProcs), and the one-line visit summary
+''' the visit lists show (Visits, VisitDtl's student information).
+''' </summary>
+Public Class VisitJobsTests
+
+    <Theory>
+    <InlineData("250 mg", 250)>
+    <InlineData("3.5 pills", 3.5)>
+    <InlineData("  1   tablespoon ", 1)>
+    <InlineData("2", 2)>
+    <InlineData("", 0)>
+    <InlineData("two tablets", 0)>
+    Public Sub DoseTakenFromSupply_IsTheNumberTheDosageStartsWith(dosage As String, taken As Double)
+        Assert.Equal(CDec(taken), Generic.MedCount_Get(dosage))
+    End Sub
+
+    <Fact>
+    Public Sub VisitSummary_IsTheFirstTextGiven_OnOneLine()
+        Dim vst As New Visit_Log With {.ShortDescrip = "", .Student_Explanation = "Headache" & vbCrLf & "Med given(TYL)",
+                                       .Notes = "Sent back to class"}
+        Assert.Equal("Headache/Med given(TYL)", Generic.VisitDescrip(vst))
+
+        vst.ShortDescrip = "Daily med (INS) 1"
+        Assert.Equal("Daily med (INS) 1", Generic.VisitDescrip(vst))
+
+        vst.ShortDescrip = "" : vst.Student_Explanation = "" : vst.Notes = "[No Show] missed insulin"
+        Assert.Equal("[No Show] missed insulin", Generic.VisitDescrip(vst))
+    End Sub
+
+End Class
