@@ -115,6 +115,7 @@ Public NotInheritable Class SqlConnection
         IO.File.Delete(tmp)
         Using conn As New SqliteConnection(New SqliteConnectionStringBuilder With {.DataSource = tmp, .Pooling = False}.ToString)
             conn.Open()
+            TSql.AddFunctions(conn)
             Using tx As SqliteTransaction = conn.BeginTransaction(), cmd As SqliteCommand = conn.CreateCommand()
                 cmd.Transaction = tx
                 cmd.CommandText = TSql.ToSqlite(IO.File.ReadAllText(script), Folder)
@@ -128,6 +129,14 @@ Public NotInheritable Class SqlConnection
     Public Overrides Sub Close()
         If Inner IsNot Nothing Then Inner.Close()
     End Sub
+
+    Public Shared Sub ClearAllPools()
+        SqliteConnection.ClearAllPools()
+    End Sub
+
+    Public Shadows Function BeginTransaction() As SqlTransaction
+        Return New SqlTransaction(Me, Inner.BeginTransaction())
+    End Function
 
     Public Shadows Function BeginTransaction(transactionName As String) As SqlTransaction
         Return New SqlTransaction(Me, Inner.BeginTransaction())

@@ -1,6 +1,6 @@
 ' Stand-in for SQL Server: turns the T-SQL that the program sends into SQLite where the two differ,
 ' and adds the T-SQL functions the program's SQL calls (Left, Right, PatIndex, DateAdd, DatePart,
-' GetDate, Convert with a style) to each SQLite connection.
+' GetDate, Convert with a style, Object_ID, ObjectProperty) to each SQLite connection.
 Imports System.Globalization
 Imports System.IO
 Imports System.Text
@@ -77,6 +77,8 @@ Friend Module TSql
             ElseIf Char.IsDigit(c) Then
                 Do While j < sql.Length AndAlso (Char.IsDigit(sql(j)) OrElse sql(j) = "."c) : j += 1 : Loop
                 toks.Add(New Tok(TokKind.Num, sql.Substring(i, j - i)))
+                ' SQL Server ends a number where a word starts ("= 0Order By"); SQLite needs a space.
+                If j < sql.Length AndAlso Char.IsLetter(sql(j)) Then toks.Add(New Tok(TokKind.Space, " "))
             Else
                 toks.Add(New Tok(TokKind.Punct, c.ToString))
             End If
@@ -175,11 +177,27 @@ Friend Module TSql
         Public Function Emit(a As Integer, b As Integer) As String
             Dim sb As New StringBuilder
             Dim limit As String = ""
+            Dim inSelect As Boolean = False, itemStart As Boolean = False
             Dim i As Integer = a
             Do While i < b
                 Dim t As Tok = Toks(i)
                 Dim p As Integer = Nxt(i, b)
                 Dim textual As Boolean = False
+                If t.Kind <> TokKind.Space Then
+                    Dim w As String = t.Text.ToLowerInvariant
+                    If itemStart AndAlso t.Kind = TokKind.Word AndAlso Not w.StartsWith("@") AndAlso IsText(p, "=") Then
+                        ' A select item "alias = expression" is "expression AS alias".
+                        Dim e As Integer = Nxt(p, b)
+                        Do While e < b AndAlso Not IsText(e, ",") AndAlso Not IsWord(e, "from", "into")
+                            e = If(IsText(e, "("), Closing(e), e) + 1
+                        Loop
+                        sb.Append(Emit(Nxt(p, b), Math.Min(e, b)) & " AS " & t.Text & " ")
+                        i = e : itemStart = False : Continue Do
+                    End If
+                    If w = "select" Then inSelect = True
+                    If inSelect AndAlso (w = "from" OrElse w = "into" OrElse w = "where") Then inSelect = False
+                    itemStart = inSelect AndAlso (w = "select" OrElse w = "distinct" OrElse w = ",")
+                End If
                 If t.Kind = TokKind.Word Then
                     Dim w As String = t.Text.ToLowerInvariant
                     If w = "with" AndAlso IsText(p, "(") AndAlso IsWord(Nxt(p, b), "nolock") Then
@@ -204,7 +222,7 @@ Friend Module TSql
                         Else
                             limit = " LIMIT " & Toks(n).Text
                         End If
-                        i = n + 1 : Continue Do
+                        i = n + 1 : itemStart = True : Continue Do
                     ElseIf w = "convert" AndAlso IsText(p, "(") Then
                         ' CONVERT(type, expr[, style]) is CAST(expr AS type); a style formats dates.
                         Dim c As Integer = Closing(p)
@@ -220,6 +238,19 @@ Friend Module TSql
                         End If
                         textual = TextualAt(i, b)
                         i = c + 1 : lastTextual = textual : Continue Do
+                    ElseIf w = "sysobjects" Then
+                        sb.Append("(SELECT rowid AS id, name, type AS xtype FROM sqlite_master)")
+                    ElseIf w = "object_id" AndAlso IsText(p, "(") Then
+                        Dim c As Integer = Closing(p)
+                        sb.Append("(SELECT rowid FROM sqlite_master WHERE name = tsql_objname(" & Emit(p + 1, c) & "))")
+                        i = c + 1 : lastTextual = False : Continue Do
+                    ElseIf w = "objectproperty" AndAlso IsText(p, "(") Then
+                        Dim c As Integer = Closing(p)
+                        Dim parts As List(Of Integer()) = Args(p + 1, c)
+                        sb.Append("(SELECT CASE " & Emit(parts(1)(0), parts(1)(1)) & " WHEN 'IsUserTable' THEN type = 'table'" &
+                                  " WHEN 'IsView' THEN type = 'view' ELSE 0 END FROM sqlite_master WHERE rowid = (" &
+                                  Emit(parts(0)(0), parts(0)(1)) & "))")
+                        i = c + 1 : lastTextual = False : Continue Do
                     ElseIf (w = "dateadd" OrElse w = "datepart" OrElse w = "datediff") AndAlso IsText(p, "(") Then
                         ' The date part is a keyword in T-SQL; the function takes it as text.
                         Dim c As Integer = Closing(p)
@@ -230,9 +261,9 @@ Friend Module TSql
                         sb.Append(t.Text)
                         If w = "create" AndAlso IsWord(p, "table") Then inCreateTable = True
                         If inCreateTable AndAlso CharTypes.Contains(w) Then
-                            ' SQL Server compares text without regard to case.
+                            ' SQL Server compares text without regard to case or trailing spaces.
                             If IsText(p, "(") AndAlso Not IsHint(p) Then sb.Append(Emit(p, Closing(p) + 1)) : i = Closing(p)
-                            sb.Append(" COLLATE NOCASE")
+                            sb.Append(" COLLATE TSQL")
                         ElseIf IsText(p, "(") AndAlso Not IsHint(p) Then
                             ' A call or a parenthesised list after a word.
                             textual = TextualAt(i, b)
@@ -268,6 +299,7 @@ Friend Module TSql
 #Region " Functions added to each connection "
 
     Friend Sub AddFunctions(conn As SqliteConnection)
+        conn.CreateCollation("TSQL", Function(x, y) String.Compare(x.TrimEnd(" "c), y.TrimEnd(" "c), StringComparison.OrdinalIgnoreCase))
         conn.CreateFunction(Of String, Integer, String)("left", Function(s, n) If(s Is Nothing, Nothing, s.Substring(0, Math.Max(0, Math.Min(n, s.Length)))))
         conn.CreateFunction(Of String, Integer, String)("right", Function(s, n) If(s Is Nothing, Nothing, s.Substring(Math.Max(0, s.Length - Math.Max(0, n)))))
         conn.CreateFunction(Of String, String, Integer)("patindex", AddressOf PatIndex)
@@ -275,6 +307,7 @@ Friend Module TSql
         conn.CreateFunction(Of String, Integer, Object, String)("dateadd", AddressOf DateAdd)
         conn.CreateFunction(Of String, Object, Object)("datepart", AddressOf DatePart)
         conn.CreateFunction(Of Object, Integer, Integer, String)("tsql_convert", AddressOf ConvertStyle)
+        conn.CreateFunction(Of String, String)("tsql_objname", Function(n) If(n, "").Replace("[", "").Replace("]", "").Split("."c).Last())
     End Sub
 
     ''' <summary>Dates are stored as the program writes them: yyyy/MM/dd, with the time when it has one.</summary>
