@@ -192,10 +192,11 @@ Public Class TablesUpdated
                             nots As String) As TableUpdated
         'Put the values into a new Student_Key record
         'and return it.
+        ' Without initials of its own, the entry takes those of the nurse who logged in.
         Return New TableUpdated With {.Student_Key = studKy,
                                       .TableName = tblNam,
                                       .UpdatedOn = Date.Now,
-                                      .Initials = lclInitials,
+                                      .Initials = If(lclInitials.Length > 0 OrElse StartDB.NA_Globals Is Nothing, lclInitials, StartDB.NA_Globals.NursesInitials),
                                       .SQL_Login = lclSQL_Login,
                                       .ComputerName = lclComputerName,
                                       .Notes = nots}
