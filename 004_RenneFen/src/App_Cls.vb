@@ -77,3 +77,23 @@ Public Class Bool2BoldConverter
 
     Public Property ConverterParameter() As Object
 End Class
+
+''' <summary>
+''' Shows a number, and nothing for 0 or no value (convNonZero, VisitDtl's measures).
+''' </summary>
+<ValueConversion(GetType(Object), GetType(String))>
+Public Class NonZeroConverter
+    Implements IValueConverter
+
+    Function Convert(ByVal value As Object, ByVal targettype As System.Type, ByVal parameter As Object, ByVal culture As System.Globalization.CultureInfo) As Object Implements System.Windows.Data.IValueConverter.Convert
+        If value Is Nothing OrElse Val(value.ToString) = 0 Then Return ""
+        Return value.ToString
+    End Function
+
+    ''' <summary>
+    ''' One-way only: a two-way binding using this converter throws on write-back.
+    ''' </summary>
+    Function ConvertBack(value As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements IValueConverter.ConvertBack
+        Throw New NotSupportedException
+    End Function
+End Class
