@@ -2,21 +2,22 @@ Option Compare Text
 <Runtime.InteropServices.ComVisible(False)>
 Public Class ImmVaccine
     ''' <summary>
-    ''' A student's standing for one vaccine as the state reports grade it (Oregon rules), in
-    ''' this order: Incomplete and below need action; Up_To_Date, Insufficient and Complete lie
-    ''' between Incomplete and Not_Reqd; the exemptions come after.
+    ''' A student's standing for one vaccine as the state reports grade it (Oregon rules), by the
+    ''' numbers the reports count and print them under (State_ImmReqs.OR_Category_Primary): 1 a
+    ''' temporary medical exemption, 3 and 4 insufficient and incomplete, 5 and 6 up to date and
+    ''' complete, 7 no record, 8 not required, 9 a permanent medical exemption.
     ''' </summary>
     Public Enum Category As Short
         Not_Calculated = 0
-        No_Record = 1
+        Temp_Ex = 1
         Non_Med = 2
-        Incomplete = 3
-        Up_To_Date = 4
-        Insufficient = 5
+        Insufficient = 3
+        Incomplete = 4
+        Up_To_Date = 5
         Complete = 6
-        Not_Reqd = 7
-        Perm_Med = 8
-        Temp_Ex = 9
+        No_Record = 7
+        Not_Reqd = 8
+        Perm_Med = 9
     End Enum
     Public Doses As New List(Of ImmDose)
     Private lclImmuniz_Code As Short = 0      'Vaccine combo of ccccssss - Series identification

@@ -22,6 +22,8 @@ Public Class ReportFamilyTests
         Assert.Contains("*Doe, Mary", html)
         Assert.Contains("555-0101 (H)", html)
         Assert.Contains("Roe, Rick", html)
+        ' The page reads as it prints.
+        Assert.Contains("Page 1 of 1", html)
     End Sub
 
     <Fact>
@@ -37,6 +39,13 @@ Public Class ReportFamilyTests
         Dim html As String = fx.Run("ProcsLst")
         Assert.Contains("Roe, Rick", html)
         Assert.Contains("Check peak flow", html)
+        ' The day's schedule and the count of the inhaler's puffs, dose by dose.
+        html = fx.Run("MedsSched")
+        Assert.Contains("10:00 AM", html)
+        Assert.Contains("Two puffs before recess", html)
+        html = fx.Run("MedCntAudit")
+        Assert.Contains("med brought in", html)
+        Assert.Contains("Inhaler given", html)
     End Sub
 
     <Fact>
@@ -45,6 +54,9 @@ Public Class ReportFamilyTests
         Assert.Contains("Scraped knee", html)
         Assert.Contains("Cleaned and bandaged", html)
         Assert.Contains("Sent home", html)
+        ' Attendance lists each visit of the school day; the med-code summary names the code.
+        Assert.Contains("Doe, Jane ID101", fx.Run("Visit_Attendance"))
+        Assert.Contains("45 - Asthma", fx.Run("MedCodes"))
     End Sub
 
     <Fact>
@@ -52,6 +64,8 @@ Public Class ReportFamilyTests
         Dim html As String = fx.Run("CntsVisits")
         Assert.Contains("15mins.", html)
         Assert.Contains("20mins.", html)
+        ' Student-info counts: the alerts on record.
+        Assert.Contains("Asthma", fx.Run("CntsListSI"))
     End Sub
 
     <Fact>
@@ -59,6 +73,12 @@ Public Class ReportFamilyTests
         Dim html As String = fx.Run("ScrnFailOther")
         Assert.Contains("Roe, Rick", html)
         Assert.Contains("Referred to eye doctor", html)
+        Assert.DoesNotContain("Doe, Jane", html)
+        ' Pending referrals of one screening type.
+        Dim rpt As GenericReport = clsRptList.Get_RptByName("ScrnRefer")
+        rpt.BodyText = "Vision"
+        html = fx.Run(rpt)
+        Assert.Contains("Roe, Rick", html)
         Assert.DoesNotContain("Doe, Jane", html)
     End Sub
 
@@ -68,6 +88,36 @@ Public Class ReportFamilyTests
         Assert.Contains("Doe, Jane", html)
         Assert.Contains("DTaP", html)
         Assert.Contains("No Immunizations recorded", html)
+        ' Only a real exemption is one, shown with its date.
+        html = fx.Run("ImmExceptsExemp")
+        Assert.Contains("Exempt: Medical (09/02/24)", html)
+        Assert.DoesNotContain("Doe, Jane", html)
+
+        ' The state compliance reports read the state's rules file; here a rule of one DTaP dose.
+        Dim rules As String() = {"[Index]", "Num=1", "Code1=1001", "[1001]", "Num=1", "Required=Y",
+                                 "[1001_1]", "Num=1", "[1001_1_1]", "Imm_Type=2"}
+        Dim files As String() = {"Imms4OR4.ini", "Imms4ORCDC4.ini", "Imms4TX4.ini"}
+        Try
+            For Each f As String In files
+                IO.File.WriteAllLines(RptStuf.AppPath_pgm & f, rules)
+            Next
+            ' Jane has one dose of five, Rick a medical exemption, Pia no record.
+            html = fx.Run("Oregon_SecH")
+            Assert.Contains("Total enrollment: 3 No record: 1", html)
+            Assert.Contains("Medical exemptions: 1", html)
+            Assert.DoesNotContain("12,345", html)
+            html = fx.Run("OregonCompl")
+            Assert.Contains("Total enrollment 3", html)
+            Assert.Contains("1 Number permanent medical exemptions", html)
+            Assert.Contains("1 Number incomplete/insufficient 1 Number no record", html)
+            html = fx.Run("TexasCompl")
+            Assert.Contains("Total enrollment 2nd grade 3", html)
+            Assert.Contains("students without an immunization record 1", html)
+        Finally
+            For Each f As String In files
+                IO.File.Delete(RptStuf.AppPath_pgm & f)
+            Next
+        End Try
     End Sub
 
     <Fact>

@@ -67,17 +67,27 @@ Public Class ReportFixture
              101, "Peanuts", #9/1/2022#, #12/31/2099#)
         Exec("INSERT INTO AlertNotes (Student_Key, Alert_No, Seq_No, School_No, Confidential, NurseInitials, DateOfEntry, Notes) VALUES (@p0, 1, 1, 1, 0, 'NN', @p1, @p2)",
              101, #9/1/2022#, "Carries an epinephrine pen")
+        Exec("INSERT INTO AlertGeneral (Student_Key, Alert_No, Alert_Type, AlertAllergy, StartDate, EndDate, PE_Excused) VALUES (@p0, 1, 'Alert', @p1, @p2, @p3, 1)",
+             102, "Asthma", #9/1/2022#, #12/31/2099#)
         ' a medication and a procedure for Rick
         Exec("INSERT INTO MedsList (Med_Key, Med_Code, Description, Prescription, Presentation_Order) VALUES (@p0, @p1, @p2, 1, 1)", 11, "ALB", "Albuterol inhaler")
         Exec("INSERT INTO MedGeneral (Student_Key, Med_Key, Med_No, Strength, Phys_Sig, Parent_Sig, Student_Take_Home, Instructions, SHARS_Reimb) VALUES (@p0, @p1, 1, '90 mcg', 1, 1, 0, @p2, 0)",
              102, 11, "Two puffs before recess")
         Exec("INSERT INTO Procedures (Student_Key, Proc_No, Seq_No, Time_Of_Day, FromDate, ToDate, Frequency, Notes, SubType) VALUES (@p0, 3, 1, 1130, @p1, @p2, 'Daily', @p3, '')",
              102, Date.Today.AddMonths(-1), Date.Today.AddMonths(6), "Check peak flow")
+        ' his daily dose, the inhaler he brought (200 puffs) and the dose given at his visit
+        Exec("INSERT INTO MedDoses (Student_Key, Med_Key, Med_No, DoseTime_No, Seq_No, Dose_No, Dosage, Time_Of_Day, Frequency, StartDate, EndDate, Route) VALUES (@p0, @p1, 1, 1, 1, 1, '2 puffs', 1000, 'Daily', @p2, @p3, 'Inhaled')",
+             102, 11, Date.Today.AddMonths(-1), Date.Today.AddMonths(6))
+        Exec("INSERT INTO MedTrack (Student_Key, Med_Key, Med_No, Brought_Date, Seq_No, Expiration_Date, Start_Level, Current_Level, Brought_By, Disposition) VALUES (@p0, @p1, 1, @p2, 1, @p3, 200, 198, 'Parent', '')",
+             102, 11, Date.Today.AddMonths(-1), Date.Today.AddYears(1))
         ' visits
         Exec("INSERT INTO Visit_Log (Student_Key, Visit_No, Revision_No, Visit_Type, On_Going, Visit_Date, Time_In, Time_Out, Admitted_By, ReleaseTo, Student_Explanation, Notes, SentFrom, School_No, ShortDescrip, VisitResult) VALUES (@p0, 1, 0, 'Illness', 0, @p1, 930, 945, 'NN', 'Class', @p2, @p3, 'Tanner', 1, @p4, 'Returned to class')",
              101, Date.Today.AddDays(-3), "Headache", "Rested fifteen minutes", "Headache")
         Exec("INSERT INTO Visit_Log (Student_Key, Visit_No, Revision_No, Visit_Type, On_Going, Visit_Date, Time_In, Time_Out, Admitted_By, ReleaseTo, Student_Explanation, Notes, SentFrom, School_No, ShortDescrip, VisitResult) VALUES (@p0, 1, 0, 'Injury', 0, @p1, 1100, 1120, 'NN', 'Parent', @p2, @p3, 'Tanner', 1, @p4, 'Sent home')",
              102, Date.Today.AddDays(-2), "Scraped knee", "Cleaned and bandaged", "Scraped knee")
+        Exec("INSERT INTO Med_Codes (Med_Code, Description) VALUES ('45', 'Asthma')")
+        Exec("INSERT INTO Visit_Meds (Student_Key, Visit_No, Revision_No, Med_Key, Med_No, Med_Time, Strength, Dosage, Administer_By, Spec_Code, Interventions, Notes) VALUES (@p0, 1, 0, @p1, 10000, 1105, '90 mcg', '2 puffs', 'NN', '45', '[Rest]', @p2)",
+             102, 11, "Inhaler given")
         ' screenings
         Exec("INSERT INTO Screenings (Student_Key, Screening_Type, Screening_Date, Screening_Measure, Screening_Value, Referred, Under_Care, Completed, Administered_By, Notes, Result, School_No, ReScreen) VALUES (@p0, 'Vision', @p1, 'Right', '20/20', 0, '', 1, 'NN', '', 'Pass', 1, 0)",
              101, Date.Today.AddMonths(-1))
@@ -86,6 +96,8 @@ Public Class ReportFixture
         ' immunizations: DTaP required in five doses; Jane has one
         Exec("INSERT INTO State_Immunizations (Immuniz_Code, Immuniz_Name, Required, Series, By_Age, Presentation_Order) VALUES (@p0, @p1, 1, 5, 0, 1)", 1001, "DTaP")
         Exec("INSERT INTO Immunizations (Student_Key, Immuniz_Code, Treatment_No, Exemption, Immunized_On, Imm_Result) VALUES (@p0, @p1, 1, '', @p2, '')", 101, 1001, #5/4/2015#)
+        ' Rick has a medical exemption from it
+        Exec("INSERT INTO Immunizations (Student_Key, Immuniz_Code, Treatment_No, Exemption, Exemption_Date, Imm_Result) VALUES (@p0, @p1, 1, 'Medical', @p2, '')", 102, 1001, #9/2/2024#)
     End Sub
 
     ''' <summary>
