@@ -128,18 +128,6 @@ Partial Public Class StudentInfo
     ' Blood pressure percentile tables, loaded on first use by Update_BP_Stats.
     Dim BPs As BloodPressures
 
-    ' Screening type numbers, in the order of Generic.Get_ScreeningNo and Get_ScreenTypeName.
-    Private Enum Screen_Types
-        Vision = 0
-        Hearing = 1
-        Spinal = 2
-        HtWt = 3
-        Acanthosis = 4
-        Dental = 5
-        HeadLice = 6
-        BloodPress = 7
-        Drug = 8
-    End Enum
     Private Const NDX_SPINAL As Integer = Screen_Types.Spinal
     Private Const NDX_HT_WT As Integer = Screen_Types.HtWt
     Private Const NDX_VITALS As Integer = Screen_Types.BloodPress
