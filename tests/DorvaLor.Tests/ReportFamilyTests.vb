@@ -83,7 +83,7 @@ Public Class ReportFamilyTests
     End Sub
 
     <Fact>
-    Public Sub Immunizations_the_non_compliant_list_judges_each_student_by_the_state_rules()
+    Public Sub Immunizations_the_non_compliant_list_the_exemptions_and_the_state_compliance_reports()
         Dim html As String = fx.Run("ImmNonCompStuds")
         Assert.Contains("Doe, Jane", html)
         Assert.Contains("DTaP", html)
