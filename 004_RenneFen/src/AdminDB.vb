@@ -14,7 +14,7 @@ Public Module AdminDB
 
     ''' <summary>The tables that hold a student's records (column Student_Key), Students first.</summary>
     Public ReadOnly StudentTables As String() = {"Students", "Immunizations", "ImmunNotice", "Screenings", "AlertGeneral",
-        "AlertNotes", "MedGeneral", "MedDoses", "MedTrack", "SlidingScales", "Procedures", "IHPs", "IHP_NicNocV4", "NOC_Scales",
+        "AlertNotes", "MedGeneral", "MedDoses", "MedTrack", "SlidingScales", "Procedures", "IHPs", "IHP_NicNocV4",
         "ExtDocuments", "To_Do", "Visit_Log", "Visit_Meds", "Visit_Procs", "Visit_Special", "Visit_ImpAssess", "Visit_Review"}
 
     ''' <summary>School number of the "Archived" school that archived students move to.</summary>

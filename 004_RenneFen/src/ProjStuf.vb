@@ -28,9 +28,9 @@ Module ProjStuf
 #End Region
 
 #Region " Enumerations "
-    ''' <summary>Values of NA_Globals.UserLevel (SummaryInfo: a view-only user changes no alert).</summary>
+    ''' <summary>Values of NA_Globals.UserLevel (SummaryInfo: a view-only user changes no alert; 1 is read/write, 2 view only).</summary>
     Public Enum AccessLevel As Short
-        ViewOnly = 1
+        ViewOnly = 2
     End Enum
 
     ''' <summary>
@@ -394,6 +394,7 @@ Module ProjStuf
         DB_Access.School_No = schoolNo
         If reload OrElse Lcl_School Is Nothing OrElse Lcl_School.School_No <> schoolNo Then Lcl_School = Get_School(schoolNo)
         NA_Globals.NursesInitials = inits
+        TblsUpdated.Initials = inits        'The change log names the nurse who logged in
 
         If reload OrElse NA_Users Is Nothing Then
             NA_Users = New NA_Users
@@ -406,6 +407,8 @@ Module ProjStuf
         Else
             UserAccess.AccessLevel = NA_Users(curUser).Access_Level
         End If
+        ' The windows' system-wide level (StudentInfo.Set_Access): 1 read/write with write access to the whole program, else 2 view only.
+        NA_Globals.UserLevel = If(UserAccess.GetAccess("tApp") = NA3_Util.UserAccess_Type.WRITE, 1S, 2S)
 
         If reload OrElse studlst_All Is Nothing Then
             studlst_All = New StudLst

@@ -24,8 +24,10 @@ Public Class AdminTests
         Dim connStr As String = GenDB.Build_ConnectionString(globs.DBType, ini)
         db.EstablishConnection(connStr)
         db.School_No = 1
+        Acc_DB.Share_TblsUpdated.Initials = "AB"   ' the nurse the login names in the change log
         globs.ConnectionStringMain = connStr
         ProjStuf.NA_Globals = globs
+        ProjStuf.errhdlr = New Error_Handler With {.log_name = Path.Combine(folder, "error.log")}
 
         Dim notes As String = "Allergic" & vbTab & "peanuts" & vbCrLf & "see nurse \ office"
         Call New Students().DB_AddRec(New Student With {.Last_Name = "Doe", .First_Name = "Jane", .Gender = "F",
@@ -58,7 +60,8 @@ Public Class AdminTests
         Assert.Equal(2, acc.GetAccess("tADM_Reports"))
         Assert.Equal(0, acc.GetAccess("tADM_Colors"))
         Assert.Equal(2, acc.GetHighestLevel("tADM"))
-        Assert.StartsWith("App_2 CV_22110 SI_22211022211 ADM_21011112210 PDA_2", acc.AccessLevel)
+        ' The 11-digit SI part of an older string gains its Comments digit (the Alerts level).
+        Assert.StartsWith("App_2 CV_22110 SI_222110222110 ADM_21011112210 PDA_2", acc.AccessLevel)
     End Sub
 
     Private Shared Function Scalar(ByVal connStr As String, ByVal sql As String, ByVal n As Object) As Object

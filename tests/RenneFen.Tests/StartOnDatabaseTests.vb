@@ -26,12 +26,14 @@ Public Class StartOnDatabaseTests
         ProjStuf.SetUserData(ProjStuf.NA_Globals.ConnectionStringMain, 1S, "AB", True)
         Assert.Equal("AB", ProjStuf.NA_Globals.NursesInitials)
         Assert.Equal("AB", ProjStuf.NA_Users(ProjStuf.curUser).Initials)
-        Assert.Equal("App_2 CV_11110", ProjStuf.UserAccess.AccessLevel)
+        Assert.StartsWith("App_2 CV_11110 ", ProjStuf.UserAccess.AccessLevel)
+        Assert.Equal(1S, ProjStuf.NA_Globals.UserLevel)
+        Assert.Equal("AB", Acc_DB.Share_TblsUpdated.Initials)
         Assert.Contains(ProjStuf.studlst_All, Function(s) s.Student_Name.Contains("Doe"))
 
         ProjStuf.SetUserData(ProjStuf.NA_Globals.ConnectionStringMain, 1S, "ZZ", False)
         Assert.Equal(-1, ProjStuf.curUser)
-        Assert.Equal(ProjStuf.cDfltAccessLevel, ProjStuf.UserAccess.AccessLevel)
+        Assert.Equal(New clsPgmAccs With {.AccessLevel = ProjStuf.cDfltAccessLevel}.AccessLevel, ProjStuf.UserAccess.AccessLevel)
     End Sub
 
     ''' <summary>
@@ -43,6 +45,7 @@ Public Class StartOnDatabaseTests
         Acc_DB.Share_Globals = globs
         db.EstablishConnection(GenDB.Build_ConnectionString(globs.DBType, ini))
         db.School_No = 1
+        Acc_DB.Share_TblsUpdated.Initials = "AB"   ' seeded as the nurse would, after her login
 
         Dim schl As New School With {.School_No = 1, .School_Name = "Lincoln", .State = "TX", .Nurse_Initials = "AB"}
         Call New Schools().DB_AddRec(schl)
