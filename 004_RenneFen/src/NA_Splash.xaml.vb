@@ -31,6 +31,7 @@ Public Class NA_Splash
 
                 If response = MessageBoxResult.Cancel Then
                     ShutDown()
+                    Exit Sub                ' Cancel starts nothing (no database, no login)
                 ElseIf response = MessageBoxResult.Yes Then
                     ' Appending /LOG makes uiTrace true below. The jump-list task built later also
                     ' carries it.

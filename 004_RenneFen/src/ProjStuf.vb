@@ -162,7 +162,7 @@ Module ProjStuf
     Public uiAppPath_data As String = ""    'Data folder, ends with "\"
     Public Logit As Log2Ini                 'Trace log
     Public rethrow As Boolean = False       'Last answer of a HandleError
-    Public errhdlr As Error_Handler
+    Public errhdlr As New Error_Handler     'Init_DB gives it its log; the splash's handler may need it before
     Public NA_Globals As clsGlobals
     Public DB_Access As Acc_DB
     Public TblsUpdated As TablesUpdated
