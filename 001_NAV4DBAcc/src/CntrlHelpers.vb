@@ -486,13 +486,6 @@ Public Module CntrlHelpers
 #End Region
 
 #Region "Chk_KeyPress"
-    ''' <summary>
-    ''' Checks one typed key for a field type and builds allTxt, the text as it would read after the
-    ''' key. This function never writes the control. The key reaches the control only when e.Handled
-    ''' is left False. A caller that needs a filled-in date or time must copy allTxt back itself.
-    ''' Filter names match without regard to case ("date" acts as "Date"). A name that is not listed
-    ''' below, such as "Text", accepts every character.
-    ''' </summary>
     ''' <summary>Results of Chk_KeyPress</summary>
     Public Enum Res
         NoEntry = -1
@@ -500,6 +493,13 @@ Public Module CntrlHelpers
         User_Complete = 1
     End Enum
 
+    ''' <summary>
+    ''' Checks one typed key for a field type and builds allTxt, the text as it would read after the
+    ''' key. This function never writes the control. The key reaches the control only when e.Handled
+    ''' is left False. A caller that needs a filled-in date or time must copy allTxt back itself.
+    ''' Filter names match without regard to case ("date" acts as "Date"). A name that is not listed
+    ''' below, such as "Text", accepts every character.
+    ''' </summary>
     Public Function Chk_KeyPress(e As System.Windows.Input.TextCompositionEventArgs,
                                  fltrType As String, ByRef allTxt As String) As Integer
         ' OBJECTIVE: See if the typed char is allowed.
