@@ -539,7 +539,7 @@ Partial Public Class Admin
         cbo_ScreeningType.Visibility = If(Index = 5, Visibility.Visible, Visibility.Collapsed)
         cbo_FormLtrTypes.Visibility = If(Index = 3, Visibility.Visible, Visibility.Collapsed)
         dp_ImmAssess.Visibility = If(Index = 4, Visibility.Visible, Visibility.Collapsed)
-        gb_FormLetter.Visibility = Visibility.Collapsed
+        gb_FormLetter.Visibility = If(Index = 3, Visibility.Visible, Visibility.Collapsed)
         Call SetNodeExpansion(Index)
         If Index = 3 OrElse Index = 5 Then
             ' The letter or screening type picks the list.

@@ -299,6 +299,7 @@ Partial Public Class Admin
                 opt_Databases_1.IsEnabled = True
             End If
             opt_Databases_0.IsChecked = True
+            opt_Acts_0.IsChecked = True
 
             cmd_goto_EndOfYear.Visibility = Visibility.Visible
 
