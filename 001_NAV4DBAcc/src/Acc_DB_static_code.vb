@@ -30,6 +30,16 @@ Partial Public Class Acc_DB
         Return New Acc_Lvl
     End Function
 
+    ''' <summary>
+    ''' Puts the user ID and password into the login window's boxes. They are Friend fields of
+    ''' the window, which late binding does not reach.
+    ''' </summary>
+    Private Shared Sub SetLoginText(ByVal DbLogin As Object, ByVal UserID As String, ByVal Pswd As String)
+        Dim frm As Acc_Lvl = CType(DbLogin, Acc_Lvl)
+        frm.txt_UserID.Text = UserID
+        frm.Pswd.Password = Pswd
+    End Sub
+
     Public Sub EstablishConnection(ByRef cs_main As String)
         Call EstablishConnection(cs_main, "")
     End Sub
@@ -189,8 +199,7 @@ Partial Public Class Acc_DB
                         ' Setup account information form before exiting function
                         '---
                         DbLogin.Title = DB_Type
-                        DbLogin.txt_UserID.Text = UserID
-                        DbLogin.Pswd.Password = Pswd
+                        SetLoginText(DbLogin, UserID, Pswd)
                         DbLogin.Remote_Cmd = retrys
                         DbLogin.ShowDialog()
                         ' An empty PassData after the dialog is treated as a cancel.

@@ -143,7 +143,7 @@ Public Class dbselect
                 cbo_Database.Items.Clear()
                 cbo_Database.IsEnabled = False
                 loc_cnString = connString
-                loc_Database = cbo_Server.Text.Trim
+                loc_Database = Get_cbo_SelectedText(cbo_Server)
                 Update_ConnectionString(loc_cnString, loc_Database, "Master", lclCallingForm.txt_UserID.Text.Trim(),
                                                     lclCallingForm.Pswd.Password.Trim)
                 ' The global is replaced before Run_SQL_Select runs. connString restores it

@@ -339,7 +339,7 @@ Public Class Error_Handler
     ''' service, a console, a test run, where PresentationFramework may not even load) gets the
     ''' log and the rethrow flag alone.
     ''' </summary>
-    Private Shared Function HasWpfApp() As Boolean
+    Friend Shared Function HasWpfApp() As Boolean
         Try
             Return WpfAppRunning()
         Catch ex As IO.FileNotFoundException

@@ -1,3 +1,5 @@
+Imports System.Windows.Threading
+
 Public Module SafeNativeMethods
 
     Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String,
@@ -44,7 +46,21 @@ Public Module SafeNativeMethods
         Return rv
     End Function
 
+    ''' <summary>
+    ''' Lets the windows repaint and answer the user (a progress bar, a click on Exit) while long
+    ''' work runs on their thread: the dispatcher runs the work waiting above Background priority,
+    ''' then returns. Where no WPF application runs (a test run) there is nothing to pump.
+    ''' </summary>
     Public Sub Do_Events()
+        If Error_Handler.HasWpfApp() Then PumpDispatcher()
+    End Sub
+
+    ''' <summary>
+    ''' An empty step queued at Background priority: waiting for it runs everything queued above it
+    ''' (input, layout, rendering) first.
+    ''' </summary>
+    Private Sub PumpDispatcher()
+        Dispatcher.CurrentDispatcher.Invoke(Sub() Exit Sub, DispatcherPriority.Background)
     End Sub
 
     Public Function Get_INI_Val(ByRef FileName As String, ByRef Section As String, ByRef Entry As String) As String
