@@ -603,6 +603,7 @@ Partial Public Class AdminCP
     list &= " Order By Last_Name, First_Name"
     Rcds = tmp_TeacherLst.Load_col(list, False)
     Add_lst_Item(lst_Teachers, "", -1)
+    Teacherlst_All.Add(New Teacher)
     For indx = 0 To Rcds - 1
       New_Teacher = tmp_TeacherLst(indx)
       sNum = "(" & New_Teacher.School_No.ToString & ")"
@@ -932,18 +933,7 @@ Partial Public Class AdminCP
         Else
           AddingNow = True
         End If
-        Select Case NA_Globals.DBType
-          Case eDBType.AccDB
-            ' For Access and unlisted types, the name is matched as a prefix of the typed length.
-            ' For example, "Smi" gives Left(Last_Name, 3) = 'Smi'.
-            list &= "Left(Last_Name, " & wkTxt.Length.ToString & ") = '" & wkTxt.Replace("'", "''") & "'"
-          Case eDBType.SQLsr
-            list &= "Last_Name Like '" & wkTxt.Replace("'", "''") & "*'"
-          Case eDBType.SQLsr_Ex
-            list &= "Last_Name Like '" & wkTxt.Replace("'", "''") & "*'"
-          Case Else
-            list &= "Left(Last_Name, " & wkTxt.Length.ToString & ") = '" & wkTxt.Replace("'", "''") & "'"
-        End Select
+        list &= NameFilter(NA_Globals.DBType, wkTxt)
       End If
 
       ' The combo text is matched as a prefix of the same length in the paired column.

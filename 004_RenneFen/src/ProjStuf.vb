@@ -352,7 +352,9 @@ Module ProjStuf
     ''' </summary>
     Private Function Login(ByRef inits As String) As Boolean
         Do
-            Pass_Data = If(Lcl_School.Nurse_Initials, "")
+            ' The administrator logs in as user SYS of school 999 (NA_GainAccess looks him up so and
+            ' keeps his initials box shut); a nurse starts from the school nurse's initials.
+            Pass_Data = If(NA_Globals.IsAdministrator, "SYS", If(Lcl_School.Nurse_Initials, ""))
             Dim ga As New NA_GainAccess
             ga.SQLID = allSchls.SQLID
             ga.ShowDialog()
@@ -413,12 +415,14 @@ Module ProjStuf
         If reload OrElse studlst_All Is Nothing Then
             studlst_All = New StudLst
             studlst_All.Load_col(allSchls.SQL_WhichSchool())
+            addBlankStudItem(studlst_All)       'Index 0 is "no student" in the windows' pickers
             Teacherlst_All = New Teachers
             If allSchls.ListofActiveSchools.Length > 0 Then
                 Teacherlst_All.Load_col("School_No IN(" & allSchls.ListofActiveSchools & ")", False, NA_Globals.DBType)
             Else
                 Teacherlst_All.Load_col("", False, NA_Globals.DBType)
             End If
+            Teacherlst_All.Insert(0, New Teacher)   'The blank teacher (key -1) the windows skip or drop
             MedsLst_All = New MedsList
             MedsLst_All.Load_col("")
             Immunz_All = New St_Immunz
@@ -432,6 +436,7 @@ Module ProjStuf
                 Next
             End If
             Gradelst_All = Generic.GetAllGrades()
+            Gradelst_All.Insert(0, "")          'The blank grade (all grades) the windows skip or drop
             To_Do_Types = New Collection(Of String)
             Share_Rpts.col_Load_from_INI(INILists.GetSource("To_Do_Types"), To_Do_Types, "To_Do_Types")
             Open_IRpts.Share_Data = DB_Access
@@ -587,6 +592,24 @@ Module ProjStuf
             DB_Access.Put_to_Lists(NA_Globals.DBType, "CityAndZip", city.Trim, zip.Trim)
         End Sub
     End Class
+
+    ''' <summary>
+    ''' AdminCP's student-name filter: last names that start with the typed text. SQL Server's
+    ''' wildcard is %. For Access and unlisted types, the name is matched as a prefix of the typed
+    ''' length. For example, "Smi" gives Left(Last_Name, 3) = 'Smi'.
+    ''' </summary>
+    Public Function NameFilter(ByVal dbTyp As Short, ByVal wkTxt As String) As String
+        Select Case dbTyp
+            Case eDBType.AccDB
+                Return "Left(Last_Name, " & wkTxt.Length.ToString & ") = '" & wkTxt.Replace("'", "''") & "'"
+            Case eDBType.SQLsr
+                Return "Last_Name Like '" & wkTxt.Replace("'", "''") & "%'"
+            Case eDBType.SQLsr_Ex
+                Return "Last_Name Like '" & wkTxt.Replace("'", "''") & "%'"
+            Case Else
+                Return "Left(Last_Name, " & wkTxt.Length.ToString & ") = '" & wkTxt.Replace("'", "''") & "'"
+        End Select
+    End Function
 #End Region
 
 #Region " Schools of a login "
@@ -807,6 +830,7 @@ Module ProjStuf
             With eml
                 .SendTo.Add("support@helpdesk.example")
                 .Subject = "NAV4 trace, " & Date.Now.ToString("MM/dd/yy HH:mm:ss")
+                .IsHTML = True
                 .Body = "Computer/user: " & Environment.UserName & CRLF & "Version: " & ShowVersionNo("5.12.03")
                 .Attachments.Add(Logit.FileName)
                 Dim srvr As String = ""

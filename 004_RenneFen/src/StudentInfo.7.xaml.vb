@@ -705,8 +705,8 @@ Partial Public Class StudentInfo
             ' get the currently selected grade.
             grd = First_Word(get_cbo_SelectedText(cbo_Grade_0))
             loc = 5
-            ' With no teacher and "(All)" or no grade, the full list is used without a blank item.
-            ' Any filtered list gets one from addBlankStudItem.
+            ' With no teacher and "(All)" or no grade, the full list is used; its blank first item
+            ' comes with it. Any filtered list gets one from addBlankStudItem.
             If tkey = -1 Then
                 ' no teacher selected, load up all students in this grade or the whole school.
                 If grd = "(All)" OrElse grd.Length = 0 Then
