@@ -182,15 +182,13 @@ Partial Public Class ControlPanel
                         End If
                     End If
                     If orgTitle.Length > 0 Then
-                        Dim tmp As New System.Windows.Controls.Image
                         Dim bmI As New BitmapImage()
                         bmI.BeginInit()
                         ' UriKind.Absolute needs a full path; a relative one throws and is caught
                         ' below.
                         bmI.UriSource = New Uri(orgTitle, UriKind.Absolute)
                         bmI.EndInit()
-                        tmp.Source = bmI
-                        Me.img_NursesOffice = tmp
+                        Me.img_NursesOffice.Source = bmI
                         Call Split_FnExt(orgTitle, fn, fExt)
                         ' The click-area map is a bitmap named fn & "_cm.bmp". Without it,
                         ' shadowImg stays Nothing and TrackMouse ignores the picture.

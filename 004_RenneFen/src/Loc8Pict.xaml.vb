@@ -33,6 +33,7 @@ Public Class Loc8Pict
 	'- - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - 
 	Public Sub New()
 
+		InitializeComponent()
 		SetWindow("Loc8Pict", Me)
 
 	End Sub

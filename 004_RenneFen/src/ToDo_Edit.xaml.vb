@@ -712,7 +712,7 @@ Partial Public Class ToDo_Edit
         'Seq_No before saving the changes, after which,
         'c) we reload the form give up control
         Try
-            Dim lngS As Integer = Get_cbo_SelectedKey(cbo_School)
+            Dim lngS As Integer = If(cbo_School.SelectedIndex = -1, -1, CType(cbo_School.SelectedItem, dispSimpleItem).Key)
             ' Below 1 covers no selection (-1). Equal to curTD.School_No covers ShowTD
             ' re-selecting the current school, which raises this handler.
             If lngS < 1 Then
