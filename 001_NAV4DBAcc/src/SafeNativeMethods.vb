@@ -1,5 +1,3 @@
-Imports System.Windows.Threading
-
 Public Module SafeNativeMethods
 
     Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String,
@@ -60,7 +58,7 @@ Public Module SafeNativeMethods
     ''' (input, layout, rendering) first.
     ''' </summary>
     Private Sub PumpDispatcher()
-        Dispatcher.CurrentDispatcher.Invoke(Sub() Exit Sub, DispatcherPriority.Background)
+        System.Windows.Threading.Dispatcher.CurrentDispatcher.Invoke(Sub() Exit Sub, System.Windows.Threading.DispatcherPriority.Background)
     End Sub
 
     Public Function Get_INI_Val(ByRef FileName As String, ByRef Section As String, ByRef Entry As String) As String

@@ -363,6 +363,7 @@ Partial Public Class Admin
 				sval = String.Concat("School_No = ", tLcl_School.School_No.ToString,
 											" Order by Last_Name, First_Name")
 				rcflg = Teacherlst_All.Load_col(sval, False, NA_Globals.DBType)
+				Teacherlst_All.Insert(0, New Teacher)   'The blank teacher (key -1) the windows skip or drop
 
 				' May need this empty waste basket
 				cbo_Teachers.ItemsSource = Nothing
