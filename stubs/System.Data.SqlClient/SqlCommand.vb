@@ -1,4 +1,5 @@
-' Stand-in for SQL Server: a command whose T-SQL runs on SQLite once TSql has turned it into SQLite.
+' Stand-in for SQL Server: a command whose T-SQL runs on SQLite once TSql has turned it into SQLite;
+' database upkeep (BACKUP, RESTORE, detach, attach) runs through TSql.RunUpkeep.
 Imports System.Data
 Imports System.Data.Common
 Imports Microsoft.Data.Sqlite
@@ -136,6 +137,15 @@ Public NotInheritable Class SqlCommand
     End Function
 
     Public Overrides Function ExecuteNonQuery() As Integer
+        If TSql.IsUpkeep(_text) AndAlso _conn IsNot Nothing AndAlso _conn.State = ConnectionState.Open Then
+            ' Back-up, restore, detach and attach work on the database files.
+            Try
+                Return TSql.RunUpkeep(_text, _conn, _params.Cast(Of SqlParameter).ToDictionary(
+                                      Function(p) p.ParameterName, Function(p) p.SqliteValue, StringComparer.OrdinalIgnoreCase))
+            Catch ex As SqliteException
+                Throw SqlException.FromSqlite(ex)
+            End Try
+        End If
         Using cmd As SqliteCommand = Build()
             Try
                 Return cmd.ExecuteNonQuery()

@@ -2,7 +2,8 @@
 ' (Initial Catalog or Database) names the file <catalog>.db; it lies in the folder that Data Source
 ' names when that folder exists, else in the working directory. A database file that does not exist
 ' is made from Schema.sql (the T-SQL script beside the program, turned into SQLite); catalog "master"
-' is an empty database in memory, where sp_databases lists the database files. Any login is accepted.
+' is an empty database in memory, where sp_databases lists the database files. A database detached
+' by sp_detach_db is not opened until it is attached again. Any login is accepted.
 Imports System.Data
 Imports System.Data.Common
 Imports System.IO
@@ -84,6 +85,9 @@ Public NotInheritable Class SqlConnection
             csb.DataSource = Path.Combine(Folder, catalog & ".db")
             csb.Cache = SqliteCacheMode.Shared
             csb.Mode = SqliteOpenMode.ReadWrite
+            If TSql.Detached.Contains(Path.GetFullPath(csb.DataSource)) Then
+                Throw New SqlException("Cannot open database """ & catalog & """ requested by the login. The login failed.", 4060, Nothing)
+            End If
             SyncLock Creating
                 If Not File.Exists(csb.DataSource) Then CreateDatabase(csb.DataSource, catalog)
             End SyncLock

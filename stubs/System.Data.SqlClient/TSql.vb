@@ -1,6 +1,8 @@
 ' Stand-in for SQL Server: turns the T-SQL that the program sends into SQLite where the two differ,
 ' and adds the T-SQL functions the program's SQL calls (Left, Right, PatIndex, DateAdd, DatePart,
-' GetDate, Convert with a style, Object_ID, ObjectProperty) to each SQLite connection.
+' GetDate, Convert with a style, Object_ID, ObjectProperty, QuoteName) to each SQLite connection.
+' Database upkeep (BACKUP, RESTORE, sp_detach_db, CREATE DATABASE ... FOR ATTACH) works on the
+' database files (RunUpkeep).
 Imports System.Globalization
 Imports System.IO
 Imports System.Text
@@ -26,7 +28,7 @@ Friend Module TSql
         End Sub
     End Structure
 
-    Private ReadOnly TextFunctions As String() = {"left", "right", "substring", "replace", "ltrim", "rtrim", "upper", "lower", "tsql_convert"}
+    Private ReadOnly TextFunctions As String() = {"left", "right", "substring", "replace", "ltrim", "rtrim", "upper", "lower", "tsql_convert", "quotename"}
     Private ReadOnly CharTypes As String() = {"char", "varchar", "nchar", "nvarchar", "text", "ntext"}
 
     ''' <summary>
@@ -39,7 +41,7 @@ Friend Module TSql
            words.Count = 1 AndAlso words(0).Text.Equals("sp_databases", StringComparison.OrdinalIgnoreCase) Then
             Return ListDatabases(folder)
         End If
-        Dim tr As New Translator With {.Toks = toks}
+        Dim tr As New Translator With {.Toks = toks, .Folder = folder}
         Return tr.Emit(0, toks.Count)
     End Function
 
@@ -91,6 +93,7 @@ Friend Module TSql
     Private Function ListDatabases(folder As String) As String
         Dim sb As New StringBuilder("SELECT '' AS DATABASE_NAME, 0 AS DATABASE_SIZE, NULL AS REMARKS WHERE 0")
         For Each fn As String In Directory.GetFiles(folder, "*.db")
+            If Detached.Contains(Path.GetFullPath(fn)) Then Continue For
             sb.Append(" UNION ALL SELECT '" & Path.GetFileNameWithoutExtension(fn).Replace("'", "''") & "', " &
                       (New FileInfo(fn).Length \ 1024).ToString & ", NULL")
         Next
@@ -99,6 +102,7 @@ Friend Module TSql
 
     Private Class Translator
         Public Toks As List(Of Tok)
+        Public Folder As String
         Private inCreateTable As Boolean = False
         Private lastTextual As Boolean = False
 
@@ -238,6 +242,16 @@ Friend Module TSql
                         End If
                         textual = TextualAt(i, b)
                         i = c + 1 : lastTextual = textual : Continue Do
+                    ElseIf w = "sys" AndAlso IsText(p, ".") AndAlso IsWord(Nxt(p, b), "master_files", "computed_columns") Then
+                        ' The catalog views: the database files of the folder, the computed columns of the tables.
+                        sb.Append(If(IsWord(Nxt(p, b), "master_files"), "(" & DatabaseFiles(Folder) & ")",
+                                     "(SELECT m.rowid AS object_id, c.name AS name FROM sqlite_master AS m" &
+                                     " JOIN pragma_table_xinfo(m.name) AS c WHERE m.type = 'table' AND c.hidden IN (2, 3))"))
+                        i = Nxt(p, b) + 1 : Continue Do
+                    ElseIf w = "db_id" AndAlso IsText(p, "(") Then
+                        Dim c As Integer = Closing(p)
+                        sb.Append("(SELECT database_id FROM (" & DatabaseFiles(Folder) & ") WHERE name = " & Emit(p + 1, c) & ")")
+                        i = c + 1 : lastTextual = False : Continue Do
                     ElseIf w = "sysobjects" Then
                         sb.Append("(SELECT rowid AS id, name, type AS xtype FROM sqlite_master)")
                     ElseIf w = "object_id" AndAlso IsText(p, "(") Then
@@ -307,6 +321,7 @@ Friend Module TSql
         conn.CreateFunction(Of String, Integer, Object, String)("dateadd", AddressOf DateAdd)
         conn.CreateFunction(Of String, Object, Object)("datepart", AddressOf DatePart)
         conn.CreateFunction(Of Object, Integer, Integer, String)("tsql_convert", AddressOf ConvertStyle)
+        conn.CreateFunction(Of String, String)("quotename", Function(n) If(n Is Nothing, Nothing, "[" & n.Replace("]", "]]") & "]"))
         conn.CreateFunction(Of String, String)("tsql_objname", Function(n) If(n, "").Replace("[", "").Replace("]", "").Split("."c).Last())
     End Sub
 
@@ -400,6 +415,159 @@ Friend Module TSql
         Dim m As Match = Regex.Match(s, core, RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         Return If(m.Success, m.Index + 1, 0)
     End Function
+
+#End Region
+
+#Region " Database upkeep "
+
+    ''' <summary>The database files that sp_detach_db took off: not served until attached again.</summary>
+    Friend ReadOnly Detached As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+
+    Private Const Opts As RegexOptions = RegexOptions.IgnoreCase Or RegexOptions.Singleline
+    Private Const Arg As String = "('(?:[^']|'')*'|\[[^\]]*\]|@?\w+)"
+
+    ''' <summary>sys.master_files as a SELECT: one data file (type 0) per database file of the folder.</summary>
+    Private Function DatabaseFiles(folder As String) As String
+        Dim sb As New StringBuilder("SELECT 0 AS database_id, '' AS name, '' AS physical_name, 0 AS type WHERE 0")
+        Dim id As Integer = 4   ' SQL Server's own databases come first
+        For Each fn As String In Directory.GetFiles(folder, "*.db").OrderBy(Function(f) f)
+            If Detached.Contains(Path.GetFullPath(fn)) Then Continue For
+            id += 1
+            sb.Append(" UNION ALL SELECT " & id.ToString & ", '" & Path.GetFileNameWithoutExtension(fn).Replace("'", "''") & "', '" &
+                      Path.GetFullPath(fn).Replace("'", "''") & "', 0")
+        Next
+        Return sb.ToString
+    End Function
+
+    ''' <summary>Whether the batch is database upkeep (or declares the variables of one), for RunUpkeep.</summary>
+    Friend Function IsUpkeep(sql As String) As Boolean
+        Return Regex.IsMatch(sql, "^\s*(DECLARE|BACKUP|RESTORE)\b", Opts)
+    End Function
+
+    ''' <summary>
+    ''' Runs a batch of database upkeep statement by statement, as SQL Server does. DECLARE and SET
+    ''' give variables their values, EXEC(@v) runs the text a variable holds. BACKUP DATABASE copies
+    ''' the database file into the back-up file and RESTORE DATABASE copies a back-up file over the
+    ''' database file (SQLite's online backup; a back-up file holds one back-up, as WITH INIT).
+    ''' ALTER DATABASE ... SET SINGLE_USER closes the pooled connections. sp_detach_db stops serving a
+    ''' database file and leaves it in its folder; CREATE DATABASE ... FOR ATTACH serves it again, a
+    ''' file from elsewhere copied in as &lt;name&gt;.db. Other statements run on SQLite.
+    ''' </summary>
+    Friend Function RunUpkeep(sql As String, conn As SqlConnection, vars As Dictionary(Of String, Object)) As Integer
+        For Each stmt As String In Statements(sql)
+            Dim m As Match = Regex.Match(stmt, "^(?:DECLARE\s+(@\w+)\s+[^=]+|SET\s+(@\w+)\s*)=(.*)$", Opts)
+            If m.Success Then
+                Using cmd As SqliteCommand = OnSqlite(conn, "SELECT " & m.Groups(3).Value, vars)
+                    vars(m.Groups(1).Value & m.Groups(2).Value) = cmd.ExecuteScalar()
+                End Using
+                Continue For
+            End If
+            m = Regex.Match(stmt, "^EXEC(?:UTE)?\s*\(\s*(@\w+)\s*\)$", Opts)
+            If m.Success Then
+                ' Dynamic SQL runs in a scope of its own, without the batch's variables.
+                RunUpkeep(CStr(vars(m.Groups(1).Value)), conn, New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase))
+                Continue For
+            End If
+            m = Regex.Match(stmt, "^BACKUP\s+DATABASE\s+" & Arg & "\s+TO\s+DISK\s*=\s*" & Arg & "(\s+WITH\s.*)?$", Opts)
+            If m.Success Then
+                Dim db As String = Value(m.Groups(1).Value, vars)
+                If Not Served(conn.Folder, db) Then
+                    Throw New SqlException("Database '" & db & "' does not exist. Make sure that the name is entered correctly.", 911, Nothing)
+                End If
+                CopyDatabase(DatabaseFile(conn.Folder, db), Value(m.Groups(2).Value, vars))
+                Continue For
+            End If
+            m = Regex.Match(stmt, "^RESTORE\s+DATABASE\s+" & Arg & "\s+FROM\s+DISK\s*=\s*" & Arg & "(\s+WITH\s.*)?$", Opts)
+            If m.Success Then
+                CopyDatabase(Value(m.Groups(2).Value, vars), DatabaseFile(conn.Folder, Value(m.Groups(1).Value, vars)))
+                Continue For
+            End If
+            m = Regex.Match(stmt, "^ALTER\s+DATABASE\s+" & Arg & "\s+SET\s+(\w+)", Opts)
+            If m.Success Then
+                If m.Groups(2).Value.Equals("SINGLE_USER", StringComparison.OrdinalIgnoreCase) Then SqliteConnection.ClearAllPools()
+                Continue For
+            End If
+            m = Regex.Match(stmt, "^EXEC(?:UTE)?\s+sp_detach_db\s+(?:@dbname\s*=\s*)?" & Arg & "$", Opts)
+            If m.Success Then
+                Dim db As String = Value(m.Groups(1).Value, vars)
+                If Not Served(conn.Folder, db) Then
+                    Throw New SqlException("The database '" & db & "' does not exist. Supply a valid database name.", 15010, Nothing)
+                End If
+                SqliteConnection.ClearAllPools()
+                Detached.Add(DatabaseFile(conn.Folder, db))
+                Continue For
+            End If
+            m = Regex.Match(stmt, "^CREATE\s+DATABASE\s+" & Arg & "\s+ON\s+\(\s*FILENAME\s*=\s*" & Arg & ".*\bFOR\s+ATTACH$", Opts)
+            If m.Success Then
+                Dim db As String = Value(m.Groups(1).Value, vars)
+                Dim file As String = DatabaseFile(conn.Folder, db)
+                Dim source As String = Path.GetFullPath(Value(m.Groups(2).Value, vars))
+                If Served(conn.Folder, db) Then
+                    Throw New SqlException("Database '" & db & "' already exists. Choose a different database name.", 1801, Nothing)
+                End If
+                If Not source.Equals(file, StringComparison.OrdinalIgnoreCase) Then IO.File.Copy(source, file, True)
+                Detached.Remove(file)
+                Continue For
+            End If
+            Using cmd As SqliteCommand = OnSqlite(conn, stmt, vars)
+                cmd.ExecuteNonQuery()
+            End Using
+        Next
+        Return -1
+    End Function
+
+    ''' <summary>The file of a database in the folder.</summary>
+    Private Function DatabaseFile(folder As String, db As String) As String
+        Return Path.GetFullPath(Path.Combine(folder, db & ".db"))
+    End Function
+
+    ''' <summary>Whether the database's file is there and not detached.</summary>
+    Private Function Served(folder As String, db As String) As Boolean
+        Return IO.File.Exists(DatabaseFile(folder, db)) AndAlso Not Detached.Contains(DatabaseFile(folder, db))
+    End Function
+
+    ''' <summary>The statements of a batch, split at the semicolons outside strings.</summary>
+    Private Function Statements(sql As String) As List(Of String)
+        Dim res As New List(Of String)
+        Dim sb As New StringBuilder
+        For Each t As Tok In Tokenize(sql & ";")
+            If t.Kind = TokKind.Punct AndAlso t.Text = ";" Then
+                If sb.ToString.Trim.Length > 0 Then res.Add(sb.ToString.Trim)
+                sb.Clear()
+            Else
+                sb.Append(t.Text)
+            End If
+        Next
+        Return res
+    End Function
+
+    ''' <summary>The text of a variable, 'text', [name] or name in an upkeep statement.</summary>
+    Private Function Value(a As String, vars As Dictionary(Of String, Object)) As String
+        If a.StartsWith("@") Then Return CStr(vars(a))
+        If a.StartsWith("'") Then Return a.Substring(1, a.Length - 2).Replace("''", "'")
+        If a.StartsWith("[") Then Return a.Substring(1, a.Length - 2)
+        Return a
+    End Function
+
+    ''' <summary>A statement of an upkeep batch as a SQLite command, with the variables as its parameters.</summary>
+    Private Function OnSqlite(conn As SqlConnection, stmt As String, vars As Dictionary(Of String, Object)) As SqliteCommand
+        Dim cmd As SqliteCommand = conn.Inner.CreateCommand()
+        cmd.CommandText = ToSqlite(stmt, conn.Folder)
+        For Each kv As KeyValuePair(Of String, Object) In vars
+            cmd.Parameters.AddWithValue(kv.Key, If(kv.Value, DBNull.Value))
+        Next
+        Return cmd
+    End Function
+
+    ''' <summary>Copies the SQLite database of one file over the one of another (made when missing).</summary>
+    Private Sub CopyDatabase(source As String, target As String)
+        Using src As New SqliteConnection(New SqliteConnectionStringBuilder With {.DataSource = source, .Mode = SqliteOpenMode.ReadOnly, .Pooling = False}.ToString),
+              tgt As New SqliteConnection(New SqliteConnectionStringBuilder With {.DataSource = target, .Pooling = False}.ToString)
+            src.Open()
+            tgt.Open()
+            src.BackupDatabase(tgt)
+        End Using
+    End Sub
 
 #End Region
 
