@@ -1,4 +1,4 @@
--- The database of the program: the tables and the view that NAV4_DBAcc reads and writes.
+-- The database of the program: the tables and the views that the program reads and writes.
 -- Columns stand in the order the record classes write them (their INSERTs name no columns);
 -- the primary keys are the keys the classes update and delete by.
 -- A new database is made from this script.
@@ -366,6 +366,9 @@ CREATE TABLE Visit_Meds (
     Interventions varchar(max),
     Notes varchar(max),
     Instructions varchar(max),
+    -- The dose given, which the record writes as Med_No; the visit window's check for a dose
+    -- already given that day reads it as Dose_No. Computed, so the INSERTs pass it by.
+    Dose_No AS (Med_No),
     CONSTRAINT PK_Visit_Meds PRIMARY KEY (Student_Key, Visit_No, Revision_No, Med_Key, Med_No)
 );
 
@@ -630,6 +633,14 @@ CREATE VIEW vwHighest_RevNo AS
     SELECT Student_Key AS Stud_Key, Visit_No AS Vst_No, Max(Revision_No) AS Rev_No
     FROM Visit_Log
     GROUP BY Student_Key, Visit_No;
+
+-- Each student's highest visit number among the Daily visits (the Missed Daily Visits list and
+-- the reports join Visit_Log's Visit_No to Highest_Daily).
+CREATE VIEW Highest_Daily_Visit AS
+    SELECT Student_Key, Max(Visit_No) AS Highest_Daily
+    FROM Visit_Log
+    WHERE Visit_Type = 'Daily'
+    GROUP BY Student_Key;
 
 -- The schema's version, which Acc_DB.EstablishConnection reads.
 INSERT INTO Lists VALUES (999, 'Version4', 'Number', '5.10.00');

@@ -174,11 +174,21 @@ Public Module AdminDB
                         Dim keys As List(Of Integer) = rows.Select(Function(r) Integer.Parse(r(keyCol))).Distinct.ToList
                         If tbl = "Students" Then nStuds = keys.Count
                         If keys.Count > 0 Then KeysCommand("DELETE FROM " & tbl, keys, conn, trn).ExecuteNonQuery()
-                        Dim ins As String = "INSERT INTO " & tbl & " (" & String.Join(", ", cols) & ") VALUES (" &
-                                            String.Join(", ", cols.Select(Function(c, n) "@p" & n.ToString)) & ")"
+                        ' A column the table computes (Visit_Meds.Dose_No) takes no value.
+                        Dim put As New List(Of Integer)(Enumerable.Range(0, cols.Length))
+                        Using cmd As New SqlCommand("SELECT name FROM sys.computed_columns WHERE object_id = OBJECT_ID(@t)", conn, trn)
+                            cmd.Parameters.AddWithValue("@t", tbl)
+                            Using rdr As SqlDataReader = cmd.ExecuteReader()
+                                While rdr.Read()
+                                    put.Remove(Array.IndexOf(cols, rdr.GetString(0)))
+                                End While
+                            End Using
+                        End Using
+                        Dim ins As String = "INSERT INTO " & tbl & " (" & String.Join(", ", put.Select(Function(n) cols(n))) & ") VALUES (" &
+                                            String.Join(", ", put.Select(Function(n) "@p" & n.ToString)) & ")"
                         For Each r As String() In rows
                             Using cmd As New SqlCommand(ins, conn, trn)
-                                For n As Integer = 0 To cols.Length - 1
+                                For Each n As Integer In put
                                     cmd.Parameters.AddWithValue("@p" & n.ToString, ImportValue(If(n < r.Length, r(n), "\N")))
                                 Next
                                 cmd.ExecuteNonQuery()
