@@ -86,17 +86,19 @@ Public Module AdminDB
     ''' file: per table a line "[table]", a line of column names, then one line per row, tab
     ''' separated. archive "No" only writes the file; "Yes" then removes the students' immunization,
     ''' screening, visit and other records and moves them to the Archived school; "Complete" removes
-    ''' the students altogether. True when the file is written (and the removal done).
+    ''' the students altogether; an archive with no file name ("") writes no file. True when the file
+    ''' is written (and the removal done).
     ''' </summary>
     Public Function Export_Students(ByVal keyClause As String, ByVal fileName As String, ByVal archive As String) As Boolean
         Dim keys As List(Of Integer) = KeysOfClause(keyClause)
-        If keys.Count = 0 OrElse fileName.Trim.Length = 0 Then Return False
+        Dim toFile As Boolean = fileName.Trim.Length > 0
+        If keys.Count = 0 OrElse Not toFile AndAlso archive = "No" Then Return False
         Try
-            Dim fldr As String = Path.GetDirectoryName(fileName)
+            Dim fldr As String = If(toFile, Path.GetDirectoryName(fileName), "")
             If fldr.Length > 0 AndAlso Not Directory.Exists(fldr) Then Directory.CreateDirectory(fldr)
             Using conn As New SqlConnection(NA_Globals.ConnectionStringMain)
                 conn.Open()
-                Using wrt As New StreamWriter(fileName, False, Encoding.UTF8)
+                Using wrt As New StreamWriter(If(toFile, File.Create(fileName), Stream.Null), Encoding.UTF8)
                     For Each tbl As String In StudentTables
                         Using cmd As SqlCommand = KeysCommand("SELECT * FROM " & tbl, keys, conn, Nothing)
                             Using rdr As SqlDataReader = cmd.ExecuteReader()

@@ -747,8 +747,10 @@ Module ProjStuf
 
     ''' <summary>
     ''' Backs the database up into the file (full back-up, overwriting the file). True on success.
+    ''' A name without an extension gets ".mdf", the file Admin's restore looks for.
     ''' </summary>
     Public Function SQLBackup(ByVal dbName As String, ByVal fileName As String) As Boolean
+        If Path.GetExtension(fileName).Length = 0 Then fileName &= ".mdf"
         Try
             Using conn As New SqlClient.SqlConnection(NA_Globals.ConnectionStringMain)
                 conn.Open()
