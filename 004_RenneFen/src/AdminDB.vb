@@ -86,17 +86,19 @@ Public Module AdminDB
     ''' file: per table a line "[table]", a line of column names, then one line per row, tab
     ''' separated. archive "No" only writes the file; "Yes" then removes the students' immunization,
     ''' screening, visit and other records and moves them to the Archived school; "Complete" removes
-    ''' the students altogether. True when the file is written (and the removal done).
+    ''' the students altogether; an archive with no file name ("") writes no file. True when the file
+    ''' is written (and the removal done).
     ''' </summary>
     Public Function Export_Students(ByVal keyClause As String, ByVal fileName As String, ByVal archive As String) As Boolean
         Dim keys As List(Of Integer) = KeysOfClause(keyClause)
-        If keys.Count = 0 OrElse fileName.Trim.Length = 0 Then Return False
+        Dim toFile As Boolean = fileName.Trim.Length > 0
+        If keys.Count = 0 OrElse Not toFile AndAlso archive = "No" Then Return False
         Try
-            Dim fldr As String = Path.GetDirectoryName(fileName)
+            Dim fldr As String = If(toFile, Path.GetDirectoryName(fileName), "")
             If fldr.Length > 0 AndAlso Not Directory.Exists(fldr) Then Directory.CreateDirectory(fldr)
             Using conn As New SqlConnection(NA_Globals.ConnectionStringMain)
                 conn.Open()
-                Using wrt As New StreamWriter(fileName, False, Encoding.UTF8)
+                Using wrt As New StreamWriter(If(toFile, File.Create(fileName), Stream.Null), Encoding.UTF8)
                     For Each tbl As String In StudentTables
                         Using cmd As SqlCommand = KeysCommand("SELECT * FROM " & tbl, keys, conn, Nothing)
                             Using rdr As SqlDataReader = cmd.ExecuteReader()
@@ -174,11 +176,21 @@ Public Module AdminDB
                         Dim keys As List(Of Integer) = rows.Select(Function(r) Integer.Parse(r(keyCol))).Distinct.ToList
                         If tbl = "Students" Then nStuds = keys.Count
                         If keys.Count > 0 Then KeysCommand("DELETE FROM " & tbl, keys, conn, trn).ExecuteNonQuery()
-                        Dim ins As String = "INSERT INTO " & tbl & " (" & String.Join(", ", cols) & ") VALUES (" &
-                                            String.Join(", ", cols.Select(Function(c, n) "@p" & n.ToString)) & ")"
+                        ' A column the table computes (Visit_Meds.Dose_No) takes no value.
+                        Dim put As New List(Of Integer)(Enumerable.Range(0, cols.Length))
+                        Using cmd As New SqlCommand("SELECT name FROM sys.computed_columns WHERE object_id = OBJECT_ID(@t)", conn, trn)
+                            cmd.Parameters.AddWithValue("@t", tbl)
+                            Using rdr As SqlDataReader = cmd.ExecuteReader()
+                                While rdr.Read()
+                                    put.Remove(Array.IndexOf(cols, rdr.GetString(0)))
+                                End While
+                            End Using
+                        End Using
+                        Dim ins As String = "INSERT INTO " & tbl & " (" & String.Join(", ", put.Select(Function(n) cols(n))) & ") VALUES (" &
+                                            String.Join(", ", put.Select(Function(n) "@p" & n.ToString)) & ")"
                         For Each r As String() In rows
                             Using cmd As New SqlCommand(ins, conn, trn)
-                                For n As Integer = 0 To cols.Length - 1
+                                For Each n As Integer In put
                                     cmd.Parameters.AddWithValue("@p" & n.ToString, ImportValue(If(n < r.Length, r(n), "\N")))
                                 Next
                                 cmd.ExecuteNonQuery()
