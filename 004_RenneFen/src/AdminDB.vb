@@ -232,6 +232,8 @@ Public Module AdminDB
     Public Function ImportValue(ByVal s As String) As Object
         If s = "\N" Then Return DBNull.Value
         If s.StartsWith("\B") Then Return Convert.FromBase64String(s.Substring(2))
+        Dim d As Date
+        If Date.TryParseExact(s, "yyyy-MM-ddTHH:mm:ss.fff", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then Return d
         Dim sb As New StringBuilder
         Dim i As Integer = 0
         While i < s.Length

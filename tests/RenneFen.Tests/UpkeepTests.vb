@@ -55,6 +55,7 @@ Public Class UpkeepTests
         Assert.True(AdminDB.Export_Students(" = " & key.ToString, file, "Complete"))
         Assert.Equal(1, AdminDB.Import_Students(file))   ' the file holds Dose_No, which the table computes
         Assert.Equal(1, CInt(db.ScalarResult(1, "Select count(*) From Visit_Meds Where Dose_No = 10203")))
+        Assert.Equal(2, CInt(db.ScalarResult(1, "Select count(*) From Visit_Log Where Visit_Date >= " & GenDB.Prep_Fld(Date.Today.AddDays(-7)))))
     End Sub
 
     <Fact>
