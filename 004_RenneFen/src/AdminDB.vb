@@ -218,10 +218,13 @@ Public Module AdminDB
         Return cmd
     End Function
 
+    ''' <summary>The form ExportValue writes dates in, and ImportValue reads back as dates.</summary>
+    Private Const ExportDateFormat As String = "yyyy-MM-ddTHH:mm:ss.fff"
+
     ''' <summary>One value as written to the export file: \N for null; tab, line breaks and \ escaped.</summary>
     Public Function ExportValue(ByVal v As Object) As String
         If v Is Nothing OrElse IsDBNull(v) Then Return "\N"
-        If TypeOf v Is Date Then Return CDate(v).ToString("yyyy-MM-ddTHH:mm:ss.fff", Globalization.CultureInfo.InvariantCulture)
+        If TypeOf v Is Date Then Return CDate(v).ToString(ExportDateFormat, Globalization.CultureInfo.InvariantCulture)
         If TypeOf v Is Boolean Then Return If(CBool(v), "1", "0")
         If TypeOf v Is Byte() Then Return "\B" & Convert.ToBase64String(CType(v, Byte()))
         Dim s As String = Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)
@@ -233,7 +236,7 @@ Public Module AdminDB
         If s = "\N" Then Return DBNull.Value
         If s.StartsWith("\B") Then Return Convert.FromBase64String(s.Substring(2))
         Dim d As Date
-        If Date.TryParseExact(s, "yyyy-MM-ddTHH:mm:ss.fff", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then Return d
+        If Date.TryParseExact(s, ExportDateFormat, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then Return d
         Dim sb As New StringBuilder
         Dim i As Integer = 0
         While i < s.Length
