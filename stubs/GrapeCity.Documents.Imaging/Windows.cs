@@ -8,8 +8,7 @@ namespace GrapeCity.Documents.Imaging.Windows
 {
     public enum WicPixelFormat
     {
-        Format1bppIndexed,
-        Format32bppGrayFloat
+        Format1bppIndexed
     }
 
     public enum WicDitherType

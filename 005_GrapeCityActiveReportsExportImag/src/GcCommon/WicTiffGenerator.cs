@@ -38,10 +38,10 @@ namespace GrapeCity.ActiveReports.Export.Image.GcCommon
 			if (_info.Compression == TiffCompressionType.Ccitt3)
 			{
 				// CCITT needs bilevel data. Without dithering the page converts straight to 1 bpp;
-				// with dithering it passes through a gray format using an ordered 4×4 dither.
+				// with dithering it converts to 1 bpp using an ordered 4×4 dither.
 				var converter = !_info.Dithering
 					? new Documents.Imaging.Windows.FormatConverter(Documents.Imaging.Windows.WicPixelFormat.Format1bppIndexed) {DitherType = Documents.Imaging.Windows.WicDitherType.None}
-					: new Documents.Imaging.Windows.FormatConverter(Documents.Imaging.Windows.WicPixelFormat.Format32bppGrayFloat) {DitherType = Documents.Imaging.Windows.WicDitherType.Ordered4x4};
+					: new Documents.Imaging.Windows.FormatConverter(Documents.Imaging.Windows.WicPixelFormat.Format1bppIndexed) {DitherType = Documents.Imaging.Windows.WicDitherType.Ordered4x4};
 
 
 				// The converted copy is disposed once its frame has been appended; the page bitmap
