@@ -142,18 +142,20 @@ public class BitmapRenderersFactoryTests
     {
     }
 
-    [Fact]
-    public void ImageRenderer_DrawsAnItemAloneToTheAskedFormat()
+    [Theory]
+    [InlineData("image/gif", "image/gif", "GIF")]
+    [InlineData("image/x-unknown", "image/png", "PNG")]
+    public void ImageRenderer_DrawsAnItemAloneToTheAskedFormat(string asked, string mimeType, string formatName)
     {
         var box = new StandInBox(new RectangleF(720, 720, 1440, 720), Color.Blue);
         var renderer = new BitmapRenderersFactory(null!, null!, new BitmapRenderersFactory.ExportSettings())
             .GetRenderer<IImageRenderer>(box);
 
-        var image = renderer.Render(box, "image/gif", new SizeF(96, 48))!;
+        var image = renderer.Render(box, asked, new SizeF(96, 48))!;
 
-        Assert.Equal("image/gif", image.MimeType);
+        Assert.Equal(mimeType, image.MimeType);
         using var picture = IsImage.Load<Rgba32>(image.Stream, out var format);
-        Assert.Equal("GIF", format.Name);
+        Assert.Equal(formatName, format.Name);
         Assert.Equal((96, 24), (picture.Width, picture.Height));
         Assert.Equal(new Rgba32(0, 0, 255, 255), picture[0, 0]);
     }

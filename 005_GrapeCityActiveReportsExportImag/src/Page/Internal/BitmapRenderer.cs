@@ -57,6 +57,7 @@ namespace GrapeCity.ActiveReports.Export.Image.Page.Internal
             if (imageFormat == ImageFormats.None)
             {
                 mimeType = "image/png";
+                imageFormat = ImageFormats.Png;
             }
 
             // Not disposed here, because the stream is handed back to the caller inside ImageInfo.
@@ -91,7 +92,7 @@ namespace GrapeCity.ActiveReports.Export.Image.Page.Internal
 
         private static ImageFormats GetImageFormat(string mimeType)
         {
-            // Unknown mime types map to PNG. A TIFF mime type is handed to the bitmap generator
+            // Unknown mime types map to None and are drawn as PNG. A TIFF mime type is handed to the bitmap generator
             // too, and its bitmap save in this file accepts only GIF, PNG, JPEG and BMP.
             switch (mimeType.ToLower())
             {
@@ -106,7 +107,7 @@ namespace GrapeCity.ActiveReports.Export.Image.Page.Internal
                 case "image/tiff":
                     return ImageFormats.Tiff;
                 default:
-                    return ImageFormats.Png;
+                    return ImageFormats.None;
             }
         }
     }
