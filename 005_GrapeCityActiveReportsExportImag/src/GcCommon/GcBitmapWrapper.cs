@@ -36,7 +36,7 @@ namespace GrapeCity.ActiveReports.Export.Image.GcCommon
 
             // An opaque bitmap is asked for only when the background is not transparent, so
             // transparent output keeps its alpha channel.
-            var bitmap = new GcBitmap(pixels.Width, pixels.Height, !info.BackgroundColor.IsTransparent(), (float)info.DpiX, (float)info.DpiY);
+            var bitmap = new GcBitmap(pixels.Width, pixels.Height, !info.BackgroundColor.IsTransparent(), info.DpiX, info.DpiY);
 
             bitmap.ApplyLicenseKey(BitmapGenerator.LicenseKey);
 
