@@ -188,7 +188,7 @@ Public Class AlertNotes
         MyBase.Clear()
 
         If dbtyp = -1 Then
-            dbtyp = CShort(StartDB.NA_Globals.DBType)
+            dbtyp = StartDB.NA_Globals.DBType
         End If
 
         Dim cond As String = "Student_Key = " & student_ky.ToString

@@ -543,7 +543,7 @@ Public Module CntrlHelpers
             '...figure out what type of element is in the cell...
             If gridCell.Content.GetType().ToString().EndsWith("TextBox") Then
                 Dim txtBx As TextBox = CType(gridCell.Content, TextBox)
-                allTxt = CStr(txtBx.Text)
+                allTxt = txtBx.Text
                 selStart = txtBx.SelectionStart   '...starting point of selected text...
                 selLen = txtBx.SelectionLength    '...length of selected text...
             Else
@@ -553,7 +553,7 @@ Public Module CntrlHelpers
             End If
         ElseIf e.OriginalSource.GetType().ToString.EndsWith("TextBox") Then
             Dim txtBx As TextBox = CType(e.OriginalSource, TextBox)
-            allTxt = CStr(txtBx.Text)
+            allTxt = txtBx.Text
             selStart = txtBx.SelectionStart   '...starting point of selected text...
             selLen = txtBx.SelectionLength    '...length of selected text...
         End If

@@ -187,7 +187,7 @@ Public Class ImmRex
                         Else
 
                             If intCnt.Contains(config_cod) OrElse config_cod = immPolio Then
-                                Dependencies(Dependencies.Count() - 1).Add(CInt(intCnt(0)))
+                                Dependencies(Dependencies.Count() - 1).Add(intCnt(0))
                             Else
                                 Dependencies(Dependencies.Count() - 1).Add(CInt(config_cod))
                             End If

@@ -126,30 +126,30 @@ Module StartDB
             If ht = 0 And wid = 0 And tp = 0 And lft = 0 Then Exit Sub
             Select Case wndName.ToUpper
                 Case "PROGBAR"
-                    If ht <> 0 Then My.Settings.ProgBar_Height = CType(ht, Integer)
-                    If wid <> 0 Then My.Settings.ProgBar_Width = CType(wid, Integer)
-                    If tp <> 0 Then My.Settings.ProgBar_Top = CType(tp, Integer)
-                    If lft <> 0 Then My.Settings.ProgBar_Left = CType(lft, Integer)
+                    If ht <> 0 Then My.Settings.ProgBar_Height = ht
+                    If wid <> 0 Then My.Settings.ProgBar_Width = wid
+                    If tp <> 0 Then My.Settings.ProgBar_Top = tp
+                    If lft <> 0 Then My.Settings.ProgBar_Left = lft
                 Case "ERROR_DISP"
-                    If ht <> 0 Then My.Settings.Error_Disp_Height = CType(ht, Integer)
-                    If wid <> 0 Then My.Settings.Error_Disp_Width = CType(wid, Integer)
-                    If tp <> 0 Then My.Settings.Error_Disp_Top = CType(tp, Integer)
-                    If lft <> 0 Then My.Settings.Error_Disp_Left = CType(lft, Integer)
+                    If ht <> 0 Then My.Settings.Error_Disp_Height = ht
+                    If wid <> 0 Then My.Settings.Error_Disp_Width = wid
+                    If tp <> 0 Then My.Settings.Error_Disp_Top = tp
+                    If lft <> 0 Then My.Settings.Error_Disp_Left = lft
                 Case "ACC_LVL"
-                    If ht <> 0 Then My.Settings.Acc_lvl_Height = CType(ht, Integer)
-                    If wid <> 0 Then My.Settings.Acc_lvl_Width = CType(wid, Integer)
-                    If tp <> 0 Then My.Settings.Acc_lvl_Top = CType(tp, Integer)
-                    If lft <> 0 Then My.Settings.Acc_lvl_Left = CType(lft, Integer)
+                    If ht <> 0 Then My.Settings.Acc_lvl_Height = ht
+                    If wid <> 0 Then My.Settings.Acc_lvl_Width = wid
+                    If tp <> 0 Then My.Settings.Acc_lvl_Top = tp
+                    If lft <> 0 Then My.Settings.Acc_lvl_Left = lft
                 Case "EMAILUI"
-                    If ht <> 0 Then My.Settings.EmailUI_Height = CType(ht, Integer)
-                    If wid <> 0 Then My.Settings.EmailUI_Width = CType(wid, Integer)
-                    If tp <> 0 Then My.Settings.EmailUI_Top = CType(tp, Integer)
-                    If lft <> 0 Then My.Settings.EmailUI_Left = CType(lft, Integer)
+                    If ht <> 0 Then My.Settings.EmailUI_Height = ht
+                    If wid <> 0 Then My.Settings.EmailUI_Width = wid
+                    If tp <> 0 Then My.Settings.EmailUI_Top = tp
+                    If lft <> 0 Then My.Settings.EmailUI_Left = lft
                 Case "DBSELECT"
-                    If ht <> 0 Then My.Settings.dbselect_Height = CType(ht, Integer)
-                    If wid <> 0 Then My.Settings.dbselect_Width = CType(wid, Integer)
-                    If tp <> 0 Then My.Settings.dbselect_Top = CType(tp, Integer)
-                    If lft <> 0 Then My.Settings.dbselect_Left = CType(lft, Integer)
+                    If ht <> 0 Then My.Settings.dbselect_Height = ht
+                    If wid <> 0 Then My.Settings.dbselect_Width = wid
+                    If tp <> 0 Then My.Settings.dbselect_Top = tp
+                    If lft <> 0 Then My.Settings.dbselect_Left = lft
                 ' Unknown window names return before Save, so nothing is written.
                 Case Else
                     Exit Sub

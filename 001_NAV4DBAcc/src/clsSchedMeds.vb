@@ -335,7 +335,7 @@ Public Class clsSchedMeds
     End Function 'IsDowOK
     Public Function LoadData(dat As Date, allRecs As Boolean,
                     schlList As String, SQL_Stmt As String, ByRef UserLst As NA_Users) As Integer
-        Dim dowAbbr As Integer
+        Dim dow As Integer
         Dim RS As SqlClient.SqlDataReader = Nothing, sql As String
         Dim studName As String, lookForKey As String, prevName1 As String,
             currKey As String,
@@ -354,7 +354,7 @@ Public Class clsSchedMeds
         Dim allNeg1 As String, readOnlyAllRecs As Boolean
         LoadData = 0
         Try
-            dowAbbr = dat.DayOfWeek
+            dow = dat.DayOfWeek
             sql = Get_SQL_Statement(dat, schlList, SQL_Stmt)
             RS = StartDB.DB_Access.Run_SQL_Select(StartDB.NA_Globals.DBType, sql)
             If RS.HasRows Then
@@ -365,7 +365,7 @@ Public Class clsSchedMeds
                     With schdMed
                         '12.03.26
                         .Frequency = CatchNullC(RS, 13).Trim
-                        If Not IsDowOK(.Frequency, dowAbbr) Then
+                        If Not IsDowOK(.Frequency, dow) Then
                             Continue While
                         End If
                         If .Frequency.ToUpper.Contains("ODD DAYS") Then
@@ -390,11 +390,11 @@ Public Class clsSchedMeds
                             .Seq_No = -1
                             Dim SL As Decimal = CatchNullF(RS, 15)
                             If SL > 0 Then
-                                .Start_Level = CDec(SL)
+                                .Start_Level = SL
                             End If
                             Dim CL As Decimal = CatchNullF(RS, 16)
                             If (SL > 0) = (CL > 0) Then
-                                .Current_Level = CDec(CL)
+                                .Current_Level = CL
                             End If
                         End If
                         .Sched_Time = CatchNullS(RS, 7)
