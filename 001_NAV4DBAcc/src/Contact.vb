@@ -341,7 +341,6 @@ Public Class Contact
 
     Public Property Text(ByVal delim As String) As String
         Get
-            Dim Ztr As String
             Dim sb As New StringBuilder
             ' Only a comma gets a following space. The order of these 19 fields must match indexes
             ' 0 to 18 in the setter and the ordinals in FillSQL.
@@ -365,9 +364,7 @@ Public Class Contact
             sb.Append(myDelim & GenDB.Prep_Fld(Fax))                  ' 17
             sb.Append(myDelim & GenDB.Prep_Fld(Last_Changed, True))   ' 18
             sb.Append(myDelim & GenDB.Prep_Fld(Notes))                ' 19
-            Ztr = sb.ToString
-
-            Return Ztr
+            Return sb.ToString
         End Get
         Set(ByVal Value As String)
 

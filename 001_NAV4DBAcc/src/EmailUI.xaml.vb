@@ -61,8 +61,7 @@ Public Class EmailUI
         Get
             ' The format is picked from ReturnHTML when Body is read, not when it was set.
             If lclReturnHTML Then
-                Dim stg As String = SharedFns.Rtf2Html(rtb_Body).Trim
-                Return stg
+                Return SharedFns.Rtf2Html(rtb_Body).Trim
             End If
             Return CntrlHelpers.GetRTF(rtb_Body).Trim
         End Get

@@ -86,8 +86,7 @@ Public Class Teacher
 
     Public ReadOnly Property FullName(ByVal FirstNameFirst As Boolean) As String
         Get
-            Dim fn As String = Bld_Name(Me.Last_Name, Me.First_Name, Me.Middle_Initial, FirstNameFirst)
-            Return fn
+            Return Bld_Name(Me.Last_Name, Me.First_Name, Me.Middle_Initial, FirstNameFirst)
         End Get
     End Property
 
