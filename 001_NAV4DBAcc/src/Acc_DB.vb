@@ -591,15 +591,15 @@ Public Class Acc_DB : Implements IDisposable
             Try
                 Dim SQLcmd As SqlCommand = Nothing
 
-                Dim Btx As SqlConnection = Nothing
+                Dim conn As SqlConnection = Nothing
                 ' Inside an active transaction, the shared connection and transaction are used.
                 ' Otherwise each call opens a connection of its own.
                 If InTransSQL Then
-                    Btx = connSQL
-                    SQLcmd = New SqlCommand(SQL_Stmt, Btx, transSQL)
+                    conn = connSQL
+                    SQLcmd = New SqlCommand(SQL_Stmt, conn, transSQL)
                 Else
-                    Btx = OpenConnection(dbtyp, NA_Globals.ConnectionStringMain, OneTimeOnly:=True)
-                    SQLcmd = New SqlCommand(SQL_Stmt, Btx)
+                    conn = OpenConnection(dbtyp, NA_Globals.ConnectionStringMain, OneTimeOnly:=True)
+                    SQLcmd = New SqlCommand(SQL_Stmt, conn)
                 End If
                 Try
                     '--- Set CommandType according to whether SQL text, table, or stored procedure
@@ -626,7 +626,7 @@ Public Class Acc_DB : Implements IDisposable
                     SQLcmd = Nothing
                     ' The per-call connection is closed here unless KeepConnectionOpen is set.
                     ' During a transaction it is set, so connSQL survives.
-                    Call CloseConnection(Btx, Keep_Conn_Open)
+                    Call CloseConnection(conn, Keep_Conn_Open)
                 End Try
             Catch SQLexc As SqlException
                 '--- SQL Object Error

@@ -34,7 +34,7 @@ Imports System.Collections.ObjectModel
     Dim lclCity As String
     ' Stays 0 until a row has been read. The final pair is only added when it is above 0.
     Dim lclLogic As Integer = 0
-    Dim ZZZ As Integer
+    Dim zipLen As Integer
     Dim rdr As SqlClient.SqlDataReader = Nothing
 
     Try
@@ -77,14 +77,14 @@ Imports System.Collections.ObjectModel
               ' zero length string. We don't want to cut the length. Allow minimum of one chars
               ' in mask.
               ' Zip codes start similarly; truncate zip code length to match.
-              ZZZ = lclZipDesired.Length
+              zipLen = lclZipDesired.Length
               ' Shortens the kept zip until it equals the new zip cut to the same length, never
               ' below one character. This leaves the prefix shared by all of the city's zips:
               ' 12345 then 12389 keeps 123.
-              Do While lclZipDesired <> SharedFns.MaxLength(lclZipTxt, ZZZ)
-                If ZZZ <= 1 Then Exit Do
-                lclZipDesired = SharedFns.MaxLength(lclZipDesired, ZZZ - 1)
-                ZZZ -= 1
+              Do While lclZipDesired <> SharedFns.MaxLength(lclZipTxt, zipLen)
+                If zipLen <= 1 Then Exit Do
+                lclZipDesired = SharedFns.MaxLength(lclZipDesired, zipLen - 1)
+                zipLen -= 1
               Loop
             Else
               ' When we get here, city doesn't match. Add a record for the previous zip code 

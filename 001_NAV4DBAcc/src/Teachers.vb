@@ -168,10 +168,10 @@ Public Class Teachers
 
         Try
             'Delete attached links.
-            Dim TourContx As New ContLinks      'Create a pointer to a ContLinks class.
+            Dim links As New ContLinks      'Create a pointer to a ContLinks class.
             ' Links are deleted for TKey regardless of key2, before the teacher rows. A delete
             ' limited to one School_No still removes all "Teacher" links for that key.
-            TourContx.DB_Delete(dbtyp, TKey, "Teacher")
+            links.DB_Delete(dbtyp, TKey, "Teacher")
 
             SQLcmd = "DELETE FROM " & lclTableName
             SQLcmd += " WHERE Teacher_Key = " & TKey.ToString

@@ -79,8 +79,8 @@ Public Class clsFTP_Directory
     End Function
 
     Public Function FileExists(ByVal filename As String) As Boolean
-        For Each cDpb As clsFTP_File In Me
-            If cDpb.Filename = filename Then Return True
+        For Each ftpFile As clsFTP_File In Me
+            If ftpFile.Filename = filename Then Return True
         Next
         Return False
     End Function
