@@ -394,7 +394,7 @@ Public Class AlertGenerals
 
         Catch ex As Exception
             ' The error handler decides whether the exception is rethrown or swallowed.
-            rethrow = DB_Access.Error_Hndlr.HandleError(12,
+            rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.act_LogPerm,
                 235153, "Error deleting records from database.",
                 ex, "No remedy is available.",
                 lclClsName & ":DB_Delete")

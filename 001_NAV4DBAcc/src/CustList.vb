@@ -173,7 +173,7 @@ Public Class StudLst
             End Select
         Catch ex As Exception
             ' If the handler swallows the error, the count of whatever loaded so far is returned.
-            If DB_Access.Error_Hndlr.HandleError(12,
+            If DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.act_LogPerm,
                     235115, "Error loading student summary records from database.",
                     ex, "No remedy is available.",
                     "StudLst:Load_col") Then Throw

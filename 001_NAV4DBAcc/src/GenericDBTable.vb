@@ -541,7 +541,7 @@ Public MustInherit Class GenericDBTable(Of ItemType As {IDBTable, New})
       Try
          If dbtyp = -1 Then
             dbtyp = StartDB.NA_Globals.DBType
-         ElseIf dbtyp <> 1 AndAlso dbtyp <> 2 Then
+         ElseIf dbtyp <> DBTypes.MSAccess AndAlso dbtyp <> DBTypes.SQLServer Then
             Return 0
          End If
 

@@ -290,7 +290,7 @@ Public Class MedGenerals : Inherits GenericDBTable(Of MedGeneral)
 
             DB_Access.Run_SQL_Cmd(db, sql, recsaff)
         Catch ex As Exception
-            rethrow = DB_Access.Error_Hndlr.HandleError(12,
+            rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.act_LogPerm,
                                                     235153, "Error deleting records from database.",
                                                     ex, "No remedy is available.", lclClsName & ":DB_Delete")
             If rethrow Then Throw
@@ -657,7 +657,7 @@ Public Class MedGenerals : Inherits GenericDBTable(Of MedGeneral)
                 Next
             Next
         Catch ex As Exception
-            rethrow = DB_Access.Error_Hndlr.HandleError(12,
+            rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.act_LogPerm,
                                             235144, "Error retrieving Meds in Use data.",
                                             ex, "No remedy is available.", "Medications2:SetInUse")
             If rethrow Then Throw

@@ -375,7 +375,7 @@ Option Strict On
     Dim idx As Integer
     Dim schools As New List(Of Int32)
 
-    If StartDB.NA_Globals.DBType = 1 Then
+    If StartDB.NA_Globals.DBType = DBTypes.MSAccess Then
       GetAllSystemSchoolsWithNames(schools, lclSchoolNames)
       Me.Merge(schools)
 
@@ -420,7 +420,7 @@ Option Strict On
               schlTrans = 1
             End If
 
-            If StartDB.NA_Globals.DBType = 1 Then
+            If StartDB.NA_Globals.DBType = DBTypes.MSAccess Then
               If schlTrans = -1 Then
                 ' for DB 1, visibility is determined by key_Value in list
                 idx = IndexOf(schlNum)

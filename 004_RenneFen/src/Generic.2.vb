@@ -683,7 +683,7 @@ Partial Module Generic
                 vals.Add(Convert_Grade(aryIndx))
             Next
         Catch ex As Exception
-            rethrow = errhdlr.HandleError(12, 235415, _
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.act_LogPerm, 235415, _
                     "Error adding archived grades to combobox.", ex, _
                     "No remedy is available.", "Generic:AddInArchiveGrades")
             ' When HandleError says not to rethrow, the grades gathered so far are still returned.
@@ -736,7 +736,7 @@ Partial Module Generic
                 Exit Try
             End If
         Catch ex As Exception
-            rethrow = errhdlr.HandleError(12, 235420,
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.act_LogPerm, 235420,
                         "Screening types not Fetched!",
                         ex, "No remedy is available.", "Generic:GetAuxScreenings")
             If rethrow Then Throw

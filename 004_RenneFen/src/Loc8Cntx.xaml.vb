@@ -492,7 +492,7 @@ Private cmdSrchBusy As Boolean
       Catch uxcptn As Exception
         sql = "Error when attempting to find Contacts in database."
         sql = sql & CRLF & "Contacts not Found!"
-        Rethrow = errhdlr.HandleError(6, 235299, sql, uxcptn,
+        Rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235299, sql, uxcptn,
                   "No remedy is available.", "Loc8Cntx.Search_and_Fill")
         If Rethrow Then
           Throw
@@ -520,7 +520,7 @@ Private cmdSrchBusy As Boolean
     Catch ex As Exception
       Dim Err_Msg As String
       Err_Msg = "Error putting contact data on form."
-      Rethrow = errhdlr.HandleError(6, 235300, Err_Msg, ex,
+      Rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235300, Err_Msg, ex,
               "No remedy is available.", "Loc8Cntx.frm:Search_and_Fill")
       If Rethrow Then
         Throw

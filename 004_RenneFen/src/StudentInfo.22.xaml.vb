@@ -93,7 +93,7 @@ Partial Public Class StudentInfo
                 cbo.EndInit()
             End If
         Catch ex As Exception
-            rethrow = DB_Access.Error_Hndlr.HandleError(6, 235508, "Error updating teachers list.", ex, "No remedy is available.", "StudentInfo:Upd_Teacher_lb")
+            rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235508, "Error updating teachers list.", ex, "No remedy is available.", "StudentInfo:Upd_Teacher_lb")
         End Try
         ' prog_ctrl is raised only while the saved teacher name is reselected, then set back to
         ' its prior value, so a caller that already set it keeps its setting. Only the index 0
@@ -565,7 +565,7 @@ Partial Public Class StudentInfo
             End If
         Catch ex As Exception
             If uiTrace Then Logit.LogMulti("StudentInfo.Update_Student_Rec: Error - " & ex.Message)
-            rethrow = DB_Access.Error_Hndlr.HandleError(6, 235501, "Error updating student record.", ex, "No remedy is available.", "StudentInfo:Update_Student_Rec")
+            rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235501, "Error updating student record.", ex, "No remedy is available.", "StudentInfo:Update_Student_Rec")
             If rethrow Then Throw
         Finally
             inProc.ProgStop()

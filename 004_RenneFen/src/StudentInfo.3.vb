@@ -440,7 +440,7 @@ exit_here:
             ShowScrnHistory(screentype_no)
 
         Catch ex As Exception
-            rethrow = errhdlr.HandleError(6, 235363, "Error selecting a screening type.", ex, "No remedy is available.", "StudentInfo:tab_Scr_SelectionChanged")
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235363, "Error selecting a screening type.", ex, "No remedy is available.", "StudentInfo:tab_Scr_SelectionChanged")
             If rethrow Then Throw
         Finally
             ' prog_ctrl is reset to False here, not to its earlier value.

@@ -273,7 +273,7 @@ Partial Public Class StudentInfo
                 stb.Focus() : e.Handled = True
             End If
         Catch ex As Exception
-            rethrow = errhdlr.HandleError(6, 235352, "Error validating custom date field.",
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235352, "Error validating custom date field.",
                                            ex, "No remedy is available.", "StudentInfo:txt_CustomDate_PreviewLostKeyboardFocus")
             If rethrow Then Throw
         Finally
@@ -336,7 +336,7 @@ Partial Public Class StudentInfo
             End If
             Det_MaxInSeries(-1)
         Catch ex As Exception
-            rethrow = errhdlr.HandleError(6, 235353, "Error validating date of birth field.",
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235353, "Error validating date of birth field.",
                                            ex, "No remedy is available.", "StudentInfo:txt_DOB")
             If rethrow Then Throw
         Finally
@@ -394,7 +394,7 @@ Partial Public Class StudentInfo
             End If
             cur_stud.Enrolled = CDate(tmp) : StudRecModified("Student") = True
         Catch ex As Exception
-            rethrow = errhdlr.HandleError(6, 235354, "Error validating enrollment date field.",
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235354, "Error validating enrollment date field.",
                                            ex, "No remedy is available.", "StudentInfo:txt_Enrolled_Validating")
             If rethrow Then Throw
         Finally
@@ -589,7 +589,7 @@ Partial Public Class StudentInfo
             End If
             Exit Sub
         Catch ex As Exception
-            rethrow = errhdlr.HandleError(6, 235521, "Error updating IHP record to allow changes.",
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235521, "Error updating IHP record to allow changes.",
                ex, "No remedy is available.", "StudentInfo:cmd_IHPChg")
             If rethrow Then Throw
         Finally
@@ -626,7 +626,7 @@ Partial Public Class StudentInfo
                 CntrlHelpers.Form2Front(CType(My.Application.Windows(FormNo), NicNocProg))
             End If
         Catch ex1 As Exception
-            rethrow = errhdlr.HandleError(6, 235543, "Error displaying IHP record.",
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235543, "Error displaying IHP record.",
                                    ex1, "No remedy is available.", "StudentInfo:cmd_IHPDisplay_Click")
             If rethrow Then Throw
         End Try

@@ -128,7 +128,7 @@ Partial Public Class StudentInfo
         Catch ex As Exception
             ' errloc records the last step reached, so the logged location shows where the failure
             ' happened. HandleError decides whether the exception is rethrown.
-            rethrow = errhdlr.HandleError(6, 235361, "Error validating teacher selection (location=" & errloc.ToString & ").", ex,
+            rethrow = errhdlr.HandleError(Error_Handler.ErrActions.LogAndDisplay, 235361, "Error validating teacher selection (location=" & errloc.ToString & ").", ex,
                                     "No remedy is available.", "StudentInfo:cbo_Teacher_1_SelectedIndexChanged")
             If rethrow Then
                 Throw
