@@ -463,7 +463,7 @@ Public Class RptAAI
 
 #Region "SubReport Setup"
 
-        Const lngIndentTst = 5
+        Const noInjIllSubRptNo = 5
         Dim aSubReportNo As Integer
 
         ' Rpt_AAI has three sub reports linked to it:
@@ -483,7 +483,7 @@ Public Class RptAAI
         AllergyDtl.Report = subRpt1
 
         ' With SubReportNo 5, no injury/illness report is attached.
-        If aSubReportNo <> lngIndentTst Then ' Otherwise the injury/illness sub report stays empty
+        If aSubReportNo <> noInjIllSubRptNo Then ' Otherwise the injury/illness sub report stays empty
           Dim subRpt2 As RptSubInjIll = New RptSubInjIll With {.Tag = "Student_Key = " & llngStudentKey.ToString}
           IllnessDtl.Report = subRpt2
         End If

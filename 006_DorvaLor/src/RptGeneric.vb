@@ -209,7 +209,7 @@ Public Class RptGeneric
     Dim iRow As Int32
     Dim Stud_Key As Int32
     Dim vStudentID As String
-    Dim vhpStextNo As String = ""
+    Dim noClause As String = ""
 
     Try
       If (Me.dr Is Nothing) Then Return
@@ -247,11 +247,11 @@ Public Class RptGeneric
             cur_Stud_Key = Stud_Key
             cur_Stud_cnt = 0
           End If
-          vhpStextNo = Me.vstCol(iRow).Split(Chr(44))(cur_Stud_cnt).Trim
-          vhpStextNo = "IHP_No = " + vhpStextNo
+          noClause = Me.vstCol(iRow).Split(Chr(44))(cur_Stud_cnt).Trim
+          noClause = "IHP_No = " + noClause
           spclFile = "SELECT Count(*) FROM IHPs (Nolock)" +
             " Where Student_Key = " + Stud_Key.ToString +
-            " And " + vhpStextNo
+            " And " + noClause
           spclFile = DB_Access.ScalarResult(NA_Globals.DBType, spclFile)
           iRow = ParseInt(spclFile)
 
@@ -259,7 +259,7 @@ Public Class RptGeneric
           ' studCol.IndexOf finds only the student's first med group, so the group is found again
           ' by its full key.
           iRow = mKyCol.IndexOf(spclFile)
-          vhpStextNo = "Visit_No In(" + Me.vstCol(iRow) + ")"
+          noClause = "Visit_No In(" + Me.vstCol(iRow) + ")"
 
           spclFile = "SELECT Count(*) FROM Visit_Meds as Vmd (Nolock) Left Join Visit_Log as VL (Nolock)"
           spclFile += " On Vmd.Student_Key = VL.Student_Key"
@@ -267,21 +267,21 @@ Public Class RptGeneric
           spclFile += " And Vmd.Revision_No = VL.Revision_No"
 
           spclFile += " Where Vmd.Student_Key = " + Stud_Key.ToString
-          spclFile += " And Vmd." + vhpStextNo
+          spclFile += " And Vmd." + noClause
           spclFile += " And Vmd.Med_Key > 0"
 
           spclFile = DB_Access.ScalarResult(NA_Globals.DBType, spclFile)
           iRow = ParseInt(spclFile)
 
         Else
-          vhpStextNo = "Visit_No In(" + Me.vstCol(iRow) + ")"
+          noClause = "Visit_No In(" + Me.vstCol(iRow) + ")"
 
           spclFile = "SELECT * FROM Visit_Special as VSp (Nolock) Left Join Visit_Log as VL (Nolock)"
           spclFile += " On VSp.Student_Key = VL.Student_Key"
           spclFile += " And VSp.Visit_No = VL.Visit_No"
 
           spclFile += " Where VSp.Student_Key = " + Stud_Key.ToString
-          spclFile += " And Vsp." + vhpStextNo
+          spclFile += " And Vsp." + noClause
           spclFile += " And VSp.Visit_Type = '"
           If (Me.ReportData.SubReportNo = 0) Then
             spclFile += "Asthma'"
@@ -343,15 +343,15 @@ Public Class RptGeneric
           End If
           Me.lbl_Gender.Text = spclFile
 
-          ' vhpStextNo already holds "IHP_No = n" or "Visit_No In(...)". Only the table alias
+          ' noClause already holds "IHP_No = n" or "Visit_No In(...)". Only the table alias
           ' prefix differs for each sub-report.
           spclFile = "Student_Key = " + Stud_Key.ToString
           If (Me.ReportData.SubReportNo = 9) Then
-            spclFile += " And " + vhpStextNo
+            spclFile += " And " + noClause
           ElseIf (Me.ReportData.SubReportNo = 5) Then
-            spclFile += " And Vmd." + vhpStextNo
+            spclFile += " And Vmd." + noClause
           Else
-            spclFile += " And spcl." + vhpStextNo
+            spclFile += " And spcl." + noClause
           End If
 
           SQL_Stmt_Set(Me.ReportData, spclFile)

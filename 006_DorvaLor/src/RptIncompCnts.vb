@@ -98,9 +98,9 @@ Public Class RptIncompCnts
             Next
             '
             If crts.Length > 2 Then
-               Dim srceeples() As String = crts(2).Split(";")
-               If srceeples.Length > 0 Then
-                  crtAr = srceeples(0).Trim.Split(" ")
+               Dim scrnParts() As String = crts(2).Split(";")
+               If scrnParts.Length > 0 Then
+                  crtAr = scrnParts(0).Trim.Split(" ")
                   For ndx = 0 To crtAr.Length - 1
                      Select Case crtAr(ndx).ToUpper
                         ' Type values step by 9 from 7, each being the first slot of that type's
@@ -117,8 +117,8 @@ Public Class RptIncompCnts
                      End Select
                   Next
                   '
-                  If srceeples.Length > 1 Then
-                     crtAr = srceeples(1).Trim.Split(" ")
+                  If scrnParts.Length > 1 Then
+                     crtAr = scrnParts(1).Trim.Split(" ")
                      For ndx = 0 To crtAr.Length - 1
                         Select Case crtAr(ndx).ToUpper
                            ' Status offsets 0 to 7 are added to a type's first slot.

@@ -5,8 +5,8 @@ Partial Public Class RptMedCounts
 
     ' The two queries GenericReport.RetrieveData runs: 0 counts the rows, 1 reads them.
     Private Enum eTblTy
-        Pat_Chart = 0
-        QuestionnaireAnswer = 1
+        CountOnly = 0
+        CountAndSelect = 1
     End Enum
 
     Public Overrides Sub NABaseRpt_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.DataInitialize
@@ -25,9 +25,9 @@ Partial Public Class RptMedCounts
             If (anEntryN = 1) Then
                 lbl_Hdr1.Text = "Procedure"
             End If
-            cols = ReportData.RetrieveData(eTblTy.Pat_Chart)
-            ' If there are no answers, the report is cancelled even when chart rows exist.
-            j = ReportData.RetrieveData(eTblTy.QuestionnaireAnswer, "")
+            cols = ReportData.RetrieveData(eTblTy.CountOnly)
+            ' If the select finds no rows, the report is cancelled even when the count is not 0.
+            j = ReportData.RetrieveData(eTblTy.CountAndSelect, "")
             If (j < 1) Then
                 cols = 0
             End If
@@ -218,7 +218,7 @@ Partial Public Class RptMedCounts
                 Next
             End If
             ' Put together the query to get the # of med's & create the recordset to pass to PrintReport.
-            fld = ReportData.GetSQLStatement(eTblTy.QuestionnaireAnswer)
+            fld = ReportData.GetSQLStatement(eTblTy.CountAndSelect)
             ' This assumes the statement opens with the six characters of "Select". The Where
             ' clause is dropped so the Top query can return one row per report entry.
             fld = fld.Substring(6)
@@ -227,7 +227,7 @@ Partial Public Class RptMedCounts
                 fld = fld.Substring(0, i)
             End If
             cmd = "Select Top " & medNames.Count.ToString & fld
-            Call ReportData.RetrieveData(eTblTy.QuestionnaireAnswer, cmd)
+            Call ReportData.RetrieveData(eTblTy.CountAndSelect, cmd)
             dr = ReportData.Recordset
             Fields.Clear()
             cols = dr.FieldCount - 1

@@ -8,7 +8,7 @@ Imports NAV4_DBAcc
 #End Region
 
 Public Class RptScrnForm
-    Private fz As Integer
+    Private prevStudKey As Integer
     Private Sub RptScrnForm_ReportStart(sender As Object, e As EventArgs) Handles Me.ReportStart
         If RptStuf.Lcl_School.State = "TX" Then
             lbl_Hdr7.Text = "Spinal/AN"
@@ -36,10 +36,10 @@ Public Class RptScrnForm
                 Exit Sub
             End If
 
-            ' fz holds the last printed Student_Key, so only back-to-back repeats are skipped.
-            ' Advancing without PrintSection prints nothing for the repeat. Since fz starts at 0,
+            ' prevStudKey holds the last printed Student_Key, so only back-to-back repeats are skipped.
+            ' Advancing without PrintSection prints nothing for the repeat. Since prevStudKey starts at 0,
             ' a first record whose key is 0 would also be skipped.
-            If fz = GenDB.drInt(dr, "Student_Key") Then
+            If prevStudKey = GenDB.drInt(dr, "Student_Key") Then
                 Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord
                 Detail.NewPage = GrapeCity.ActiveReports.SectionReportModel.NewPage.None
 
@@ -49,7 +49,7 @@ Public Class RptScrnForm
                 CurrentRecord += 1
                 ' Stored only after deciding to print, so the next row with the same key is
                 ' caught.
-                fz = GenDB.drInt(dr, "Student_Key")
+                prevStudKey = GenDB.drInt(dr, "Student_Key")
             End If
 
             Dim x As Integer = GenDB.drShrt(dr, "Yr_Started_K")

@@ -36,8 +36,8 @@ Public Module State_ImmReqs
             ' name the object stays empty and every Get_Reqs call below depends on that.
             If ImmReqs Is Nothing Then
                 ImmReqs = New NAV4_DBAcc.ImmRex
-                Dim XmlReq_fnp As String = Share_Rpts.Get_ImmReqs_FN("OR")
-                If XmlReq_fnp.Length > 0 Then ImmReqs.FromFile(XmlReq_fnp)
+                Dim reqsFN As String = Share_Rpts.Get_ImmReqs_FN("OR")
+                If reqsFN.Length > 0 Then ImmReqs.FromFile(reqsFN)
             End If
 
             ' Need to ensure the grade is correct
