@@ -603,8 +603,8 @@ Partial Public Class NABaseRpt
             Lin_Hdr.Name = "lin_Hdr"
             Lin_Hdr.X1 = 0.0!
             Lin_Hdr.X2 = 7.4375! + fldWdth2
-            Lin_Hdr.Y1 = CSng(0.79!)
-            Lin_Hdr.Y2 = CSng(0.79!)
+            Lin_Hdr.Y1 = 0.79!
+            Lin_Hdr.Y2 = 0.79!
             'PAGE FOOTER
             pgFt.CanGrow = True
             ' Without a PageFooter section, pgFt is Nothing and this line throws after the header

@@ -305,19 +305,19 @@ Public Class RptBMISumryCDC
                 cur_Col += 1
                 '
                 txt_00_05_Num.Text = data_vec(index + 1).ToString("###,##0")
-                txt_00_05_Pct.Text = (CDbl(0.1 * data_vec(index + 7)).ToString("###,##0.0")) & "%"
+                txt_00_05_Pct.Text = (0.1 * data_vec(index + 7)).ToString("###,##0.0") & "%"
                 '
                 txt_05_85_Num.Text = data_vec(index + 2).ToString("###,##0")
-                txt_05_85_Pct.Text = (CDbl(0.1 * data_vec(index + 8)).ToString("###,##0.0")) & "%"
+                txt_05_85_Pct.Text = (0.1 * data_vec(index + 8)).ToString("###,##0.0") & "%"
                 '
                 txt_85_95_Num.Text = data_vec(index + 3).ToString("###,##0")
-                txt_85_95_Pct.Text = (CDbl(0.1 * data_vec(index + 9)).ToString("###,##0.0")) & "%"
+                txt_85_95_Pct.Text = (0.1 * data_vec(index + 9)).ToString("###,##0.0") & "%"
                 '
                 txt_95_100_Num.Text = data_vec(index + 4).ToString("###,##0")
-                txt_95_100_Pct.Text = (CDbl(0.1 * data_vec(index + 10)).ToString("###,##0.0")) & "%"
+                txt_95_100_Pct.Text = (0.1 * data_vec(index + 10)).ToString("###,##0.0") & "%"
                 '
                 txt_NotScreened_Num.Text = data_vec(index + 5).ToString("###,##0")
-                txt_NotScreened_Pct.Text = (CDbl(0.1 * data_vec(index + 11)).ToString("###,##0.0")) & "%"
+                txt_NotScreened_Pct.Text = (0.1 * data_vec(index + 11)).ToString("###,##0.0") & "%"
                 '
                 txt_Total.Text = data_vec(index + 6).ToString("###,##0")
             End If

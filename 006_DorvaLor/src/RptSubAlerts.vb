@@ -180,7 +180,7 @@ Public Class RptSubAlerts
             rec = Nothing
 
         Catch ex As Exception
-            Err_Hndler(ex, CType(Me.ReportData, GenericReport).UserCancelled, "RptSubAlerts:Format")
+            Err_Hndler(ex, Me.ReportData.UserCancelled, "RptSubAlerts:Format")
         End Try
 
     End Sub

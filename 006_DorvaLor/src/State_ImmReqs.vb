@@ -361,7 +361,7 @@ Public Module State_ImmReqs
             With imms.Item(i)
                 If .Immuniz_Code = immCod Then
                     If .Exemption.Trim.Length > 0 Then
-                        ret_Exmp_Date = CType(.Exemption_Date, Date)
+                        ret_Exmp_Date = .Exemption_Date
                         Exit For
                     End If
                 End If

@@ -140,8 +140,7 @@ Public Class clsICntsVisits
             Case 1 'Join Query
                 Dim abbr1 As String = Table_Abbr("Students")
 
-                Dim ordr1 As String = sqlClause_OrderBy
-                ordr = "Select Distinct " & DistinctWithSort(Select_String, ordr1)
+                ordr = "Select Distinct " & DistinctWithSort(Select_String, sqlClause_OrderBy)
                 ' Uses the visit's school when it is positive, and otherwise falls back to the
                 ' student's school.
                 ordr &= ", Case When " & tbla & ".School_No is Not Null And " &

@@ -50,9 +50,8 @@ Public Class clsIIHPs
                     ".Student_Key) " & sqlClause_From & " " & stmt
             Case 1 'Join Query
                 Dim abbr = Table_Abbr("IHPs")
-                Dim ordr1 As String = sqlClause_OrderBy
                 ordr = "Select Distinct " &
-                    DistinctWithSort(Select_String, ordr1) & " " & sqlClause_From
+                    DistinctWithSort(Select_String, sqlClause_OrderBy) & " " & sqlClause_From
                 ' The caller's order is used as is. Otherwise the highest IHP number comes first.
                 If sqlClause_OrderBy.Length > 0 Then
                     stmt &= " " & sqlClause_OrderBy

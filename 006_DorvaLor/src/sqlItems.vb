@@ -687,16 +687,16 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 			Dim mlist() As String, mlst() As String, mitm As String, mndx As Integer, msqlItm As sqlItem
 
 			NewVal = NewVal.Replace(Convert.ToChar(10), "")
-			mlist = NewVal.Split(CChar(Convert.ToChar(13)))
+			mlist = NewVal.Split(Convert.ToChar(13))
 			If mlist.GetUpperBound(0) < 1 Then Exit Property
 
-			mlst = mlist(Nothing).Split(CChar(Convert.ToChar(9)))
+			mlst = mlist(Nothing).Split(Convert.ToChar(9))
 			For mndx = 0 To mlst.GetUpperBound(0)
 				mitm = mlst(mndx)
 				If mitm.ToUpper.StartsWith("SCHOOL:") Then
-					School_No = CType(ParseInt(CStr(mitm & " ").Substring(7).Trim), Short)
+					School_No = CType(ParseInt((mitm & " ").Substring(7).Trim), Short)
 				ElseIf mitm.ToUpper.StartsWith("NAME:") Then
-					Name = CStr(mitm & " ").Substring(5).Trim
+					Name = (mitm & " ").Substring(5).Trim
 				End If
 			Next mndx
 
