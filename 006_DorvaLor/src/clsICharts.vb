@@ -51,7 +51,7 @@ Public Class clsIChartBMI
         Select_String = "0.Student_Key, 0.Last_Name, 0.First_Name, 0.Middle_Initial, 0.Gender, 0.Date_of_Birth"
         FileName = AppPath_data & "Reports\rptChartBMI.htm"
         ReviewFlag = 1
-        ReviewType = -14
+        ReviewType = ReviewTypesEnum.ReportBMI
     End Sub
     Public Overrides Property ActiveReport() As NABaseRpt
         Get
@@ -79,7 +79,7 @@ Public Class clsIChartHtWt_BMI
         Select_String = "0.Student_Key, 0.Last_Name, 0.First_Name, 0.Middle_Initial, 0.Gender, 0.Date_of_Birth"
         FileName = AppPath_data & "Reports\rptChartHtWt_BMI.htm"
         ReviewFlag = 1
-        ReviewType = -14
+        ReviewType = ReviewTypesEnum.ReportBMI
     End Sub
     Public Overrides Property ActiveReport() As NABaseRpt
         Get
