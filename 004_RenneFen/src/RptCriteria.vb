@@ -268,7 +268,7 @@ Public Class RptCriteria
         si.Translate = False
         Me.Add(si)
 
-        si = New DorvaLor.sqlItem(startIndex + MyBase.Count) 'Task 1524
+        si = New DorvaLor.sqlItem(startIndex + MyBase.Count)
         ' Unlike the other items, this one is a BoolCheckBox over Students.Student_Key.
         si.Type = DorvaLor.sqlItem.sqlItemType.BoolCheckBox : si.Level = 1 : si.DataType = DorvaLor.sqlItem.sqlItemDataType.longInteger : si.DataLength = 1
         si.DisplayText = "Retrieved on Group Changes tab" : si.TableName = "Students" : si.ColumnName = "Student_Key"
@@ -520,7 +520,7 @@ Public Class RptCriteria
         si = New DorvaLor.sqlItem(startIndex + MyBase.Count)
         si.Type = DorvaLor.sqlItem.sqlItemType.SQL : si.Level = 1 : si.DataType = DorvaLor.sqlItem.sqlItemDataType.timeBit : si.DataLength = 1
         si.DisplayText = "On-Going" : si.TableName = "Visit_Log" : si.ColumnName = "On_Going"
-        si.Comparators = "{:^&|~" 'Task 2057
+        si.Comparators = "{:^&|~"
         si.Translate = True
         Me.Add(si)
         si = New DorvaLor.sqlItem(startIndex + MyBase.Count)

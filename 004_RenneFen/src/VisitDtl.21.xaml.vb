@@ -433,7 +433,6 @@ Partial Public Class VisitDtl
                             Case 0
                                 'alert button
                                 Dim alerts As New AlertGenerals
-                                '' issue #154
                                 '' stuff logic for "discontinued" alerts/conditions/allergies here
                                 cmdText = "Student_Key = " & vstr_key & " And Alert_Type IN('Alert', 'Allergy')"
                                 ' Alerts ending today or later count, as do those whose EndDate
