@@ -49,15 +49,15 @@ Public Class About_NA
     '-------------------------------------------------------------------------------------------------------
     Private Sub cmd_SystemInfo_Click(sender As Object, e As RoutedEventArgs) Handles cmd_SystemInfo.Click
         Try
-            Dim dblkide As RegistryKey
+            Dim msInfoKey As RegistryKey
             Dim sysInfoPath As String
             Dim sysInfoKey As String = "SOFTWARE\Microsoft\Shared Tools\MSInfo\"
 
             ' The key is opened read-only. If it is missing, this returns Nothing and the next
             ' line throws, so the Catch shows the "unavailable" message.
-            dblkide = Registry.LocalMachine.OpenSubKey(sysInfoKey, False)
+            msInfoKey = Registry.LocalMachine.OpenSubKey(sysInfoKey, False)
             ' A missing Path value gives "", which leads to the "could not be located" message.
-            sysInfoPath = dblkide.GetValue("Path", "").ToString
+            sysInfoPath = msInfoKey.GetValue("Path", "").ToString
             If sysInfoPath.Length > 0 Then
                 Process.Start(sysInfoPath)
             Else

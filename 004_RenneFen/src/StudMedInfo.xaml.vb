@@ -84,13 +84,13 @@ Partial Public Class StudentInfo
         Dim control_text As String
         Dim rel_loc As String
         Dim rel_name As String
-        Dim snaff As Boolean
+        Dim isFamily As Boolean
 
         If StartUp_Shutdown OrElse txt_ContactNotes.IsReadOnly Then Exit Sub
 
-        ' rel_name and snaff, used below, come from this call. The contact record is fetched,
+        ' rel_name and isFamily, used below, come from this call. The contact record is fetched,
         ' or created, right after.
-        Find_Contact(rel_loc, rel_name, snaff)
+        Find_Contact(rel_loc, rel_name, isFamily)
         Dim cont As ContLink = GetOrCreateContact()
 
         'start of code copied from lost focus procedure
@@ -112,15 +112,15 @@ Partial Public Class StudentInfo
                 Case Else
                     cont.ContactData.Last_Name = rel_name
             End Select
-            ' With snaff set, the last-name box shows the name just stored. Otherwise it shows
+            ' With isFamily set, the last-name box shows the name just stored. Otherwise it shows
             ' the relation name.
-            If snaff Then txt_RelName_0.Text = cont.ContactData.Last_Name Else txt_RelName_0.Text = rel_name
+            If isFamily Then txt_RelName_0.Text = cont.ContactData.Last_Name Else txt_RelName_0.Text = rel_name
         End If
         StudRecModified("Contax") = True
         cont.ContactData.Modified = True
-        ' When snaff is set and Same Address is checked, the edit is passed on through
+        ' When isFamily is set and Same Address is checked, the edit is passed on through
         ' Check_SameAddr.
-        If snaff Then
+        If isFamily Then
             If chk_SameAddr.IsChecked.GetValueOrDefault = True Then
                 Check_SameAddr(True, True)
             End If
@@ -164,7 +164,7 @@ Partial Public Class StudentInfo
         Dim control_text As String
         Dim rel_loc As String
         Dim rel_name As String
-        Dim snaff As Boolean
+        Dim isFamily As Boolean
 
         If StartUp_Shutdown Then Exit Sub
         Dim control_ref As System.Windows.Controls.TextBox = Nothing
@@ -172,7 +172,7 @@ Partial Public Class StudentInfo
         Dim indx As Integer = ResolveControlIndex(sender, control_ref)
         If indx = -1 OrElse control_ref.IsReadOnly Then Exit Sub
 
-        Call Find_Contact(rel_loc, rel_name, snaff)
+        Call Find_Contact(rel_loc, rel_name, isFamily)
         Dim cont As ContLink = GetOrCreateContact()
 
         'start of code copied from lost focus procedure
@@ -233,11 +233,11 @@ Partial Public Class StudentInfo
                 Case Else
                     cont.ContactData.Last_Name = rel_name
             End Select
-            If snaff Then txt_RelName_0.Text = cont.ContactData.Last_Name Else txt_RelName_0.Text = rel_name
+            If isFamily Then txt_RelName_0.Text = cont.ContactData.Last_Name Else txt_RelName_0.Text = rel_name
         End If
         StudRecModified("Contax") = True
         cont.ContactData.Modified = True
-        If snaff Then
+        If isFamily Then
             If chk_SameAddr.IsChecked.GetValueOrDefault = True Then
                 Check_SameAddr(True, True)
             End If
@@ -268,7 +268,7 @@ Partial Public Class StudentInfo
         Dim control_text As String
         Dim rel_loc As String
         Dim rel_name As String
-        Dim snaff As Boolean
+        Dim isFamily As Boolean
 
         If StartUp_Shutdown Then Exit Sub
         Dim control_ref As System.Windows.Controls.TextBox = Nothing
@@ -276,7 +276,7 @@ Partial Public Class StudentInfo
         Dim indx As Integer = ResolveControlIndex(sender, control_ref)
         If indx = -1 OrElse control_ref.IsReadOnly = True Then Exit Sub
 
-        Call Find_Contact(rel_loc, rel_name, snaff)
+        Call Find_Contact(rel_loc, rel_name, isFamily)
         Dim cont As ContLink = GetOrCreateContact()
 
         'start of code copied from lost focus procedure
@@ -402,7 +402,7 @@ Partial Public Class StudentInfo
         Dim control_text As String
         Dim rel_loc As String
         Dim rel_name As String
-        Dim snaff As Boolean
+        Dim isFamily As Boolean
 
         If StartUp_Shutdown Then Exit Sub
         Dim control_ref As System.Windows.Controls.TextBox = Nothing
@@ -413,7 +413,7 @@ Partial Public Class StudentInfo
 
         ' The contact is resolved before the text is read, so the new value goes to the
         ' relation selected now.
-        Call Find_Contact(rel_loc, rel_name, snaff)
+        Call Find_Contact(rel_loc, rel_name, isFamily)
         Dim cont As ContLink = GetOrCreateContact()
 
 
@@ -452,11 +452,11 @@ Partial Public Class StudentInfo
                 Case Else
                     cont.ContactData.Last_Name = rel_name
             End Select
-            If snaff Then txt_RelName_0.Text = cont.ContactData.Last_Name Else txt_RelName_0.Text = rel_name
+            If isFamily Then txt_RelName_0.Text = cont.ContactData.Last_Name Else txt_RelName_0.Text = rel_name
         End If
         StudRecModified("Contax") = True
         cont.ContactData.Modified = True
-        If snaff Then
+        If isFamily Then
             If chk_SameAddr.IsChecked.GetValueOrDefault = True Then
                 Check_SameAddr(True, True)
             End If

@@ -308,20 +308,20 @@ Partial Public Class StudentInfo
                 ' Otherwise select the first item drawn in the checked type button's color,
                 ' falling back to the Alert button's color. If nothing matches, the selection is
                 ' left as it is.
-                Dim seth As SolidColorBrush
+                Dim typeBrush As SolidColorBrush
                 If opt_AA2_Alert.IsChecked = True Then
-                    seth = opt_AA2_Alert.Foreground
+                    typeBrush = opt_AA2_Alert.Foreground
                 ElseIf opt_AA2_Allergy.IsChecked = True Then
-                    seth = opt_AA2_Allergy.Foreground
+                    typeBrush = opt_AA2_Allergy.Foreground
                 ElseIf opt_AA2_HH.IsChecked = True Then
-                    seth = opt_AA2_HH.Foreground
+                    typeBrush = opt_AA2_HH.Foreground
                 ElseIf opt_AA2_Comments.IsChecked = True Then
-                    seth = opt_AA2_Comments.Foreground
+                    typeBrush = opt_AA2_Comments.Foreground
                 Else
-                    seth = opt_AA2_Alert.Foreground
+                    typeBrush = opt_AA2_Alert.Foreground
                 End If
                 For idx = 0 To disp_AlertsAllergies.Count - 1
-                    If disp_AlertsAllergies(idx).FldColor.Equals(seth) Then
+                    If disp_AlertsAllergies(idx).FldColor.Equals(typeBrush) Then
                         lv_AA2sList.SelectedIndex = idx
                         Exit For
                     End If

@@ -330,13 +330,13 @@ Partial Public Class StudentInfo
 		Dim am As Boolean
 		Dim noedit As Boolean
 		Dim uedit As Boolean
-		Dim asorp As Boolean
+		Dim isArchived As Boolean
 		Dim isadmin As Boolean = NA_Globals.IsAdministrator
 		Dim nomeds As Boolean
 
 		' Students with School_No 999 cannot have visits created or medications, alerts or
 		' procedures edited.
-		asorp = cur_stud.School_No = 999
+		isArchived = cur_stud.School_No = 999
 		' Level 1 is read/write, 0 and 2 are read-only, and any other level returns without
 		' changing any control.
 		Select Case lvl
@@ -451,7 +451,7 @@ Partial Public Class StudentInfo
 			cmd_Visit_Detail.Visibility = Windows.Visibility.Visible
 		End If
 		' Administrators never see Create, and it also needs full record access.
-		If isadmin OrElse asorp OrElse UserAccess.GetAccess("tCV_Record") < 2 Then
+		If isadmin OrElse isArchived OrElse UserAccess.GetAccess("tCV_Record") < 2 Then
 			cmd_CreateVisit.Visibility = Windows.Visibility.Hidden
 		Else
 			cmd_CreateVisit.Visibility = Windows.Visibility.Visible
@@ -460,7 +460,7 @@ Partial Public Class StudentInfo
         '
 		' tab_SI_Medications
 		'
-		editok = UserAccess.GetAccess("tSI_Medications") = 2 AndAlso Not asorp
+		editok = UserAccess.GetAccess("tSI_Medications") = 2 AndAlso Not isArchived
 		nomeds = cur_stud.Student_Key < 1
 		nomeds = (nomeds OrElse uedit) AndAlso Not isadmin
 		Set_Access_Meds(nomeds)
@@ -468,7 +468,7 @@ Partial Public Class StudentInfo
         '
 		' tab_SI_Alerts2
 		'
-		editok = UserAccess.GetAccess("tSI_Alerts") = 2 And Not asorp
+		editok = UserAccess.GetAccess("tSI_Alerts") = 2 And Not isArchived
 		Set_Access_AA2s(editok)
 		lv_AA2sList.IsEnabled = UserAccess.GetAccess("tSI_Alerts") > 0 AndAlso cur_stud.Student_Key > 0
 		Call SafeNativeMethods.Do_Events()
@@ -502,7 +502,7 @@ Partial Public Class StudentInfo
         '
 		' tab_SI_Procedures
 		'
-		editok = UserAccess.GetAccess("tSI_Procedures") = 2 AndAlso Not asorp
+		editok = UserAccess.GetAccess("tSI_Procedures") = 2 AndAlso Not isArchived
 		Set_Access_Procs(editok)
 		lv_ProcsList.IsEnabled = cur_stud.Student_Key > 0
 	End Sub

@@ -326,11 +326,11 @@ Partial Class StudentInfo
         Dim newly_selected_contact As Integer
         Dim relation As String = ""
         Dim altRel As String = ""
-        Dim firstName As Boolean
+        Dim isFamily As Boolean
         If lbusy Then Return
         lbusy = True
         Try
-            Find_Contact(altRel, relation, firstName)
+            Find_Contact(altRel, relation, isFamily)
 
             ' The dialog input is "name|relation". A blank name becomes the student's last name
             ' for Mother/Father, e.g. "Lee|Mother", and "-" for any other relation.

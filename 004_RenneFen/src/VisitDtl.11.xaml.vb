@@ -617,7 +617,7 @@ Partial Public Class VisitDtl
         Static Processing As Boolean
 
         ' avoid processing when batch setting checkboxes
-        Dim piss As Integer
+        Dim bowelFlags As Integer
         If progctrl Then Exit Sub
         If Processing Then Exit Sub
 
@@ -625,20 +625,20 @@ Partial Public Class VisitDtl
             Processing = True
             ' evacuation data was changed.
             ' set the visit summary appropriately
-            piss = 0
+            bowelFlags = 0
             ' Continent
-            If Convert.ToBoolean(chk_Bowel_0.IsChecked) Then piss = 1
+            If Convert.ToBoolean(chk_Bowel_0.IsChecked) Then bowelFlags = 1
             ' Incontinent
-            If Convert.ToBoolean(chk_Bowel_1.IsChecked) Then piss += 2
+            If Convert.ToBoolean(chk_Bowel_1.IsChecked) Then bowelFlags += 2
             ' Gas passed
-            If Convert.ToBoolean(chk_Bowel_2.IsChecked) Then piss += 4
+            If Convert.ToBoolean(chk_Bowel_2.IsChecked) Then bowelFlags += 4
             Dim spcl As Visit_Spcl
             spcl = Get_Spcl("Bowel")
             ' If the value is unchanged, the routine exits without marking the visit dirty.
             ' Processing is still cleared in the Finally.
-            If spcl.Measure_1 = piss Then Exit Sub
+            If spcl.Measure_1 = bowelFlags Then Exit Sub
 
-            spcl.Measure_1 = piss
+            spcl.Measure_1 = bowelFlags
             Me("Spcl") = True
             Set_Buttons()
 
@@ -766,7 +766,7 @@ Partial Public Class VisitDtl
     Private Sub chk_Urine_Changed()
         ' prevent re-entrancy into function after it starts processing
         Static Processing As Boolean
-        Dim piss As Integer
+        Dim urineFlags As Integer
 
         If progctrl Then Exit Sub
         If Processing Then Exit Sub
@@ -774,19 +774,19 @@ Partial Public Class VisitDtl
         Try
             Processing = True
 
-            piss = 0
+            urineFlags = 0
             ' Voided Successfully is one
-            If Convert.ToBoolean(chk_Urine_0.IsChecked) Then piss = 1
+            If Convert.ToBoolean(chk_Urine_0.IsChecked) Then urineFlags = 1
             ' Catheterized is two
-            If Convert.ToBoolean(chk_Urine_1.IsChecked) Then piss += 2
+            If Convert.ToBoolean(chk_Urine_1.IsChecked) Then urineFlags += 2
             Dim spcl As Visit_Spcl
             spcl = Get_Spcl("Urinary")
 
             ' nothing changed?
-            If spcl.Measure_1 = piss Then Exit Sub
+            If spcl.Measure_1 = urineFlags Then Exit Sub
 
             ' yes, mark as changed the element
-            spcl.Measure_1 = piss
+            spcl.Measure_1 = urineFlags
             Me("Spcl") = True
             Set_Buttons()
             Add_Spcl_If_Needed(spcl)

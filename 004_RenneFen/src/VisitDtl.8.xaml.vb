@@ -302,7 +302,7 @@ Partial Public Class VisitDtl
     End Sub
 
     Private Sub cbo_FormLetter_SelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs) Handles cbo_FormLetter.SelectionChanged
-        Dim train As Short = -1
+        Dim schlNo As Short = -1
         Dim who As String = cbo_FormLetter.Get_cbo_SelectedText
         If who.Length = 0 Then Exit Sub         ' Perform function when combobox is not empty. 
         If who = "<Select NEW Form Letter>" Then Exit Sub
@@ -312,17 +312,17 @@ Partial Public Class VisitDtl
         cbo_FormLettersSent.SelectedIndex = 0  ' Unselect "sent" selection.
         rtb_Msg.IsReadonly = False
         ' Letter entries may have the form "number-name", for example "12-Absence", which gives
-        ' train 12 and the name "Absence". Only a dash after position 0 counts. Without one, train
+        ' schlNo 12 and the name "Absence". Only a dash after position 0 counts. Without one, schlNo
         ' stays -1 and the whole text is the name.
         Dim index As Integer = who.IndexOf("-"c)
         If index > 0 Then
-            train = ParseInt(who.Substring(0, index), -1)
+            schlNo = ParseInt(who.Substring(0, index), -1)
             If who.Length <= index + 1 Then Exit Sub
             who = who.Substring(index + 1).Trim
             If who.Length = 0 Then Exit Sub
         End If
 
-        Dim newtext As String = New FormLetters().Fetch(train, who, "Visit Notice", NA_Globals.DBType)
+        Dim newtext As String = New FormLetters().Fetch(schlNo, who, "Visit Notice", NA_Globals.DBType)
         Generic.RTF_Control_Fill(newtext, rtb_Msg)
     End Sub
     Private Sub cbo_FormLettersSent_SelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs) Handles cbo_FormLettersSent.SelectionChanged

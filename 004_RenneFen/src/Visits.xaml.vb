@@ -2312,7 +2312,7 @@ Partial Public Class Visits
         Set(Post As String)
             ' Commands that arrive while one is still running are ignored.
             Static processing As Boolean = False
-            Dim sky, nky, schno As Integer, saveProgCtrl As Boolean
+            Dim sky, nky, cboIdx As Integer, saveProgCtrl As Boolean
             Dim valueLst As String()
             If processing Then Exit Property
             saveProgCtrl = prog_ctrl
@@ -2340,8 +2340,8 @@ Partial Public Class Visits
                                 sky = studlst_All.Find_Index(nky)
                                 If sky > -1 Then
                                     ' verify Combobox Includes this student
-                                    schno = Get_cbo_index(cbo_Students, studlst_All(sky).Student_Name, True, "", True)
-                                    If schno = -1 Then
+                                    cboIdx = Get_cbo_index(cbo_Students, studlst_All(sky).Student_Name, True, "", True)
+                                    If cboIdx = -1 Then
                                         cbo_Students.ItemsSource = Students_with_Visits()
                                     End If
                                 End If

@@ -904,7 +904,7 @@ Public Class uc_Docs
       ' display row with the same Seq_No is refreshed.
       If edoc.Seq_No < 1 Then
          Dim fileId As String = ""
-         Dim baek As String = ""
+         Dim fileExt As String = ""
          '
          With edoc
             If opt_DocList_0.IsChecked Then
@@ -952,8 +952,8 @@ Public Class uc_Docs
             .Document_Type = Me.lclDocType
             '
             .FileName = Me.txt_DocFileName.Text.Trim
-            Split_FnExt(.FileName, fileId, baek)
-            .FileExtension = baek
+            Split_FnExt(.FileName, fileId, fileExt)
+            .FileExtension = fileExt
             '
             .LongDescription = Me.txt_DocExp.Text.Trim
             .ShortDescription = Me.txt_DocDescrip.Text.Trim
