@@ -336,7 +336,7 @@ Partial Public Class StudentInfo
 
 		' Students with School_No 999 cannot have visits created or medications, alerts or
 		' procedures edited.
-		isArchived = cur_stud.School_No = 999
+		isArchived = cur_stud.School_No = AdminDB.ArchivedSchool
 		' Level 1 is read/write, 0 and 2 are read-only, and any other level returns without
 		' changing any control.
 		Select Case lvl
