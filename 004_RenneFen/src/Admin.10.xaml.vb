@@ -554,7 +554,7 @@ Partial Public Class Admin
         If critIdx > -1 Then
             ' The saved name is the text after the first hyphen, so "5-Fall screening" becomes
             ' "Fall screening". The full name is still passed to SavedCrit_Display.
-            winCrit = (critName & CStr(" ")).Substring(critIdx + 1).Trim
+            winCrit = (critName & " ").Substring(critIdx + 1).Trim
         Else
             winCrit = critName
         End If

@@ -271,7 +271,7 @@ Public Class GrpScreen
             cmd_Reset.Content = "De-_Select All"
             ' The "##,###" format gives "1,234" for 1234 but an empty string for 0, so a zero
             ' count leaves the placeholder blank.
-            scrnText = dispText.Replace("###", CStr(disp_SL_Students.Count.ToString("##,###")))
+            scrnText = dispText.Replace("###", disp_SL_Students.Count.ToString("##,###"))
             txt_ScrnData.Text = scrnText
 
         ElseIf cmd_Reset.Content.ToString = "De-_Select All" Then
@@ -339,7 +339,7 @@ Public Class GrpScreen
     End Sub
     Private Sub lv_Students_SelectionChanged()
         Dim numStuds As Integer = CountStuds()
-        Dim scrnText As String = dispText.Replace("###", CStr(numStuds.ToString("##,###")))
+        Dim scrnText As String = dispText.Replace("###", numStuds.ToString("##,###"))
         txt_ScrnData.Text = scrnText
     End Sub
 

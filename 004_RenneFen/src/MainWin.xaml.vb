@@ -257,8 +257,8 @@ Partial Class StudentInfo
                 If screening.Screening_Type = "Ht/Wt" Then
                     ' This is only a warning. A date within three years after the birth date is
                     ' still accepted.
-                    If CDate(dt) > cur_stud.Date_of_Birth AndAlso
-                        cur_stud.Date_of_Birth >= Get_YrsPrior(CDate(dt), 3) Then
+                    If dt > cur_stud.Date_of_Birth AndAlso
+                        cur_stud.Date_of_Birth >= Get_YrsPrior(dt, 3) Then
 
                         SoundBeep()
                         msg = "The date you have entered is for a child younger that three years old." + CRLF

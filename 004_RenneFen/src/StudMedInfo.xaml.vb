@@ -64,10 +64,10 @@ Partial Public Class StudentInfo
         Dim index As Integer = studlst_All.Find_Index(cur_stud.Student_Key)
         ' The new ID is also pushed into both student lists, so they show it without a reload.
         ' -1 means the student is not in that list.
-        If index > -1 Then DirectCast(studlst_All(index), StudItem).Student_ID = control_text
+        If index > -1 Then studlst_All(index).Student_ID = control_text
 
         index = studlst_cur.Find_Index(cur_stud.Student_Key)
-        If index > -1 Then DirectCast(studlst_cur(index), StudItem).Student_ID = control_text
+        If index > -1 Then studlst_cur(index).Student_ID = control_text
     End Sub
 
 

@@ -222,7 +222,7 @@ Partial Public Class StudentInfo
 
       ' The display row index is used directly as an index into mgm.Tracking, so disp_MedTracks
       ' and Tracking must stay in the same order.
-      imt = CType(mgm.Tracking.Item(iTrk), MedTrack)
+      imt = mgm.Tracking.Item(iTrk)
       ' A negative Start_Level marks a withdrawal line, which takes no In Date. The text is
       ' cleared and the keystroke swallowed.
       If imt.Start_Level < 0 Then
@@ -321,7 +321,7 @@ Partial Public Class StudentInfo
       ' "[New]" is the placeholder on a new line and counts as empty.
       If mStr = "[New]" Then mStr = ""
 
-      If CType(nxtMed.Tracking.Item(iRec), MedTrack).Start_Level < 0 Then
+      If nxtMed.Tracking.Item(iRec).Start_Level < 0 Then
         If mStr.Length = 0 Then Return True
 
         SoundBeep()
@@ -349,12 +349,12 @@ Partial Public Class StudentInfo
 
         ' An unchanged date returns at once, skipping the Modified flags and the count
         ' recalculation.
-        If CType(nxtMed.Tracking.Item(iRec), MedTrack).Brought_Date = dteBr Then
+        If nxtMed.Tracking.Item(iRec).Brought_Date = dteBr Then
           Return True
         End If
 
-        CType(nxtMed.Tracking.Item(iRec), MedTrack).Brought_Date = dteBr
-        CType(nxtMed.Tracking.Item(iRec), MedTrack).Brought_Date = dteBr
+        nxtMed.Tracking.Item(iRec).Brought_Date = dteBr
+        nxtMed.Tracking.Item(iRec).Brought_Date = dteBr
 
         mStrX = itm.Expiration_Date.Trim()
         If mStrX.Length > 0 Then
@@ -380,7 +380,7 @@ Partial Public Class StudentInfo
       End If
 
       AssureMedAdditions(nxtMed)
-      itm.Status = CType(nxtMed.Tracking.Item(iRec), MedTrack).Status()
+      itm.Status = nxtMed.Tracking.Item(iRec).Status()
 
       CalcMedsRemaining(nxtMed)
       bRslt = True
@@ -404,11 +404,11 @@ Partial Public Class StudentInfo
           itm.Expiration_Date = expDte.ToString("M/dd/yy")
         End If
 
-        If CType(nxtMed.Tracking.Item(iRec), MedTrack).Expiration_Date = expDte Then
+        If nxtMed.Tracking.Item(iRec).Expiration_Date = expDte Then
           Return True
         End If
 
-        CType(nxtMed.Tracking.Item(iRec), MedTrack).Expiration_Date = expDte
+        nxtMed.Tracking.Item(iRec).Expiration_Date = expDte
         If expDte < Date.Today AndAlso expDte > #1/3/1900# Then
           itm.Expiration_DateColor = brush_Error
         End If
@@ -451,7 +451,7 @@ Partial Public Class StudentInfo
         mStr &= "Please enter a Valid Out/Exp. Date."
         ShowMsg(mStr, "Invalid Date Entered")
 
-        mTrk = CType(nxtMed.Tracking.Item(iRec), MedTrack)
+        mTrk = nxtMed.Tracking.Item(iRec)
 
         ' An invalid entry restores the stored date. Dates before 1/3/1900 are shown blank.
         If mTrk.Expiration_Date < #1/3/1900# Then
@@ -471,7 +471,7 @@ Partial Public Class StudentInfo
       End If
 
       AssureMedAdditions(nxtMed)
-      itm.Status = CType(nxtMed.Tracking.Item(iRec), MedTrack).Status()
+      itm.Status = nxtMed.Tracking.Item(iRec).Status()
 
       Set_Med_Track(nxtMed, itm)
       CalcMedsRemaining(nxtMed)
@@ -492,7 +492,7 @@ Partial Public Class StudentInfo
       ' Empty text becomes "00". It parses as zero but, unlike a typed "0", it is recognised by
       ' the follow-up line checks below.
       If mStr = "" Then mStr = "00"
-      mTrk = CType(nxtMed.Tracking.Item(iRec), MedTrack)
+      mTrk = nxtMed.Tracking.Item(iRec)
 
       ' -999888777 is only a failure marker for ParseDbl. On failure the stored amount is shown
       ' again.
@@ -628,7 +628,7 @@ Partial Public Class StudentInfo
             ' The source bottle is found by AssociatedSeqNo, and its current count is compared
             ' with the amount withdrawn.
             For nn As Integer = 0 To (nxtMed.Tracking.Count() - 1)
-              With CType(nxtMed.Tracking.Item(nn), MedTrack)
+              With nxtMed.Tracking.Item(nn)
                 If .Seq_No = mTrk.AssociatedSeqNo Then
                   dRem = CDbl(.Current_Level)
                   Exit For
@@ -714,7 +714,7 @@ still_ok:
         strX = itx.Text.Trim()
       End If
 
-      cnew = CType(nxtMed.Tracking.Item(iRec), MedTrack)
+      cnew = nxtMed.Tracking.Item(iRec)
       If col = 6 Then
         itm.Disposition = strX
         If cnew.Disposition = strX Then Return True

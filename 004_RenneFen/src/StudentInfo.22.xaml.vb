@@ -158,7 +158,7 @@ Partial Public Class StudentInfo
 
         ' Only an index above 0 is reselected, so a student at the first position is not
         ' reselected.
-        If i > CInt(0) Then
+        If i > 0 Then
             Me.cbo_Students.SelectedIndex = i : SafeNativeMethods.Do_Events()
         End If
     End Sub
@@ -250,7 +250,7 @@ Partial Public Class StudentInfo
                 ij = -99
                 ' A negative key with no name is a blank new record and is accepted; an existing
                 ' record without a name is refused.
-                If stdnt_key < CInt(0) Then
+                If stdnt_key < 0 Then
                     If uiTrace Then Logit.LogMulti("StudentInfo.Update_Student_Rec: Exiting, blank record.")
                     Return True
                 Else
@@ -317,8 +317,8 @@ Partial Public Class StudentInfo
                             ' An alert survives only with a positive student key and alert number
                             ' and non-blank type and allergy text. Blank notes dated today are
                             ' discarded, and the other notes are stamped with the alert's keys.
-                            If aG.Student_Key > CInt(0) AndAlso aG.Alert_No > CInt(0) _
-                                    AndAlso aG.Alert_Type.Trim.Length > CInt(0) AndAlso aG.AlertAllergy.Trim.Length > CInt(0) Then
+                            If aG.Student_Key > 0 AndAlso aG.Alert_No > 0 _
+                                    AndAlso aG.Alert_Type.Trim.Length > 0 AndAlso aG.AlertAllergy.Trim.Length > 0 Then
                                 For v = aG.Notes.Count - 1 To 0 Step -1
                                     If aG.Notes(v).Notes.Trim.Length = 0 AndAlso aG.Notes(v).DateOfEntry = Date.Today Then
                                         aG.Notes.RemoveAt(v)
@@ -400,7 +400,7 @@ Partial Public Class StudentInfo
                     For i = 0 To cur_stud.Screenz.Count - 1
                         With cur_stud.Screenz(i)
                             ' A spinal screening with no value is saved as "N/A".
-                            If .Screening_Type = "Spinal" AndAlso .Screening_Value.Trim.Length = CInt(0) Then
+                            If .Screening_Type = "Spinal" AndAlso .Screening_Value.Trim.Length = 0 Then
                                 .Screening_Value = "N/A"
                             End If
                         End With
@@ -491,7 +491,7 @@ Partial Public Class StudentInfo
                                         ' studlst_cur is handled the same way only when it is a
                                         ' non-empty subset of studlst_All; otherwise it holds
                                         ' every student and Update_cboStudents rebinds it.
-                                        If studlst_cur.Count > CInt(0) AndAlso studlst_cur.Count <> studlst_All.Count Then
+                                        If studlst_cur.Count > 0 AndAlso studlst_cur.Count <> studlst_All.Count Then
                                             Dim cur_ix As Int32 = studlst_cur.Find_Index(stdnt_key)
                                             For i = 0 To studlst_cur.Count - 1
                                                 If i <> cur_ix AndAlso -1 <> String.Compare(studlst_cur(i).Student_Name, stdnt_nm, False) Then
@@ -584,7 +584,7 @@ Partial Public Class StudentInfo
             inProc.ProgStart()
             Dim k As Int32
             k = studlst_All.Find_Index(ky)
-            If k > CInt(-1) Then
+            If k > -1 Then
                 With studlst_All(k)
                     .Grade = grd
                     .Teacher_Key = tchr_ky
@@ -592,7 +592,7 @@ Partial Public Class StudentInfo
             End If
 
             k = studlst_cur.Find_Index(ky)
-            If k > CInt(-1) Then
+            If k > -1 Then
                 With studlst_cur(k)
                     .Grade = grd
                     .Teacher_Key = tchr_ky

@@ -580,8 +580,8 @@ Partial Public Class StudentInfo
                 lbl_BP_GndrAge.Foreground = cmd_AddScrn.Foreground
             End If
 
-            txt_BloodPress_0.Text = _systl.ToString.ToString.MakeZeroBlank
-            txt_BloodPress_1.Text = _diast.ToString.ToString.MakeZeroBlank
+            txt_BloodPress_0.Text = _systl.ToString.MakeZeroBlank
+            txt_BloodPress_1.Text = _diast.ToString.MakeZeroBlank
             txt_BloodPress_0.Background = Brushes.White
             txt_BloodPress_1.Background = Brushes.White
             lbl_BP_Assess.Content = ""

@@ -328,8 +328,8 @@ Public Class ToDo_Clock
         tmr_Clock.Stop()
         ' The tab's x:Name is what gets saved, so renaming a TabItem loses the remembered tab.
         My.Settings.ToDo_Clock_LastTab = CType(tab_ToDo.SelectedItem, TabItem).Name
-        SetWindowValues("ToDo_Clock", CInt(lastHt), CInt(lastWid),
-                         CInt(lastTop), CInt(lastLeft))
+        SetWindowValues("ToDo_Clock", lastHt, lastWid,
+                         lastTop, lastLeft)
     End Sub
 
     Private Sub ToDo_Clock_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded

@@ -409,7 +409,7 @@ Partial Public Class VisitDtl
 
             ' A current med that is not yet in meds_lst gets this visit's keys and the nurse's
             ' initials before it is added.
-            If (meds_lst.Count = 0) OrElse (Not (CBool(meds_lst.Contains(curmed)))) Then
+            If (meds_lst.Count = 0) OrElse (Not (meds_lst.Contains(curmed))) Then
                 curmed.Student_Key = vstr_key
                 curmed.Visit_No = visit_key
                 curmed.Revision_No = visit_revno
