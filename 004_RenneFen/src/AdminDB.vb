@@ -265,7 +265,7 @@ Public Module AdminDB
         Return bldr.ConnectionString
     End Function
 
-    Private Sub RunOnMaster(ByVal connStr As String, ByVal sql As String, ByVal ParamArray nameValues() As Object)
+    Friend Sub RunOnMaster(ByVal connStr As String, ByVal sql As String, ByVal ParamArray nameValues() As Object)
         Using conn As New SqlConnection(MasterOf(connStr))
             conn.Open()
             Using cmd As New SqlCommand(sql, conn)

@@ -775,15 +775,7 @@ Module ProjStuf
     Public Function SQLBackup(ByVal dbName As String, ByVal fileName As String) As Boolean
         If Path.GetExtension(fileName).Length = 0 Then fileName &= ".mdf"
         Try
-            Using conn As New SqlClient.SqlConnection(NA_Globals.ConnectionStringMain)
-                conn.Open()
-                Using cmd As New SqlClient.SqlCommand("BACKUP DATABASE @db TO DISK = @file WITH INIT", conn)
-                    cmd.CommandTimeout = 0
-                    cmd.Parameters.AddWithValue("@db", dbName)
-                    cmd.Parameters.AddWithValue("@file", fileName)
-                    cmd.ExecuteNonQuery()
-                End Using
-            End Using
+            RunOnMaster(NA_Globals.ConnectionStringMain, "BACKUP DATABASE @db TO DISK = @file WITH INIT", "@db", dbName, "@file", fileName)
             If uiTrace Then Logit.LogMulti("ProjStuf.SQLBackup: " & dbName & " backed up to " & fileName)
             Return True
         Catch ex As Exception
