@@ -278,6 +278,8 @@ Public Class Acc_DB : Implements IDisposable
         Catch ex As Exception
             Me.rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.act_LogPermIgnore, 235049, "Error in Begin/Commit/Rollback transaction.", ex, "No remedy is available.", "Acc_DB:Transaction")
             ' After any failure connSQL is closed, so later commands open their own connections.
+            Keep_Conn_Open = False
+            InTransSQL = False
             CloseConnection(connSQL, False)
             If rethrow Then Throw
         End Try
@@ -381,7 +383,7 @@ Public Class Acc_DB : Implements IDisposable
             section_name = section_name.Trim
             len = section_name.Length
             If len = 0 Then Return Key_Value
-            If len > 16 Then section_name = MaxLength(section_name, 16)
+            If len > 32 Then section_name = MaxLength(section_name, 32)
 
             len = key_name.Length
             If len = 0 Then Return Key_Value
@@ -397,7 +399,7 @@ Public Class Acc_DB : Implements IDisposable
             Else
                 Return "N/A"
             End If
-            Sqlstmt &= " And Section_Name = " & Prep_Fld(section_name, 16)
+            Sqlstmt &= " And Section_Name = " & Prep_Fld(section_name, 32)
             Sqlstmt &= " And Key_Name = " & Prep_Fld(key_name, 32)
 
             rdr = Run_SQL_Select(NA_Globals.DBType, Sqlstmt)
@@ -416,7 +418,7 @@ Public Class Acc_DB : Implements IDisposable
                 ' school has no row of its own.
                 Sqlstmt = "SELECT Key_Value FROM Lists (Nolock) Where"
                 Sqlstmt &= " School_No = 999"
-                Sqlstmt &= " And Section_Name = " & Prep_Fld(section_name, 16)
+                Sqlstmt &= " And Section_Name = " & Prep_Fld(section_name, 32)
                 Sqlstmt &= " And Key_Name = " & Prep_Fld(key_name, 32)
 
                 rdr = Run_SQL_Select(NA_Globals.DBType, Sqlstmt)
@@ -549,23 +551,23 @@ Public Class Acc_DB : Implements IDisposable
         Dim rc As Integer = 0
         Dim rowsaffected As Long = 0
 
-        Call Run_SQL_Cmd(dbtyp, SQL_Stmt, rc, rowsaffected, flgs:=1, cmdType:=CommandType.Text, cmdTimeOut:=30)
+        Call Run_SQL_Cmd(dbtyp, SQL_Stmt, rc, rowsaffected, flgs:=1, cmdType:=CommandType.Text, cmdTimeOut:=_CommandTimeout)
     End Sub
     Public Sub Run_SQL_Cmd(dbtyp As Short, SQL_Stmt As String, ByRef rc As Integer)
         Dim rowsaffected As Long = 0
 
-        Call Run_SQL_Cmd(dbtyp, SQL_Stmt, rc, rowsaffected, flgs:=1, cmdType:=CommandType.Text, cmdTimeOut:=30)
+        Call Run_SQL_Cmd(dbtyp, SQL_Stmt, rc, rowsaffected, flgs:=1, cmdType:=CommandType.Text, cmdTimeOut:=_CommandTimeout)
     End Sub
     Public Sub Run_SQL_Cmd(dbtyp As Short, SQL_Stmt As String, ByRef rc As Integer, ByRef rowsAffected As Long)
-        Call Run_SQL_Cmd(dbtyp, SQL_Stmt, rc, rowsAffected, flgs:=1, cmdType:=CommandType.Text, cmdTimeOut:=30)
+        Call Run_SQL_Cmd(dbtyp, SQL_Stmt, rc, rowsAffected, flgs:=1, cmdType:=CommandType.Text, cmdTimeOut:=_CommandTimeout)
     End Sub
 
     ' Following for support of COM calls
     Public Sub Run_SQL_Cmd(dbtyp As Short, SQL_Stmt As String, ByRef rc As Integer, ByRef rowsAffected As Long, flgs As Integer)
-        Call Run_SQL_Cmd(dbtyp, SQL_Stmt, rc, rowsAffected, flgs, cmdType:=CommandType.Text, cmdTimeOut:=30)
+        Call Run_SQL_Cmd(dbtyp, SQL_Stmt, rc, rowsAffected, flgs, cmdType:=CommandType.Text, cmdTimeOut:=_CommandTimeout)
     End Sub
     Public Sub Run_SQL_Cmd(dbtyp As Short, SQL_Stmt As String, ByRef rc As Integer, ByRef rowsAffected As Long, flgs As Integer, cmdType As CommandType)
-        Call Run_SQL_Cmd(dbtyp, SQL_Stmt, rc, rowsAffected, flgs, cmdType, cmdTimeOut:=30)
+        Call Run_SQL_Cmd(dbtyp, SQL_Stmt, rc, rowsAffected, flgs, cmdType, cmdTimeOut:=_CommandTimeout)
     End Sub
     Public Sub Run_SQL_Cmd(dbtyp As Short, SQL_Stmt As String, ByRef rc As Integer, ByRef rowsAffected As Long, flgs As Integer, cmdType As CommandType, cmdTimeOut As Integer)
         ' Bit 1 of flgs sends errors other than duplicate keys to act_LogTempIgnore. Duplicate-key
@@ -720,6 +722,7 @@ Read_SQL:
                              SQLexc.Number.ToString & "]" & CRLF & _
                              "SQL Statement: " & SQL_Stmt
                     If dbaTrace Then logit.LogMulti("Run_SQL_Select(0): SQL Execute Error=" & sqlmsg)
+                    Call CloseConnection(conn, False)
                     ' Number -2 is the client timeout. With retries starting at 4, the statement
                     ' runs at most four times in all, each time on a newly opened connection.
                     If SQLexc.ErrorCode = -2146232060 AndAlso

@@ -115,6 +115,9 @@ Public Class DataJobsAdminTests
         db.Put_to_Lists(1, "Abnormal_Screen", "Height", "6")
         db.Put_to_Lists(1, "Abnormal_Screen", "Weight", "95")
         Assert.Equal("6", db.Get_from_Lists(1, "Abnormal_Screen", "Height", "0"))
+        ' A section name of 17 to 32 characters is read back by its full name.
+        db.Put_to_Lists(1, "Abnormal_Screen_Limits", "Vision", "20/40")
+        Assert.Equal("20/40", db.Get_from_Lists(1, "Abnormal_Screen_Limits", "Vision", ""))
         Dim dat As New Ini_Data
         Assert.Equal(2, dat.Get_INI(1, "Abnormal_Screen"))
         db.Clear_from_Lists(1, "Abnormal_Screen", "Height")
