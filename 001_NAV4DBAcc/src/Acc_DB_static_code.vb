@@ -123,9 +123,9 @@ Partial Public Class Acc_DB
 
                         Exit For
 
-                    ElseIf SQLexc.ErrorCode = -2146232060 OrElse
-                           rc = -2147217843 OrElse
-                           rc = 18456 Then
+                    ElseIf SQLexc.ErrorCode = -2146232060 AndAlso
+                           (rc = -2147217843 OrElse
+                            rc = 18456) Then
 
                         '--- This is a login failure - showing the login form allows next loop iteration
                         '         to run.
