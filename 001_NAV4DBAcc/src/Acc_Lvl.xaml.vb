@@ -143,9 +143,9 @@ Public Class Acc_Lvl
                 If lclDataSource.Trim.Length > 0 Then
                     If lclServers.Trim.Length > 0 Then
                         ' The current server is added to the front of the list when it is not
-                        ' already part of it. For example, "SRV1" with "SRV2|" becomes
+                        ' already an entry in it. For example, "SRV1" with "SRV2|" becomes
                         ' "SRV1|SRV2|". The change stays in ServerList.
-                        If lclServers.ToUpper.Contains(lclDataSource.ToUpper) = False Then lclServers = lclDataSource & "|" & lclServers
+                        If ("|" & lclServers.ToUpper & "|").Contains("|" & lclDataSource.ToUpper & "|") = False Then lclServers = lclDataSource & "|" & lclServers
                     Else
                         lclServers = lclDataSource & "|"
                     End If
