@@ -29,7 +29,7 @@ Public Class BloodPressure
             Return lcl_Age
         End Get
         Set(value As Integer)
-            If value >= 3 OrElse value <= 17 Then
+            If value >= 3 AndAlso value <= 17 Then
                 lcl_Age = value
             Else
                 Throw New ArgumentException("Invalid 'Age'")
@@ -87,7 +87,7 @@ Public Class BloodPressure
             Return lcl_mmHg_Ht05
         End Get
         Set(value As Integer)
-            If value >= 40 OrElse value <= 170 Then
+            If value >= 40 AndAlso value <= 170 Then
                 lcl_mmHg_Ht05 = value
             Else
                 Throw New ArgumentException("Invalid 'mmHg_Ht05'")
@@ -100,7 +100,7 @@ Public Class BloodPressure
             Return lcl_mmHg_Ht10
         End Get
         Set(value As Integer)
-            If value >= 40 OrElse value <= 170 Then
+            If value >= 40 AndAlso value <= 170 Then
                 lcl_mmHg_Ht10 = value
             Else
                 Throw New ArgumentException("Invalid 'mmHg_Ht10'")
@@ -113,7 +113,7 @@ Public Class BloodPressure
             Return lcl_mmHg_Ht25
         End Get
         Set(value As Integer)
-            If value >= 40 OrElse value <= 170 Then
+            If value >= 40 AndAlso value <= 170 Then
                 lcl_mmHg_Ht25 = value
             Else
                 Throw New ArgumentException("Invalid 'mmHg_Ht25'")
@@ -126,7 +126,7 @@ Public Class BloodPressure
             Return lcl_mmHg_Ht50
         End Get
         Set(value As Integer)
-            If value >= 40 OrElse value <= 170 Then
+            If value >= 40 AndAlso value <= 170 Then
                 lcl_mmHg_Ht50 = value
             Else
                 Throw New ArgumentException("Invalid 'mmHg_Ht50'")
@@ -139,7 +139,7 @@ Public Class BloodPressure
             Return lcl_mmHg_Ht75
         End Get
         Set(value As Integer)
-            If value >= 40 OrElse value <= 170 Then
+            If value >= 40 AndAlso value <= 170 Then
                 lcl_mmHg_Ht75 = value
             Else
                 Throw New ArgumentException("Invalid 'mmHg_Ht75'")
@@ -152,7 +152,7 @@ Public Class BloodPressure
             Return lcl_mmHg_Ht90
         End Get
         Set(value As Integer)
-            If value >= 40 OrElse value <= 170 Then
+            If value >= 40 AndAlso value <= 170 Then
                 lcl_mmHg_Ht90 = value
             Else
                 Throw New ArgumentException("Invalid 'mmHg_Ht90'")
@@ -165,7 +165,7 @@ Public Class BloodPressure
             Return lcl_mmHg_Ht95
         End Get
         Set(value As Integer)
-            If value >= 40 OrElse value <= 170 Then
+            If value >= 40 AndAlso value <= 170 Then
                 lcl_mmHg_Ht95 = value
             Else
                 Throw New ArgumentException("Invalid 'mmHg_Ht95'")
