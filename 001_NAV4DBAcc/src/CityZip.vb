@@ -32,7 +32,8 @@ Imports System.Collections.ObjectModel
     Dim lclZipDesired As String
     Dim lclZipTxt As String
     Dim lclCity As String
-    ' Stays 0 until a row has been read. The final pair is only added when it is above 0.
+    ' Stays 0 until a row with a city and a zip has been read. The final pair is only added when
+    ' it is above 0.
     Dim lclLogic As Integer = 0
     Dim zipLen As Integer
     Dim rdr As SqlClient.SqlDataReader = Nothing
@@ -62,7 +63,7 @@ Imports System.Collections.ObjectModel
 
           ' If this is the first city found, set initial values for Internal city
           ' name and zip code to avoid trailing problem.
-          If lclLogic = 0 Then
+          If lclLogic = 0 AndAlso lclZipTxt.Length <> 0 AndAlso lclCity.Length <> 0 Then
             lclInternalCity = lclCity
             lclZipDesired = lclZipTxt
             lclLogic = 1
@@ -218,6 +219,7 @@ Imports System.Collections.ObjectModel
     If cty.Length = 0 Then Exit Sub
     ' Find out if anthing is to be modified or added.
     Zip = Zip.Trim
+    Zip = SharedFns.MaxLength(Zip, 5)
     If Zip.Length = 0 Then Exit Sub
     Dim wasFound As Boolean = False
     For lclIndex = 0 To CZ.Count - 1 Step 2
