@@ -21,6 +21,7 @@ Public Class ContLink
     Private lclSource_Type As String = "S"
     Private lclContact_Type As String = ""
     Private lclContact_Key As Integer = -1
+    Private lclOrig_Contact_Key As Integer = -1
 
     Private lclContact As New Contact
     ''' <summary>
@@ -193,7 +194,10 @@ Public Class ContLink
         SQLStr.Append(" WHERE Source_Key = " & GenDB.Prep_Fld(Me.Source_Key))
         SQLStr.Append(" AND Source_Type = " & GenDB.Prep_Fld(Me.Source_Type))
         SQLStr.Append(" AND Contact_Type = " & GenDB.Prep_Fld(Me.Contact_Type))
-        SQLStr.Append(" AND Contact_Key = " & GenDB.Prep_Fld(Me.Contact_Key))
+        SQLStr.Append(" AND Contact_Key = " & GenDB.Prep_Fld(If(lclOrig_Contact_Key = -1, Me.Contact_Key, lclOrig_Contact_Key)))
+        ' From here on the row is under the current key, by this update or by the insert that
+        ' follows when no row matched.
+        lclOrig_Contact_Key = Me.Contact_Key
         Return SQLStr.ToString
 
     End Function
@@ -212,6 +216,7 @@ Public Class ContLink
         tObj.Source_Type = Me.Source_Type
         tObj.Contact_Type = Me.Contact_Type
         tObj.Contact_Key = Me.Contact_Key
+        tObj.lclOrig_Contact_Key = Me.lclOrig_Contact_Key
 
         ' ContactData is copied, not shared, so changes to the copy's contact do not reach
         ' this object.
@@ -232,6 +237,7 @@ Public Class ContLink
         Me.Source_Type = GenDB.CatchNullC(dr, 1)
         Me.Contact_Type = GenDB.CatchNullC(dr, 2)
         Me.Contact_Key = GenDB.CatchNullI(dr, 3)
+        lclOrig_Contact_Key = Me.Contact_Key
 
     End Sub
 

@@ -26,6 +26,16 @@ Public Class DataJobsContactTests
         Dim back As New ContLinks
         Assert.Equal(1, back.Get_Links(key, "S"))
         Assert.Equal("555-0100", back(0).ContactData.Home_Phone)
+        ' The link moves to another contact; saving it twice keeps one row, under the new key.
+        Dim other As New Contact With {.Last_Name = "Diaz", .First_Name = "Ana", .Contact_Key = conts.Get_Next_Key()}
+        conts.DB_AddRec(other)
+        back(0).Contact_Key = other.Contact_Key
+        back(0).ContactData = back(0).Get_Data()
+        back.DB_UpdRec(back(0))
+        back.DB_UpdRec(back(0))
+        Assert.Equal(1, back.Get_Links(key, "S"))
+        Assert.Equal(other.Contact_Key, back(0).Contact_Key)
+        conts.DB_Delete(1, other.Contact_Key, 0, 0)
 
         back.DB_Delete(1, key, "S", "")
         conts.DB_Delete(1, cont.Contact_Key, 0, 0)
