@@ -79,8 +79,9 @@ Public Class ContLinks
             Else
                 If (Not StartDB.DB_Access.RowsExist(StartDB.NA_Globals.DBType,
                                                     "Contacts", "Contact_Key = " & rec.ContactData.Contact_Key.ToString)) Then
-                    Call ContactObj.DB_UpdRec(rec.ContactData)
+                    Call ContactObj.DB_AddRec(rec.ContactData)
                 Else
+                    Call ContactObj.DB_UpdRec(rec.ContactData)
                 End If
             End If
             ' The link always takes its key from the contact, so the two keys stay in step.
@@ -128,8 +129,9 @@ Public Class ContLinks
                 Else
                     If (Not StartDB.DB_Access.RowsExist(StartDB.NA_Globals.DBType,
                                                         "Contacts", "Contact_Key = " & rec.ContactData.Contact_Key.ToString)) Then
-                        Call ContactObj.DB_UpdRec(rec.ContactData)
+                        Call ContactObj.DB_AddRec(rec.ContactData)
                     Else
+                        Call ContactObj.DB_UpdRec(rec.ContactData)
                     End If
                 End If
                 ' Only this branch needs it; the delegated call sets the key itself.
@@ -472,6 +474,7 @@ Public Class ContLinks
                 Next
 
             End If
+            If lclTempcoll Is Nothing Then Exit Sub
             ' The same ContLink objects are re-added, not copies.
             Me.Clear()
             For i = 0 To lclTempcoll.Count - 1
