@@ -205,7 +205,11 @@ Public Class StudLst
         If lclRetrieveAsNeeded AndAlso lst.Count = 0 Then
             Dim stmt As String = "School_No = 999 And Student_Key <> 99900000 And"
             ' Rows with Yr_Started_K before 1970 are also included by the database fallback.
-            stmt &= " (Yr_Started_K < 1970 Or Yr_Started_K = " & Get_Yr_Started_K(grd).ToString
+            If grd = -9 Then
+                stmt &= " (1 = 1"
+            Else
+                stmt &= " (Yr_Started_K < 1970 Or Yr_Started_K = " & Get_Yr_Started_K(grd).ToString
+            End If
             ' Both branches close the parenthesis opened above. The OR must stay grouped, or it
             ' would bypass the other conditions.
             If tchr > 0 Then
