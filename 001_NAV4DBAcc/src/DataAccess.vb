@@ -185,7 +185,7 @@ Partial Public Class Procedures
     End Sub
 
     Overloads Sub DB_Delete(dbtyp As Short, student_ky As Integer, Proc_No As Short)
-        DB_Delete(dbtyp, student_ky, Proc_No, 0)
+        DB_Delete(dbtyp, student_ky, Proc_No, -1)
     End Sub
 
     Overloads Sub DB_Delete(dbtyp As Short, student_ky As Integer, Proc_No As Short,
