@@ -294,6 +294,8 @@ Public Class EmailOut
             ' through outMsg.
             If StartDB.dbaTrace = True Then StartDB.logit.LogMulti("EmailOut.Send: Error " & ex.Message)
             outMsg = "Send Error: " & ex.Message
+        Finally
+            If oMsg IsNot Nothing Then oMsg.Dispose()
         End Try
         Return isOk
     End Function
