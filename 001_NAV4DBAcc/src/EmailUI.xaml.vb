@@ -314,6 +314,7 @@ Public Class EmailUI
             Select Case entry
                 Case ";", ","
                     ' Consecutive delimiters add no empty entries; e.g. "a;;b" gives "a" and "b".
+                    val = val.Trim()
                     If val.Length > 0 Then
                         col.Add(val)
                         val = ""
