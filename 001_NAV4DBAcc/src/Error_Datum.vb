@@ -93,7 +93,7 @@ Public Class Error_Datum
         Set(ByVal descrip As String)
             ' Set errNumber before Description. An empty or blank description is replaced by
             ' the Get_Descrip text only when the number is already nonzero.
-            If IsDBNull(descrip) Then
+            If IsDBNull(descrip) OrElse descrip Is Nothing Then
                 lclerr_descrip = ""
             Else
                 lclerr_descrip = descrip.Trim
@@ -177,7 +177,7 @@ Public Class Error_Datum
         End Get
 
         Set(ByVal msgText As String)
-            If IsDBNull(msgText) Then
+            If IsDBNull(msgText) OrElse msgText Is Nothing Then
                 lclerr_msg = ""
             Else
                 lclerr_msg = msgText.Trim
@@ -196,7 +196,7 @@ Public Class Error_Datum
         End Get
 
         Set(ByVal remedyText As String)
-            If IsDBNull(remedyText) Then
+            If IsDBNull(remedyText) OrElse remedyText Is Nothing Then
                 lclerr_remedy = ""
             Else
                 ' Contains is case-sensitive here, so any remedy containing "No remedy" is
