@@ -295,7 +295,12 @@ Public Class Error_Disp
 
     Private Sub cmd_ToClip_Click(sender As Object, e As RoutedEventArgs) Handles cmd_ToClip.Click
         Try
-            Dim body As String = "Version: " & NA_Globals.VersionNo_exe & CRLF & CRLF
+            Dim body As String
+            If NA_Globals IsNot Nothing Then
+                body = "Version: " & NA_Globals.VersionNo_exe & CRLF & CRLF
+            Else
+                body = "Version: ???" & CRLF & CRLF
+            End If
             body &= "Description: " & txt_Msg.Text & CRLF & CRLF
             body &= "Details: " & txt_Details.Text & CRLF & CRLF
             Clipboard.Clear()
