@@ -27,6 +27,10 @@ Public Class Error_Handler
     ''' <summary>Stack that holds errors</summary>
     Private errStack As New List(Of Error_Datum)
 
+    ''' <summary>Timestamp of the most recent log section, and its repeat count within that second</summary>
+    Private Shared last_log_time As String = ""
+    Private Shared last_log_seq As Integer = 0
+
 #End Region
 
 #Region "Properties"
@@ -398,6 +402,14 @@ Public Class Error_Handler
             ' One timestamp per call, at second resolution, is shared by all entries written
             ' in that call. The "/" in the format is the culture's date separator.
             Dim time_dat As String = Date.Now.ToString("yyyy/MM/dd_HH:mm:ss")
+            ' A later call within the same second gets its own section, e.g. "..._1".
+            If time_dat = last_log_time Then
+                last_log_seq = last_log_seq + 1
+            Else
+                last_log_time = time_dat
+                last_log_seq = 0
+            End If
+            If last_log_seq > 0 Then time_dat = time_dat & "_" & last_log_seq.ToString
 
             SafeNativeMethods.Set_INI_Val(val, time_dat, "Application", iniName)
 
