@@ -9,45 +9,45 @@ Public NotInheritable Class FormLetters
 
 
     ''' <summary>
-    ''' These overloads pass -1 for the school so the current school is used, and they turn on the
-    ''' fallback to school 999.
+    ''' These overloads pass -1 for the school so the current school is used. Except for Delete,
+    ''' they turn on the fallback to school 999.
     ''' </summary>
     Public Function Delete(ByVal nam As String) As Boolean
 
         Dim schlNo As Short = -1
-        Return Delete(schlNo, nam, "", -1, True)
+        Return Delete(schlNo, nam, "", -1, False)
 
     End Function
 
     Public Function Delete(ByRef schlNo As Short, ByVal nam As String) As Boolean
 
-        Return Delete(schlNo, nam, "", -1, True)
+        Return Delete(schlNo, nam, "", -1, False)
 
     End Function
 
     Public Function Delete(ByVal nam As String, ByVal dbtyp As Short) As Boolean
 
         Dim schlNo As Short = -1
-        Return Delete(schlNo, nam, "", dbtyp, True)
+        Return Delete(schlNo, nam, "", dbtyp, False)
 
     End Function
 
     Public Function Delete(ByRef schlNo As Short, ByVal nam As String,
                            ByVal flTyp As String) As Boolean
 
-        Return Delete(schlNo, nam, flTyp, -1, True)
+        Return Delete(schlNo, nam, flTyp, -1, False)
 
     End Function
 
     Public Function Delete(ByRef schlNo As Short, ByVal nam As String,
                            ByVal dbtyp As Short) As Boolean
-        Return Delete(schlNo, nam, "", dbtyp, True)
+        Return Delete(schlNo, nam, "", dbtyp, False)
 
     End Function
 
     Public Function Delete(ByRef schlNo As Short, ByVal nam As String,
                            ByVal flTyp As String, ByVal dbtyp As Short) As Boolean
-        Return Delete(schlNo, nam, flTyp, dbtyp, True)
+        Return Delete(schlNo, nam, flTyp, dbtyp, False)
 
     End Function
 

@@ -86,6 +86,11 @@ Public Class DataJobsAdminTests
         Assert.Equal("Short now", letters.Fetch(4S, "Welcome", "Regular", 1S, False))
         letters.Delete(4S, "Welcome", "Regular", 1S, False)
         Assert.False(letters.Exists(4S, "Welcome", "Regular", 1S, False))
+        ' A school without its own copy deletes nothing, and the shared default (999) stays.
+        letters.Update(999S, "Welcome", "Default", "Regular", 1S)
+        letters.Delete(4S, "Welcome", "Regular", 1S)
+        Assert.True(letters.Exists(999S, "Welcome", "Regular", 1S, False))
+        letters.Delete(999S, "Welcome", "Regular", 1S)
     End Sub
 
     <Fact>
