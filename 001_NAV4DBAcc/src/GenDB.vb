@@ -54,7 +54,7 @@ Public Module GenDB
                If iniTxt.Length = 0 Then iniTxt = "Microsoft.Jet.OLEDB.4.0"
 
                rVal = "Provider=" & iniTxt
-               oleBldr.Provider = "Microsoft.Jet.OLEDB.4.0"
+               oleBldr.Provider = iniTxt
 
                keyName = "Dbq"                                      ' get database file from IniFile file...
                iniTxt = SafeNativeMethods.Get_INI_Val(IniFile, secName, keyName)       'iniTxt = full path or "[APP_PATH]\" + database filename...
@@ -80,6 +80,7 @@ Public Module GenDB
                         iniTxt = "A Nurse's Aide database could not be located on your machine." & CRLF
                         iniTxt &= "Either call your system administrator, or try re-installing the program." & CRLF
                         iniTxt &= CRLF & "The program cannot continue."
+                        SharedFns.ShowMsg(iniTxt, "Database not Found")
                         Return ""
                      End If
                   End If
@@ -113,8 +114,12 @@ Public Module GenDB
                If iniTxt.Length > 0 Then
                   If Pswd.Length > 0 Then
                      rVal &= ";Jet OLEDB:Database Password=" & Pswd
+                     oleBldr("Jet OLEDB:Database Password") = Pswd
                   Else
-                     If iniTxt = "NursesAide" Then rVal &= ";Jet OLEDB:Database Password=<ACCESS_DB_PASSWORD>"
+                     If iniTxt = "NursesAide" Then
+                        rVal &= ";Jet OLEDB:Database Password=<ACCESS_DB_PASSWORD>"
+                        oleBldr("Jet OLEDB:Database Password") = "<ACCESS_DB_PASSWORD>"
+                     End If
                   End If
                End If
 
@@ -607,8 +612,7 @@ Public Module GenDB
 
          ep = 3
          ' Option Compare Text makes these Case labels match without regard to case. A type name
-         ' not listed, such as date, datetime2, time or datetimeoffset, reaches the final Return
-         ' and yields an empty string.
+         ' not listed reaches the final Return and yields an empty string.
          Select Case dBase
 
             Case "char", "nchar", "ntext", "nvarchar", "text", "varchar"   ' string
@@ -635,7 +639,7 @@ Public Module GenDB
                ep = 9
                Return dr.GetSqlDouble(Index).ToString
 
-            Case "money"    ' real
+            Case "money", "smallmoney"    ' real
                ep = 10
                Return dr.GetSqlMoney(Index).ToString
 
@@ -643,7 +647,7 @@ Public Module GenDB
                ep = 11
                Return dr.GetSqlSingle(Index).ToString
 
-            Case "decimal", "numeric", "smallmoney"  ' paper decimal
+            Case "decimal", "numeric"  ' paper decimal
                ep = 12
                Return dr.GetSqlDecimal(Index).ToString
 
@@ -670,6 +674,10 @@ Public Module GenDB
             Case "xml"     'xml 
                ep = 18
                Return dr.GetSqlXml(Index).ToString
+
+            Case "date", "datetime2", "time", "datetimeoffset"   ' date, time of day
+               ep = 20
+               Return dr.GetValue(Index).ToString
 
          End Select
 
@@ -1237,8 +1245,8 @@ Public Module GenDB
    End Function
 
    ''' <summary>
-   ''' Unlike Prep_Fld(datum, withTime), no 1900 floor is applied here. dbtyp 1 wraps the text in
-   ''' "#"; every other value uses single quotes.
+   ''' Unlike Prep_Fld(datum, withTime), no 1900 floor is applied here. Every dbtyp wraps the text
+   ''' in single quotes.
    ''' </summary>
    Public Function Prep_Fld(dbtyp As Short, datum As Date, withTime As Boolean) As String
 
@@ -1249,7 +1257,7 @@ Public Module GenDB
             fmtTxt = String.Format("{0:yyyy\/MM\/dd HH:mm:ss}", datum)
             Select Case dbtyp
                Case 1
-                  Return "#" & fmtTxt & "#"
+                  Return "'" + fmtTxt + "'"
                Case 2
                   Return "'" + fmtTxt + "'"
                Case Else
@@ -1259,7 +1267,7 @@ Public Module GenDB
             fmtTxt = String.Format("{0:yyyy\/MM\/dd}", datum)
             Select Case dbtyp
                Case 1
-                  Return "#" & fmtTxt & "#"
+                  Return "'" + fmtTxt + "'"
                Case 2
                   Return "'" + fmtTxt + "'"
                Case Else
@@ -1584,10 +1592,9 @@ Public Module GenDB
             connStr = connStr & ";User ID=" & UserID
          Else
             connStr = Rep_Attrib(connStr, "User ID", UserID, ";")
-            ' Integrated Security is set back to False only when a User ID key already existed. An
-            ' appended User ID leaves it as it was.
-            connStr = Rep_Attrib(connStr, "Integrated Security", "False", ";")      ' use SQL Server security
          End If
+         ' Integrated Security is set back to False whenever a User ID is given.
+         connStr = Rep_Attrib(connStr, "Integrated Security", "False", ";")      ' use SQL Server security
          ' A password is applied only together with a non-blank UserID.
          If pswd.Trim.Length > 0 Then
             If 0 > connStr.IndexOf("PASSWORD", StringComparison.CurrentCultureIgnoreCase) Then

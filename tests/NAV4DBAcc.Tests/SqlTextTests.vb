@@ -13,7 +13,7 @@ Public Class SqlTextTests
         Assert.Equal("'2024/03/05'", GenDB.Prep_Fld(#3/5/2024 2:07:09 PM#))
         Assert.Equal("'2024/03/05 14:07:09'", GenDB.Prep_Fld(#3/5/2024 2:07:09 PM#, True))
         Assert.Equal("'1900/01/01'", GenDB.Prep_Fld(Date.MinValue))
-        Assert.Equal("#2024/03/05#", GenDB.Prep_Fld(1S, #3/5/2024#, False))
+        Assert.Equal("'2024/03/05'", GenDB.Prep_Fld(1S, #3/5/2024#, False))
         Assert.Equal("'2024/03/05 00:00:00'", GenDB.Prep_Fld(2S, #3/5/2024#, True))
         Assert.Equal("1", GenDB.Prep_Fld(True))
         Assert.Equal("0", GenDB.Prep_Fld(2S, False))
