@@ -290,7 +290,6 @@ Public MustInherit Class GenericDBTable(Of ItemType As {IDBTable, New})
                   If lclMirror Then
                      Try
                         DB_AddRec(add_rec, 1)
-                        DB_Add_SubTables(1, add_rec)
                      Catch ex
                         StartDB.DB_Access.Error_Hndlr.Clear()
                      End Try
@@ -492,6 +491,8 @@ Public MustInherit Class GenericDBTable(Of ItemType As {IDBTable, New})
                   StartDB.DB_Access.Run_SQL_Cmd(typ, UpdCmd, rc, ra)
                   If ra = 0 Then
                      DB_AddRec(newitm, dbtyp)
+                  Else
+                     DB_Update_SubTables(dbtyp, newitm)
                   End If
                Catch ex
                   rethrow = StartDB.DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.RecordOnly, 235007,
