@@ -110,7 +110,7 @@ Public Class HtsWts
             If asofDate < #1/3/1900# Then asofDate = Today
 
             'figure out age in years for retrieving ht wt stats
-            scrnAge = DateDiff(DateInterval.Month, dob, asofDate) \ 12
+            scrnAge = (DateDiff(DateInterval.Month, dob, asofDate) - If(asofDate.Day < dob.Day, 1, 0)) \ 12
 
             'establish normal ranges, based upon age
             If scrnAge < 5 Then
