@@ -374,6 +374,7 @@ Public Class IHP
             .ChangeDate = Me.ChangeDate
             .Visit_No = Me.Visit_No
             .Revision_No = Me.Revision_No
+            .School_No = Me.School_No
             .IsNew = Me.IsNew
             .FreeFormEAP = Me.FreeFormEAP
             ' Children are copied item by item through each item's own Copy, so the copy does not
