@@ -421,8 +421,10 @@ Public Class ImmReq
                             have_prev_dose = True
                             If Me.Imm_Type = 3 Then
                                 tmpdate = dates_col(i)
-                            Else
+                            ElseIf last_i - 1 >= 0 Then
                                 tmpdate = dates_col(last_i - 1)
+                            Else
+                                have_prev_dose = False
                             End If
                         End If
                         If have_prev_dose Then
@@ -955,10 +957,12 @@ Public Class ImmReq
         lcl.After_dose_yr = After_dose_yr
         lcl.After_dose_mo = After_dose_mo
         lcl.After_dose_day = After_dose_day
+        lcl.After_Dose_Recommended = After_Dose_Recommended
 
         lcl.Between2_dose_yr = Between2_dose_yr
         lcl.Between2_dose_mo = Between2_dose_mo
         lcl.Between2_dose_day = Between2_dose_day
+        lcl.Between2_dose_Recommended = Between2_dose_Recommended
         lcl.Dose_Back_1 = Dose_Back_1
         lcl.Dose_Back_2 = Dose_Back_2
         lcl.Dose_within_yr = Dose_within_yr
@@ -966,6 +970,8 @@ Public Class ImmReq
         lcl.Dose_within_day = Dose_within_day
         lcl.Accept_before_date = Accept_before_date
         lcl.Invalid_to = Invalid_to
+        lcl.Effective_date = Effective_date
+        lcl.Ineffective_date = Ineffective_date
         lcl.RequiresPathItem = RequiresPathItem
         lcl.Flags = Flags
         Return lcl
@@ -1088,7 +1094,7 @@ Public Class ImmReq
         ElseIf Me.Born_to > #1/3/1900# AndAlso Me.Born_to < dob Then
             reasonFailed = "Born after " & Me.Born_to.ToString("M/dd/yy")
             Return -3
-        ElseIf Me.Effective_date > #1/3/1900# AndAlso Me.Effective_date >= AssessDate Then
+        ElseIf Me.Effective_date > #1/3/1900# AndAlso Me.Effective_date > AssessDate Then
             reasonFailed = "Requirement not yet effective (" & Me.Effective_date.ToString("M/dd/yy") & ")"
             Return -13
         ElseIf Me.Ineffective_date > #1/3/1900# AndAlso Me.Ineffective_date < AssessDate Then
@@ -1143,10 +1149,10 @@ Public Class ImmReq
                 If Me.Dose_to_mo > 0 Then
                     tmpMaxdate = tmpMaxdate.AddMonths(Me.Dose_to_mo)
                 End If
-                If Me.Dose_Back_1 AndAlso tmpMindate <> dob Then
+                If Me.Dose_Back_1 AndAlso tmpMaxdate <> dob Then
                     pos = 1 - dob.Day
                     tmpMaxdate = tmpMaxdate.AddDays(pos)
-                ElseIf Me.Dose_Back_2 AndAlso tmpMindate <> dob Then
+                ElseIf Me.Dose_Back_2 AndAlso tmpMaxdate <> dob Then
                     tmpMaxdate = tmpMaxdate.AddMonths(-1)
                     tmpMaxdate = tmpMaxdate.AddDays(1 - dob.Day)
                     pos = 1 - dob.Day - 30
