@@ -133,14 +133,14 @@ Imports NAV4_Structs, NAV4_MSAccessAcc, System.Runtime.InteropServices
   End Sub
 
   ''' <summary>
-  ''' key2 is dropped, and the call reaches the first signature and then the delete for the whole
+  ''' key2 is passed on as the notice number; a value of 0 or less deletes every notice for the
   ''' student.
   ''' </summary>
   Public Overrides Sub DB_Delete(ByVal dbtyp As Short, ByVal key1 As Integer, _
                                  ByVal key2 As Integer, ByVal key3 As String)
 
     'Second interface signature...
-    DB_Delete(dbtyp, key1, "", 0)
+    DB_Delete(dbtyp, key1, key2, 0)
 
   End Sub
 
