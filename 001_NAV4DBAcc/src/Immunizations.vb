@@ -230,7 +230,10 @@ Imports System.Runtime.InteropServices
         'Set our Ky value to that of rec we're about to delete...
         Ky = Me(delIdx)
         'Remove the 0-original record from the application view and DB.
-        DB_Delete(StartDB.NA_Globals.DBType, StudKey, immCode, 0)
+        DB_Delete_Sub(StartDB.NA_Globals.DBType, "DELETE FROM " & lclTableName & _
+                      " WHERE Student_Key = " & StudKey.ToString & _
+                      " AND Immuniz_Code = " & GenDB.Prep_Fld(immCode) & _
+                      " AND Treatment_No = 0", StudKey, immCode, 0)
         ' Removed from the collection as well, so the collection matches the table before
         ' DB_AddRec.
         RemoveAt(delIdx)

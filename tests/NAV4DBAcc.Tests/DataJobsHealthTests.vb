@@ -21,6 +21,11 @@ Public Class DataJobsHealthTests
         back.DB_Delete(1, key, 1006, 2)
         Assert.Equal(1, back.Get_Immuns(key))
         Assert.Equal("ok", back(0).Imm_Result)
+        ' A treatment-0 row gives way to the next dose; the numbered doses of that code stay.
+        imms.DB_AddRec(New Immunization With {.Student_Key = key, .Immuniz_Code = 1007, .Treatment_No = 1, .Immunized_On = #9/1/2016#})
+        imms.DB_AddRec(New Immunization With {.Student_Key = key, .Immuniz_Code = 1007, .Treatment_No = 0, .Deferral_Date = #9/1/2020#})
+        imms.DB_AddNext(key, 1007S, #9/1/2020#)
+        Assert.Equal(2, back.Get_Immuns(key, 1007S))
 
         Dim notes As New ImmuNots
         notes.Add(New ImmuNotc With {.Student_Key = key, .Notice_Date = #10/1/2024#, .Immunizations = "MMR", .SentBy_Inits = "AB"})
