@@ -106,7 +106,7 @@ Public Class MedGenerals : Inherits GenericDBTable(Of MedGeneral)
                 dose.IsNew = False
                 ' History doses end yesterday at the latest, so they do not overlap the new
                 ' current doses, which start today.
-                If dose.EndDate >= Date.Today Then dose.EndDate = Date.Today.AddDays(-1)
+                If dose.EndDate >= Date.Today OrElse dose.EndDate < #1/3/1900# Then dose.EndDate = Date.Today.AddDays(-1)
             Next
 
             With newRec

@@ -79,6 +79,17 @@ Public Class MedRuleTests
         Assert.Equal(1, later.Doses.Count)
     End Sub
 
+    <Fact>
+    Public Sub A_strength_change_ends_the_old_doses_yesterday()
+        Dim meds As New MedGenerals
+        Dim med As New MedGeneral With {.Student_Key = 5, .Med_Key = 3, .Med_No = 1, .Strength = "200 mg", .IsNew = False}
+        med.Doses.Add(New MedDose With {.Student_Key = 5, .Med_Key = 3, .Med_No = 1, .Dosage = "1 tab", .StartDate = #9/1/2024#})
+        Assert.True(meds.AddChangeRec(med))
+        ' The history copy of a dose without an end date is ended too, not left open beside the new one.
+        Assert.Equal(Today.AddDays(-1), meds(0).Doses(0).EndDate)
+        Assert.Equal(2, med.Med_No)
+    End Sub
+
 End Class
 
 ''' <summary>When a PRN medication or procedure may be given again on the same day.</summary>
