@@ -389,9 +389,9 @@ Public Class MedsList
         cnt = 0
         reader = Nothing
         Try
-            ' Left joins from MedGeneral make the sum NULL for rows without a dose, and count
+            ' Left joins from MedGeneral make the combined key NULL for rows without a dose, and count
             ' ignores NULLs. Conditions in stmt may use the aliases mg, md and mt.
-            qry = "SELECT count(distinct md.Student_Key + md.Med_Key + md.Dose_No) AS cnt FROM MedGeneral as mg (NoLock)"
+            qry = "SELECT count(distinct CONVERT(varchar(20), md.Student_Key) + '|' + CONVERT(varchar(20), md.Med_Key) + '|' + CONVERT(varchar(20), md.Dose_No)) AS cnt FROM MedGeneral as mg (NoLock)"
             qry += " Left Join MedDoses as md (Nolock)"
             qry += " On mg.Student_Key = md.Student_Key And mg.Med_Key = md.Med_Key And mg.Med_No = md.Med_No"
             qry += " Left Join MedTrack as mt (Nolock)"
