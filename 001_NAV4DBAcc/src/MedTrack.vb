@@ -334,7 +334,7 @@ Public Class MedTrack
                 Return 2
             Else
                 Dim dem_EndDate As Date = Get_RecentStartDate(asOfDate.AddYears(1))
-                If Expiration_Date < #6/24/1905# OrElse Expiration_Date < dem_EndDate Then
+                If Expiration_Date < #6/24/1905# OrElse Expiration_Date >= dem_EndDate Then
                     Return 1
                 Else
                     Return 0

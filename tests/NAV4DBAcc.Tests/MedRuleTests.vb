@@ -12,8 +12,8 @@ Public Class MedRuleTests
         Assert.Equal(-1, New MedTrack With {.Start_Level = -1}.Status(asOf))
         Assert.Equal(2, New MedTrack With {.Brought_Date = #9/1/2024#}.Status(asOf))
         Assert.Equal(1, New MedTrack With {.Brought_Date = #9/20/2024#}.Status(asOf))
-        Assert.Equal(1, New MedTrack With {.Brought_Date = #9/1/2024#, .Expiration_Date = #9/5/2024#}.Status(asOf))
-        Assert.Equal(0, New MedTrack With {.Brought_Date = #10/1/2024#, .Expiration_Date = #12/1/2025#}.Status(asOf))
+        Assert.Equal(0, New MedTrack With {.Brought_Date = #9/1/2024#, .Expiration_Date = #9/5/2024#}.Status(asOf))
+        Assert.Equal(1, New MedTrack With {.Brought_Date = #10/1/2024#, .Expiration_Date = #12/1/2025#}.Status(asOf))
         Dim trks As New MedTracks
         Assert.Equal(2, trks.Status(asOf))
         trks.Add(New MedTrack With {.Brought_Date = #10/1/2024#, .Expiration_Date = #12/1/2025#})
