@@ -348,6 +348,7 @@ Public Class MedDose
                 Exit While
             End While
         End If
+        dr.Close()
         Return retVal
     End Function
 
