@@ -118,8 +118,8 @@ Public Class NA_Users
         End If
       End If
     Next
-    ' The 999 fallback applies only when no school list was given.
-    If Not chkSchl AndAlso try999 Then
+    ' The 999 fallback applies only when a school list was given.
+    If chkSchl AndAlso try999 Then
       Return Find_Rec(999, Inits, False)
     End If
     Return New NA_User
