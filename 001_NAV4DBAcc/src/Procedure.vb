@@ -797,6 +797,7 @@ Public Class Procedure
                 Exit Do
             Loop
         End If
+        dr.Close()
 
         Return rtnVal
     End Function
