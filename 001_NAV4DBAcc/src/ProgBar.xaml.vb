@@ -11,6 +11,9 @@ Public Class ProgBar
     Public Sub New()
         InitializeComponent()
         SetWindow("ProgBar", Me)
+        ' The captions stay collapsed until Set_Left_Cap or Set_Right_Cap shows them.
+        lbl_Left.Visibility = Visibility.Collapsed
+        lbl_Right.Visibility = Visibility.Collapsed
     End Sub
 
     Private Sub ProgBar_Closing(sender As Object, e As CancelEventArgs) Handles Me.Closing
@@ -19,9 +22,6 @@ Public Class ProgBar
     End Sub
 
     Private Sub ProgBar_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
-        ' The captions stay collapsed until Set_Left_Cap or Set_Right_Cap shows them.
-        lbl_Left.Visibility = Visibility.Collapsed
-        lbl_Right.Visibility = Visibility.Collapsed
     End Sub
 
     '''  A kludge, but a 'handy' way to keep track of last known window placement (when .Left is negative - i.e. not valid!)
