@@ -194,7 +194,7 @@ Option Strict On
   End Property
   Public Property ListofAllSystemSchoolsWithNames() As String
     Get
-      If lcl_ListofAllSystemSchools.Length > 0 Then Return lcl_ListofAllSystemSchoolsWithNames
+      If lcl_ListofAllSystemSchoolsWithNames.Length > 0 Then Return lcl_ListofAllSystemSchoolsWithNames
 
       Dim sNums As New List(Of Int32)
       ' With the cache empty, reading this property replaces the whole list with every system
