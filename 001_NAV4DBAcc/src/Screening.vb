@@ -397,9 +397,9 @@ Public Class Screening
                     ReScreen = UnPrep_FldB(ProtoArray(15))
                     If ItemCnt > 15 Then
                         TestRes1 = UnPrep_FldC(ProtoArray(16))
-                        TestRes2 = UnPrep_FldC(ProtoArray(17))
-                        Device = UnPrep_FldC(ProtoArray(18))
-                        ListItems = UnPrep_FldC(ProtoArray(19))
+                        TestRes2 = If(ItemCnt > 16, UnPrep_FldC(ProtoArray(17)), "")
+                        Device = If(ItemCnt > 17, UnPrep_FldC(ProtoArray(18)), "")
+                        ListItems = If(ItemCnt > 18, UnPrep_FldC(ProtoArray(19)), "")
                     Else
                         TestRes1 = ""
                         TestRes2 = ""
