@@ -394,9 +394,9 @@ Public Class SlidingScale
       Me.BG_Threshhold2 = GenDB.CatchNullI(dr, 12)
       Me.CarbCoverage = GenDB.CatchNullI(dr, 13)
       Me.Notes = GenDB.CatchNullC(dr, 14)
-      ' With 14 or fewer columns both unit fields fall back to 1. A null in either column also
+      ' With 16 or fewer columns both unit fields fall back to 1. A null in either column also
       ' reads as 1.
-      If dr.FieldCount > 14 Then
+      If dr.FieldCount > 16 Then
          ' These are written to the backing fields directly rather than through the properties.
          lclUnit4CorFac = GenDB.CatchNullF(dr, 15, 1D)
          lclUnit4CarbCnt = GenDB.CatchNullF(dr, 16, 1D)
