@@ -179,7 +179,7 @@ Public Class TableUpdated
             ' Convert.ToChar throws unless delim is exactly one character. Text built by the
             ' getter with "," uses ", ", so splitting on "," leaves a leading space on every
             ' field after the first.
-            Dim Dlm_Flds() As String = Value.Split(System.Convert.ToChar(delim))
+            Dim Dlm_Flds() As String = Value.Split(New Char() {System.Convert.ToChar(delim)}, 7)
             '(#, #, '''yyyy-MM-dd hh:mm:ss:nnn''', sss, '''ccc'''))
             If Dlm_Flds.GetUpperBound(0) = 6 Then
                 Student_Key = UnPrep_FldI(Dlm_Flds(0))
