@@ -251,8 +251,8 @@ Public Class Teachers
                 End If
             End If
         Catch ex As Exception
-            ' If the error is not rethrown, the returned key is 1.
-            KeyNum = 1
+            ' If the error is not rethrown, the returned key is 0, which no record accepts as valid.
+            KeyNum = 0
             rethrow = StartDB.DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.logAndMessage, 235117,
                         "Error determining next Medications key.", ex,
                         "No remedy is available.", lclClsName & ":Get_Next_Key")
