@@ -136,9 +136,8 @@ Public Class Visit_Procs
     End Sub
 
     Public Sub DB_Delete(ByVal dbtyp As Short, ByVal student_ky As Integer, ByVal num As Short)
-        ' rev_no is passed as 0 here, so only revision 0 of the visit is deleted, not all
-        ' revisions.
-        Me.DB_Delete(dbtyp, student_ky, num, CShort(0), CShort(0), CShort(-1))
+        ' rev_no is passed as -1 here, so every revision of the visit is deleted.
+        Me.DB_Delete(dbtyp, student_ky, num, CShort(-1), CShort(0), CShort(-1))
     End Sub
 
     Public Sub DB_Delete(ByVal dbtyp As Short, ByVal student_ky As Integer, ByVal num As Short, ByVal rev_no As Short)
