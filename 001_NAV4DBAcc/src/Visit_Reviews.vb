@@ -176,9 +176,10 @@ Public Class Visit_Reviews
         sc &= " And Date_Time = " & Prep_Fld(DatTim, True)
         sc &= " And Review_Action = " & Prep_Fld(Action)
 
-        ' The existence check always runs against NA_Globals.DBType, whatever dbtyp was
-        ' passed.
-        If Not DB_Access.RowsExist(NA_Globals.DBType, "Visit_Review", sc) Then
+        ' The existence check runs against the passed dbtyp, or NA_Globals.DBType when it is -1.
+        Dim chkTyp As Short = dbtyp
+        If chkTyp = -1 Then chkTyp = NA_Globals.DBType
+        If Not DB_Access.RowsExist(chkTyp, "Visit_Review", sc) Then
             ' add the record to the DB
             Dim rec As New Visit_Review
             With rec
