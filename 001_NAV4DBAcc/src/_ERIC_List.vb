@@ -573,7 +573,7 @@ Public Class Visit_Med
             Me.Visit_No = UnPrep_FldS(ar(1))
             Me.Revision_No = UnPrep_FldS(ar(2))
             Me.Med_Key = UnPrep_FldS(ar(3))
-            Me.Med_No = UnPrep_FldS(ar(4))
+            Me.Med_No = UnPrep_FldI(ar(4))
             Me.Med_Time = UnPrep_FldS(ar(5))
             Me.Strength = UnPrep_FldC(ar(6))
             Me.Dosage = UnPrep_FldC(ar(7))
