@@ -976,7 +976,7 @@ SkipOut:
             For inds = 0 To .Count - 1
                 With .Item(inds)
                     If inds = indx Then Continue For
-                    If Not .Frequency.Contains("PRN") Then Continue For
+                    If Not .Frequency.ToUpper.Contains("PRN") Then Continue For
                     If .Med_Key = -1 Then
                         testKey = .Student_Key.ToString & "-" & .Med_No.ToString
                     Else
@@ -1119,6 +1119,7 @@ SkipOut:
             ' Update their med data
             Dim P1 As New clsSchedMeds, incr As Integer
             UpdateRec = P1.LoadData(dat, True, schlList, "std.Student_Key = " & StudKey.ToString, UserLst)
+            If UpdateRec = -1 Then Exit Function
             incr = -1
             For indx = Me.Count - 1 To 0 Step -1
                 If incr < Me.Item(indx).ReferenceNo Then incr = Me.Item(indx).ReferenceNo
