@@ -94,7 +94,7 @@ Public Class dispClrItem
         End Get
         Set(value As SolidColorBrush)
             lclForeColor = value
-            NotifyPropertyChanged("Color")
+            NotifyPropertyChanged("ForeColor")
         End Set
     End Property
     Private lclKey As Integer
