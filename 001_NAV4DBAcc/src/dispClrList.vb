@@ -213,7 +213,7 @@ Public Class dispClrList
 			End If
 
 			' if user forgot shift to rev sort allow return to original with two clicks
-			If fldName = fldLast Then
+			If fldName = fldLast AndAlso Not noReverse Then
 FlipMe:
 				For idx As Integer = itms To 1 Step -1
 					Dim DI As dispClrItem = Me.Items(itms)
@@ -224,7 +224,7 @@ FlipMe:
 				Exit Sub
 			End If
 
-			If fldName = fldLast.Replace("*", "") Then
+			If fldName = fldLast.Replace("*", "") AndAlso Not noReverse Then
 				doRev = True
 			End If
 
