@@ -16,10 +16,10 @@ Public Class FTP_Trans
 
     Private Sub FTP_Trans_MouseMove(sender As Object, e As Input.MouseEventArgs) Handles Me.MouseMove
         If e.LeftButton = Input.MouseButtonState.Pressed Then
-            Dim p As System.Windows.Point = e.GetPosition(Me)
-            ' I am relative to that, so (0,0) is my top left  
-            Me.curX = p.X
-            Me.curY = p.Y
+            Me.DragMove()
+            ' DragMove returns when the button is released, so this is the final screen position
+            Me.curX = Me.Left
+            Me.curY = Me.Top
             e.Handled = True
         End If
 
