@@ -86,9 +86,8 @@ Public Class FloatMsg
         End Set
     End Property
     Public Sub Show()
-        ' The program is looked up in the current working directory, so changing the working
-        ' directory changes which file is found.
-        Dim execName As String = System.IO.Directory.GetCurrentDirectory & "\NA_AsyncMsg.exe"
+        ' The program is looked up in the application's base directory.
+        Dim execName As String = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "NA_AsyncMsg.exe")
         If IO.File.Exists(execName) Then
             Dim qrys As String = ""
 
@@ -97,7 +96,7 @@ Public Class FloatMsg
             ' /D for Display time (seconds)
             If lclDisplayTime > 0 Then qrys &= " /D " & lclDisplayTime.ToString
             ' /H for Heading (Title)
-            If lclTitle.Trim.Length > 0 Then qrys &= " /H " & """" & lclTitle & """"
+            If lclTitle.Trim.Length > 0 Then qrys &= " /H " & """" & lclTitle.Replace("""", "\""") & """"
             ' /L for left side distance from edge
             If lclLeft >= 0 Then qrys &= " /L " & lclLeft.ToString
             ' /S to play sound or not
@@ -105,10 +104,11 @@ Public Class FloatMsg
             ' /T Top side distance from edge
             If lclTop >= 0 Then qrys &= " /T " & lclTop.ToString
             ' /X to display msg 
-            If lclDisplayText.Trim.Length > 0 Then qrys &= " /X " & """" & lclDisplayText & """"
+            If lclDisplayText.Trim.Length > 0 Then qrys &= " /X " & """" & lclDisplayText.Replace("""", "\""") & """"
 
             ' Show returns without waiting for the message program to finish.
-            Process.Start(execName, qrys)
+            Using proc As Process = Process.Start(execName, qrys)
+            End Using
         Else
             If lclPlaySound Then
                 Dim csound As New Microsoft.VisualBasic.Devices.Audio()
