@@ -108,7 +108,7 @@ Module GenTools
    '----------------------------------------------------------------
    Public Function ReadFile(ByRef FN As String) As String()
       Try
-         If Not File.Exists(FN) Then Return New String(0) {}
+         If Not File.Exists(FN) Then Return New String() {}
          Return File.ReadAllLines(FN)
       Catch ex As Exception
          Return New String(0) {}
@@ -153,7 +153,7 @@ Module GenTools
             If rtn = 0 Then
                rtn = Copy_Rpt(new_fn, old_fn, verbose)
                If rtn = 0 Then
-                  Kill_Rpt(newFN, verbose)
+                  Kill_Rpt(newFN, Not verbose)
                Else 'copy failed; rename back
                   Rename_Rpt(newFN, old_fn, verbose)
                End If
