@@ -112,7 +112,7 @@ Public Module SafeNativeMethods
             If key IsNot Nothing Then
                 rv = key.GetValue(typ, "").ToString()
                 rv = rv.Replace("%UserProfile%", up)
-
+                key.Close()
             End If
 
         Catch ex As Exception
