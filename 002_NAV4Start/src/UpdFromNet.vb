@@ -160,22 +160,25 @@ Module UpdFromNet
          '-------------------------------------------------------------------------------------
          Dim fn As String
          Dim rtn As Integer
+         Dim ok As Boolean = True
          For x As Integer = 0 To file_list.Count - 2 Step 2
             fn = file_list.Item(x + 1)
             '--------------------------------------------------------------
             If "2" = rollback.Substring(x + 1, 1) Then 'copied from net, so remove new version
                rtn = Kill_Rpt(NA_Dir & fn, True)
-               If rtn = 0 Then 'successful, so rename backup to original
+               If rtn = 0 AndAlso rollback.Substring(x, 1) = "1" Then 'successful, so rename backup to original
                   rtn = Rename_Rpt(NA_Dir & fn & "_old", NA_Dir & fn)
                End If
+               If rtn <> 0 Then ok = False
             End If
             '--------------------------------------------------------------
-            If rollback.Substring(x, 1) = "1" Then 'renamed current version to _old, so now rename to original
+            If rollback.Substring(x, 1) = "1" AndAlso rollback.Substring(x + 1, 1) <> "2" Then 'renamed current version to _old, so now rename to original
                rtn = Rename_Rpt(NA_Dir & fn & "_old", NA_Dir & fn)
+               If rtn <> 0 Then ok = False
             End If
          Next
          '-------------------------------------------------------------------------------------
-         Return True
+         Return ok
       Catch ex As Exception
          Put2LogFile("RollBackFiles: Error - " & ex.Message)
       End Try
