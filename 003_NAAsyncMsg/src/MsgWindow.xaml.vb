@@ -101,6 +101,7 @@ Partial Public Class MsgWindow
         If tmr_Fade IsNot Nothing Then
             tmr_Fade.IsEnabled = False
         End If
+        Me.BeginAnimation(UIElement.OpacityProperty, Nothing)
         Me.Opacity = 1
 
         ' Reset the timers
@@ -334,8 +335,8 @@ Partial Public Class MsgWindow
                         End If
                     Case Is = "D" ' lclDisplayTime
                         ' Seconds to display
-                        If Arg.Length > 0 Then
-                            ' Non-numeric text makes CInt throw. Decimals are rounded to even, so
+                        If IsNumeric(Arg) Then
+                            ' Non-numeric text leaves the default. Decimals are rounded to even, so
                             ' "2.5" gives 2.
                             lclDisplayTime = CInt(Arg)
                         End If
@@ -345,7 +346,7 @@ Partial Public Class MsgWindow
                             lclTitle = Arg
                         End If
                     Case Is = "L" ' lclLeft
-                        If Arg.Length > 0 Then
+                        If IsNumeric(Arg) Then
                             lclLeft = CInt(Arg)
                         End If
                     Case Is = "S" ' lclPlaySound
@@ -359,7 +360,7 @@ Partial Public Class MsgWindow
                                 lclPlaySound = False
                         End Select
                     Case Is = "T" '"TopRow"
-                        If Arg.Length > 0 Then
+                        If IsNumeric(Arg) Then
                             lclTop = CInt(Arg)
                         End If
                     Case Is = "X" ' display message (X may be shifted to capital case)
