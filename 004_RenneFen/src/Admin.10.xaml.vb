@@ -91,17 +91,21 @@ Partial Public Class Admin
                     End If
 
                 Case "lv_Schools"
-                    Dim workDisp As dispSimpleItem = DirectCast(lv_Schools.SelectedItem, dispSimpleItem)
-                    workDisp.IsChecked = Not workDisp.IsChecked
-                    procSchoolChange(workDisp)
+                    If lv_Schools.SelectedIndex > -1 Then
+                        Dim workDisp As dispSimpleItem = DirectCast(lv_Schools.SelectedItem, dispSimpleItem)
+                        workDisp.IsChecked = Not workDisp.IsChecked
+                        procSchoolChange(workDisp)
+                    End If
 
                 ' This may look wrong but actually right in that if the operator puts a bullet on a field then they want to see 
                 ' it's values and be able to change the checkmark on these values.   Up arrow and down arrow will allow you to
                 ' navigate beetween this ListView and the 'fields selected' list while it has the current focus  
                 Case "lv_fldValues"
-                    Dim workDisp As dispSimpleItem = DirectCast(lv_fldValues.SelectedItem, dispSimpleItem)
-                    workDisp.IsChecked = Not workDisp.IsChecked
-                    Update_FldValues()
+                    If lv_fldValues.SelectedIndex > -1 Then
+                        Dim workDisp As dispSimpleItem = DirectCast(lv_fldValues.SelectedItem, dispSimpleItem)
+                        workDisp.IsChecked = Not workDisp.IsChecked
+                        Update_FldValues()
+                    End If
 
                 Case "lv_CS_List"
                     Dim selIDX As Integer = lv_CS_List.SelectedIndex
