@@ -300,13 +300,16 @@ Partial Public Class Admin
                         If uiTrace Then Logit.LogMulti("Admin.dg_ImmReqs_PreviewKeyDown: " & _
                                       "Attempt to delete immunization record.")
                         e.Handled = True
+                        max_row = disp_ImmReqs.IndexOf(dith)
                         If Delete_Imm(dith) Then
                             ' Keeps the index inside the list after a row has been removed.
                             If max_row >= disp_ImmReqs.Count Then
                                 max_row = disp_ImmReqs.Count - 1
                             End If
-                            dith = disp_ImmReqs(max_row)
-                            dg_ImmReqs_LocationSet(dith) ' Moves focus to name entry for new row
+                            If max_row >= 0 Then
+                                dith = disp_ImmReqs(max_row)
+                                dg_ImmReqs_LocationSet(dith) ' Moves focus to name entry for new row
+                            End If
                             Return
                         End If
                     End If
@@ -332,9 +335,9 @@ Partial Public Class Admin
                 End If
             End If
         ElseIf e.Key = Key.Tab OrElse e.Key = Key.Return Then
-            If dith.Immunization_Number <= 999 Then
-                Dim errMsg As String = ""
-                If dg_ImmReqs_LocationGet(sender, dith, col) Then
+            Dim errMsg As String = ""
+            If dg_ImmReqs_LocationGet(sender, dith, col) Then
+                If dith.Immunization_Number <= 999 Then
                     ' Marked handled so the grid's own Tab/Enter navigation does not also move;
                     ' MoveIfValid chooses the next cell.
                     e.Handled = True
