@@ -314,7 +314,7 @@ Partial Public Class Admin
                     cmd_goto_ServerSetup.Visibility = Visibility.Visible
                 End If
 
-                If cmd_goto_ServerSetup.Visibility Then
+                If cmd_goto_ServerSetup.Visibility = Visibility.Visible Then
                     If File.Exists(uiAppPath_pgm & "SrvrSetup\NA_SrvrSetup.exe") Then
                         cmd_goto_ServerSetup.Visibility = Visibility.Visible
                     ElseIf File.Exists(uiAppPath_pgm & "Support\NA_SrvrSetup.exe") Then
