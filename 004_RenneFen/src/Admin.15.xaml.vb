@@ -104,7 +104,7 @@ Partial Public Class Admin
     End Function
 
     Private Function is_lv_FldValues_Expanded() As Boolean
-        Return grd_Selections.RowDefinitions(1).Height = New GridLength(0, GridUnitType.Star)
+        Return grd_Selections.RowDefinitions(1).Height = New GridLength(1, GridUnitType.Star)
     End Function
 
     ''' <summary>
@@ -148,7 +148,7 @@ Partial Public Class Admin
                     Case Else
                         errloc = 7
                         msg = "Please select the type of Form Letter you want."
-                        ShowMsg(msg, "Report cannot be run") : cbo_ScreeningType.Focus() : Exit Sub
+                        ShowMsg(msg, "Report cannot be run") : cbo_FormLtrTypes.Focus() : Exit Sub
                 End Select
             End If
 
@@ -392,6 +392,7 @@ Sect_End:
             useDflt = True : indx = rpt_SelFlds.Find_Index("Screenings", "Screening_Date")
             If indx = -1 Then
                 rpt_SelFlds.Add(selFlds.CopyItem(selFlds.Find_Index("Screenings", "Screening_Date")))
+                indx = rpt_SelFlds.Count() - 1
                 Dim lastOne = rpt_SelFlds(rpt_SelFlds.Count() - 1) : lastOne.UniqKey = 1 + rpt_SelFlds.Get_Highest_KeyNo()
                 lastOne.DataSelected = dfltVal : lastOne.Comparators = "-" & lastOne.Comparators.Replace("-", "")
                 disp_FldsList.Add(New dispAuxRec(Convert.ToChar(249), lastOne.DisplayText.Trim(), dfltVal, lastOne.Index.ToString(), lastOne.UniqKey))
