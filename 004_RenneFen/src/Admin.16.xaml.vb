@@ -166,7 +166,7 @@ Inherits System.Windows.Window
                         sel = cbo_FldOperation.Items.Count - 1
                     End If
                 Else
-                    sqlItm.Comparators.Replace(itm, "")
+                    sqlItm.Comparators = sqlItm.Comparators.Replace(itm, "")
                 End If
             End If
         Next
