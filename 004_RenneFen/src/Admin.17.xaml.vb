@@ -173,6 +173,12 @@ Partial Public Class Admin
                     Case 106
                         sTbl = "E-mail"
                         iDB = NA_Globals.DBType
+                    Case 104
+                        sTbl = "Data_Source"
+                        iDB = NA_Globals.DBType
+                    Case 107
+                        sTbl = "HearingHzLevel"
+                        iDB = NA_Globals.DBType
                     Case Else
                         sTbl = "Unknown"
                 End Select
