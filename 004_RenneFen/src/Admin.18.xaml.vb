@@ -67,6 +67,7 @@ Partial Public Class Admin
                                                                 "Admin:dg_ImmReqs_KeyDown")
                     ' HandleError decides whether the exception propagates to the caller.
                     If rethrow Then Throw
+                    Exit Function
                 End Try
 
                 '_____ Immunization deleted, remove it from the Display _____
