@@ -247,7 +247,7 @@ Partial Public Class Admin
                     reply &= " '~' + Source_Type + '~' + Contact_Type + '~' +"
                     ' Text columns such as Source_Type go into key1, so single quotes are doubled
                     ' before key1 is placed inside the SQL literal.
-                    reply &= " Cast(Contact_Key as varchar(8)) > '" & key1.Replace("'", "''")
+                    reply &= " Right('0000000' + Cast(Contact_Key as varchar(8)),8) > '" & key1.Replace("'", "''")
                     reply &= "' Order By Source_Key, Source_Type, Contact_Type, Contact_Key"
                     NA_Globals.ConnectionStringMain = from_connstr
                     tableX5.Clear()
@@ -271,9 +271,9 @@ Partial Public Class Admin
                     ' This must use the same padding and '~' separators as the Where clause, or
                     ' the next batch starts at the wrong place. Example: Source_Key 1234,
                     ' Source_Type "A", Contact_Type "B" and Contact_Key 56 give
-                    ' "000001234~A~B~56".
+                    ' "000001234~A~B~00000056".
                     key1 = item.Source_Key.ToString("000000000") & "~" & item.Source_Type & "~" &
-                           item.Contact_Type & "~" & item.Contact_Key.ToString
+                           item.Contact_Type & "~" & item.Contact_Key.ToString("00000000")
                     item = Nothing
                     ' Each batch resumes after the key of the last row written. If a batch ends on
                     ' the same key as the previous batch, the Where clause made no progress.
@@ -371,9 +371,9 @@ Partial Public Class Admin
                     reply &= " From Students (Nolock) Left Join ImmunNotice (Nolock)"
                     reply &= " On ImmunNotice.Student_Key = Students.Student_Key"
                     reply &= " Where Right('00000000' + Cast(ImmunNotice.Student_Key as varchar(8)),9) +"
-                    ' Notice_No is left unpadded both here and in key1 below; the two must stay
+                    ' Notice_No is padded to 2 digits both here and in key1 below; the two must stay
                     ' identical.
-                    reply &= " '~' + Cast(Notice_No as varchar(2)) > '" & key1.Replace("'", "''")
+                    reply &= " '~' + Right('0' + Cast(Notice_No as varchar(2)),2) > '" & key1.Replace("'", "''")
                     reply &= "' Order By ImmunNotice.Student_Key, Notice_No"
                     NA_Globals.ConnectionStringMain = from_connstr
                     tableX5.Clear()
@@ -392,7 +392,7 @@ Partial Public Class Admin
                     SafeNativeMethods.Do_Events()
                     tableX5.DB_Add()
                     Dim item = tableX5(tableX5.Count - 1)
-                    key1 = item.Student_Key.ToString("000000000") & "~" & item.Notice_No.ToString
+                    key1 = item.Student_Key.ToString("000000000") & "~" & item.Notice_No.ToString("00")
                     item = Nothing
                     If last_key1 = key1 Then    ' Databases are equal
                         Exit Do
@@ -656,7 +656,7 @@ Partial Public Class Admin
                     ' rows at a time.
                     reply = "Select Top " & topx.ToString & " * From Visit_Log (Nolock)"
                     reply &= " Where Right('00000000' + Cast(Visit_Log.Student_Key as varchar(8)),9) +"
-                    reply &= " '~' + Cast(Visit_No as varchar(4)) +"
+                    reply &= " '~' + Right('000' + Cast(Visit_No as varchar(4)),4) +"
                     reply &= " '~' + Cast(Revision_No as varchar(2)) > '" & key1.Replace("'", "''")
                     reply &= "' Order By Visit_Log.Student_Key, Visit_No, Revision_No"
                     NA_Globals.ConnectionStringMain = from_connstr
@@ -678,7 +678,7 @@ Partial Public Class Admin
                     SafeNativeMethods.Do_Events()
                     tableX5.DB_Add()
                     Dim item = tableX5(tableX5.Count - 1)
-                    key1 = item.Student_Key.ToString("000000000") & "~" & item.Visit_No.ToString
+                    key1 = item.Student_Key.ToString("000000000") & "~" & item.Visit_No.ToString("0000")
                     key1 &= "~" & item.Revision_No.ToString
                     item = Nothing
                     If last_key1 = key1 Then    ' Databases are equal
@@ -894,9 +894,9 @@ Partial Public Class Admin
                     reply &= " On Visit_Review.Student_Key = Students.Student_Key"
                     reply &= " Where Right('00000000' + Cast(Visit_Review.Student_Key as varchar(8)),9) +"
                     reply &= " '~' + Cast(Visit_No as varchar(4)) +"
-                    ' Style 112 keeps only the date part of Date_Time, so the key, and therefore
-                    ' the paging, works on the day, not the time.
-                    reply &= " '~' + Convert(varchar, Date_Time, 112) +"
+                    ' Style 121 keeps the date and the time of Date_Time to the millisecond, so the
+                    ' key, and therefore the paging, follows the Order By.
+                    reply &= " '~' + Convert(varchar, Date_Time, 121) +"
                     reply &= " '~' + Review_Action > '" & key1.Replace("'", "''")
                     reply &= "' Order By Visit_Review.Student_Key, Visit_No, Date_Time, Review_Action"
                     NA_Globals.ConnectionStringMain = from_connstr
@@ -925,8 +925,8 @@ Partial Public Class Admin
                     End Try
                     Dim item = tableX5(tableX5.Count - 1)
                     key1 = item.Student_Key.ToString("000000000") & "~" & item.Visit_No.ToString
-                    ' Matches the style 112 date text used in the Where clause.
-                    key1 &= "~" & item.Date_Time.ToString("yyyyMMdd")
+                    ' Matches the style 121 date and time text used in the Where clause.
+                    key1 &= "~" & item.Date_Time.ToString("yyyy-MM-dd HH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture)
                     key1 &= "~" & item.Review_Action
                     item = Nothing
                     If last_key1 = key1 Then    ' Databases are equal
