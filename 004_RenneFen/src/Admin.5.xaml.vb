@@ -78,7 +78,7 @@ Partial Public Class Admin
             FD1.DefaultExt = "txt"
             tstr2 = "Text Files (*.txt)|*.txt"
             FD1.Filter = tstr2
-            FD1.ShowDialog()
+            If Not FD1.ShowDialog().GetValueOrDefault() Then Exit Sub
             tstr3 = FD1.FileName
             ' An empty name leaves the text box unchanged.
             If tstr3.Length = 0 Then
@@ -402,7 +402,7 @@ Partial Public Class Admin
                         If lst_ndx >= SLen Then
                             ReDim sa1(1)
                         Else
-                            ReDim Preserve sa1(SLen - lst_ndx)
+                            ReDim Preserve sa1(SLen - lst_ndx - 1)
                         End If
                     End If
                 End If
@@ -426,6 +426,7 @@ Partial Public Class Admin
                     ' listed, the statement ends "Not IN(4, 7, 12)". The statement text is kept in
                     ' tstr1 so the save loop can test keys against it.
                     tstr1 = "Delete From MedsList Where Med_Key Not IN(" & tstr2 & ")"
+                    If tstr2.Length = 0 Then tstr1 = "Delete From MedsList"
 
                     DB_Access.Run_SQL_Cmd(NA_Globals.DBType, tstr1, ndx, rcdcnt)
 
@@ -731,8 +732,8 @@ Partial Public Class Admin
                             ' If the (New Item) placeholder was selected, select the first
                             ' real item instead so it is ready for user input.
                             ndx2 = 1
-                        ElseIf ndx2 >= ikey Then
-                            ndx2 = ikey - 1
+                        ElseIf ndx2 > ikey Then
+                            ndx2 = ikey
                         End If
 
                         lst_List.SelectedIndex = ndx2
