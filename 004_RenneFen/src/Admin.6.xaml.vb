@@ -48,7 +48,7 @@ Partial Public Class Admin
             fDlg.DefaultExt = "sql"
             fDlg.Filter = ffilter
             fDlg.FilterIndex = 1
-            fDlg.ShowDialog()
+            If Not fDlg.ShowDialog().GetValueOrDefault() Then Return
             fname = fDlg.FileName
             If fname.Length = 0 Then Return
 
@@ -160,7 +160,7 @@ Partial Public Class Admin
             ffltr = "SQL Databases (*.mdf)|*.mdf|All files (*.*)|*.*"
             objOpenFileDialog.Filter = ffltr
 
-            objOpenFileDialog.ShowDialog()
+            If Not objOpenFileDialog.ShowDialog().GetValueOrDefault() Then Return
 
             fname = objOpenFileDialog.FileName
             If fname.Length = 0 Then Return
@@ -170,7 +170,7 @@ Partial Public Class Admin
                 ' is reloaded from the list first so both hold the same items in the same order.
                 .Load_cbo(cbo_DB_Loc)
                 idx = lst_DB_Loc.GetIndex(fname)
-                If idx > 0 Then
+                If idx >= 0 Then
                     cbo_DB_Loc.SelectedIndex = idx
                 Else
                     ' A name picked here is added only to the combo. It reaches the saved list
