@@ -79,8 +79,7 @@ Partial Public Class Admin
                         fd.CheckPathExists = True
                         Split_PthFn(tFil, tPath, tFName)
                         fd.InitialDirectory = tPath
-                        tFil = tFName
-                        fd.FileName = tFil
+                        fd.FileName = tFName
                     ElseIf opt_StudMove_2.IsChecked Then
                         If tFil.Length = 0 Then
                             sGrade = cbo_MoveGrade.Text
@@ -109,7 +108,7 @@ Partial Public Class Admin
                     fd.DefaultExt = "txt"
                     tFil = "Text Files (*.txt)|*.txt|All Files|*.*"
                     fd.Filter = tFil
-                    fd.ShowDialog()
+                    If Not fd.ShowDialog().GetValueOrDefault Then Return
 
                     tRec_Path = fd.FileName
                     ' An empty file name leaves the text box as it was.
@@ -133,7 +132,7 @@ Partial Public Class Admin
                             Split_PthFn(tRec_Path, tFil, sFileName)
                             ' Split_PthFn puts the directory part in tFil, so a bare name with no
                             ' directory is refused.
-                            If tFil.Length = 0 Then
+                            If tFil.Length = 0 OrElse sFileName.Length = 0 Then
                                 tFil = "Please enter a file name."
                                 ShowMsg(tFil, "Filename Required")
                                 txt_StudMove.Focus()
@@ -473,6 +472,8 @@ Save_CS_Changes:
                 End If
             End If
         Catch ex As Exception
+            Put2LogFile("Admin.txt_2Speech_KeyUp: " & ex.Message)
+            ShowMsg("Speech entry could not be completed." & CRLF & ex.Message, "Speech Entry Error")
         End Try
 
     End Sub
