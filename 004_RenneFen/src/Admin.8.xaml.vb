@@ -33,17 +33,17 @@ Partial Public Class Admin
         If sndr.IsReadOnly Then Return
 
         NewText = sndr.Text
-        ' Option Compare Text makes these "=" checks case-insensitive. An edit that only changes
-        ' letter case, such as "main st" to "Main St", returns early and is not saved.
+        ' These checks use a binary StrComp, so an edit that only changes letter case, such as
+        ' "main st" to "Main St", is saved.
         Select Case fldNdx
             Case 0 ' address 1
-                If current_Contact.ContactData.Address1 = NewText Then Return
+                If StrComp(current_Contact.ContactData.Address1, NewText, CompareMethod.Binary) = 0 Then Return
                 current_Contact.ContactData.Address1 = NewText
             Case 1 ' address 2
-                If current_Contact.ContactData.Address2 = NewText Then Return
+                If StrComp(current_Contact.ContactData.Address2, NewText, CompareMethod.Binary) = 0 Then Return
                 current_Contact.ContactData.Address2 = NewText
             Case 2 ' city
-                If current_Contact.ContactData.City = NewText Then Return
+                If StrComp(current_Contact.ContactData.City, NewText, CompareMethod.Binary) = 0 Then Return
                 current_Contact.ContactData.City = NewText
                 ' Only an empty Zip is auto-filled from the city. The lookup result is also
                 ' written to txt_RelAddr_4 so the box matches the record. That box's own handler
@@ -56,13 +56,13 @@ Partial Public Class Admin
                     End If
                 End If
             Case 3 ' state
-                If current_Contact.ContactData.State = NewText Then Return
+                If StrComp(current_Contact.ContactData.State, NewText, CompareMethod.Binary) = 0 Then Return
                 current_Contact.ContactData.State = NewText
             Case 4 ' zip code
-                If current_Contact.ContactData.Zip = NewText Then Return
+                If StrComp(current_Contact.ContactData.Zip, NewText, CompareMethod.Binary) = 0 Then Return
                 current_Contact.ContactData.Zip = NewText
             Case 5 ' email addr
-                If current_Contact.ContactData.Email = NewText Then Return
+                If StrComp(current_Contact.ContactData.Email, NewText, CompareMethod.Binary) = 0 Then Return
                 current_Contact.ContactData.Email = NewText
             Case Else
                 Return
@@ -150,7 +150,7 @@ Partial Public Class Admin
             Dim selNdx As Integer = cbo_Teachers.SelectedIndex
             Select Case fldNdx
                 Case 0 ' last name
-                    ' String.Compare with ignoreCase False is case-sensitive. Unlike the address
+                    ' String.Compare with ignoreCase False is case-sensitive. As in the address
                     ' fields, a case-only change such as "smith" to "Smith" is saved.
                     If String.Compare(current_Teacher.Last_Name, NewText, False) = 0 Then Exit Sub
                     oldText = current_Teacher.Last_Name
@@ -248,6 +248,7 @@ Partial Public Class Admin
             ' before Cole, and index 0 is removed, leaving [Brown, Bz, Cole] with oldNdx = 1.
             Dim oldNdx As Integer = Teacherlst_All.Get_Index(current_Teacher.Teacher_Key)
             NewText = current_Teacher.FullName
+            Dim moved As Boolean = False
             ' may have to move this teacher in the combobox list's sort order
             For ndx As Integer = 0 To Teacherlst_All.Count - 1
                 If ndx <> oldNdx Then
@@ -263,10 +264,17 @@ Partial Public Class Admin
                             Teacherlst_All.RemoveAt(oldNdx)
                             oldNdx = ndx - 1
                         End If
+                        moved = True
                         Exit For
                     End If
                 End If
             Next
+            ' No other entry sorts at or after the new name, so the teacher goes last.
+            If Not moved AndAlso oldNdx <> -1 Then
+                Teacherlst_All.RemoveAt(oldNdx)
+                Teacherlst_All.Add(current_Teacher)
+                oldNdx = Teacherlst_All.Count - 1
+            End If
             ' Assigning the same list to ItemsSource again would not refresh the ComboBox, because
             ' WPF ignores setting a dependency property to its current value. Clearing it first
             ' makes the ComboBox rebuild from the reordered list. SelectedIndex then reselects the
@@ -275,6 +283,7 @@ Partial Public Class Admin
             cbo_Teachers.ItemsSource = Teacherlst_All
             cbo_Teachers.SelectedIndex = oldNdx
         Catch ex As Exception
+            ShowMsg("Error encountered while updating the teacher list." & CRLF & ex.Message, "Teacher List Error")
         Finally
             ' Cleared in Finally so every exit path, including each Exit Sub inside the Try,
             ' re-arms the handler.
@@ -381,6 +390,10 @@ Partial Public Class Admin
 
         ' In case the phone nbr changed the list order
         Ndx = Teacherlst_All.Get_Index(current_Teacher.Teacher_Key)
+        If Ndx = -1 Then
+            Teacherlst_All.Add(current_Teacher)
+            Return
+        End If
         ' Removes the teacher and puts it back at the same index. When it was last, the removal
         ' leaves Ndx past the end, so Add is used. Example: Count 3, Ndx 2 leaves Count 2 after
         ' removal, and 2 > 1 selects Add.
