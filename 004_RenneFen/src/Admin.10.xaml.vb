@@ -111,12 +111,12 @@ Partial Public Class Admin
                     Dim selIDX As Integer = lv_CS_List.SelectedIndex
                     If selIDX > -1 Then
                         disp_SL_CS_List(selIDX).IsChecked = Not disp_SL_CS_List(selIDX).IsChecked
-                        lv_Sort(lv_CS_List, "Put_Checks2Top")
                         ' A scheme is applied only when it becomes checked. Unchecking still
                         ' refreshes the in-use list.
                         If disp_SL_CS_List(selIDX).IsChecked = True Then
                             Set4SelectedCS(selIDX)
                         End If
+                        lv_Sort(lv_CS_List, "Put_Checks2Top")
                         Put_InUseList()
                     End If
 

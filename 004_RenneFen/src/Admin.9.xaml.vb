@@ -507,6 +507,8 @@ Partial Public Class Admin
                 disp_SL_CS_Fonts.SortByField(colName, False)
             Case "lv_Schools"
                 disp_SL_Schools.SortByField(colName, False)
+            Case "lv_CS_List"
+                disp_SL_CS_List.SortByField(colName, False)
             Case Else
                 Call SoundBeep()
         End Select
