@@ -17,14 +17,14 @@ Public Class Bool2VisibilityConverter
     ''' </summary>
     Function Convert(ByVal value As Object, ByVal targettype As System.Type, ByVal parameter As Object, ByVal culture As System.Globalization.CultureInfo) As Object Implements System.Windows.Data.IValueConverter.Convert
         If parameter IsNot Nothing Then
-            If value.ToString = "True" Then
+            If value IsNot Nothing AndAlso value.ToString = "True" Then
                 value = False
             Else
                 value = True
             End If
         End If
         If Not IsDBNull(value) Then
-            If value.ToString = "True" Then
+            If value IsNot Nothing AndAlso value.ToString = "True" Then
                 Return Visibility.Visible
             Else
                 Return Visibility.Collapsed
@@ -54,14 +54,14 @@ Public Class Bool2BoldConverter
     ''' </summary>
     Function Convert(ByVal value As Object, ByVal targettype As System.Type, ByVal parameter As Object, ByVal culture As System.Globalization.CultureInfo) As Object Implements System.Windows.Data.IValueConverter.Convert
         If parameter IsNot Nothing Then
-            If value.ToString = "True" Then
+            If value IsNot Nothing AndAlso value.ToString = "True" Then
                 value = False
             Else
                 value = True
             End If
         End If
         If Not IsDBNull(value) Then
-            If value.ToString = "True" Then
+            If value IsNot Nothing AndAlso value.ToString = "True" Then
                 Return FontWeights.Bold
             Else
                 Return FontWeights.Normal
