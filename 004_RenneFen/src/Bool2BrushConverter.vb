@@ -31,7 +31,7 @@ Public Class Bool2BrushConverter : Implements IValueConverter
                 value = "Error"
             ElseIf lclttype.ToUpper = "RED" Then
                 value = "Red"
-            ElseIf value.ToString() = "True" Then
+            ElseIf value IsNot Nothing AndAlso value.ToString() = "True" Then
                 value = False
             Else
                 value = True
@@ -40,7 +40,7 @@ Public Class Bool2BrushConverter : Implements IValueConverter
 
         ' Without a parameter, False is transparent, while DBNull and every other value get the
         ' colour scheme brush.
-        If IsDBNull(value) Then
+        If value Is Nothing OrElse IsDBNull(value) Then
             Return brush_ColorScheme
         ElseIf value.ToString = "Required" Then
             Return brush_Required
