@@ -133,9 +133,8 @@ Partial Public Class ControlPanel
             If UserAccess.GetAccess("tSI") = 0 Then cmd_StudentRec.IsEnabled = False
             If UserAccess.GetAccess("tADM") = 0 Then cmd_Admin.IsEnabled = False
 
-            ' Everything from here to Check4Backups shares this Try. A failure loading the picture
-            ' or its colour map therefore also skips the To-Do clock and the reopening of crash
-            ' records, and it is only logged when uiTrace is on.
+            ' The picture and its colour map load in their own Try. A failure there is logged and
+            ' the To-Do clock and the reopening of crash records still run afterwards.
             Try
                 ' Alignment of background image to suit menu.
                 orgTitle = clsListParams.Value("Global", "ShowMenuOnly").Trim
@@ -200,21 +199,21 @@ Partial Public Class ControlPanel
                     End If
                 End If
 
-                ' ==== Moved the following here so that it doesn't start counting down time until the main form is completely loaded.
-                ' Define ToDo_Clock.
-                Dim tmpToDo_Clock As New ToDo_Clock
-                tmpToDo_Clock.Show()
-
-                Call Check4Backups()
-
             Catch ex As Exception
-                If uiTrace Then Logit.LogMulti("Error loading StartUp background image(" & orgTitle & "). Error = " & ex.Message)
+                Logit.LogMulti("Error loading StartUp background image(" & orgTitle & "). Error = " & ex.Message)
             End Try
 
             is_Active = True
 
             ' Save the ControlPanel background color in case program restarts are executed later.
             brush_ColorScheme = cmd_Exit.Background
+
+            ' ==== Moved the following here so that it doesn't start counting down time until the main form is completely loaded.
+            ' Define ToDo_Clock.
+            Dim tmpToDo_Clock As New ToDo_Clock
+            tmpToDo_Clock.Show()
+
+            Call Check4Backups()
 
         Catch ex As Exception
             If uiTrace Then Logit.LogMulti("Error loading ControlPanel form. Error = " & ex.Message)
