@@ -1118,6 +1118,8 @@ Public Class DaysMedsProcs
       DefVal = Date.Today.ToString("M/dd/yy")
       txt_Date.Text = DefVal
       If cur_Date = DefVal Then Exit Sub
+      dg_MedProcs.IsReadOnly = False
+      cur_Date = Date.Today
       isToday = cur_Date = Date.Today
       haveAllRecs = False
       Fill_Form(Date.Today)
@@ -1161,7 +1163,7 @@ Public Class DaysMedsProcs
             End If
             If new_Date > #1/3/1900# Then
                ' A future date is loaded for viewing and printing only.
-               If CDate(tmp_date) > Date.Today Then
+               If new_Date > Date.Today Then
                   SoundBeep()
                   ShowMsg("You may not enter data for a future date." & CRLF _
                         & "The data will be available to view and print only.",
