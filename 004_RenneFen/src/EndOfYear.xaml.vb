@@ -413,6 +413,8 @@ Public Class EndOfYear
       End If
     Catch ex As Exception
       If uiTrace Then Logit.LogMulti("EndOfYear.cmd_DoIt_Click: Error - " & ex.Message)
+      MsgText = "An error stopped the remaining tasks: " & ex.Message
+      Call ShowMsg(MsgText, "End of Year Tasks Stopped")
     Finally
       Me.Cursor = Cursors.Arrow
     End Try
