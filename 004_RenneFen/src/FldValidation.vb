@@ -49,7 +49,7 @@ Module FldValidation
         Else                                    ' a non-null input was entered
             ' The leading zero leaves valid numbers unchanged, so "12" reads as 012 = 12. It also
             ' lets a bare decimal parse.
-            inpStr = "0" & inpStr                   ' gives a number as zero, in case non-numeric entered
+            If Not inpStr.StartsWith("-") Then inpStr = "0" & inpStr ' gives a number as zero, in case non-numeric entered
             Dim numVal As Integer = SharedFns.ParseInt(inpStr, -999888777)
             ' A result equal to the fallback is taken as a parse failure, whatever was typed.
             If numVal = -999888777 Then                 ' if an invalid input
