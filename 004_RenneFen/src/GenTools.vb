@@ -164,16 +164,14 @@ Module GenTools
             If rethrow Then Throw
 
         Catch drex As IO.DriveNotFoundException
-            If CD_retry AndAlso to_fn.Length > 3 Then
+            If CD_retry AndAlso to_fn.Length > 3 AndAlso to_fn.Substring(1, 1) = ":" AndAlso "CD" = SafeNativeMethods.DetermineDriveType(to_fn) Then
                 ' On a missing CD drive, the target is redirected into the local CD Burning
                 ' staging folder. For example, "E:\Reports\a.txt" becomes "<Local
                 ' AppData>\Microsoft\CD Burning\Reports\a.txt". Passing False as CD_retry allows
                 ' at most one redirect.
-                If to_fn.Substring(1, 1) = ":" AndAlso "CD" = SafeNativeMethods.DetermineDriveType(to_fn) Then
-                    pth = SafeNativeMethods.GetFolderPath("Local AppData")
-                    pth = SharedFns.EndDelim(pth) & "Microsoft\CD Burning\"
-                    Return Copy_Rpt(from_fn, pth & to_fn.Substring(3), verbose, False)
-                End If
+                pth = SafeNativeMethods.GetFolderPath("Local AppData")
+                pth = SharedFns.EndDelim(pth) & "Microsoft\CD Burning\"
+                Return Copy_Rpt(from_fn, pth & to_fn.Substring(3), verbose, False)
             Else
                 lResult = 235464
                 errmsg = errmsg.Replace("XXX", "Drive not found")
@@ -335,7 +333,7 @@ Module GenTools
         Try
             srclns = ReadFile(FN)
             ln = srclns.GetUpperBound(0) + 1
-            If ln < 1 Then
+            If ln < 1 OrElse srclns(srclns.GetLowerBound(0)) Is Nothing Then
                 stmt = "Could not find valid resource file '" & FN & "'."
                 stmt &= CRLF & "This file is required to update the database."
                 stmt &= CRLF & CRLF & "The program cannot continue."
@@ -658,7 +656,7 @@ Module GenTools
             ' The delete and all inserts share one transaction, so a failure restores the previous
             ' list.
             DB_Access.Transaction("Begin")  ' making sure old version really gone before saving new
-            DB_Access.Run_SQL_Cmd(NA_Globals.DBType, stmt)
+            DB_Access.Run_SQL_Cmd(dbtyp, stmt)
 
             For i = 0 To lng - 1
                 stmt = lst(lower + i)
