@@ -89,7 +89,7 @@ Partial Module Generic
         Dim cell As DataGridCell = TryCast(presenter.ItemContainerGenerator.ContainerFromIndex(nCol), DataGridCell)
         If cell Is Nothing Then
             ' cells might be virtualized, so scroll them into view
-            dgGrid.ScrollIntoView(row, dgGrid.Columns(nCol))
+            dgGrid.ScrollIntoView(dgGrid.Items(nRow), dgGrid.Columns(nCol))
             cell = TryCast(presenter.ItemContainerGenerator.ContainerFromIndex(nCol), DataGridCell)
         End If
 
@@ -320,7 +320,7 @@ Partial Module Generic
         Dim valid As Boolean = False
         retVal = inp.Trim
         'If it has any alpha characters in it, just leave as is
-        If Not retVal Like "*[A-Za-wy-z]*" Then
+        If Not retVal Like "*[A-WY-Za-wy-z]*" Then
             retVal = retVal.Replace(" ", "")
             retVal = retVal.Replace("-", "")
             retVal = retVal.Replace("(", "")
@@ -609,8 +609,8 @@ Partial Module Generic
         Dim curGrd As Integer
         Dim maxCurGrd As Integer = -9
         Dim minCurGrd As Integer = -9
-        Dim maxGrade As Integer = -9
-        Dim minGrade As Integer = -9
+        Dim maxGrade As Integer = -99
+        Dim minGrade As Integer = 99
         Dim aryIndx As Integer
         Dim foundRow As Boolean
         Dim lType As Short 'Keys for INILists.GetSource
@@ -677,8 +677,8 @@ Partial Module Generic
             ' The output covers every integer from the lower bound to the upper bound of the list
             ' grades and the database grades together, including gaps. For example, list grades
             ' 0..5 with database grades -1..8 give -1..8.
-            If minCurGrd < minGrade Then minGrade = minCurGrd
-            If maxCurGrd > maxGrade Then maxGrade = maxCurGrd
+            If minCurGrd <> -9 AndAlso minCurGrd < minGrade Then minGrade = minCurGrd
+            If maxCurGrd <> -9 AndAlso maxCurGrd > maxGrade Then maxGrade = maxCurGrd
             For aryIndx = minGrade To maxGrade
                 vals.Add(Convert_Grade(aryIndx))
             Next
