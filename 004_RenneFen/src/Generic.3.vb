@@ -361,11 +361,14 @@ Partial Module Generic
         Dim key As RegistryKey = Registry.LocalMachine
         Dim subKey As RegistryKey = key.OpenSubKey("Software\\Microsoft\\Microsoft SQL Server\\", False)
         Dim instKey As RegistryKey
-        Dim setupKey As RegistryKey
+        Dim setupKey As RegistryKey = Nothing
 
         If subKey Is Nothing Then Return ""
         KeyNames = subKey.GetSubKeyNames()
-        If KeyNames.Length = 0 Then Return ""
+        If KeyNames.Length = 0 Then
+            subKey.Close()
+            Return ""
+        End If
 
         ' The first Express instance whose Data folder under SQLDataRoot holds the .mdf file wins.
         ' The result ends with a backslash, and "" means none was found.
@@ -373,8 +376,11 @@ Partial Module Generic
             instName = KeyNames(idx)
             If instName.StartsWith("MSSQL.") Then
                 instKey = subKey.OpenSubKey(instName, False)
+                If instKey IsNot Nothing Then instKey.Close()
+                If setupKey IsNot Nothing Then setupKey.Close()
                 setupKey = subKey.OpenSubKey(instName & "\\Setup\\", False)
-                edition = setupKey.GetValue("Edition").ToString
+                If setupKey Is Nothing Then Continue For
+                edition = setupKey.GetValue("Edition", "").ToString
                 If edition.Contains("Express") Then
                     fldrPath = setupKey.GetValue("SQLDataRoot").ToString
                     If fldrPath.Length > 0 Then
@@ -395,6 +401,9 @@ Partial Module Generic
                 End If
             End If
         Next
+
+        If setupKey IsNot Nothing Then setupKey.Close()
+        subKey.Close()
 
         Return retVal
 
