@@ -120,6 +120,7 @@ Partial Module Generic
             DB_Access.Transaction("Commit")
         Catch ex As Exception
             DB_Access.Transaction("Rollback")
+            upd_cnt = curCnt
             rethrow = errhdlr.HandleError(Error_Handler.ErrActions.UserErr_NoRethrow, 235422, _
                     "Medications not updated to current level", ex, "No remedy is available.", _
             "Generic:MedCount_Upd")
@@ -416,6 +417,7 @@ Partial Module Generic
             rtf_Cntrl.SetRTF(txt)
         Catch ex As Exception
             'Probably not text - will need to display it as is
+            buggyText = True
             Put2LogFile("Generic.RTF_Control_Fill: Error - " & ex.Message)
             ShowMsg("There was a problem loading the text of your formletter." _
                     & CRLF & "The formatting may be lost.", "Error loading Form Letter")
@@ -427,7 +429,7 @@ Partial Module Generic
             End Try
         End Try
 
-        ' Always returns False.
+        ' Returns True when the text could not be loaded as RTF.
         Return buggyText
     End Function
 
@@ -500,7 +502,7 @@ Partial Module Generic
         Dim idx As Integer, stud_nam As String, msg As String
 
         Try
-            ' A negative dispno is an index into disp_VisitRecs, so -3 shows item 3. A negative
+            ' A negative dispno is a position in disp_VisitRecs, so -3 shows the third item. A negative
             ' value beyond the count falls through to the person lookup.
             If dispno < 0 AndAlso Math.Abs(dispno) <= disp_VisitRecs.Count Then
                 'Display an existing visit record
@@ -509,7 +511,7 @@ Partial Module Generic
                     Call ShowMsg(msg, "Access Denied")
                     Exit Sub
                 End If
-                Call disp_VisitRecs.ShowItem(Math.Abs(dispno))
+                Call disp_VisitRecs.ShowItem(Math.Abs(dispno) - 1)
             Else
                 'This can be a student, a staff member, or administration
                 idx = studlst_All.Find_Index(ky)
@@ -517,7 +519,7 @@ Partial Module Generic
                     stud_nam = studlst_All(idx).Student_Name
                 Else
                     idx = Teacherlst_All.Get_Index(ky)
-                    If idx > 0 Then
+                    If idx > -1 Then
                         stud_nam = Teacherlst_All(idx).FullName
                         is_tchr = True
                     ElseIf ky = Lcl_School.School_No Then
