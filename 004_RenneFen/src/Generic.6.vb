@@ -102,7 +102,7 @@ Partial Module Generic
 
                     Else
                         ' The last item's text decides which format the added entry uses.
-                        comboString = cbo.Items.Item(cbo.Items.Count - 1).ToString()
+                        comboString = CType(cbo.Items.Item(cbo.Items.Count - 1), ComboBoxItem).Content.ToString()
                         ' Five trailing spaces keep Substring(0, 5) from throwing on short text. A
                         ' "-" in the first five characters selects the format that includes the
                         ' user name.
@@ -373,7 +373,7 @@ Partial Module Generic
                         strt = vstNo.ToString & "|" & sNo.ToString
 
                         '** Now, see if we've already created the same date entry.
-                        If Not fnd.Contains(strt) Then
+                        If Not ("?" & fnd).Contains("?" & strt & "?") Then
                             fnd &= strt & "?"
 
                             '** And flag old.
@@ -801,7 +801,7 @@ Partial Module Generic
         ' The same timestamp is used for both install dates.
         Dim todaysDate As String = DateTime.Now.ToString("yyyy/MM/dd hh:mm:ss")
 
-        Dim regKey As RegistryKey
+        Dim regKey As RegistryKey = Nothing
 
         Try
 
@@ -865,6 +865,8 @@ Partial Module Generic
             ' Any failure only shows a message. Values written before it stay in the registry.
             MessageBox.Show(ex.Message, "Error Setting Registry Values", MessageBoxButton.OK, MessageBoxImage.Exclamation, MessageBoxResult.OK)
 
+        Finally
+            If regKey IsNot Nothing Then regKey.Close()
         End Try
     End Sub
 
