@@ -181,7 +181,7 @@ Partial Module Generic
             rtrnVal = 0
         ElseIf Date_Chk(cnvrtVal, 2, "HH:mm") Then
             'NOTE: Use date validate to see if it is a time stamp, first, and then process as time.
-            If cnvrtVal = "00:00" Then cnvrtVal = "12:00"
+            If cnvrtVal = "00:00" Then cnvrtVal = "24:00"
             rtrnVal = CInt(cnvrtVal.Replace(":", ""))
         ElseIf IsNumeric(cnvrtVal) Then
             rtrnVal = CInt(cnvrtVal)

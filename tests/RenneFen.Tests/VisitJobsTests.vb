@@ -19,6 +19,16 @@ Public Class VisitJobsTests
         Assert.Equal(CDec(taken), Generic.MedCount_Get(dosage))
     End Sub
 
+    <Theory>
+    <InlineData("0000", 2400)>
+    <InlineData("12:00a", 2400)>
+    <InlineData("2:15p", 1415)>
+    Public Sub TimeGiven_IsTheHhmmOfTheDay_MidnightBeing2400(typed As String, hhmm As Integer)
+        Dim errMsg As String = Nothing
+        Assert.Equal(hhmm, Generic.ValidateTime(typed, errMsg))
+        Assert.Equal("", errMsg)
+    End Sub
+
     <Fact>
     Public Sub VisitSummary_IsTheFirstTextGiven_OnOneLine()
         Dim vst As New Visit_Log With {.ShortDescrip = "", .Student_Explanation = "Headache" & vbCrLf & "Med given(TYL)",
