@@ -64,7 +64,7 @@ Public Class GrpScreen
                     ' Each tab-separated item is "name|key", e.g. "Smith, Ann|1234". Items that
                     ' are empty or have nothing after the "|" are skipped, and a key that won't
                     ' parse becomes -1.
-                    If studItem.Length > idx + 1 Then  '--- if proper format...
+                    If idx >= 0 AndAlso studItem.Length > idx + 1 Then  '--- if proper format...
                         Dim dispStud = New dispSimpleItem With {
                             .IsChecked = True, .IsEnabled = True,
                             .Text = studItem.Substring(0, idx),
