@@ -253,12 +253,12 @@ Public Class ImmNotc
             If noticeType = "Imm" Then
                 cur_immnot.Immunizations = ImmData
                 sel = ""
+                cur_immnot.Additional_Text = sel
                 If Me.cbo_FormLetter.Items.Count < 2 Then
                     cur_immnot.Additional_Text = ""
                 Else
                     Me.cbo_FormLetter.SelectedIndex = 1
                 End If
-                cur_immnot.Additional_Text = sel
             Else
                 If Me.cbo_FormLetter.Items.Count < 2 Then
                     cur_immnot.Additional_Text = ""
@@ -894,11 +894,11 @@ Public Class ImmNotc
                             cur_immnot.Additional_Text = tmp_String
                         End If
                     Else
-                        If cbo_FormLetter.SelectedIndex = 0 Then
+                        If cbo_FormLetter.SelectedIndex = 1 Then
                             cbo_FormLetter.SelectedIndex = -1
                         End If
-                        If cbo_FormLetter.Items.Count > 0 Then
-                            cbo_FormLetter.SelectedIndex = 0
+                        If cbo_FormLetter.Items.Count > 1 Then
+                            cbo_FormLetter.SelectedIndex = 1
                         Else
                             tmp_String = "There are no Screening notice form letters." & CRLF
                             tmp_String += "To create these letters, go into Administrivia > Reports" & CRLF
@@ -1024,7 +1024,7 @@ Public Class ImmNotc
             Dim dgrCell As DataGridCell = TryCast(sender, DataGridCell)
             If dgrCell Is Nothing Then Exit Sub
             If dgrCell.IsReadOnly = True Then Exit Sub
-            If curRow > 0 Then
+            If curRow >= 0 Then
                 Dim txtCol As DataGridCheckBoxColumn = TryCast(dgrCell.Column, DataGridCheckBoxColumn)
                 If txtCol Is Nothing Then Exit Sub
                 If txtCol.DisplayIndex = 0 Then
