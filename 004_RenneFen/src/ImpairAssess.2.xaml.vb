@@ -121,9 +121,9 @@ Partial Public Class ImpairAssess
 		Set(value As Boolean)
 			If lclCanEdit <> value Then
 				lclCanEdit = value
-				' Set_Access is only called here once prog_ctrl is False, and only when editing is
-				' switched on, never when it is switched off.
-				If Not prog_ctrl AndAlso lclCanEdit Then
+				' Set_Access is only called here once prog_ctrl is False, whether editing is
+				' switched on or off.
+				If Not prog_ctrl Then
 					Set_Access()
 				End If
 			End If
