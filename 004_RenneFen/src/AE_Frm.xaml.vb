@@ -118,17 +118,20 @@ Partial Public Class ImpairAssess
                         .BreathAssess = "[Sweet]" & .BreathAssess
                     End If
 
-                ' None is exclusive: it clears all five odour boxes, forces itself checked, and
-                ' puts a single "[None]" at the front of BreathAssess.
+                ' None is exclusive: checking it clears all five odour boxes, forces itself
+                ' checked, and puts a single "[None]" at the front of BreathAssess. Clearing it
+                ' only removes "[None]".
                 Case "chk_Breath_5"       'NONE
                     .BreathAssess = .BreathAssess.Replace("[None]", "")
-                    chk_Breath_0.IsChecked = False
-                    chk_Breath_1.IsChecked = False
-                    chk_Breath_2.IsChecked = False
-                    chk_Breath_3.IsChecked = False
-                    chk_Breath_4.IsChecked = False
-                    chk_Breath_5.IsChecked = True
-                    .BreathAssess = "[None]" & .BreathAssess
+                    If bool Then
+                        chk_Breath_0.IsChecked = False
+                        chk_Breath_1.IsChecked = False
+                        chk_Breath_2.IsChecked = False
+                        chk_Breath_3.IsChecked = False
+                        chk_Breath_4.IsChecked = False
+                        chk_Breath_5.IsChecked = True
+                        .BreathAssess = "[None]" & .BreathAssess
+                    End If
 
                 ' Conjunctiva is a two-way single choice. Clearing either box empties
                 ' Eye_Conjunctiva.
@@ -339,16 +342,18 @@ Partial Public Class ImpairAssess
                     If bool Then
                         .SpeechAssess = "[Slurred]" & .SpeechAssess
                     End If
-                ' None clears the four quality boxes, forces itself checked, and leaves one
-                ' "[None]" at the front of SpeechAssess.
+                ' Checking None clears the four quality boxes, forces itself checked, and leaves
+                ' one "[None]" at the front of SpeechAssess. Clearing it only removes "[None]".
                 Case "chk_Speech_4"       'NONE
                     .SpeechAssess = .SpeechAssess.Replace("[None]", "")
-                    chk_Speech_0.IsChecked = False
-                    chk_Speech_1.IsChecked = False
-                    chk_Speech_2.IsChecked = False
-                    chk_Speech_3.IsChecked = False
-                    chk_Speech_4.IsChecked = True
-                    .SpeechAssess = "[None]" & .SpeechAssess
+                    If bool Then
+                        chk_Speech_0.IsChecked = False
+                        chk_Speech_1.IsChecked = False
+                        chk_Speech_2.IsChecked = False
+                        chk_Speech_3.IsChecked = False
+                        chk_Speech_4.IsChecked = True
+                        .SpeechAssess = "[None]" & .SpeechAssess
+                    End If
 
             End Select
 

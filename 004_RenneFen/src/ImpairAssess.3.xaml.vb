@@ -471,8 +471,8 @@ Partial Public Class ImpairAssess
                                     chk_MentalEmotional_10.Unchecked, chk_MentalEmotional_11.Unchecked, chk_MentalEmotional_12.Unchecked, chk_MentalEmotional_13.Unchecked, chk_MentalEmotional_14.Unchecked,
                                     chk_MentalEmotional_20.Unchecked, chk_MentalEmotional_21.Unchecked, chk_MentalEmotional_22.Unchecked, chk_MentalEmotional_23.Unchecked, chk_MentalEmotional_24.Unchecked,
                                     chk_MentalEmotional_30.Unchecked, chk_MentalEmotional_31.Unchecked, chk_MentalEmotional_32.Unchecked, chk_MentalEmotional_33.Unchecked,
-                                    chk_Speech_0.Unchecked, chk_Speech_1.Unchecked, chk_Speech_2.Unchecked, chk_Speech_3.Unchecked,
-                                    chk_Breath_0.Unchecked, chk_Breath_1.Unchecked, chk_Breath_2.Unchecked, chk_Breath_3.Unchecked, chk_Breath_4.Unchecked,
+                                    chk_Speech_0.Unchecked, chk_Speech_1.Unchecked, chk_Speech_2.Unchecked, chk_Speech_3.Unchecked, chk_Speech_4.Unchecked,
+                                    chk_Breath_0.Unchecked, chk_Breath_1.Unchecked, chk_Breath_2.Unchecked, chk_Breath_3.Unchecked, chk_Breath_4.Unchecked, chk_Breath_5.Unchecked,
                                     chk_Eye_Conjunctiva_0.Unchecked, chk_Eye_Conjunctiva_1.Unchecked,
                                     chk_Eye_GeneralObs_0.Unchecked, chk_Eye_GeneralObs_1.Unchecked, chk_Eye_GeneralObs_2.Unchecked,
                                     chk_Eye_React2Light_0.Unchecked, chk_Eye_React2Light_1.Unchecked, chk_Eye_React2Light_2.Unchecked
