@@ -350,7 +350,7 @@ conv_Sprs_sel:
         Select Case cntrl.Name
 
             Case "txt_AdminPresent"
-                If fld_val <> cur_impAss_Rec.AdminPresent Then
+                If StrComp(fld_val, cur_impAss_Rec.AdminPresent, CompareMethod.Binary) <> 0 Then
                     cur_impAss_Rec.AdminPresent = fld_val
                     fld_lcl_modified = True
                     ' Re-read so the box shows what the record holds after assignment, not the raw
@@ -359,14 +359,14 @@ conv_Sprs_sel:
                 End If
 
             Case "txt_AssessLocation"
-                If fld_val <> cur_impAss_Rec.AssessLocation Then
+                If StrComp(fld_val, cur_impAss_Rec.AssessLocation, CompareMethod.Binary) <> 0 Then
                     cur_impAss_Rec.AssessLocation = fld_val
                     fld_lcl_modified = True
                     fld_val = cur_impAss_Rec.AssessLocation
                 End If
 
             Case "txt_AteWhat"
-                If fld_val <> cur_impAss_Rec.LastMeal Then
+                If StrComp(fld_val, cur_impAss_Rec.LastMeal, CompareMethod.Binary) <> 0 Then
                     cur_impAss_Rec.LastMeal = fld_val
                     fld_lcl_modified = True
                     fld_val = cur_impAss_Rec.LastMeal
@@ -383,7 +383,7 @@ conv_Sprs_sel:
                     ' text is then "".
                     ref_val = (ref_val & " ").Substring(xInx + 1).Trim
                 End If
-                If fld_val <> ref_val Then
+                If StrComp(fld_val, ref_val, CompareMethod.Binary) <> 0 Then
                     ' With no "]" in the field, the typed text replaces the whole value.
                     If xInx > -1 Then fld_val = cur_impAss_Rec.BreathAssess.Substring(0, xInx + 1) & fld_val
                     cur_impAss_Rec.BreathAssess = fld_val
@@ -398,28 +398,28 @@ conv_Sprs_sel:
                 End If
 
             Case "txt_ClinicalNotes"
-                If fld_val <> cur_impAss_Rec.Clinical_Notes Then
+                If StrComp(fld_val, cur_impAss_Rec.Clinical_Notes, CompareMethod.Binary) <> 0 Then
                     cur_impAss_Rec.Clinical_Notes = fld_val
                     fld_lcl_modified = True
                     fld_val = cur_impAss_Rec.Clinical_Notes
                 End If
 
             Case "txt_Eye_GeneralObs"
-                If fld_val <> cur_impAss_Rec.Eye_OtherNotes Then
+                If StrComp(fld_val, cur_impAss_Rec.Eye_OtherNotes, CompareMethod.Binary) <> 0 Then
                     cur_impAss_Rec.Eye_OtherNotes = fld_val
                     fld_lcl_modified = True
                     fld_val = cur_impAss_Rec.Eye_OtherNotes
                 End If
 
             Case "txt_IllnessInjury"
-                If fld_val <> cur_impAss_Rec.MedCondition Then
+                If StrComp(fld_val, cur_impAss_Rec.MedCondition, CompareMethod.Binary) <> 0 Then
                     cur_impAss_Rec.MedCondition = fld_val
                     fld_lcl_modified = True
                     fld_val = cur_impAss_Rec.MedCondition
                 End If
 
             Case "txt_Medications"
-                If fld_val <> cur_impAss_Rec.Medications Then
+                If StrComp(fld_val, cur_impAss_Rec.Medications, CompareMethod.Binary) <> 0 Then
                     cur_impAss_Rec.Medications = fld_val
                     fld_lcl_modified = True
                     fld_val = cur_impAss_Rec.Medications
@@ -431,7 +431,7 @@ conv_Sprs_sel:
                 If xInx > -1 Then
                     ref_val = (ref_val & " ").Substring(xInx + 1).Trim
                 End If
-                If fld_val <> ref_val Then
+                If StrComp(fld_val, ref_val, CompareMethod.Binary) <> 0 Then
                     If xInx > -1 Then fld_val = cur_impAss_Rec.MentEmoStatus.Substring(0, xInx + 1) & fld_val
                     cur_impAss_Rec.MentEmoStatus = fld_val
                     fld_lcl_modified = True
@@ -443,28 +443,28 @@ conv_Sprs_sel:
                 End If
 
             Case "txt_NasalInspect"
-                If fld_val <> cur_impAss_Rec.Clinical_Nasal Then
+                If StrComp(fld_val, cur_impAss_Rec.Clinical_Nasal, CompareMethod.Binary) <> 0 Then
                     cur_impAss_Rec.Clinical_Nasal = fld_val
                     fld_lcl_modified = True
                     fld_val = cur_impAss_Rec.Clinical_Nasal
                 End If
 
             Case "txt_OtherComments_Prelim"
-                If fld_val <> cur_impAss_Rec.GeneralNotes Then
+                If StrComp(fld_val, cur_impAss_Rec.GeneralNotes, CompareMethod.Binary) <> 0 Then
                     cur_impAss_Rec.GeneralNotes = fld_val
                     fld_lcl_modified = True
                     fld_val = cur_impAss_Rec.GeneralNotes
                 End If
 
             Case "txt_ReferBy"
-                If fld_val <> cur_impAss_Rec.ReferBy Then
+                If StrComp(fld_val, cur_impAss_Rec.ReferBy, CompareMethod.Binary) <> 0 Then
                     cur_impAss_Rec.ReferBy = fld_val
                     fld_lcl_modified = True
                     fld_val = cur_impAss_Rec.ReferBy
                 End If
 
             Case "txt_ReferReason"
-                If fld_val <> cur_impAss_Rec.ReferReason Then
+                If StrComp(fld_val, cur_impAss_Rec.ReferReason, CompareMethod.Binary) <> 0 Then
                     cur_impAss_Rec.ReferReason = fld_val
                     fld_lcl_modified = True
                     fld_val = cur_impAss_Rec.ReferReason
@@ -476,7 +476,7 @@ conv_Sprs_sel:
                 If xInx > -1 Then
                     ref_val = (ref_val & " ").Substring(xInx + 1).Trim
                 End If
-                If fld_val <> ref_val Then
+                If StrComp(fld_val, ref_val, CompareMethod.Binary) <> 0 Then
                     If xInx > -1 Then fld_val = cur_impAss_Rec.SpeechAssess.Substring(0, xInx + 1) & fld_val
                     cur_impAss_Rec.SpeechAssess = fld_val
                     fld_lcl_modified = True
@@ -488,14 +488,14 @@ conv_Sprs_sel:
                 End If
 
             Case "txt_TongueInspect"
-                If fld_val <> cur_impAss_Rec.Clinical_TongueLip Then
+                If StrComp(fld_val, cur_impAss_Rec.Clinical_TongueLip, CompareMethod.Binary) <> 0 Then
                     cur_impAss_Rec.Clinical_TongueLip = fld_val
                     fld_lcl_modified = True
                     fld_val = cur_impAss_Rec.Clinical_TongueLip
                 End If
 
             Case "txt_Witnesses"
-                If fld_val <> cur_impAss_Rec.Witnesses Then
+                If StrComp(fld_val, cur_impAss_Rec.Witnesses, CompareMethod.Binary) <> 0 Then
                     cur_impAss_Rec.Witnesses = fld_val
                     fld_lcl_modified = True
                     fld_val = cur_impAss_Rec.Witnesses
