@@ -414,6 +414,7 @@ Private cmdSrchBusy As Boolean
       End If
 
     Catch unk As Exception
+      Put2LogFile("Loc8Cntx.lv_Matching_SelectionChanged: Error - " & unk.Message)
 
 
     Finally
