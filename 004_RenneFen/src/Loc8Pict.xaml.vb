@@ -58,12 +58,13 @@ Public Class Loc8Pict
 		'Piggy-back on all KeyDown events to add ENTER key functionality to form
 
 		Try
-			' Ctrl+Enter is only answered with a beep and marked handled, which keeps it from
-			' reaching the focused control; Save is not run here.
+			' Ctrl+Enter is answered with a beep, runs Save and is marked handled, which keeps it
+			' from reaching the focused control.
 			If e.KeyboardDevice.Modifiers = ModifierKeys.Control AndAlso e.Key = Key.Enter Then
 				'User hit CTRL+ENTER. That simulates clicking the form's "Save" button
 				SoundBeep()
 				e.Handled = True
+				cmd_Save_Click(sender, New RoutedEventArgs())
 				
 			End If
 		
