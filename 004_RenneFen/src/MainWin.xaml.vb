@@ -116,12 +116,15 @@ Partial Class StudentInfo
             End If
 
             '~~ Date was unchanged from what was previously entered for this screening.
-            If screening.Screening_Date = dt Then Exit Sub
+            If screening.Screening_Date = dt Then
+                scrnDate_ForceTab = False
+                Exit Sub
+            End If
 
             '~~ Check if the date deleted (blanked out) or entered is valid. 
             Dim scrn_type As String
             Dim scrn_type_ndx As Integer
-            If dt < GC_DT_PREHISTORIC Then
+            If dt <= GC_DT_PREHISTORIC Then
                 '~~ Date was deleted. 
                 If screening.Screening_Date > GC_DT_PREHISTORIC Then
                     SoundBeep()
@@ -188,13 +191,13 @@ Partial Class StudentInfo
 
                 '~~ Check if there already exists a screen of the same type and date.
                 Dim scrn_ct As Integer = NumScreensOnDay(cur_stud.Screenz,
-                                                         screening.Screening_Type,
+                                                         scrn_type,
                                                          screening.Screening_Measure,
                                                          dt)
                 '~~ Allow for multiple visions screens on the same day by showing them as diff distance measures
                 '~~ if one of them has already been done. Know what the other measure one is and show that one now.
                 If scrn_ct > 0 AndAlso
-                    screening.Screening_Type = "Vision" Then
+                    scrn_type = "Vision" Then
                     Dim ms As String
                     ' Option Compare Text makes these string comparisons case-insensitive, so
                     ' "near" also matches.
