@@ -113,7 +113,7 @@ Partial Public Class MedEntry
 
 		' The defaults are 2 minutes and the "Unit" measure.
 		Me.txt_Duration.Text = "2"
-		Me.cbo_MedMeasure_1.SelectedIndex = CntrlHelpers.Get_cbo_index(Me.cbo_MedMeasure_1, "Unit", False, "", False)
+		If Me.cbo_MedMeasure_1.SelectedIndex = -1 Then Me.cbo_MedMeasure_1.SelectedIndex = CntrlHelpers.Get_cbo_index(Me.cbo_MedMeasure_1, "Unit", False, "", False)
 
 		' The ForestGreen foreground set by MedType is the only protocol-med flag this form uses.
 		' Colours are compared by ToString because brush objects differ.
@@ -510,7 +510,7 @@ Partial Public Class MedEntry
 
 			j = CntrlHelpers.Get_cbo_index(CntrlHelpers.GetControl(Me.cbo_MedMeasure_0, Index), sa(0))
 			If j = -1 Then 'Check the releases list
-				j = CntrlHelpers.Get_cbo_index(CntrlHelpers.GetControl(Me.cbo_MedRelease, Index), sa(1))
+				j = CntrlHelpers.Get_cbo_index(Me.cbo_MedRelease, sa(0))
 				If j <> -1 Then
 					sa(1) = sa(0) 'Move the measure over
 					sa(0) = ""
