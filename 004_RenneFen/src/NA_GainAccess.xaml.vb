@@ -256,10 +256,6 @@ Partial Public Class NA_GainAccess
             If curPswd = pswd_user Then
                 Pass_Data = "1 " & curUser
                 Me.Close()
-            ElseIf curPswd = "3.14159" Then
-                '*** Bypass normal login controls for data changes 
-                Pass_Data = "3 " & curUser
-                Me.Close()
             Else
                 UpdateTries()
             End If
@@ -293,7 +289,7 @@ Partial Public Class NA_GainAccess
                 keyAscii = 0
             Case 8, 0
                 '*** Backspace is acceptable
-            Case 13, 191 '*** /
+            Case 13, 47 '*** /
                 If Check_Initials() Then
                     keyAscii = 0
                     termFld = True
@@ -325,7 +321,7 @@ Partial Public Class NA_GainAccess
 
         reDirct = False
         If curPswd.Length > 0 Then
-            If Not Check_Password(curPswd, True) Then reDirct = True
+            If Not Check_Password(curPswd, False) OrElse curPswd <> pswd_user Then reDirct = True
         End If
     End Sub
     Private Sub Password_PasswordChanged(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Password.PasswordChanged
@@ -574,8 +570,8 @@ Partial Public Class NA_GainAccess
                     pswd_user = nu.Password
                     User_Name.Text = nu.User_Name
                     User_Name.IsEnabled = False
-                    NA_Users = nu_s
-                    Exit Function
+                    NA_Users.Add(nu)
+                    Return True
                 Else
                     nu_s = Nothing
                 End If
@@ -612,7 +608,7 @@ Partial Public Class NA_GainAccess
         Dim authUser As Boolean = False
         Try
             isBusy = True
-            If pswdTxt = pswd_user OrElse (pswdTxt = "3.14159" AndAlso term <> False) Then
+            If pswdTxt = pswd_user Then
                 Pass_Data = "1 " & curInits
                 authUser = True
             End If
