@@ -422,7 +422,7 @@ Public Class NicNocProg
     End Sub
     ''' <summary>
     ''' Pending edits are saved first so the report reads them from the database. A failed save is
-    ''' logged only when uiTrace is set, and printing still proceeds.
+    ''' logged when uiTrace is set, shown to the user, and the report is not printed.
     ''' </summary>
     Private Sub cmd_Print_Click(sender As Object, e As RoutedEventArgs) Handles cmd_Print.Click
         Dim rpt As GenericReport = Nothing
@@ -441,6 +441,9 @@ Public Class NicNocProg
             If uiTrace Then
                 Logit.LogMulti("NicNocProg.cmd_Print_Click: Error - " & ex.Message)
             End If
+            MessageBox.Show("Error saving IHP record data. The report was not printed." & CRLF & ex.Message,
+                            "IHP", MessageBoxButton.OK, MessageBoxImage.Error)
+            Exit Sub
         End Try
 
         rpt = clsRptList.Get_RptByName("IHPs")
@@ -920,6 +923,7 @@ Public Class NicNocProg
         End If
 
         ' Highlight the 'new' selected element 
+        If e.NewValue IsNot Nothing Then
         With CType(e.NewValue, TreeViewItem)
             If .Tag IsNot Nothing Then
 
@@ -983,6 +987,7 @@ Public Class NicNocProg
                 End If
             End If
         End With
+        End If
 
         ' Both buttons carry the same tag; Update_Ind_Result reads it from cmd_AddItem.
         cmd_AddItem.Tag = prog
@@ -2482,7 +2487,7 @@ Public Class NicNocProg
                                             End If
                                         Next
                                     Else
-                                        If tvnOthLoad.Tag.ToString.StartsWith(prog) Then
+                                        If tvnOthLoad.Tag.ToString = prog Then
                                             tvnOutLoad.Items.Remove(tvnOthLoad)
                                             Exit Sub
                                         End If
