@@ -332,8 +332,10 @@ Partial Public Class PgmAccess
                             sMsg = sMsg & "in the various lists of users, edit the" & CRLF
                             sMsg = sMsg & "name to start with a period (.), as in" & CRLF
                             sMsg = sMsg & "      "
-                            If Not curRec.User_Name.StartsWith(".") Then sMsg = sMsg & "."
-                            sMsg = sMsg & curRec.User_Name
+                            Dim delName As String = disp_SL_Initials.Item(i).Text
+                            If (-1 < delName.IndexOf(" - ")) Then delName = delName.Substring(delName.IndexOf(" - ") + 3)
+                            If Not delName.StartsWith(".") Then sMsg = sMsg & "."
+                            sMsg = sMsg & delName
                             ShowMsg(sMsg, "Initials in Use")
 
                         Else
@@ -348,7 +350,7 @@ Partial Public Class PgmAccess
                                 If (0 <> rc) Then
                                     sMsg = "Failed to delete the initials; rc = " & rc.ToString
                                     ShowMsg(sMsg, "Error Deleting Initials")
-                                    Return
+                                    GoTo DeleteDone
                                 Else
                                     didDelete = True
                                 End If
@@ -356,7 +358,7 @@ Partial Public Class PgmAccess
                             Catch ex As Exception
                                 sMsg = "Failed to delete the initials; error = " & ex.Message
                                 ShowMsg(sMsg, "Error Deleting Initials")
-                                Return
+                                GoTo DeleteDone
                             End Try
 
                         End If
@@ -365,6 +367,7 @@ Partial Public Class PgmAccess
             End If
         Next
 
+DeleteDone:
         If didDelete Then
             didAddDel = True
 
@@ -524,7 +527,7 @@ Partial Public Class PgmAccess
                                 End If
 
                                 If (chk_Update_1.IsChecked = True) OrElse (chk_Update_1.IsChecked = False) Then
-                                    If (0 < txt_Name.Text.Trim.Length) AndAlso (chk_Update_1.IsChecked.HasValue) Then
+                                    If (0 < txt_Name.Text.Trim.Length) AndAlso ((chk_Update_1.IsChecked = True) OrElse AddToNA_UsersList) Then
                                         rcd.User_Name = txt_Name.Text.Trim
                                         '#Update the display value
                                         disp_SL_Initials.Item(i).Text = GenTools.First_Word(disp_SL_Initials.Item(i).Text) & " - " & rcd.User_Name
@@ -534,7 +537,7 @@ Partial Public Class PgmAccess
                                 End If
 
                                 If (chk_Update_2.IsChecked = True) OrElse (chk_Update_2.IsChecked = False) Then
-                                    If (.Password.Trim.Length > 0) AndAlso (chk_Update_2.IsChecked.HasValue) Then
+                                    If (.Password.Trim.Length > 0) AndAlso ((chk_Update_2.IsChecked = True) OrElse AddToNA_UsersList) Then
                                         '#If the password is being changed, make sure to save the date of change
                                         If rcd.Password <> .Password Then
                                             rcd.Password = .Password
@@ -550,7 +553,7 @@ Partial Public Class PgmAccess
                                 End If
 
                                 If (chk_Update_3.IsChecked = True) OrElse (chk_Update_3.IsChecked = False) Then
-                                    If (0 < .Position.Trim.Length) AndAlso (chk_Update_3.IsChecked.HasValue) Then
+                                    If (0 < .Position.Trim.Length) AndAlso (chk_Update_3.IsChecked = True) Then
                                         rcd.Position = .Position
                                     End If
                                 End If
@@ -741,6 +744,17 @@ Partial Public Class PgmAccess
             End With
 
             set_Initials(-1, -1)
+
+            For i2 = 0 To (disp_SL_Initials.Count - 1)
+                If (GenTools.First_Word(disp_SL_Initials.Item(i2).Text) = newInit) Then
+                    Dim newItm As dispSimpleItem = disp_SL_Initials.Item(i2)
+                    newItm.IsChecked = True
+                    newItm.IsSelected = True
+                    lv_Initials.Items.Refresh()
+                    DisplayData(newItm, New dispSimpleItem)
+                    Exit For
+                End If
+            Next
 
             Set2Add(False)
 
@@ -1054,8 +1068,10 @@ Partial Public Class PgmAccess
                     End If
 
                 Case "lv_Schools"
-                    dispRow = DirectCast(lv_Schools.SelectedItem, dispSimpleItem)
-                    dispRow.IsChecked = Not dispRow.IsChecked
+                    If (lv_Schools.SelectedIndex > -1) Then
+                        dispRow = DirectCast(lv_Schools.SelectedItem, dispSimpleItem)
+                        dispRow.IsChecked = Not dispRow.IsChecked
+                    End If
 
             End Select
 
@@ -1165,7 +1181,7 @@ Partial Public Class PgmAccess
     '#This routine sets up the school after it's "clicked"
     Private Sub lv_Schools_PreviewMouseLeftButtonUp(sender As Object, e As System.Windows.Input.MouseButtonEventArgs) Handles lv_Schools.PreviewMouseLeftButtonUp
         Dim success As Boolean = False
-        Dim rcdInit As dispSimpleItem = Nothing
+        Dim rcdInit As dispSimpleItem = New dispSimpleItem
         Dim rcdSch As dispSimpleItem = Nothing
         Dim ipt As TextBlock = TryCast(e.OriginalSource, TextBlock)
         Dim rowPtr As Integer
