@@ -27,9 +27,9 @@ Public Class ProgProc
             ' Disable the list of controls... unless they have the focus
             lclCntrlState.Clear()
             For i = 0 To lclCntrls.Count - 1
-                ' The saved flag is visibility, not the enabled state. ProgStop re-enables only
-                ' buttons that were visible when processing began.
-                lclCntrlState.Add(lclCntrls(i).IsVisible)
+                ' The saved flag is the enabled state. ProgStop re-enables only
+                ' buttons that were enabled when processing began.
+                lclCntrlState.Add(lclCntrls(i).IsEnabled)
                 If lclCntrls(i).IsFocused = False Then lclCntrls(i).IsEnabled = False
             Next
         Else
