@@ -73,6 +73,7 @@ Public Class SchoolAccess
                             ' come in only through the archive clause that is ORed on next.
                             SQL_WhichSchool = SQL_WhichSchool.Replace(", 999", "")
                             Dim Arch_stmt = SQLStmt_Archived(prefix)
+                            If Arch_stmt.Length = 0 Then Arch_stmt = prefix & "School_No = 999"
                             If Arch_stmt.Length > 0 Then SQL_WhichSchool = "(" & SQL_WhichSchool & " Or (" & Arch_stmt & "))"
                         Else
                             SQL_WhichSchool = SQLStmt_Schools(prefix)
