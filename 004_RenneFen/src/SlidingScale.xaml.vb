@@ -117,7 +117,7 @@ Partial Public Class SlidingScale
          End If
          txt_Notes.Text = cur_SS.Notes
 
-         Set_Access(lclCanEdit)
+         Set_Access(lclCanEdit AndAlso Not cur_SS.AutoCalc)
       Catch ex As Exception
          If ProjStuf.uiTrace Then ProjStuf.Logit.LogMulti("SlidingScale.SlidingScale_Load: Error - " & ex.Message)
       Finally
@@ -236,6 +236,8 @@ Partial Public Class SlidingScale
       cur_SS.BG_CorrectionFactor2 = orig_SS.BG_CorrectionFactor2
       cur_SS.BG_Threshhold2 = orig_SS.BG_Threshhold2
       cur_SS.CarbCoverage = orig_SS.CarbCoverage
+      cur_SS.Unit4CorFac = orig_SS.Unit4CorFac
+      cur_SS.Unit4CarbCnt = orig_SS.Unit4CarbCnt
       cur_SS.Notes = orig_SS.Notes
       cur_SS.Modified = False
       Me.Close()
@@ -1027,7 +1029,7 @@ Partial Public Class SlidingScale
    ''' </summary>
    Private Sub opt_Units_Checked(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles opt_Units_0.Checked, opt_Units_1.Checked,
                      opt_Units_2.Checked, opt_Units_3.Checked
-      If lclCanEdit Then
+      If lclCanEdit AndAlso Not prog_ctrl Then
          Dim rb As RadioButton = Nothing
          Dim ndx As Integer = Share_Rpts.ResolveControlIndex(sender, rb)
          If ndx <> -1 Then
@@ -1230,7 +1232,7 @@ Partial Public Class SlidingScale
    End Function
 
    Private Sub dg_Scale_LostKeyboardFocus(ByVal sender As Object, ByVal e As System.Windows.Input.KeyboardFocusChangedEventArgs) Handles dg_Scale.LostKeyboardFocus
-      If sender Is Me AndAlso Not Me.IsKeyboardFocusWithin Then
+      If sender Is dg_Scale AndAlso Not dg_Scale.IsKeyboardFocusWithin Then
          Generic.dg_ClearEdits(dg_Scale)
       End If
    End Sub
