@@ -192,12 +192,12 @@ Partial Public Class StudentInfo
                 ' overwritten by a city change.
                 If cont.ContactData.Zip.Length = 0 Then 'see if there is a match on city
                     'we have a new city, see if we can guess the zip code
-                    control_text = CityAndZip.Get_Zip(control_text)
-                    If control_text.Length > 0 Then 'display it on screen and update the database
-                        cont.ContactData.Zip = control_text
+                    Dim guessed_zip As String = CityAndZip.Get_Zip(control_text)
+                    If guessed_zip.Length > 0 Then 'display it on screen and update the database
+                        cont.ContactData.Zip = guessed_zip
                         ' indx + 2 is the zip box, index 4, counted from txt_RelAddr_0. This
                         ' holds only while the address boxes keep their index order.
-                        GetControl(txt_RelAddr_0, indx + 2).Text = control_text
+                        GetControl(txt_RelAddr_0, indx + 2).Text = guessed_zip
                     End If
                 End If
             Case 3 'state
@@ -310,9 +310,8 @@ Partial Public Class StudentInfo
         StudRecModified("Contax") = True
         cont.ContactData.Modified = True
         Dim weight As FontWeight
-        ' This is measured on whichever name field was edited, so a blank first name or middle
-        ' initial is also treated here as no last name.
-        Dim contact_does_not_have_Last_Name As Boolean = (control_text.Length = 0)
+        ' This is measured on the contact's stored last name, whichever name field was edited.
+        Dim contact_does_not_have_Last_Name As Boolean = (cont.ContactData.Last_Name.Length = 0)
         ' Re-checking the relation's option button refreshes the contact panel for that
         ' relation.
         If contact_does_not_have_Last_Name Then
@@ -546,9 +545,9 @@ Partial Public Class StudentInfo
 
             If indx = 0 Then
                 If S = "0" Then
-                    ' A blank entry over a date already below 1900 is no change, so nothing is
+                    ' A blank entry over a date already at or below 1900 is no change, so nothing is
                     ' marked modified.
-                    If al.StartDate < #1/1/1900# Then Exit Sub 'no change to record
+                    If al.StartDate <= #1/1/1900# Then Exit Sub 'no change to record
                     S = "1/1/1900"
                 Else
                     If al.StartDate = CDate(S) Then Exit Sub 'no change to record
@@ -556,7 +555,7 @@ Partial Public Class StudentInfo
                 al.StartDate = CDate(S)
             Else
                 If S = "0" Then
-                    If al.EndDate < #1/1/1900# Then Exit Sub 'no change to record
+                    If al.EndDate <= #1/1/1900# Then Exit Sub 'no change to record
                     S = "1/1/1900"
                 Else
                     If al.EndDate = CDate(S) Then Exit Sub 'no change to record
