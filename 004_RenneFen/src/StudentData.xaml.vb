@@ -189,9 +189,10 @@ Partial Public Class StudentInfo
             Upd_MedslvRow()
 
         Catch ex As Exception
+            ShowMsg(ex.Message, "Error")
         Finally
             ' Every Exit Sub inside the Try still passes through Finally, so busy is always
-            ' cleared, including when an exception is swallowed by the empty Catch.
+            ' cleared, including when an exception is reported by the Catch.
             busy = False
         End Try
     End Sub
@@ -204,7 +205,7 @@ Partial Public Class StudentInfo
             Handles txt_MedNum.PreviewTextInput
 
         KeypressValidate_Text(txt_MedNum, e)
-        Dim Input As String = txt_MedNum.Text
+        Dim Input As String = e.Text
         If Input.Length > 1 Then Input = Input.Substring(Input.Length - 1)
 
         ' An empty string passes this test, because every string contains the empty string.
@@ -294,6 +295,7 @@ Partial Public Class StudentInfo
         Else
             dg_Procs.Focus()
         End If
+        e.Handled = True
     End Sub
 
 
@@ -390,9 +392,9 @@ Private Sub txt_ProcTxt_GotFocus(sender As Object, e As RoutedEventArgs) _
             End If
 
         Case ProcNums.When_to_Call_the_Physician
-            If idx = 1 Then
-                DisplayInfo.Text = "Enter the name of the physician to call when needed."
-            ElseIf idx = 2 Then
+            If idx = 0 Then
+                DisplayInfo.Text = "Enter when the physician should be called."
+            ElseIf idx = 1 Then
                 DisplayInfo.Text = "Enter the physician's phone number."
             End If
 
@@ -855,7 +857,7 @@ End Sub
             UpdProcsIfNew(Proc)
             Me("Procs") = True
         Catch ex As Exception
-
+            ShowMsg(ex.Message, "Error")
         Finally
             busy = False
         End Try
