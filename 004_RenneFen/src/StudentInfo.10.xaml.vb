@@ -525,8 +525,8 @@ Partial Public Class StudentInfo
 
             Else
                 ' need to make sure that prevSelectedIndex has not decreased in value
-                If prevSelectedIndex >= cur_stud.Alertz2.Count Then
-                    prevSelectedIndex = cur_stud.Alertz2.Count - 1
+                If prevSelectedIndex >= lv_AA2sList.Items.Count Then
+                    prevSelectedIndex = lv_AA2sList.Items.Count - 1
                 ElseIf prevSelectedIndex < 0 Then
                     prevSelectedIndex = 0
                 End If
