@@ -582,7 +582,7 @@ Partial Public Class StudentInfo
         ' In some cases I do not believe current function is helpful. It results in a 
         ' datagrid cell losing the display of a ~form~ while the user is operating elsewhere on the page!!
 
-        If ReferenceEquals(sender, Me) AndAlso Me.IsKeyboardFocusWithin = False Then
+        If ReferenceEquals(sender, dg_AA2_Descrip) AndAlso dg_AA2_Descrip.IsKeyboardFocusWithin = False Then
             Generic.dg_ClearEdits(dg_AA2_Descrip)
         End If
     End Sub
