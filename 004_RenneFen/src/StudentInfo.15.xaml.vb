@@ -437,7 +437,7 @@ Partial Public Class StudentInfo
                     col += 1
                     If col = 0 Then
                         col = 1
-                    ElseIf col = disp_Imms.Count Then
+                    ElseIf (col + 3) >= dg_Imms.Columns.Count Then
                         If (row + 1) >= disp_Imms.Count Then SharedFns.SoundBeep() : Return
                         row += 1
                         dspImm = disp_Imms(row)
@@ -452,7 +452,7 @@ Partial Public Class StudentInfo
                         If row = 0 Then SharedFns.SoundBeep() : Return
                         row -= 1
                         dspImm = disp_Imms(row)
-                        col = (dg_Imms.Columns.Count - 1)
+                        col = (dg_Imms.Columns.Count - 4)
                     Else
                         col -= 1
                     End If
