@@ -132,14 +132,12 @@ Partial Public Class StudentInfo
           rIdx += 1 : col = 0
         Catch ex As Exception
           Put2LogFile(procName & ": Error(2) - " & ex.Message)
-        Finally
-          prog_ctrl = pctl_flag 'restore it
         End Try
       End If
       If col >= 0 AndAlso col < dg_MedDoses.Columns.Count Then
         dg_SetCellFocus(dg_MedDoses, rIdx, col)
         ' The sliding-scale button follows the dose being focused.
-        If dDos.Dosage.Contains("Sliding") Then cmd_MedSSChg.Visibility = Visibility.Visible Else cmd_MedSSChg.Visibility = Visibility.Collapsed
+        If disp_MedDoses.Item(rIdx).Dosage.Contains("Sliding") Then cmd_MedSSChg.Visibility = Visibility.Visible Else cmd_MedSSChg.Visibility = Visibility.Collapsed
       Else
         b = False
       End If
