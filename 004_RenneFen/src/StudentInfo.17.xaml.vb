@@ -27,6 +27,7 @@ Partial Public Class StudentInfo
         Dim Rtn4U As Boolean
         Dim NewVal As String
         Dim frq_Changed As Boolean
+        Dim ownsGuard As Boolean = False
 
         Try
             errMsg = ""
@@ -37,6 +38,7 @@ Partial Public Class StudentInfo
 
             If medBx_Validating Then Return True
             medBx_Validating = True
+            ownsGuard = True
 
             Dim currMed As MedGeneral = Get_CurrentMedication()
 
@@ -425,7 +427,7 @@ Partial Public Class StudentInfo
         Catch ex As Exception
             Put2LogFile("StudentInfo.dg_MedDoses_Validate: Error(2) - " & ex.Message)
         Finally
-            medBx_Validating = False
+            If ownsGuard Then medBx_Validating = False
         End Try
 
         Return medUpd
@@ -639,7 +641,7 @@ Partial Public Class StudentInfo
                 setVal = CalcMedExpiry(dataItem)
                 If dataItem.Expiration_Date = setVal Then Exit Sub
                 dataItem.Expiration_Date = setVal
-                currMed.Tracking(itmIndex).Expiration_Date = Date.Today
+                currMed.Tracking(itmIndex).Expiration_Date = If(setVal.Length > 0, CDate(setVal), #1/1/1900#)
             Case Else
                 Exit Sub
         End Select
