@@ -186,8 +186,8 @@ Partial Public Class StudentInfo
 
   ''' <summary>
   ''' Each typed character goes through Chk_KeyPress. A result of -1 leaves this handler without
-  ''' changing the cell. A result of 1 is treated as a complete entry: column 0 stores the date at
-  ''' once, and every column then validates and moves on.
+  ''' changing the cell. A result of 1 is treated as a complete entry: every column then validates
+  ''' and moves on.
   ''' </summary>
   Private Sub dg_MedTrack_PreviewTextInput(sender As Object, e As TextCompositionEventArgs) Handles dg_MedTrack.PreviewTextInput
 
@@ -237,9 +237,6 @@ Partial Public Class StudentInfo
 
       mLoc = GenTools.MismatchLocation(mTrk.Brought_Date, cLevel)
       mTrk.Brought_Date = cLevel
-      If iRtn = 1 Then
-        imt.Brought_Date = CDate(cLevel)
-      End If
       mgm = Nothing
 
     Case 1
@@ -438,7 +435,7 @@ Partial Public Class StudentInfo
           Return False
         End If
 
-        If expDte < Date.Today Then
+        If expDte < Date.Today AndAlso expDte > #1/3/1900# Then
           itm.Expiration_DateColor = brush_Error
         Else
           itm.Expiration_DateColor = brush_Window
@@ -505,9 +502,9 @@ Partial Public Class StudentInfo
             itm.AmtReceived = mTrk.Start_Level.ToString("###")
           End If
         ElseIf HasFracPart(CDbl(mTrk.Start_Level)) Then
-          itm.AmtWithdrawn = mTrk.Start_Level.ToString("###.##")
+          itm.AmtWithdrawn = (-mTrk.Start_Level).ToString("###.##")
         Else
-          itm.AmtWithdrawn = mTrk.Start_Level.ToString("###")
+          itm.AmtWithdrawn = (-mTrk.Start_Level).ToString("###")
         End If
 
         dg_MedTrack_LocationSet(itm, col)
