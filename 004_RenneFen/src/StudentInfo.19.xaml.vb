@@ -441,7 +441,7 @@ Partial Class StudentInfo
                     End If
                     Dim tstDat2 As Date
                     gTxt = itm.ToDate.Trim
-                    If gTxt.Length > 0 Then
+                    If gTxt.Length > 0 AndAlso IsDate(gTxt) Then
                         tstDat2 = CDate(gTxt)
                     Else
                         tstDat2 = #1/1/1900#
