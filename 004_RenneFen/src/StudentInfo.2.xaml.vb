@@ -561,19 +561,6 @@ Partial Public Class StudentInfo
                     ' add the report to the open Irpts
                     Open_IRpts.Add(RptF)
                     clsRptList.Submit(RptF.KeyName, cur_stud.Student_Key)
-                Else
-                    ' restore proc set.
-                    If Calc_Building_List Then
-                        ' We now get by Time Of Day, frequency
-                        For I = 0 To cur_stud.Procs.Count - 1
-                            ThisProc = cur_stud.Procs(I)
-                            If ThisProc.Time_Of_Day = 2359 Then
-                                ThisProc.Time_Of_Day = 0
-                                If ThisProc.Frequency = "prn-xyz" Then ThisProc.Frequency = ""
-                            End If
-                            ThisProc = Nothing
-                        Next
-                    End If
                 End If
             End If
         Catch ex As Exception
@@ -585,6 +572,17 @@ Partial Public Class StudentInfo
             ' blocked.
             RptF = Nothing
             Building_Request = False
+            ' restore proc set when the report was not printed, or an error or an Exit Sub stopped it.
+            If Calc_Building_List Then
+                For I = 0 To cur_stud.Procs.Count - 1
+                    ThisProc = cur_stud.Procs(I)
+                    If ThisProc.Time_Of_Day = 2359 Then
+                        ThisProc.Time_Of_Day = 0
+                        If ThisProc.Frequency = "prn-xyz" Then ThisProc.Frequency = ""
+                    End If
+                    ThisProc = Nothing
+                Next
+            End If
         End Try
     End Sub
 
