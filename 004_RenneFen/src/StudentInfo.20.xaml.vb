@@ -277,8 +277,7 @@ Partial Public Class StudentInfo
 		dg_Config_Set(dg_Procs, "StudentInfo_dg_Procs")
 		dg_Config_Set(dg_ScrnHist, "StudentInfo_dg_ScrnHist")
 		dg_Config_Set(dg_Spinal, "StudentInfo_dg_Spinal")
-		dg_Config_Set(dg_Spinal, "StudentInfo_dg_AA2_Descrip")
-		dg_Config_Set(dg_Spinal, "StudentInfo_dg_AA2s")
+		dg_Config_Set(dg_AA2_Descrip, "StudentInfo_dg_AA2_Descrip")
 		Call AddDelStudents()
 		If Not NA_Globals.HaveStudentPix Then
 			img_Picture.Visibility = Windows.Visibility.Hidden
@@ -431,7 +430,7 @@ Partial Public Class StudentInfo
 		txt_RelPhone_4.IsReadOnly = noedit OrElse isadmin OrElse Not editok
 		txt_RelPhone_5.IsReadOnly = noedit OrElse isadmin OrElse Not editok
 		txt_ContactNotes.IsReadOnly = noedit OrElse isadmin OrElse Not editok
-		If noedit OrElse Not editok Then
+		If noedit OrElse isadmin OrElse Not editok Then
 			cmd_ContactSameAs.Visibility = Windows.Visibility.Hidden
 			cmd_DelContact.Visibility = Windows.Visibility.Hidden
 		Else
