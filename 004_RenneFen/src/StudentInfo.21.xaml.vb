@@ -248,7 +248,7 @@ Partial Class StudentInfo
                 Msg = "Update Conflict In table " & .TableName
                 Msg &= CRLF & "Student: " & stdnt.FullName & " [School = " & stdnt.School_No.ToString & "; ID=" & stdnt.Student_ID & "]"
                 Msg &= CRLF & "Previously updated by " & .SQL_Login & " (" & .Initials & ") at " &
-                    .UpdatedOn.ToString("MM/dd/yy hh:mm:ss")
+                    .UpdatedOn.ToString("MM/dd/yy hh:mm:ss tt")
                 Msg &= CRLF & "This record cannot be updated."
                 Msg &= CRLF & "Please reload the data and make your changes again."
             End With
