@@ -485,7 +485,7 @@ Partial Public Class StudentInfo
                     Dim cntlnkObj As New ContLink       'new "Mother" entry
                     With cur_stud.Contax(papa) : cntlnkObj.Source_Key = .Source_Key : cntlnkObj.Source_Type = .Source_Type
                         cntlnkObj.Contact_Type = "Mother" : cntlnkObj.ContactData.Last_Name = .ContactData.Last_Name : End With
-                    Dim indx As Integer = cur_stud.Contax.Get_Index("Father")
+                    Dim indx As Integer = cur_stud.Contax.Get_Index("Mother")
                     If indx > -1 Then
                         With cur_stud.Contax(indx) : cntlnkObj.ContactData.First_Name = .ContactData.First_Name
                             cntlnkObj.ContactData.Middle_Initial = .ContactData.Middle_Initial : End With
