@@ -101,9 +101,9 @@ Partial Class StudentInfo
       Dim rdok As Boolean
       Dim n As Integer 'control array index
 
-      If lastSid <> cur_stud.Student_Key Then
+      If lastSid <> If(cur_stud Is Nothing, -1, cur_stud.Student_Key) Then
 
-         lastSid = cur_stud.Student_Key
+         lastSid = If(cur_stud Is Nothing, -1, cur_stud.Student_Key)
          ' -1 means no filled contact yet. Otherwise this holds the lowest button index with data:
          ' 0-4 are Mother through Emergency+, and 5-9 are Doctor through Other.
          fnt_ctrl = -1
@@ -363,7 +363,7 @@ Partial Class StudentInfo
 
          disp_AA2_Descrip.Add(New dispAA2Note(can_AA2Notes))
          updateAA2Notes(disp_AA2_Descrip(disp_AA2_Descrip.Count() - 1), 1)
-         dg_AA2_Descrip.ScrollIntoView(can_AA2Notes)
+         dg_AA2_Descrip.ScrollIntoView(disp_AA2_Descrip(disp_AA2_Descrip.Count() - 1))
          If Get_AlertType() > 1 Then
             Set_AlertCounts()
          End If
