@@ -261,6 +261,7 @@ Partial Public Class StudentInfo
                 prog_ctrl = False
                 lv_AA2sList.SelectedIndex = indx        'This triggers the SelectionChanged event
             Catch ex As Exception
+                Logit.LogMulti("StudentInfo.Fill_AA2slv: Error - " & ex.Message)
             Finally
                 prog_ctrl = prog_ctrl_save
             End Try
@@ -512,7 +513,7 @@ Partial Public Class StudentInfo
 
         Dim cbo_idx As Integer
 
-        Dim id As Date = Date.Today
+        Dim id As Date = SharedFns.Get_RecentStartDate()
         cbo_idx = cbo_ShowAA2s.SelectedIndex
         If cbo_idx = -1 Then cbo_idx = 0
 
@@ -658,10 +659,10 @@ Partial Public Class StudentInfo
         Me("Alertz") = True
         With cur_alert
             .Modified("Notes") = True
-            ' The confidential count is taken before the note's flag changes. The list is refilled
-            ' only when that count equaled the number of notes, which refreshes the
+            ' The confidential count is taken before and after the note's flag changes. The list is
+            ' refilled when either count equals the number of notes, which refreshes the
             ' "[Confidential]" label.
-            If does_alert_show_confid = .Notes.Count Then
+            If does_alert_show_confid = .Notes.Count OrElse countConfidential(.Notes) = .Notes.Count Then
                 Fill_AA2slv(.Alert_No, False)
             End If
         End With
