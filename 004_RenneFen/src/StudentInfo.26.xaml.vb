@@ -312,8 +312,8 @@ Partial Public Class StudentInfo
 			Clear_Tab_Medz()
 			Set_Access_Meds(True)
 		Else
-			If indx >= cur_stud.Medz.Count Then
-				indx = cur_stud.Medz.Count - 1
+			If indx >= disp_Meds.Count Then
+				indx = disp_Meds.Count - 1
 			ElseIf indx < 0 Then
 				indx = 0
 			End If
