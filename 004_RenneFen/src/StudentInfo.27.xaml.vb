@@ -407,7 +407,7 @@ Partial Public Class StudentInfo
                     Stuff(1) = ""
                     i = CntrlHelpers.Get_cbo_index(cbo_MedMeasure, Stuff(0))
                     If i = -1 AndAlso index = -1 Then 'number in release if it's really there
-                        i = CntrlHelpers.Get_cbo_index(cbo_MedRelease, Stuff(1))
+                        i = CntrlHelpers.Get_cbo_index(cbo_MedRelease, Stuff(0))
                         If i <> -1 Then
                             Stuff(1) = Stuff(0) : Stuff(0) = ""
                         End If
