@@ -85,10 +85,10 @@ Partial Public Class StudentInfo
                 Clear_Tab_Procs()
                 cmd_ProcAdd.Visibility = Visibility.Visible
             Else
-                ' Keeps the cursor at the deleted row's position, clamped to the student's
-                ' procedure count, so deleting the last row selects the new last one.
-                If sv_SelectedIdx >= cur_stud.Procs.Count Then
-                    sv_SelectedIdx = cur_stud.Procs.Count - 1
+                ' Keeps the cursor at the deleted row's position, clamped to the displayed
+                ' procedure rows, so deleting the last row selects the new last one.
+                If sv_SelectedIdx >= disp_Procs.Count Then
+                    sv_SelectedIdx = disp_Procs.Count - 1
                 ElseIf sv_SelectedIdx < 0 Then
                     sv_SelectedIdx = 0
                 End If
