@@ -447,7 +447,7 @@ Partial Class StudentInfo
                 ' filtering is removed.
                 cbo_ShowAA2s.SelectedIndex = 0  'remove all previous filtering and show all
                 Dim oldidx As Integer = disp_AlertsAllergies.FindIndex(new_aa2.Alert_No)
-                Static old_prog_ctrl As Boolean = prog_ctrl
+                Dim old_prog_ctrl As Boolean = prog_ctrl
                 prog_ctrl = True
                 Try
                     Set_Access_AA2s(False)
