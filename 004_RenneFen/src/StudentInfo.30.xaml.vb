@@ -689,7 +689,7 @@ Partial Class StudentInfo
                     VaccineNotes.DB_AddRec(VaccineNotes(0), -1)
                     ImmNotes.Add(New TxtNum(nots, immCod))
                     Dim di = disp_Imms.Get_Item(immCod)
-                    di.ImmType = di.ImmType.Replace("*", "")
+                    di.ImmType = di.ImmType.Replace("*", "") + "*"
                 End With
             End If
 
