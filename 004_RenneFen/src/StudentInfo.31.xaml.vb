@@ -388,7 +388,7 @@ Partial Public Class StudentInfo
                 canedit = (Not StudentSelected() OrElse (.Screening_Date > #1/3/1900#))
                 Me.gb_Screen_0.IsEnabled = canedit
 
-                If Not canedit AndAlso Not prog_ctrl Then
+                If Not canedit AndAlso Not prog_ctl_bak Then
                     Me.txt_ScrnDate.Focus()
                 End If
 
