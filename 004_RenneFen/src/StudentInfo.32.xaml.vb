@@ -530,7 +530,7 @@ Partial Public Class StudentInfo
                 ' Under 3 becomes 0, which the form then treats like an unknown age and returns
                 ' early; 35 months gives 2, then 0. Ages above 18 are held at 18.
                 If _BP_Age < 3 Then _BP_Age = 0 Else If _BP_Age > 18 Then _BP_Age = 18
-                HasBPrecord = True
+                HasBPrecord = (_BP_Age > 0)
             End If
         End If
         If updateForm Then
