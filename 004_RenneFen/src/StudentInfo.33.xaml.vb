@@ -81,6 +81,7 @@ Partial Public Class StudentInfo
             Catch ex As Exception
                 'catch any errors here
                 If uiTrace Then Logit.LogMulti("StudentInfo.Fill_Tab_Visits: Error filling fields on the StudentInfo.VISITS tab - " & ex.Message)
+                last_stud = -1                  'allow a reload on the next call
             End Try
         End If
     End Sub
@@ -140,7 +141,7 @@ Partial Public Class StudentInfo
             End If
             ' The Finally block below puts prog_ctrl back to toggle_save, even when an error is
             ' raised.
-            Static toggle_save As Boolean = prog_ctrl
+            Dim toggle_save As Boolean = prog_ctrl
             Try
                 ' Other handlers can check prog_ctrl to skip their own work while these controls
                 ' are changed by code.
