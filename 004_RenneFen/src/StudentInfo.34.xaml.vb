@@ -165,9 +165,9 @@ Partial Public Class StudentInfo
     '
     Private Function extDocsFor(studKy As Integer) As Integer
 
-        ' Counts rows for the current student's key that have the external document type.
+        ' Counts rows for the given student's key that have the external document type.
         Dim sql As String = "Select count(*) From ExtDocuments Where " &
-            "Student_Key = " & cur_stud.Student_Key.ToString &
+            "Student_Key = " & studKy.ToString &
             " And Document_Type = 'External Docus'"
 
         sql = RenneFen.DB_Access.ScalarResult(NA_Globals.DBType, sql)
