@@ -62,7 +62,7 @@ Partial Public Class StudentInfo
                 ' then repeated with -1 for the number.
                 If ListNdx = -1 Then ListNdx = disp_Meds.FindIndex(srcStKey, -1)
 
-                Static SvProgCtrl2 As Boolean = prog_ctrl
+                Dim SvProgCtrl2 As Boolean = prog_ctrl
                 ' While prog_ctrl is True, selection changes count as made by the program, not the
                 ' operator. The Finally puts the saved value back.
                 prog_ctrl = True
@@ -268,7 +268,7 @@ Partial Public Class StudentInfo
                 ListNdx = disp_Procs.FindIndex(newProcedure.Proc_No, newProcedure.Seq_No)
                 If ListNdx = -1 Then ListNdx = disp_Procs.FindIndex(newProcedure.Proc_No, -1)
 
-                Static SvProgCtrl4 As Boolean = prog_ctrl
+                Dim SvProgCtrl4 As Boolean = prog_ctrl
                 prog_ctrl = True
                 Try
                     Set_Access_Procs(False)
