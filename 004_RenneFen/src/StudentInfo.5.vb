@@ -561,7 +561,7 @@ Partial Public Class StudentInfo
 			jj = True
 			prog_ctrl = True
 			Dim scrnDt_str As String
-			Dim scrnDt As Date
+			Dim scrnDt As Date = Date.Today
 			Dim screening_type As String
 			Dim src_ndx As Integer
 
