@@ -618,6 +618,7 @@ Partial Public Class StudentInfo
             If i > -1 Then result = result.Substring(0, i)
 
             If result = "???" Then
+                scr.Administered_By = result
                 If scr.Administered_By = "???" Then
                     scr.Administered_By = NA_Globals.NursesInitials
                 End If
@@ -625,7 +626,7 @@ Partial Public Class StudentInfo
                 Remove_UnknownScreener()
 
                 Generic.Set_NurseInitials(cbo_Screen_by,
-                    NA_Users, scr.School_No, scr.Administered_By)
+                    NA_Users, Lcl_School.School_No, scr.Administered_By)
             Else
                 scr.Administered_By = result
             End If
