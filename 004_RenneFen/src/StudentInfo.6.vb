@@ -310,7 +310,16 @@ Partial Public Class StudentInfo
     ' The name is read after the database delete but before RemoveAt. The list view shows one row
     ' per IHP name, so its row is removed only when no other record with that name remains.
     posStr = cur_stud.IHPz(currX).IHP_Name
+    Dim delIHP As IHP = cur_stud.IHPz(currX)
     cur_stud.IHPz.RemoveAt(currX)
+    If deleteAll Then
+      For currX = cur_stud.IHPz.Count - 1 To 0 Step -1
+        If cur_stud.IHPz(currX).Student_Key = delIHP.Student_Key AndAlso cur_stud.IHPz(currX).IHP_No = delIHP.IHP_No Then
+          cur_stud.IHPz.RemoveAt(currX)
+        End If
+      Next currX
+    End If
+    delIHP = Nothing
 
     If posStr = "[New]" Then posStr = ""
     foundIt = False
@@ -332,8 +341,8 @@ Partial Public Class StudentInfo
       Clear_Tab_IHPs()
       cmd_IHPAdd.Visibility = Visibility.Visible
     Else
-      If curLBNdx >= cur_stud.IHPz.Count Then
-        curLBNdx = cur_stud.IHPz.Count - 1
+      If curLBNdx >= lv_IHPsList.Items.Count Then
+        curLBNdx = lv_IHPsList.Items.Count - 1
       ElseIf curLBNdx < 0 Then
         curLBNdx = 0
       End If
