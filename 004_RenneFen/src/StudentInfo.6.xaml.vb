@@ -348,9 +348,9 @@ Partial Public Class StudentInfo
         active_scrn.Condition = combined_val
       Else                                                            'Report retrieval blood pressure
         If (combined_val.Length > 0) Then
-          ' The prefix test is skipped for an empty value because every string starts with "",
-          ' which would turn clearing the reading into a no-op.
-          If (active_scrn.ExtraInfo.StartsWith(combined_val)) Then Return 'No processing required - just exit
+          ' The match test is skipped for an empty value. Only the part of ExtraInfo before the
+          ' first "|" is compared, so a half-cleared reading is still saved.
+          If (active_scrn.ExtraInfo.Split("|"c)(0).Trim = combined_val) Then Return 'No processing required - just exit
         End If
 
         Dim vert_bar_pos As Integer = active_scrn.ExtraInfo.IndexOf("|"c)
