@@ -474,7 +474,7 @@ Partial Public Class StudentInfo
                                 End If
                                 cmd_DelStudent.IsEnabled = True
                                 cmd_Print.IsEnabled = True
-                                txt_StudID_LU.Opacity = 95
+                                txt_StudID_LU.Opacity = 0.95
                             Else
                                 loc = 56
                                 If allowRecordsDel Then
@@ -862,10 +862,10 @@ Partial Public Class StudentInfo
                 Update_Age_Text()
 
                 Dim ts As Teacher = Teacherlst_All.Get_Teacher_Rec(cur_stud.Teacher_Key)
-                ' A teacher grade of -9 is not checked. Any other teacher grade that differs from
-                ' the new grade clears the student's teacher.
-                If (ts.Grade <> CurGrade AndAlso ts.Grade > -9) OrElse
-                    (ts.Grade_too <> CurGrade AndAlso ts.Grade_too > -9) Then
+                ' A teacher grade of -9 is not checked. The student's teacher is cleared only when
+                ' the teacher has a grade set and neither teacher grade matches the new grade.
+                If (ts.Grade > -9 OrElse ts.Grade_too > -9) AndAlso
+                    ts.Grade <> CurGrade AndAlso ts.Grade_too <> CurGrade Then
                     ' since this student is not in this teacher's grade, we need to reset the student's
                     ' teacher flag to no teacher.
                     cur_stud.Teacher_Key = -1
