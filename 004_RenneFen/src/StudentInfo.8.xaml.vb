@@ -664,10 +664,12 @@ Partial Public Class StudentInfo
             ' returns early because the text is empty.
             cbo_CarePlans.SelectedIndex = -1
         Catch ex As Exception
-            ' Errors here are swallowed and only logged when uiTrace is on.
+            ' Errors here are shown to the user and only logged when uiTrace is on.
             If uiTrace Then
                 Logit.LogMulti("StudentInfo.cbo_CarePlans_SelectionChanged: Error - " & ex.Message)
             End If
+            MessageBox.Show("Unable to open the selected care plan." & CRLF & ex.Message, "Care Plan", MessageBoxButton.OK, MessageBoxImage.Warning)
+            cbo_CarePlans.SelectedIndex = -1
         End Try
 
     End Sub
