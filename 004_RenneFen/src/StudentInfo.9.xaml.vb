@@ -278,7 +278,7 @@ Partial Public Class StudentInfo
                     cur_IHP.IHP_Name = ihp_name
                     cur_IHP.NicNocs.Clear
                 Else
-                    Me.AddNew_IHP(CShort(n), 1, ihp_name)
+                    Me.AddNew_IHP(CShort(n), 1, Generic.Get_IHP_Name(CShort(n)))
 
                     Dim cur_IHP2 As NAV4_DBAcc.IHP = Me.Get_CurrentIHP()
                     ' Reads the current IHP again after the add and fills its Nic/Noc list from
