@@ -81,11 +81,15 @@ Partial Public Class StudentInfo
             closingNow = True
             Try
                 ' Waits at most 20 polls of 0.25 s, about 5 s, for running work. After the 20th
-                ' poll it returns before any save step, and the close is not cancelled.
+                ' poll it returns before any save step, and the close is cancelled unless Loaded
+                ' is closing the form (access denied) while it is still starting.
                 While inProc.InProcess()
                     Share_Rpts.Delay(0.25)
                     tries += 1
-                    If tries >= 20 Then Exit Sub
+                    If tries >= 20 Then
+                        EventArgs.Cancel = Not StartUp_Shutdown
+                        Exit Sub
+                    End If
                 End While
                 ' Takes focus off the field being edited and lets pending UI work run before the
                 ' record is saved.
