@@ -524,7 +524,9 @@ Partial Public Class StudentInfo
             Else
                 stb.Focus()
             End If
-        Catch
+        Catch ex As Exception
+            Share_Rpts.Put2LogFile("StudentInfo.txt_Name_PreviewLostKeyboardFocus: Error - " & ex.Message)
+            ShowMsg("Error saving the student's name." & CRLF & ex.Message, "Error Saving Student")
         Finally
             busy = False
         End Try
