@@ -67,7 +67,7 @@ Partial Public Class StudentInfo
                 'Do not bother changing the grade
             ElseIf cur_stud.Grade = cur_teach.Grade_too AndAlso cur_stud.Grade <> -9 Then
                 'Do not bother changing the grade
-            ElseIf cur_stud.Grade < -9 Then
+            ElseIf cur_stud.Grade <> -9 Then
                 SoundBeep()
                 new_text = "This student currently is assigned to grade: " & cur_stud.Grade.ToString & CRLF
                 new_text &= "This teacher is assigned to grade: " & cur_teach.Grade.ToString & CRLF & CRLF
