@@ -278,15 +278,13 @@ Partial Public Class StudentInfo
                     ' The frequency is picked up from the grid only when dg_Procs_LocationGet
                     ' succeeds and reports column 3. Otherwise the row is left to the time check
                     ' below.
-                    If Not dg_Procs_LocationGet(dg_Procs, dsp, col) OrElse col <> 3 Then
-                        Continue For
+                    If dg_Procs_LocationGet(dg_Procs, dsp, col) AndAlso col = 3 Then
+                        cont = dg_GetCell(dg_Procs, kdx, col)
+                        If cont Is Nothing OrElse cont.Content Is Nothing Then Continue For
+                        Dim cbo2 As ComboBox = CType(cont.Content, ComboBox)
+                        If cbo2.SelectedIndex = -1 Then Continue For
+                        .Frequency = CType(cbo2.SelectedItem, dispSimpleItem).Text.Trim
                     End If
-
-                    cont = dg_GetCell(dg_Procs, kdx, col)
-                    If cont Is Nothing OrElse cont.Content Is Nothing Then Continue For
-                    Dim cbo2 As ComboBox = CType(cont.Content, ComboBox)
-                    If cbo2.SelectedIndex = -1 Then Continue For
-                    .Frequency = CType(cbo2.SelectedItem, dispSimpleItem).Text.Trim
                 End If
                 If uiTrace Then Logit.LogMulti("StudentInfo:ChkProc-Time = " & idx.ToString)
                 ' PRN frequencies may go without a time. Any other frequency needs a time from 1
