@@ -7,7 +7,7 @@ Public Class Tag2BoolConverter
 
     Public Function Convert(ByVal value As Object, ByVal targetType As Type, ByVal parameter As Object, ByVal culture As Globalization.CultureInfo) As Object Implements IValueConverter.Convert
         ' DBNull gives False. Only text equal to "True", ignoring case, gives True.
-        If IsDBNull(value) Then
+        If IsDBNull(value) OrElse value Is Nothing Then
             Return False
         ElseIf String.Compare(value.ToString, "True", StringComparison.InvariantCultureIgnoreCase) = 0 Then
             Return True
