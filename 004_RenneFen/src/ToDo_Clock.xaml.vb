@@ -111,7 +111,7 @@ Public Class ToDo_Clock
                     ' prefix makes an empty key parse as 0.
                     TabCode = (act_cmd(1) & " ").Substring(0, 1)
                     fnd_ky = ParseInt("0" & (act_cmd(1) & "  ").Substring(1).Trim, 0)
-                    itmkey = act_cmd(2).Trim
+                    itmkey = If(act_cmd.Length > 2, act_cmd(2).Trim, "")
                     If isDisplayed(TabCode, fnd_ky, itmkey, act_cmd(1)) Then
                         is_fnd = "Y"
                     Else
@@ -898,15 +898,15 @@ Public Class ToDo_Clock
                     End If
                     NxtDay = startDat.AddMonths(datDiff)
                 Case Else       '= "WEEK(S)"
-                    ' This takes whole weeks elapsed plus one, rounds up to a multiple of n, and
-                    ' counts from today rather than from the start. With a start 10 days ago and
-                    ' every 2 weeks: 10 \ 7 + 1 = 2, so the result is today + 14 days.
+                    ' This takes the weeks elapsed rounded up, rounds up to a multiple of n, and
+                    ' counts from the start. With a start 10 days ago and every 2 weeks:
+                    ' (10 + 6) \ 7 = 2, so the result is start + 14 days.
                     datDiff = CInt(Math.Abs(startDat.Subtract(td_date).TotalDays))
-                    datDiff = CInt(datDiff \ 7) + 1
+                    datDiff = CInt((datDiff + 6) \ 7)
                     If (datDiff Mod Nos) <> 0 Then
                         datDiff += (Nos - datDiff Mod Nos)
                     End If
-                    NxtDay = td_date.AddDays(CDbl(datDiff * 7))
+                    NxtDay = startDat.AddDays(CDbl(datDiff * 7))
             End Select
         Else
             ' The codes tested below are M, T, W, Th, F, S and Su, separated by "-". If TestNo
@@ -1298,6 +1298,8 @@ Public Class ToDo_Clock
                 TDs.Load_col(strt)
             End If
         Catch ex As Exception
+            TD_haveAll = -1
+            Put2LogFile("ToDo_Clock.Load_ToDos: Error - " & ex.Message)
         Finally
             ' This runs in Finally so the guard is cleared even when loading fails.
             in_Load_ToDos = False
