@@ -312,9 +312,9 @@ Partial Public Class ToDo_Edit
 
             'walk the To-Do record and place all components of it into the rtf body text
             With curTD
-                cR &= " \b School: \b " & .School_No.ToString & "      \b Initials: \b " & .Initials & " \par\par "
-                cR &= " \b Type: \b " & .Type & " \par\par "
-                cR &= " \b Description: \b " & .ShortDescription & " \par\par "
+                cR &= " \b School: \b " & .School_No.ToString & "      \b Initials: \b " & RtfText(.Initials) & " \par\par "
+                cR &= " \b Type: \b " & RtfText(.Type) & " \par\par "
+                cR &= " \b Description: \b " & RtfText(.ShortDescription) & " \par\par "
                 ' Dates before 1/3/1900 and times outside 1 to 2400 are the empty values and print
                 ' as blanks. Times are hhmm, for example 1330.
                 If .Start_Date < #1/3/1900# Then
@@ -337,9 +337,9 @@ Partial Public Class ToDo_Edit
                 Else
                     cR &= "      \b Notify Time: \b " & FmtTime(CInt(.Notify_Time)) & " \par\par "
                 End If
-                cR &= " \b Recurs: \b " & .Recurs & " \par\par "
-                cR &= " \b Status: \b " & .Status & " (as of " & .Status_Date.ToString("M/d/yy @ HH:mm:ss") & ") \par\par "
-                cR &= " \b Details: \b " & .LongDescription
+                cR &= " \b Recurs: \b " & RtfText(.Recurs) & " \par\par "
+                cR &= " \b Status: \b " & RtfText(.Status) & " (as of " & .Status_Date.ToString("M/d/yy @ HH:mm:ss") & ") \par\par "
+                cR &= " \b Details: \b " & RtfText(.LongDescription)
             End With
             rptTD = clsRptList.Get_RptByName("JustText")
             rptTD.Title = "To-Do"
@@ -679,6 +679,14 @@ Partial Public Class ToDo_Edit
             strP = strP.Trim
             If strP.Length > 0 Then
                 If curTD.Recurs.EndsWith(strP) Then Exit Sub    'completed check since nothing changed
+            Else
+                'no period means no "every N" recurrence
+                If curTD.Recurs.Length = 0 Then Exit Sub
+                If GetLeadingNos(curTD.Recurs).Length <= 0 Then Exit Sub
+                curTD.Recurs = ""
+                cbo_EveryNum.SelectedIndex = -1
+                modified = True
+                Exit Sub
             End If
 
             Dim strN As String = Get_cbo_SelectedText(cbo_EveryNum)
@@ -821,6 +829,7 @@ Partial Public Class ToDo_Edit
                     txt_RecursDays.IsReadOnly = True : txt_RecursDays.Text = ""
                 End If
         End Select
+        If curTD.Recurs.Length > 0 Then modified = True
         curTD.Recurs = ""
     End Sub
     Private Sub opt_Recurs_Checked(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) _
@@ -969,6 +978,10 @@ Partial Public Class ToDo_Edit
 
         modified = True
     End Sub
+    Private Function RtfText(ByVal s As String) As String
+        If s Is Nothing Then Return ""
+        Return s.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")
+    End Function
     Private Sub Refresh_TD_Clock()
         'after I save or create a new record, I connect with the current clock (if it is loaded)
         'telling it to refresh To-Do data in case anythinhg has changed.
