@@ -581,7 +581,7 @@ Good_Day:
                         Dim diff As Integer = 0
                         ' With no med time yet, two is added to Time_In as the time passed to the
                         ' scale calculation.
-                        If tim < 1 Then tim = Cur_Visit.Time_In + 2              'default something good
+                        If tim < 1 Then tim = Add_Time(Cur_Visit.Time_In, 2)     'default something good
 
                         ' Only the first DIABETES entry with a positive Measure_1 is used.
                         ' MoreData gives the limit, and it defaults to 0 when it does not parse.
@@ -849,8 +849,24 @@ Good_Day:
                                 ShowMsg(s, "Insufficient Meds Left")
                                 ' The guard is cleared and the item unchecked so that the
                                 ' recursive call runs the uncheck branch and removes the record
-                                ' that was just added. The dosage is restored to the value saved
-                                ' before the sliding-scale prompt.
+                                ' that was just added. On a saved revision that branch keeps the
+                                ' record, so it is removed here instead. The dosage is restored to
+                                ' the value saved before the sliding-scale prompt.
+                                If visit_revno > 0 Then
+                                    For x = meds_lst.Count - 1 To 0 Step -1
+                                        If meds_lst(x).Revision_No = visit_revno AndAlso meds_lst(x).Med_Key = med_key AndAlso meds_lst(x).Med_No = med_no Then
+                                            meds_lst.RemoveAt(x) : Exit For
+                                        End If
+                                    Next
+                                    Try
+                                        progctrl = True
+                                        Item.IsChecked = False
+                                    Finally
+                                        progctrl = False
+                                    End Try
+                                    Item.Dosage = the_dosage
+                                    Exit Sub
+                                End If
                                 proc_med_check_chg = False
                                 Item.IsChecked = False
                                 Item.Dosage = the_dosage
