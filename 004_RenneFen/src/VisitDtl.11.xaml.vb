@@ -410,9 +410,9 @@ Partial Public Class VisitDtl
                         ' The performer defaults from the pending procedure, and is left blank
                         ' when none matches.
                         Proc_Cur2.Administer_By = GenTools.ChooseNonBlank(ptr.Primary_Performer, NA_Globals.NursesInitials)
-                        ' This compares against today, not the visit date. When the schedule has
+                        ' This compares against the visit date, not today. When the schedule has
                         ' ended, no default times are filled in below.
-                        bln_already_done = ptr.ToDate < Date.Today
+                        bln_already_done = ptr.ToDate < cur_visit.Visit_Date.Date
                         ptr = Nothing
 
                     Else
