@@ -494,13 +494,13 @@ Partial Public Class VisitDtl
                     is_editable = Not is_ViewOnly AndAlso is_editable AndAlso
                                    Date.Today.ToString("M/dd/yy") = cur_visit.Last_Changed.ToString("M/dd/yy")
                     num = visit_lst.Count()
+                    visit_revno = cur_visit.Revision_No
                     intDemo = meds_lst.Count()
                     If intDemo > 0 Then
                         For intX = 0 To intDemo - 1
                             With meds_lst(intX)
-                                ' visit_revno is still 0 here because it is set from the record
-                                ' further down, so every med with a Revision_No of -1 or more is
-                                ' kept.
+                                ' visit_revno holds the loaded visit's revision, so meds of that
+                                ' revision and the one before it are kept.
                                 If .Revision_No >= visit_revno - 1 Then
                                     ' Need to force copy of meds so can be edited by nurse
                                     key = 100000 * .Med_Key + .Med_No
@@ -1010,6 +1010,7 @@ Partial Public Class VisitDtl
                 txt_VisitDate.Focus()
             End If
 
+            visit_key = cur_visit.Visit_No
             ' Open visits are registered under "key|visit" for non-administrators only.
             If Not NA_Globals.IsAdministrator Then
                 Select Case vstr_typ
@@ -1035,7 +1036,7 @@ Partial Public Class VisitDtl
                         disp_VisitRecs.AddItem(Me, Lcl_School.ToString & "|" & visit_key.ToString, "Admin: Template")
                 End Select
             End If
-            ' For a new record this replaces the passed-in number with the number assigned above.
+            ' Matches the number assigned above, which the open visit was registered under.
             visit_key = cur_visit.Visit_No
 
         Catch ex As Exception
