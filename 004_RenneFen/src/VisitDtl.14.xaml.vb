@@ -167,12 +167,10 @@ Partial Public Class VisitDtl
                 ' Items already named in the notes or text are skipped so the summary does not
                 ' repeat them. String.Contains is case-sensitive even under Option Compare Text.
                 If curNotes.Contains(medCode) = True OrElse curTxt.Contains(medCode) = True Then Continue For
+                ' A med with no time given (outside 1 to 2400) was not administered and is left out.
+                If .Med_Time < 1 OrElse .Med_Time > 2400 Then Continue For
                 If med_Str.Length > 0 Then med_Str &= "; "
-                If .Med_Time < 1 OrElse .Med_Time > 2400 Then
-                    med_Str = ""
-                Else
-                    med_Str &= medCode & ", " & .Strength & " [" & .Dosage & " @ " & FmtTime(.Med_Time) & "]"
-                End If
+                med_Str &= medCode & ", " & .Strength & " [" & .Dosage & " @ " & FmtTime(.Med_Time) & "]"
             End With
         Next
         ' med_Str is emptied here and reused to gather the procedure list. The result looks like
