@@ -44,7 +44,7 @@ Partial Public Class VisitDtl
 	Private Sub Update_All_MedCounts(ByVal typ As String)
 		Dim medKey As Integer
 		Dim seqNo As Integer
-		Dim medUniqueKey As Integer
+		Dim medUniqueKey As Long
 		Dim thMed As Visit_Med
 		Dim updValue As Decimal
 		Dim rvsValue As Decimal
@@ -55,7 +55,7 @@ Partial Public Class VisitDtl
 		Dim prevValues As Decimal
 		Dim misc1 As Integer
 
-		Dim updMedzList As List(Of Integer)
+		Dim updMedzList As List(Of Long)
 
 		Try
 			medPtr = 0
@@ -63,7 +63,7 @@ Partial Public Class VisitDtl
 			Me("Med") = False
 			If uiTrace Then Logit.LogMulti("VisitDtl:Update_All_MedCounts-Search for medication to decrement")
 			'' Update all Medication Counts
-			updMedzList = New List(Of Integer)
+			updMedzList = New List(Of Long)
 			medPtr = 1
 			' Walks from the end so the most recent entry for a dose is handled first.
 			For ndx As Integer = meds_lst.Count - 1 To 0 Step -1
@@ -78,7 +78,7 @@ Partial Public Class VisitDtl
 					seqNo = thMed.Med_No
 					' The key packs medication and sequence into one number, e.g. Med_Key 12 and
 					' Med_No 3 give 1200003. It decodes only while Med_No stays below 100000.
-					medUniqueKey = medKey * 100000 + seqNo
+					medUniqueKey = CLng(medKey) * 100000 + seqNo
 					If thMed.Revision_No = Me.visit_revno Then
 						medPtr = 4
 						' The key times 10 plus the revision marks an entry as done, e.g. 1200003
@@ -196,6 +196,7 @@ Partial Public Class VisitDtl
 							If uiTrace Then Logit.LogMulti("VisitDtl:Update_All_MedCounts-Med count updated (item #" & medIndex.ToString & ")")
 							' Zeroed so a repeated run does not restore the same amount twice.
 							previouslyEntered(misc1 + 1) = 0
+							previouslyEntered(misc1 + 2) = 0
 						End If
 					End If
 					medPtr = 24 '' Med Count Update
@@ -519,7 +520,7 @@ Partial Public Class VisitDtl
 					Call errhdlr.HandleError(Error_Handler.ErrActions.Warning, 235396,
 											 "Error occurred when Updating the Clinic Visit record" &
 											 " (location=" & procPtr.ToString & ").",
-											 New Exception(), "No remedy is available.", "VisitDtl:Update_Visit_Recs")
+											 ex, "No remedy is available.", "VisitDtl:Update_Visit_Recs")
 					Return False
 				End Try
 
