@@ -481,7 +481,7 @@ Partial Class VisitDtl
       cnt = lst.Get_Log(vstrKey)
       If cnt > 20 Then cnt = 20         'Limiting the number displayed on screen to 20  (2017/7/22)
 
-      For vsX = 0 To cnt
+      For vsX = 0 To cnt - 1
          rcd = New dispAuxRec
          cur = lst(vsX)
          rcd.Column0 = cur.Visit_Date.ToString("MM/dd/yy")
