@@ -112,14 +112,16 @@ Partial Public Class VisitDtl
     End Sub
 
     Private Sub Add_Spcl_If_Needed(ByRef spcl As Visit_Spcl)
+        spcl.Student_Key = vstr_key
+        spcl.Visit_No = visit_key
         spcl.Revision_No = visit_revno
-        ' This lookup uses the keys spcl arrives with; only its revision is set first.
+        ' This lookup uses the current student, visit and revision keys.
         If spcls_lst.Get_Index(spcl.Student_Key, spcl.Visit_No, spcl.Revision_No, spcl.Visit_Type) > -1 Then Return
 
         spcl.Student_Key = vstr_key
         spcl.Visit_No = visit_key
         spcl.Revision_No = visit_revno
-        Dim vs As Visit_Spcl = Me.Get_Spcl("InvalidName")
+        Dim vs As Visit_Spcl = spcl
         Select Case CType(tab_Assessments.SelectedItem, TabItem).Name
             Case "tabPg_Flow" : vs.Visit_Type = "Asthma"
             Case "tabPg_Gluco" : vs.Visit_Type = "Diabetes"
