@@ -318,7 +318,7 @@ Partial Public Class VisitDtl
                      Else
                         tempspcl = spcls_lst(ndx)
                      End If
-                     spcls_lst.Add(tempspcl)
+                     If ndx < 0 Then spcls_lst.Add(tempspcl)
                   Else
                      ' There is a recent record, so get the last record
                      tempspcl = spcls_lst(ndx)
