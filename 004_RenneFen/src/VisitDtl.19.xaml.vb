@@ -519,7 +519,7 @@ Partial Public Class VisitDtl
         Dim medTimesOK As Boolean = True
         Static mt_inuse As Boolean
         Dim chkmg As String = ""
-        Static saveProgCtrl As Boolean = progctrl
+        Dim saveProgCtrl As Boolean = progctrl
 
         ' Do_Events, focus changes and the message box below can call back into this check while
         ' it is still running. A nested call returns True at once rather than validating twice.
@@ -644,7 +644,7 @@ Partial Public Class VisitDtl
                            (Not .Notes.StartsWith("Missed Proc:", StringComparison.CurrentCultureIgnoreCase)) Then
                             If .Administer_By.Trim.Length = 0 Then
                                 .Administer_By = NA_Globals.NursesInitials
-                                Me("Med") = True
+                                Me("Proc") = True
                             End If
                             If vstrev <= 0 Then
                                 ' Checks run in a fixed order: missing start, missing end, end
