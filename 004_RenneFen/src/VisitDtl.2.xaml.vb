@@ -140,7 +140,7 @@ Partial Public Class VisitDtl
 						backupRec.Delete(cur_visit.Student_Key, "VL", cur_visit.Visit_No.ToString)
 					End If
 
-					If log_review Then
+					If log_review AndAlso Not e.Cancel Then
 						If uiTrace Then Logit.LogMulti("VisitDtl:VisitDtl_FormClosing-Posting review record")
 						s = Get_Combined_Text(disp_SL_PrivWho, txt_PrivDoc_0)
 						sa = Get_Combined_Text(disp_SL_PrivWhy, txt_PrivDoc_1)
@@ -212,7 +212,7 @@ Partial Public Class VisitDtl
 					End If
 					disp_VisitRecs.DeleteItem(Me)
 					If uiTrace Then Logit.LogMulti("VisitDtl:VisitDtl_FormClosing-Begin notifying associated forms of this closure")
-					For i = 0 To My.Application.Windows.Count - 1
+					For i = My.Application.Windows.Count - 1 To 0 Step -1
 						Select Case My.Application.Windows(i).GetType.Name
 							Case "Visits"
 								CType(My.Application.Windows(i), Visits).Remote_Cmd("Refresh") = ""
