@@ -23,21 +23,21 @@ Partial Public Class VisitDtl
 		Dim saveProgCtrl As Boolean = prog_ctrl
 		Try
 			If uiTrace Then Logit.LogMulti("VisitDtl:Fill_MedsList-Entering")
-			Dim selIndx, medRvs, currVstIndx As Integer, prevKey As Integer = -1, recStat As Integer
+			Dim selIndx, medRvs, currVstIndx As Integer, prevKey As Long = -1, recStat As Integer
 			Dim doseNo As Int16, doseTime As Date, dispItem As String, procDtl As Boolean
 			Dim currItmIndx, doseIndx, doseTags, lvIndx As Integer
 			Dim curDose As dispMedDose
-			Dim checkedTags As New List(Of Integer)
+			Dim checkedTags As New List(Of Long)
 
 			'Check which doses are highlighted and save the sort keys to restore later
 			selIndx = Get_Selected_Med_Proc(0)
 			For currItmIndx = 0 To disp_MedDoses.Count - 1
 				' The composite key Med_Key * 1000000 + Dose_No identifies a dose across the
 				' rebuild, e.g. key 12 with dose 3 gives 12000003. It stays unique only while
-				' Dose_No is below 1000000, and it must fit in an Integer, so Med_Key must stay at
-				' or below 2147.
-				If currItmIndx = selIndx Then prevKey = disp_MedDoses(currItmIndx).Med_Key * 1000000 + disp_MedDoses(currItmIndx).Dose_No
-				If disp_MedDoses(currItmIndx).IsChecked Then checkedTags.Add(disp_MedDoses(currItmIndx).Med_Key * 1000000 + disp_MedDoses(currItmIndx).Dose_No)
+				' Dose_No is below 1000000, and it is held in a Long so that any Med_Key
+				' fits.
+				If currItmIndx = selIndx Then prevKey = CLng(disp_MedDoses(currItmIndx).Med_Key) * 1000000 + disp_MedDoses(currItmIndx).Dose_No
+				If disp_MedDoses(currItmIndx).IsChecked Then checkedTags.Add(CLng(disp_MedDoses(currItmIndx).Med_Key) * 1000000 + disp_MedDoses(currItmIndx).Dose_No)
 			Next currItmIndx
 			If uiTrace Then Logit.LogMulti("VisitDtl:Fill_MedsList-# items currently checked: " & checkedTags.Count.ToString)
 
@@ -275,7 +275,7 @@ Partial Public Class VisitDtl
 			' check.
 			If 0 < checkedTags.Count Then
 				For currItmIndx = 0 To disp_MedDoses.Count - 1
-					If checkedTags.Contains(disp_MedDoses(currItmIndx).Med_Key * 1000000 + disp_MedDoses(currItmIndx).Dose_No) Then
+					If checkedTags.Contains(CLng(disp_MedDoses(currItmIndx).Med_Key) * 1000000 + disp_MedDoses(currItmIndx).Dose_No) Then
 						disp_MedDoses(currItmIndx).IsChecked = True
 					End If
 				Next currItmIndx
@@ -291,7 +291,7 @@ Partial Public Class VisitDtl
 			' chosen only when nothing was selected before.
 			If -1 < prevKey Then
 				For selIndx = 0 To disp_MedDoses.Count - 1
-					If disp_MedDoses(selIndx).Med_Key * 1000000 + disp_MedDoses(selIndx).Dose_No = prevKey Then
+					If CLng(disp_MedDoses(selIndx).Med_Key) * 1000000 + disp_MedDoses(selIndx).Dose_No = prevKey Then
 						lv_Medication.SelectedIndex = selIndx
 						Exit For
 					End If
