@@ -135,7 +135,7 @@ Partial Public Class VisitDtl
                 cmdText &= " And (Not TextFld2 = '') And TextFld5 IN('Apply', 'Replace')"
             End If
 
-            ProcUsesMed = DB_Access.ScalarResult(NA_Globals.DBType, cmdText).Length > 0
+            ProcUsesMed = Val(DB_Access.ScalarResult(NA_Globals.DBType, cmdText)) > 0
         End If
 
     End Function
@@ -353,7 +353,7 @@ Partial Public Class VisitDtl
                             txt_ProcStart.Text = ""
                             txt_ProcEnd.Text = ""
                             visProc.Administer_By = ChooseNonBlank(.Primary_Performer, NA_Globals.NursesInitials)
-                            Set_NurseInitials(cbo_ProcPerformer, NA_Users, cur_visit.School_No, .Primary_Performer)
+                            Set_NurseInitials(cbo_ProcPerformer, NA_Users, cur_visit.School_No, visProc.Administer_By)
                             cbo_ProcAssisted.SelectedIndex = -1
                             txt_Proc_Notes.Text = ""
                         Else
