@@ -159,8 +159,7 @@ Partial Public Class VisitDtl
                 If wlist(i) <> -1 Then
                     ' <- handle "for sures" first...
                     w2list(i).Clear()
-                    l = wlist(i)
-                    disp_MedDoses(l).IsChecked = True
+                    disp_MedDoses(wlist(i)).IsChecked = True
                     If uiTrace Then
                         Logit.LogMulti("VisitDtl.Set_MedsAdmined: Check 'ForSure' item #" & wlist(i).ToString)
                     End If
