@@ -417,13 +417,14 @@ Partial Public Class VisitDtl
                 tspcl.Measure_2 = dia_int
                 sys_int = ParseInt(txt_BloodPressure_0.Text) Mod 1000
             End If
-            ' A blank systolic box counts as 0, so entering a diastolic value first always
-            ' triggers this message.
-            If dia_int > sys_int Then
+            ' A blank systolic box counts as 0 and is not compared, so a diastolic value can be
+            ' entered first.
+            If (sys_int > 0) AndAlso (dia_int > sys_int) Then
                 fld = "The diastolic value must be smaller than the systolic value." & CRLF
                 fld = fld & "Please correct."
                 ShowMsg(fld, "Invalid Blood Pressure entry")
                 tbx.Focus()
+                e.Handled = True
                 Exit Sub
             End If
             ' Marks the special-measure data as changed, separately from the visit record's "Log"
