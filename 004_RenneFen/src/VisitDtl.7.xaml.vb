@@ -153,6 +153,7 @@ Partial Public Class VisitDtl
             Me("Proc") = True
             Set_Buttons()
         Catch ex As Exception
+            Put2LogFile("VisitDtl.txt_ProcTimes_PreviewLostKeyboardFocus: Error - " & ex.Message)
         Finally
             pw = False
         End Try
@@ -584,7 +585,7 @@ Partial Public Class VisitDtl
                                     ' A medication with a Med_Key is kept only when the student's
                                     ' matching medication returns 2 from hasExpired for the visit
                                     ' date. A key not found in cur_stud.Medz is dropped too.
-                                    If prev_rev_found >= 0 AndAlso
+                                    If prev_rev_found < 0 OrElse
                                                     cur_stud.Medz(prev_rev_found).hasExpired(cur_visit.Visit_Date) <> 2 Then
                                         Continue For
                                     End If
