@@ -576,7 +576,7 @@ Partial Public Class Visits
                     If Studs_needed Then Where_Clause &= " AND " Else Studs_needed = True
                     ' Grade is filtered through the year the student started kindergarten, not a
                     ' stored grade.
-                    admitDt_grd = Convert_Grade(First_Word(cbo_Grade.Items(compindx).ToString))
+                    admitDt_grd = Convert_Grade(First_Word(CType(cbo_Grade.Items(compindx), ComboBoxItem).Content.ToString))
                     yrstarted_k = Get_Yr_Started_K(CShort(admitDt_grd))
                     Where_Clause &= studTbl & ".Yr_Started_K = " & yrstarted_k.ToString
                 End If
@@ -1540,9 +1540,9 @@ Partial Public Class Visits
         End While
         If Not ui_Item Is Nothing Then
             indx = tchrLst_cur.Get_Index(tchky)
-            ' tchrLst_cur lost its first entry in the constructor. Teachers found at index 0 here
-            ' get no school, building or grade detail.
-            If indx >= 1 Then
+            ' tchrLst_cur lost its first entry in the constructor, so index 0 here is a real
+            ' teacher.
+            If indx >= 0 Then
                 Dim tchr As Teacher
                 tchr = tchrLst_cur(indx)
                 ' Let's also show their school # ...
@@ -1787,7 +1787,7 @@ Partial Public Class Visits
         If indx = -1 Then
             studlst_All.Add(stdit)
             indx = studlst_All.Count - 1
-        ElseIf indx < cbo_Students.Items.Count - 1 Then
+        ElseIf indx < studlst_All.Count Then
             studlst_All.Insert(indx, stdit)
         Else
             studlst_All.Add(stdit)
