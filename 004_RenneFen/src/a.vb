@@ -6,6 +6,9 @@ Imports System.Windows.Controls
 Partial Public Class StudentInfo
     Inherits System.Windows.Window
 
+    ' txt_ProcTxt_0's MaxLength as first found, so cases 20 and 22 do not carry their limits over.
+    Private txt_ProcTxt_0_BaseMaxLength As Integer = -1
+
 #Region "Methods"
 
     ''' <summary>
@@ -26,6 +29,9 @@ Partial Public Class StudentInfo
 
         txt_ProcTxt_3.Width = txt_ProcTxt_2.Width
         txt_ProcTxt_3.MaxLength = txt_ProcTxt_2.MaxLength
+
+        If txt_ProcTxt_0_BaseMaxLength < 0 Then txt_ProcTxt_0_BaseMaxLength = txt_ProcTxt_0.MaxLength
+        txt_ProcTxt_0.MaxLength = txt_ProcTxt_0_BaseMaxLength
 
         ' Holds the result of each list load, which is never read afterwards. Inside the
         ' medication loops it is reused as the index into MedsLst_All, so its value from a load is
@@ -499,10 +505,11 @@ Partial Public Class StudentInfo
                 Lbl_SI_125.Content = "Phone #"
                 txt_ProcTxt_3.Text = ""
 
-                ' Unlike the other cases, these check boxes are relabelled here without their
-                ' ticks being set.
+                ' As in the other cases, these check boxes are unticked as they are relabelled.
                 chk_Procchk_0.Content = "Vagus Nerve Stimulation "
+                chk_Procchk_0.IsChecked = False
                 chk_Procchk_1.Content = "Emergency med. administration "
+                chk_Procchk_1.IsChecked = False
 
                 Lbl_SI_122.Content = "Medication"
                 cbo_ProcCbo_3.Items.Clear()
