@@ -118,8 +118,9 @@ L10:
         End If
 
 
-        ' An empty list starts a new letter, with saving, deleting and naming allowed.
+        ' An empty form letter list starts a new letter, with saving, deleting and naming allowed.
         If lst_Reports.Items.Count = 0 Then
+            If opt_RptFor_5.IsChecked Then Exit Sub
             rtb_Letter.Clear()
             txt_LetterName.Text = "(New Form Letter)"
 
