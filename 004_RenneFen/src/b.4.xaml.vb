@@ -67,7 +67,7 @@ Partial Public Class Admin
                     '---- Add New Row entry into INI File if not already there.
                     If SelItmIndx = 0 AndAlso lst_value = "(New Item)" Then
 
-                        If String.Compare(lst_value.PadRight(8, "*"c), "OBSERVE_", True) = 0 AndAlso lst_List.Items.Count >= ObsrvMaxNo Then
+                        If String.Compare(GetListName(lst_Lists.Get_lst_ItemKey(lst_Lists.SelectedIndex)).PadRight(8, "*"c).Substring(0, 8), "OBSERVE_", True) = 0 AndAlso lst_List.Items.Count >= ObsrvMaxNo Then
                             lst_value = "The maximum number of observation entries is " & ObsrvMaxNo.ToString & "." & CRLF
                             lst_value &= "You have reached this limit, and may not enter any more."
                             ShowMsg(lst_value, "Maximum Observations reached")
@@ -186,10 +186,10 @@ Partial Public Class Admin
                     DisplayInfo.Text = .Description
                 End With
                 '------------------------------------------------------------
-                sub_prod = (CurrentUser = 0) OrElse ((NA_Globals.UserLevel <= 1) OrElse (CurrentUser = UserType.StandAlone) AndAlso (UserAccess.GetAccess("tADM_Lists") = 2))
-                ' The sub_prod just above groups differently from the one at the top of this
-                ' handler: (CurrentUser = 0) OrElse (UserLevel <= 1 OrElse (StandAlone AndAlso
-                ' access = 2)). Here access level 2 is tested only together with StandAlone.
+                sub_prod = (CurrentUser = 0) OrElse ((NA_Globals.UserLevel <= 1) OrElse (CurrentUser = UserType.StandAlone)) AndAlso (UserAccess.GetAccess("tADM_Lists") = 2)
+                ' The sub_prod just above groups the same as the one at the top of this
+                ' handler: (CurrentUser = 0) OrElse ((UserLevel <= 1 OrElse StandAlone) AndAlso
+                ' access = 2). Everyone but user 0 needs access level 2.
                 txt_Edit.IsReadOnly = Not sub_prod
                 cbo_Edit.IsReadOnly = Not sub_prod
                 If ListNm = "Data_Source" Then
