@@ -151,7 +151,7 @@ Partial Public Class Admin
                     sql2.SortOrder = ap.SortOrder
                     sql2.Type = sqlItem.sqlItemType.Criterion
                     ap.SortOrder = 0
-                    ap.UniqKey = rpt_SelFlds.Get_Highest_KeyNo() + 1
+                    sql2.UniqKey = rpt_SelFlds.Get_Highest_KeyNo() + 1
                     rpt_SelFlds.Add(sql2)
                 End If
             ElseIf ap.ColumnName.ToUpper = "IMMUNIZ_CODE" AndAlso ap.SortOrder > 0 Then
@@ -167,7 +167,7 @@ Partial Public Class Admin
                 sql2.SortOrder = ap.SortOrder
                 sql2.Type = sqlItem.sqlItemType.Criterion
                 ap.SortOrder = 0
-                ap.UniqKey = rpt_SelFlds.Get_Highest_KeyNo() + 1
+                sql2.UniqKey = rpt_SelFlds.Get_Highest_KeyNo() + 1
                 rpt_SelFlds.Add(sql2)
             End If
             ap = Nothing
