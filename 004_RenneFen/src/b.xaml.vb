@@ -80,6 +80,8 @@ Partial Public Class Admin
                 rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.No_Remedy, 235203, st, ex,
                                 "No remedy is available.", "Admin:cmd_AddDel_Click")
                 If rethrow Then Throw
+
+                Exit Sub
             End Try
 
             'add teacher record to the Teacherlst_All
