@@ -281,6 +281,7 @@ Imports System.Windows.Controls
             .ListItems.Add("7000 Hz")
             .ListItems.Add("8000 Hz")
             .ListItems.Add("9000 Hz")
+            .ListItems.Add("N/A")
         End With
         Me.Add(itm)
 
@@ -1295,9 +1296,10 @@ Imports System.Windows.Controls
                 End If
                 DB_Access.Put_to_Lists(iniNo, Section, Key, inpValue, True)
             Catch ex As Exception
-                ' Failures are not rethrown, so the caller gets no sign that the value was not
-                ' stored. The log line appears only when uiTrace is on.
+                ' Failures are rethrown, so the caller learns that the value was not stored. The
+                ' log line appears only when uiTrace is on.
                 If uiTrace Then Logit.LogMulti("clsListParams.Value(Set): Error - " & ex.Message)
+                Throw
             Finally
                 DB_Access.School_No = uiSaveNo
             End Try
