@@ -447,18 +447,18 @@ Friend Class clsPgmAccs
     End Sub
 
     ''' <summary>
-    ''' Sets the first "r" key ending with ky, without the level checks SetAccess makes. Only one
-    ''' entry changes, and a blank ky is ignored.
+    ''' Sets every "r" key equal to ky or whose text after the first "_" equals ky, without the
+    ''' level checks SetAccess makes. A blank ky is ignored.
     ''' </summary>
     Public Sub SetRptAccess(ByVal ky As String, ByVal lvl As Integer)
         Dim ndx1 As Integer
         If ky.Trim.Length = 0 Then Exit Sub
 
         For ndx1 = 0 To Count() - 1
-            If Me(ndx1).PgmKey.EndsWith(ky) Then
-                If Me(ndx1).PgmKey.StartsWith("r") Then
+            Dim pk As String = Me(ndx1).PgmKey
+            If pk = ky OrElse pk.Substring(pk.IndexOf("_"c) + 1) = ky Then
+                If pk.StartsWith("r") Then
                     Me(ndx1).AccLevel = lvl
-                    Exit Sub
                 End If
             End If
         Next

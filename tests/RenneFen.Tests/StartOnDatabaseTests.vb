@@ -30,6 +30,10 @@ Public Class StartOnDatabaseTests
         Assert.Equal(1S, ProjStuf.NA_Globals.UserLevel)
         Assert.Equal("AB", Acc_DB.Share_TblsUpdated.Initials)
         Assert.Contains(ProjStuf.studlst_All, Function(s) s.Student_Name.Contains("Doe"))
+        ' A nurse allowed only "Visit_Sumry" gets that report, not "MedCodeVisit_Sumry" that ends with it.
+        Dim rpts As New clsPgmAccs With {.AccessLevel = "App_2 Visit_Sumry"}
+        Assert.Equal(1, rpts.GetAccess("rVst_Visit_Sumry"))
+        Assert.Equal(0, rpts.GetAccess("rVst_MedCodeVisit_Sumry"))
 
         ProjStuf.SetUserData(ProjStuf.NA_Globals.ConnectionStringMain, 1S, "ZZ", False)
         Assert.Equal(-1, ProjStuf.curUser)
