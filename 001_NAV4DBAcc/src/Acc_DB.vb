@@ -352,7 +352,7 @@ Public Class Acc_DB : Implements IDisposable
             Else
                 Exit Sub
             End If
-            SqlStmt &= " And Section_Name = " & Prep_Fld(section_name, 16)
+            SqlStmt &= " And Section_Name = " & Prep_Fld(section_name, 32)
             ' An empty key_name deletes every key in the section.
             If key_name.Length > 0 Then
                 SqlStmt &= " And Key_Name = " & Prep_Fld(key_name, 32)
