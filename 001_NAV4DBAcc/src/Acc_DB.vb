@@ -665,11 +665,11 @@ Public Class Acc_DB : Implements IDisposable
     '       returned DataReader.
     Public Function Run_SQL_Select(dbtyp As Short, SQL_Stmt As String) As SqlDataReader
 
-        Return Run_SQL_Select(dbtyp, SQL_Stmt, cmdType:=CommandType.Text, cmdTimeOut:=30)
+        Return Run_SQL_Select(dbtyp, SQL_Stmt, cmdType:=CommandType.Text, cmdTimeOut:=_CommandTimeout)
 
     End Function
     Public Function Run_SQL_Select(dbtyp As Short, SQL_Stmt As String, cmdType As CommandType) As SqlDataReader
-        Return Run_SQL_Select(dbtyp, SQL_Stmt, cmdType, cmdTimeOut:=30)
+        Return Run_SQL_Select(dbtyp, SQL_Stmt, cmdType, cmdTimeOut:=_CommandTimeout)
     End Function
     ''' <summary>
     ''' The caller owns the returned reader. It was opened with CommandBehavior.CloseConnection, so
@@ -786,6 +786,7 @@ Read_SQL:
                                 Try
                                     '--- Set Command Type and Execute SQL Command
                                     SQLselectcmd.CommandType = CommandType.Text
+                                    SQLselectcmd.CommandTimeout = _CommandTimeout
                                     SQLselectcmd.CommandText = SQL_Stmt
                                     Dim x As Object = SQLselectcmd.ExecuteScalar()
                                     ' ExecuteScalar gives Nothing for no rows. A SQL NULL comes
