@@ -136,7 +136,7 @@ Public Class Error_Datum
         End Get
 
         Set(ByVal trace As String)
-            If IsDBNull(trace) Then
+            If IsDBNull(trace) OrElse trace Is Nothing Then
                 lclerr_errTrace = ""
             Else
                 ' Trace, location and message are trimmed only when set through their
@@ -158,7 +158,7 @@ Public Class Error_Datum
         End Get
 
         Set(ByVal locText As String)
-            If IsDBNull(locText) Then
+            If IsDBNull(locText) OrElse locText Is Nothing Then
                 lclerr_path = ""
             Else
                 lclerr_path = locText.Trim
