@@ -739,9 +739,8 @@ Public Class Visit_Meds
     End Sub
 
     Public Overloads Sub DB_Delete(dbTyp As Int16, student_ky As Int32, num As Int16)
-        ' Passing rev_no 0 limits the delete to revision 0 of the visit. Get_Meds differs: its
-        ' shorter overloads pass -1, which covers all revisions.
-        DB_Delete(dbTyp, student_ky, num, 0, 0, -1)
+        ' Passing rev_no -1 deletes every revision of the visit.
+        DB_Delete(dbTyp, student_ky, num, -1, 0, -1)
     End Sub
 
     Public Overloads Sub DB_Delete(dbTyp As Int16, student_ky As Int32, num As Int16, rev_no As Int16)
