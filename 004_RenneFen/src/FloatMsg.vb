@@ -118,7 +118,7 @@ Public Class FloatMsg
    ''+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
    Public Sub Show()
       ''---------------------------------------------------------------------
-      Dim lclNA_AsyncMsgExe As String = Directory.GetCurrentDirectory & "\NA_AsyncMsg.exe"
+      Dim lclNA_AsyncMsgExe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "NA_AsyncMsg.exe")
       ''---------------------------------------------------------------------
       If (File.Exists(lclNA_AsyncMsgExe)) Then
          ''---------------------------------------------------------------
@@ -133,7 +133,7 @@ Public Class FloatMsg
          End If
          ''----------------------------------------------------------------
          If (Not lclTitle.Trim.Length = 0) Then
-            lclStartParams = lclStartParams & " /H """ & lclTitle & """"
+            lclStartParams = lclStartParams & " /H """ & lclTitle.Replace("""", "\""") & """"
          End If
          ''--------------------------------------------------------------
          If (Not lclLeft < 0) Then
@@ -149,15 +149,16 @@ Public Class FloatMsg
          If (Not lclDisplayText.Trim.Length = 0) Then
             ' Title and text are wrapped in quotes so their spaces stay one argument; the colour
             ' is passed unquoted. Show returns without waiting for the helper to exit.
-            lclStartParams = lclStartParams & " /X """ & lclDisplayText & """"
+            lclStartParams = lclStartParams & " /X """ & lclDisplayText.Replace("""", "\""") & """"
          End If
          ''-----------------------------------------------------------------
-         Dim OSObject As System.Diagnostics.Process = System.Diagnostics.Process.Start(lclNA_AsyncMsgExe, lclStartParams)
+         Using OSObject As System.Diagnostics.Process = System.Diagnostics.Process.Start(lclNA_AsyncMsgExe, lclStartParams)
+         End Using
       Else
          ''----------------------------------------------------------
          If (lclPlaySound) Then
-            ' Only reached when NA_AsyncMsg.exe is not in the current working directory, which can
-            ' differ from the application folder. With PlaySound off, nothing is shown or heard.
+            ' Only reached when NA_AsyncMsg.exe is not in the program's folder. With PlaySound off,
+            ' nothing is shown or heard.
             Dim AudioObj As New Devices.Audio
             AudioObj.PlaySystemSound(System.Media.SystemSounds.Beep)
          End If
