@@ -425,10 +425,10 @@ Partial Public Class Admin
                     reply &= " From Students (Nolock) Left Join MedGeneral (Nolock)"
                     reply &= " On MedGeneral.Student_Key = Students.Student_Key"
                     reply &= " Where Right('00000000' + Cast(MedGeneral.Student_Key as varchar(8)),9) +"
-                    ' Med_Key and Med_No are unpadded both here and in key1; any change to one
+                    ' Med_Key and Med_No are zero-padded both here and in key1; any change to one
                     ' side must be made to the other.
-                    reply &= " '~' + Cast(Med_Key as varchar(3)) +"
-                    reply &= " '~' + Cast(Med_No as varchar(2)) > '" & key1.Replace("'", "''")
+                    reply &= " '~' + Right('00' + Cast(Med_Key as varchar(3)),3) +"
+                    reply &= " '~' + Right('0' + Cast(Med_No as varchar(2)),2) > '" & key1.Replace("'", "''")
                     reply &= "' Order By MedGeneral.Student_Key, Med_Key, Med_No"
                     NA_Globals.ConnectionStringMain = from_connstr
                     tableX5.Clear()
@@ -449,8 +449,8 @@ Partial Public Class Admin
                     SafeNativeMethods.Do_Events()
                     tableX5.DB_Add()
                     Dim item = tableX5(tableX5.Count - 1)
-                    key1 = item.Student_Key.ToString("000000000") & "~" & item.Med_Key.ToString
-                    key1 &= "~" & item.Med_No.ToString
+                    key1 = item.Student_Key.ToString("000000000") & "~" & item.Med_Key.ToString("000")
+                    key1 &= "~" & item.Med_No.ToString("00")
                     item = Nothing
                     If last_key1 = key1 Then    ' Databases are equal
                         Exit Do
@@ -483,8 +483,8 @@ Partial Public Class Admin
                     reply &= " From Students (Nolock) Left Join Procedures (Nolock)"
                     reply &= " On Procedures.Student_Key = Students.Student_Key"
                     reply &= " Where Right('00000000' + Cast(Procedures.Student_Key as varchar(8)),9) +"
-                    reply &= " '~' + Cast(Proc_No as varchar(3)) +"
-                    reply &= " '~' + Cast(Seq_No as varchar(2)) > '" & key1.Replace("'", "''")
+                    reply &= " '~' + Right('00' + Cast(Proc_No as varchar(3)),3) +"
+                    reply &= " '~' + Right('0' + Cast(Seq_No as varchar(2)),2) > '" & key1.Replace("'", "''")
                     reply &= "' Order By Procedures.Student_Key, Proc_No, Seq_No"
                     NA_Globals.ConnectionStringMain = from_connstr
                     tableX5.Clear()
@@ -505,8 +505,8 @@ Partial Public Class Admin
                     SafeNativeMethods.Do_Events()
                     tableX5.DB_Add()
                     Dim item = tableX5(tableX5.Count - 1)
-                    key1 = item.Student_Key.ToString("000000000") & "~" & item.Proc_No.ToString
-                    key1 &= "~" & item.Seq_No.ToString
+                    key1 = item.Student_Key.ToString("000000000") & "~" & item.Proc_No.ToString("000")
+                    key1 &= "~" & item.Seq_No.ToString("00")
                     item = Nothing
                     If last_key1 = key1 Then    ' Databases are equal
                         Exit Do
@@ -539,8 +539,8 @@ Partial Public Class Admin
                     reply &= " From Students (Nolock) Left Join IHPs (Nolock)"
                     reply &= " On IHPs.Student_Key = Students.Student_Key"
                     reply &= " Where Right('00000000' + Cast(IHPs.Student_Key as varchar(8)),9) +"
-                    reply &= " '~' + Cast(IHP_No as varchar(3)) +"
-                    reply &= " '~' + Cast(Seq_No as varchar(2)) > '" & key1.Replace("'", "''")
+                    reply &= " '~' + Right('00' + Cast(IHP_No as varchar(3)),3) +"
+                    reply &= " '~' + Right('0' + Cast(Seq_No as varchar(2)),2) > '" & key1.Replace("'", "''")
                     reply &= "' Order By IHPs.Student_Key, IHP_No, Seq_No"
                     NA_Globals.ConnectionStringMain = from_connstr
                     tableX5.Clear()
@@ -561,8 +561,8 @@ Partial Public Class Admin
                     SafeNativeMethods.Do_Events()
                     tableX5.DB_Add()
                     Dim item = tableX5(tableX5.Count - 1)
-                    key1 = item.Student_Key.ToString("000000000") & "~" & item.IHP_No.ToString
-                    key1 &= "~" & item.Seq_No.ToString
+                    key1 = item.Student_Key.ToString("000000000") & "~" & item.IHP_No.ToString("000")
+                    key1 &= "~" & item.Seq_No.ToString("00")
                     item = Nothing
                     If last_key1 = key1 Then    ' Databases are equal
                         Exit Do
@@ -657,7 +657,7 @@ Partial Public Class Admin
                     reply = "Select Top " & topx.ToString & " * From Visit_Log (Nolock)"
                     reply &= " Where Right('00000000' + Cast(Visit_Log.Student_Key as varchar(8)),9) +"
                     reply &= " '~' + Right('000' + Cast(Visit_No as varchar(4)),4) +"
-                    reply &= " '~' + Cast(Revision_No as varchar(2)) > '" & key1.Replace("'", "''")
+                    reply &= " '~' + Right('0' + Cast(Revision_No as varchar(2)),2) > '" & key1.Replace("'", "''")
                     reply &= "' Order By Visit_Log.Student_Key, Visit_No, Revision_No"
                     NA_Globals.ConnectionStringMain = from_connstr
                     tableX5.Clear()
@@ -679,7 +679,7 @@ Partial Public Class Admin
                     tableX5.DB_Add()
                     Dim item = tableX5(tableX5.Count - 1)
                     key1 = item.Student_Key.ToString("000000000") & "~" & item.Visit_No.ToString("0000")
-                    key1 &= "~" & item.Revision_No.ToString
+                    key1 &= "~" & item.Revision_No.ToString("00")
                     item = Nothing
                     If last_key1 = key1 Then    ' Databases are equal
                         Exit Do
@@ -712,12 +712,12 @@ Partial Public Class Admin
                     reply &= " From Students (Nolock) Left Join Visit_Meds (Nolock)"
                     reply &= " On Visit_Meds.Student_Key = Students.Student_Key"
                     reply &= " Where Right('00000000' + Cast(Visit_Meds.Student_Key as varchar(8)),9) +"
-                    reply &= " '~' + Cast(Visit_No as varchar(4)) +"
-                    ' Revision_No is cast to varchar(4) here and varchar(2) for Visit_Log. In both
-                    ' it is unpadded, matching Revision_No.ToString in key1.
-                    reply &= " '~' + Cast(Revision_No as varchar(4)) +"
-                    reply &= " '~' + Cast(Med_Key as varchar(3)) +"
-                    reply &= " '~' + Cast(Med_No as varchar(2)) > '" & key1.Replace("'", "''")
+                    reply &= " '~' + Right('000' + Cast(Visit_No as varchar(4)),4) +"
+                    ' Revision_No is padded to 4 digits here and to 2 for Visit_Log. In both it
+                    ' matches the Revision_No padding in key1.
+                    reply &= " '~' + Right('000' + Cast(Revision_No as varchar(4)),4) +"
+                    reply &= " '~' + Right('00' + Cast(Med_Key as varchar(3)),3) +"
+                    reply &= " '~' + Right('0' + Cast(Med_No as varchar(2)),2) > '" & key1.Replace("'", "''")
                     reply &= "' Order By Visit_Meds.Student_Key, Visit_No, Revision_No, Med_Key, Med_No"
                     NA_Globals.ConnectionStringMain = from_connstr
                     tableX5.Clear()
@@ -738,9 +738,9 @@ Partial Public Class Admin
                     SafeNativeMethods.Do_Events()
                     tableX5.DB_Add()
                     Dim item = tableX5(tableX5.Count - 1)
-                    key1 = item.Student_Key.ToString("000000000") & "~" & item.Visit_No.ToString
-                    key1 &= "~" & item.Revision_No.ToString & "~" & item.Med_Key.ToString
-                    key1 &= "~" & item.Med_No.ToString
+                    key1 = item.Student_Key.ToString("000000000") & "~" & item.Visit_No.ToString("0000")
+                    key1 &= "~" & item.Revision_No.ToString("0000") & "~" & item.Med_Key.ToString("000")
+                    key1 &= "~" & item.Med_No.ToString("00")
                     item = Nothing
                     If last_key1 = key1 Then    ' Databases are equal
                         Exit Do
@@ -773,10 +773,10 @@ Partial Public Class Admin
                     reply &= " From Students (Nolock) Left Join Visit_Procs (Nolock)"
                     reply &= " On Visit_Procs.Student_Key = Students.Student_Key"
                     reply &= " Where Right('00000000' + Cast(Visit_Procs.Student_Key as varchar(8)),9) +"
-                    reply &= " '~' + Cast(Visit_No as varchar(4)) +"
-                    reply &= " '~' + Cast(Revision_No as varchar(4)) +"
-                    reply &= " '~' + Cast(Proc_No as varchar(3)) +"
-                    reply &= " '~' + Cast(Seq_No as varchar(2)) > '" & key1.Replace("'", "''")
+                    reply &= " '~' + Right('000' + Cast(Visit_No as varchar(4)),4) +"
+                    reply &= " '~' + Right('000' + Cast(Revision_No as varchar(4)),4) +"
+                    reply &= " '~' + Right('00' + Cast(Proc_No as varchar(3)),3) +"
+                    reply &= " '~' + Right('0' + Cast(Seq_No as varchar(2)),2) > '" & key1.Replace("'", "''")
                     reply &= "' Order By Visit_Procs.Student_Key, Visit_No, Revision_No, Proc_No, Seq_No"
                     NA_Globals.ConnectionStringMain = from_connstr
                     tableX5.Clear()
@@ -797,9 +797,9 @@ Partial Public Class Admin
                     SafeNativeMethods.Do_Events()
                     tableX5.DB_Add()
                     Dim item = tableX5(tableX5.Count - 1)
-                    key1 = item.Student_Key.ToString("000000000") & "~" & item.Visit_No.ToString
-                    key1 &= "~" & item.Revision_No.ToString & "~" & item.Proc_No.ToString
-                    key1 &= "~" & item.Seq_No.ToString
+                    key1 = item.Student_Key.ToString("000000000") & "~" & item.Visit_No.ToString("0000")
+                    key1 &= "~" & item.Revision_No.ToString("0000") & "~" & item.Proc_No.ToString("000")
+                    key1 &= "~" & item.Seq_No.ToString("00")
                     item = Nothing
                     If last_key1 = key1 Then    ' Databases are equal
                         Exit Do
@@ -832,8 +832,8 @@ Partial Public Class Admin
                     reply &= " From Students (Nolock) Left Join Visit_Special (Nolock)"
                     reply &= " On Visit_Special.Student_Key = Students.Student_Key"
                     reply &= " Where Right('00000000' + Cast(Visit_Special.Student_Key as varchar(8)),9) +"
-                    reply &= " '~' + Cast(Visit_No as varchar(4)) +"
-                    reply &= " '~' + Cast(Revision_No as varchar(4)) +"
+                    reply &= " '~' + Right('000' + Cast(Visit_No as varchar(4)),4) +"
+                    reply &= " '~' + Right('000' + Cast(Revision_No as varchar(4)),4) +"
                     ' Visit_Type is free text inside the key, which is why the quote doubling on
                     ' key1 matters here.
                     reply &= " '~' + Visit_Type > '" & key1.Replace("'", "''")
@@ -857,8 +857,8 @@ Partial Public Class Admin
                     SafeNativeMethods.Do_Events()
                     tableX5.DB_Add()
                     Dim item = tableX5(tableX5.Count - 1)
-                    key1 = item.Student_Key.ToString("000000000") & "~" & item.Visit_No.ToString
-                    key1 &= "~" & item.Revision_No.ToString & "~" & item.Visit_Type
+                    key1 = item.Student_Key.ToString("000000000") & "~" & item.Visit_No.ToString("0000")
+                    key1 &= "~" & item.Revision_No.ToString("0000") & "~" & item.Visit_Type
                     item = Nothing
                     If last_key1 = key1 Then    ' Databases are equal
                         Exit Do
@@ -893,7 +893,7 @@ Partial Public Class Admin
                     reply &= " From Students (Nolock) Left Join Visit_Review (Nolock)"
                     reply &= " On Visit_Review.Student_Key = Students.Student_Key"
                     reply &= " Where Right('00000000' + Cast(Visit_Review.Student_Key as varchar(8)),9) +"
-                    reply &= " '~' + Cast(Visit_No as varchar(4)) +"
+                    reply &= " '~' + Right('000' + Cast(Visit_No as varchar(4)),4) +"
                     ' Style 121 keeps the date and the time of Date_Time to the millisecond, so the
                     ' key, and therefore the paging, follows the Order By.
                     reply &= " '~' + Convert(varchar, Date_Time, 121) +"
@@ -924,7 +924,7 @@ Partial Public Class Admin
                         rc -= 1
                     End Try
                     Dim item = tableX5(tableX5.Count - 1)
-                    key1 = item.Student_Key.ToString("000000000") & "~" & item.Visit_No.ToString
+                    key1 = item.Student_Key.ToString("000000000") & "~" & item.Visit_No.ToString("0000")
                     ' Matches the style 121 date and time text used in the Where clause.
                     key1 &= "~" & item.Date_Time.ToString("yyyy-MM-dd HH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture)
                     key1 &= "~" & item.Review_Action
