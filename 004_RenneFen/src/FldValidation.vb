@@ -102,7 +102,7 @@ Module FldValidation
             End If
         Else                                    ' a non-null input was entered
             ' For example, ".5" becomes "0.5", which parses to 0.5.
-            inpStr = "0" + inpStr                   ' gives a number as zero, in case non-numeric entered
+            If Not inpStr.StartsWith("-") Then inpStr = "0" + inpStr ' gives a number as zero, in case non-numeric entered
             Dim numVal As Double = SharedFns.ParseDbl(inpStr, -999888777)
             ' -999888777 is a whole number exactly representable as a Double, so this equality
             ' test with the fallback is exact.
@@ -158,7 +158,7 @@ Module FldValidation
                 Return False
             End If
         Else                                    ' a non-null input was entered
-            inpStr = "0" + inpStr                   ' gives a number as zero, in case non-numeric entered
+            If Not inpStr.StartsWith("-") Then inpStr = "0" + inpStr ' gives a number as zero, in case non-numeric entered
             Dim numVal As Double = SharedFns.ParseDbl(inpStr, -999888777)
             If numVal = -999888777 Then                 ' if an invalid input
                 msg = "Please enter a numeric value into the input area."
