@@ -867,13 +867,13 @@ Public Class ImmNotc
                 'Get the other notice data from the form instead of the DB
                 If cur_immnot.Additional_Text.Length = 0 Then
                     If noticeType = "Imm" Then
-                        If cbo_FormLetter.Items.Count > 0 Then
+                        If cbo_FormLetter.Items.Count > 1 Then
                             ' Passing through -1 makes WPF raise SelectionChanged again even when
-                            ' index 0 was already selected.
-                            If cbo_FormLetter.SelectedIndex = 0 Then
+                            ' index 1, the first real letter, was already selected.
+                            If cbo_FormLetter.SelectedIndex = 1 Then
                                 cbo_FormLetter.SelectedIndex = -1
                             End If
-                            cbo_FormLetter.SelectedIndex = 0
+                            cbo_FormLetter.SelectedIndex = 1
                         Else
                             ' With no form letters, the text comes from the "Immun_Notice" INI
                             ' entries. Each value loses its first and last characters, values of
