@@ -898,7 +898,7 @@ Public Module CntrlHelpers
             dgCell = TryCast(dgPresenter.ItemContainerGenerator.ContainerFromIndex(nCol), DataGridCell)
             If dgCell Is Nothing Then
                 '...try scrolling it into view and try again...
-                dgGrid.ScrollIntoView(dgRow, dgGrid.Columns(nCol))
+                dgGrid.ScrollIntoView(dgGrid.Items(nRow), dgGrid.Columns(nCol))
                 dgCell = TryCast(dgPresenter.ItemContainerGenerator.ContainerFromIndex(nCol), DataGridCell)
             End If
         End If
