@@ -347,8 +347,8 @@ Module ProjStuf
     End Function
 
     ''' <summary>
-    ''' Shows the login window until the user is in ("1 inits", or "3 inits" with the maintenance
-    ''' password), cancels ("0 ...") or asks to log in under another SQL account ("8 ...").
+    ''' Shows the login window until the user is in ("1 inits"), cancels ("0 ...") or asks to log in
+    ''' under another SQL account ("8 ...").
     ''' </summary>
     Private Function Login(ByRef inits As String) As Boolean
         Do
