@@ -354,7 +354,7 @@ Partial Public Class StudentInfo
         nxtMed.Tracking.Item(iRec).Brought_Date = dteBr
 
         mStrX = itm.Expiration_Date.Trim()
-        If mStrX.Length > 0 Then
+        If mStrX.Length > 0 AndAlso IsDate(mStrX) Then
           expDte = CDate(mStrX)
         Else
           expDte = #1/1/1900#
