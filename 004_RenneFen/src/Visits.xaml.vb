@@ -1803,7 +1803,7 @@ Partial Public Class Visits
                 If curIndx = -1 Then
                     studLst_cur.Add(stdit)
                     curIndx = studLst_cur.Count - 1
-                ElseIf curIndx < cbo_Students.Items.Count - 1 Then
+                ElseIf curIndx < studLst_cur.Count Then
                     studLst_cur.Insert(curIndx, stdit)
                 Else
                     studLst_cur.Add(stdit)
