@@ -503,7 +503,7 @@ Partial Public Class VisitDtl
                                 ' revision and the one before it are kept.
                                 If .Revision_No >= visit_revno - 1 Then
                                     ' Need to force copy of meds so can be edited by nurse
-                                    key = 100000 * .Med_Key + .Med_No
+                                    key = 100000 * CLng(.Med_Key) + .Med_No
                                     Dim blnFound As Boolean = False
                                     ' previouslyEntered holds triples of (combined key, dose from
                                     ' another revision, dose from the current revision), so
