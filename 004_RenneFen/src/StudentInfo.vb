@@ -141,8 +141,7 @@ Partial Public Class StudentInfo
                 Generic.dg_Config_Save(dg_Procs, "StudentInfo_dg_Procs")
                 Generic.dg_Config_Save(dg_ScrnHist, "StudentInfo_dg_ScrnHist")
                 Generic.dg_Config_Save(dg_Spinal, "StudentInfo_dg_Spinal")
-                Generic.dg_Config_Save(dg_Spinal, "StudentInfo_dg_AA2_Descrip")
-                Generic.dg_Config_Save(dg_Spinal, "StudentInfo_dg_AA2s")
+                Generic.dg_Config_Save(dg_AA2_Descrip, "StudentInfo_dg_AA2_Descrip")
                 ' Only non-administrators have this window removed from the main menu's
                 ' open-record list.
                 If Not ProjStuf.NA_Globals.IsAdministrator Then
