@@ -48,9 +48,9 @@ Partial Public Class StudentInfo
                     If ihpSvd.FromDate = datTmp Then Return True
                     Dim ToDateStr As String = itm.ToDate.Trim
                     Dim ToDate As Date
-                    ' An empty stop date becomes 1/1/1900, which fails the 1/3/1990 test below, so
+                    ' An empty or unreadable stop date becomes 1/1/1900, which fails the 1/3/1990 test below, so
                     ' the order check is skipped.
-                    If ToDateStr.Length > 0 Then
+                    If ToDateStr.Length > 0 AndAlso IsDate(ToDateStr) Then
                         ToDate = CDate(ToDateStr)
                     Else
                         ToDate = #1/1/1900#
