@@ -1402,15 +1402,17 @@ Public Class ImmNotc
         Dim tmpData As String
         Dim tmp_rec As dispImm
         Dim deferralDate As Date
+        Dim ownsGuard As Boolean = False
 
         Try
             errMsg = ""
             If prog_ctrl Then Return True
             If varNot_Validated = True Then Return True
             ' Reentrancy guard. ShowMsg and dg_NotcRecs_LocationSet can end the cell edit again
-            ' and call back into this function. The flag is cleared in Finally, which also runs on
-            ' the early Returns.
+            ' and call back into this function. Only the call that set the flag clears it, in
+            ' Finally, so a nested call's early Return leaves it set.
             varNot_Validated = True
+            ownsGuard = True
 
             Select Case col
                 Case 0
@@ -1461,7 +1463,7 @@ Public Class ImmNotc
         Catch ex As Exception
             Put2LogFile("ImmNotc.dg_NotcRecs_Validate: Error(2) - " & ex.Message)
         Finally
-            varNot_Validated = False
+            If ownsGuard Then varNot_Validated = False
         End Try
         Return True
     End Function
