@@ -25,9 +25,9 @@ Partial Public Class StudentInfo
                   ProjStuf.studlst_All.Add(New StudItem) 'dummy in case 1st entry
                 ProjStuf.studlst_All.Add(stdit)     'real item
                 rtn = ProjStuf.studlst_All.Count() - 1
-            ElseIf rtn < cbo_Students.Items.Count - 1 Then  'Add into list
+            ElseIf rtn < ProjStuf.studlst_All.Count() Then  'Add into list
                 ProjStuf.studlst_All.Insert(rtn, stdit)
-            Else 'rtn >= cbo_Students.Items.Count - 1
+            Else 'rtn >= ProjStuf.studlst_All.Count()
                 ProjStuf.studlst_All.Add(stdit)
                 rtn = ProjStuf.studlst_All.Count() - 1
             End If
@@ -43,9 +43,9 @@ Partial Public Class StudentInfo
                     If indx = -1 Then  'insert at end
                         studlst_cur.Add(stdit)
                         indx = studlst_cur.Count() - 1
-                    ElseIf indx < cbo_Students.Items.Count - 1 Then  'Add into list
+                    ElseIf indx < studlst_cur.Count() Then  'Add into list
                         studlst_cur.Insert(indx, stdit)
-                    Else 'rtn >= cbo_Students.Items.Count - 1
+                    Else 'indx >= studlst_cur.Count()
                         studlst_cur.Add(stdit)
                         indx = studlst_cur.Count() - 1 'new item is last
                     End If
