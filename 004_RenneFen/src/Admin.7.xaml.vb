@@ -472,8 +472,6 @@ Save_CS_Changes:
                 End If
             End If
         Catch ex As Exception
-            Put2LogFile("Admin.txt_2Speech_KeyUp: " & ex.Message)
-            ShowMsg("Speech entry could not be completed." & CRLF & ex.Message, "Speech Entry Error")
         End Try
 
     End Sub

@@ -133,16 +133,22 @@ Partial Module Generic
 
     Public Sub EnterTextViaSpeech(ByRef txtBox As TextBox)
 
-        Dim new_su As New clsSpeech2Txt
-        ' A TextBox's MaxLength of 0 means no limit, which the dialog takes as its largest length.
-        new_su.MaxLength = If(txtBox.MaxLength = 0, 32768, txtBox.MaxLength)
-        new_su.Text = txtBox.Text
-        new_su.caretLocation = txtBox.SelectionStart
+        ' A failed speech entry is logged and shown, and the text is left unchanged.
+        Try
+            Dim new_su As New clsSpeech2Txt
+            ' A TextBox's MaxLength of 0 means no limit, which the dialog takes as its largest length.
+            new_su.MaxLength = If(txtBox.MaxLength = 0, 32768, txtBox.MaxLength)
+            new_su.Text = txtBox.Text
+            new_su.caretLocation = txtBox.SelectionStart
 
-        new_su.Show()
+            new_su.Show()
 
-        txtBox.Text = new_su.Text
-        txtBox.SelectionStart = new_su.caretLocation
+            txtBox.Text = new_su.Text
+            txtBox.SelectionStart = new_su.caretLocation
+        Catch ex As Exception
+            Put2LogFile("Generic.EnterTextViaSpeech: " & ex.Message)
+            ShowMsg("Speech entry could not be completed." & CRLF & ex.Message, "Speech Entry Error")
+        End Try
 
     End Sub
 

@@ -283,8 +283,8 @@ Partial Public Class SlidingScale
    End Sub
 
    ''' <summary>
-   ''' Ctrl+Alt+S in the notes box starts speech entry. An error is logged and shown; the text
-   ''' is left unchanged.
+   ''' Ctrl+Alt+S in the notes box starts speech entry. EnterTextViaSpeech logs and shows an
+   ''' error; the text is left unchanged.
    ''' </summary>
    Private Sub txt_2Speech_KeyUp(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles txt_Notes.KeyUp
       Try
@@ -294,8 +294,6 @@ Partial Public Class SlidingScale
             Generic.EnterTextViaSpeech(CType(sender, TextBox))
          End If
       Catch ex As Exception
-         Put2LogFile("SlidingScale.txt_2Speech_KeyUp: " & ex.Message)
-         ShowMsg("Speech entry could not be completed." & CRLF & ex.Message, "Speech Entry Error")
       End Try
    End Sub
 

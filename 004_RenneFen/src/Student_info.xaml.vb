@@ -63,8 +63,7 @@ Partial Public Class StudentInfo
                 End If
             End If
         Catch ex As Exception
-            Put2LogFile("StudentInfo.txt_2Speech_KeyUp: " & ex.Message)
-            ShowMsg("Speech entry could not be completed." & CRLF & ex.Message, "Speech Entry Error")
+
         End Try
     End Sub
     Private Sub txt_Date_MouseDoubleClick(sender As Object, e As MouseButtonEventArgs) Handles txt_DOB.MouseDoubleClick, txt_Enrolled.MouseDoubleClick,

@@ -377,8 +377,7 @@ Partial Public Class ToDo_Edit
                 EnterTextViaSpeech(CType(sender, TextBox))
             End If
         Catch ex As Exception
-            Put2LogFile("ToDo_Edit.txt_2Speech_KeyUp: " & ex.Message)
-            ShowMsg("Speech entry could not be completed." & CRLF & ex.Message, "Speech Entry Error")
+            'do nothing
         End Try
     End Sub
     Private Sub txt_Date_MouseDoubleClick(sender As Object, e As MouseButtonEventArgs) Handles txt_StartDate.MouseDoubleClick, txt_NotifyDate.MouseDoubleClick

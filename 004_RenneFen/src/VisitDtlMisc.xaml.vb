@@ -73,7 +73,7 @@ Partial Public Class VisitDtl
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub txt_2Speech_KeyUp(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles txt_Explained_0.KeyUp, txt_VitalsNotes.KeyUp, txt_FlowNotes.KeyUp, txt_DiabetesInstr.KeyUp, txt_PulseOxNotes.KeyUp, txt_Interventions.KeyUp, txt_Med_Notes.KeyUp, txt_Proc_Notes.KeyUp, txt_PrivDoc_0.KeyUp, txt_Explained_1.KeyUp, txt_PrivDoc_1.KeyUp
-        ' Errors from speech entry are logged and shown; the text is left unchanged.
+        ' EnterTextViaSpeech logs and shows a failed speech entry; the text is left unchanged.
         Try
             ' Only the Control and Alt bits are tested, so the shortcut also fires with Shift
             ' held.
@@ -82,8 +82,7 @@ Partial Public Class VisitDtl
                 Generic.EnterTextViaSpeech(tbx)
             End If
         Catch ex As Exception
-            Put2LogFile("VisitDtl.txt_2Speech_KeyUp: " & ex.Message)
-            ShowMsg("Speech entry could not be completed." & CRLF & ex.Message, "Speech Entry Error")
+
         End Try
 
     End Sub

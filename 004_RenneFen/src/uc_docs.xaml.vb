@@ -403,7 +403,7 @@ Public Class uc_Docs
    Private Sub txt_2Speech_KeyUp(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles txt_DocExp.KeyUp
       Try
          ' Ctrl+Alt+S starts speech entry. A failed speech start leaves the text unchanged and is
-         ' logged and shown.
+         ' logged and shown by EnterTextViaSpeech.
          If ((e.KeyboardDevice.Modifiers And ModifierKeys.Control) = ModifierKeys.Control) AndAlso
             ((e.KeyboardDevice.Modifiers And ModifierKeys.Alt) = ModifierKeys.Alt) AndAlso
             (e.Key = Input.Key.S) Then
@@ -412,8 +412,6 @@ Public Class uc_Docs
             EnterTextViaSpeech(sndr)
          End If
       Catch ex As Exception
-         Put2LogFile("uc_Docs.txt_2Speech_KeyUp: " & ex.Message)
-         ShowMsg("Speech entry could not be completed." & CRLF & ex.Message, "Speech Entry Error")
       End Try
    End Sub
 
