@@ -134,14 +134,8 @@ Public Class SlidingScaleCalc
                 tmpSQL &= " And m.Med_Key = " & Prep_Fld(Me.cur_SS.Ref_Key)
                 dest_Date = Date.Today.AddDays(-1)
                 tmpSQL &= " And l.Visit_Date > " & Prep_Fld(dest_Date.ToString("MM/dd/yyyy"))
-                Try
-                    tmpAdminTime = DB_Access.ScalarResult(NA_Globals.DBType, tmpSQL)
-                Catch exQry As Exception
-                    ' A failed lookup cannot rule out a recent dose, so no dose is computed.
-                    Me.lclAdminTimeOK = False : tmpAdminTime = ""
-                    If uiTrace Then Logit.LogMulti(THIS_PROC & ": Error - " & exQry.Message)
-                End Try
-                If tmpAdminTime IsNot Nothing AndAlso tmpAdminTime.Trim.Length > 0 Then
+                tmpAdminTime = DB_Access.ScalarResult(NA_Globals.DBType, tmpSQL)
+                If tmpAdminTime.Trim.Length > 0 Then
                     ' BG_AdminAfterHrs is turned into minutes for Add_Time. For example, 3 hours
                     ' adds 180. The dose is allowed only when that result is earlier than
                     ' AdminTime. An unparsable time is passed as -1.
