@@ -230,10 +230,7 @@ Imports System.Runtime.InteropServices
         'Set our Ky value to that of rec we're about to delete...
         Ky = Me(delIdx)
         'Remove the 0-original record from the application view and DB.
-        DB_Delete_Sub(StartDB.NA_Globals.DBType, "DELETE FROM " & lclTableName & _
-                      " WHERE Student_Key = " & StudKey.ToString & _
-                      " AND Immuniz_Code = " & GenDB.Prep_Fld(immCode) & _
-                      " AND Treatment_No = 0", StudKey, immCode, 0)
+        DB_Delete(StartDB.NA_Globals.DBType, StudKey, immCode, 0)
         ' Removed from the collection as well, so the collection matches the table before
         ' DB_AddRec.
         RemoveAt(delIdx)
@@ -274,7 +271,7 @@ Imports System.Runtime.InteropServices
   Public Overrides Sub DB_Delete(ByVal dbtyp As Short, ByVal key1 As Integer, _
                                  ByVal key2 As Integer, ByVal key3 As String)
     'First interface signature...
-    DB_Delete(dbtyp, key1, key2, 0)
+    DB_Delete(dbtyp, key1, key2, -1)
 
   End Sub
 
@@ -297,8 +294,9 @@ Imports System.Runtime.InteropServices
   End Sub
 
   ''' <summary>
-  ''' imm_cod &gt; 0 narrows the delete to one code, and num &gt; 0 narrows it to one treatment
-  ''' only when a code is given. Otherwise every row for the student is deleted.
+  ''' imm_cod &gt; 0 narrows the delete to one code, and num &gt;= 0 narrows it to one treatment
+  ''' only when a code is given; num -1 deletes every treatment of the code. Otherwise every row
+  ''' for the student is deleted.
   ''' </summary>
   Public Overrides Sub DB_Delete(ByVal dbtyp As Short, ByVal student_ky As Integer, _
                                  ByVal imm_cod As Integer, ByVal num As Integer)
@@ -310,7 +308,7 @@ Imports System.Runtime.InteropServices
       DB_Cmd &= " WHERE Student_Key = " & student_ky.ToString
       If imm_cod > 0 Then
         DB_Cmd &= " AND Immuniz_Code = " & GenDB.Prep_Fld(imm_cod)
-        If num > 0 Then
+        If num >= 0 Then
           DB_Cmd &= " AND Treatment_No = " & GenDB.Prep_Fld(num)
         End If
       End If
