@@ -540,21 +540,6 @@ Partial Public Class StudentInfo
                 If uiTrace Then Logit.LogMulti("StudentInfo.cmd_Print_Click: calling Update_Student_Rec function")
                 If Update_Student_Rec(cur_stud) Then
                     SafeNativeMethods.Do_Events()
-                    ' Update_Student_Rec above received the procedures while they still held 2359
-                    ' and "prn-xyz". Here only the in-memory list is put back. Because of Option
-                    ' Compare Text, the "prn-xyz" test ignores case. Any procedure that now holds
-                    ' 2359 ends up at 0, whatever its value was before.
-                    If Calc_Building_List Then
-                        ' We now get by Time Of Day, frequency
-                        For I = 0 To cur_stud.Procs.Count - 1
-                            ThisProc = cur_stud.Procs(I)
-                            If ThisProc.Time_Of_Day = 2359 Then
-                                ThisProc.Time_Of_Day = 0
-                                If ThisProc.Frequency = "prn-xyz" Then ThisProc.Frequency = ""
-                            End If
-                            ThisProc = Nothing
-                        Next
-                    End If
                     ' The open report list is cleared first, so it holds only this report when it
                     ' is submitted.
                     Open_IRpts.Clear()
@@ -572,7 +557,11 @@ Partial Public Class StudentInfo
             ' blocked.
             RptF = Nothing
             Building_Request = False
-            ' restore proc set when the report was not printed, or an error or an Exit Sub stopped it.
+            ' restore proc set, whether the report was printed or not. Update_Student_Rec received
+            ' the procedures while they still held 2359 and "prn-xyz"; the report reads them from
+            ' the database, so only the in-memory list is put back here. Because of Option Compare
+            ' Text, the "prn-xyz" test ignores case. Any procedure that now holds 2359 ends up at
+            ' 0, whatever its value was before.
             If Calc_Building_List Then
                 For I = 0 To cur_stud.Procs.Count - 1
                     ThisProc = cur_stud.Procs(I)
