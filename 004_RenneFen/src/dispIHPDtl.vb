@@ -147,12 +147,12 @@ Public Class dispIHPDtls : Inherits ObservableCollection(Of dispIHPDtl)
 		Next itemCtr
 	End Sub
 	Public Sub SetChecked(indx As Integer, bool As Boolean) Implements IdispList.SetChecked
-		If indx <= 0 OrElse indx >= Count() Then Return
+		If indx < 0 OrElse indx >= Count() Then Return
 		Me(indx).IsChecked = bool
 		SortByChecked()
 	End Sub
 	Public Sub SetSelected(indx As Integer, bool As Boolean) Implements IdispList.SetSelected
-		If indx <= 0 OrElse indx >= Count() Then Return
+		If indx < 0 OrElse indx >= Count() Then Return
 		Me(indx).IsSelected = bool
 		SortBySelected()
 	End Sub
@@ -187,7 +187,7 @@ Public Class dispIHPDtls : Inherits ObservableCollection(Of dispIHPDtl)
 				If fldName = "Put_Checks2Top" Then
 					PutChecks2Top()
 					' The trailing star makes the next sort on this field count as a re-sort, not
-					' a repeat, so it sorts again and keeps the previous direction.
+					' a repeat, so it sorts again and then flips the direction, as a repeat would.
 					fldName = LastSortField + "*"
 					Return
 				End If
@@ -217,7 +217,8 @@ ReverseRows:
 
 
 				' The last field marked with a star after moving checks to top; the rows get
-				' re-sorted, then take the old direction back below.
+				' re-sorted, then reversed below when LastIsDesc is set. LastIsDesc is True after
+				' every fresh sort, so the direction toggles as in the other lists.
 				If fldName = LastSortField.Replace("*", "") Then dResults = True
 
 				Dim strArray(lastRowIndx) As String
