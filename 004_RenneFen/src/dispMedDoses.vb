@@ -141,14 +141,14 @@ Public Class dispMedDoses
         Next
     End Sub
     Public Sub SetChecked(indx As Integer, bool As Boolean) Implements NAV4_DBAcc.IdispList.SetChecked
-        If indx > 0 AndAlso indx < Me.Count Then
+        If indx >= 0 AndAlso indx < Me.Count Then
             Me(indx).IsChecked = bool
             ' Re-sorting keeps checked items at the top.
             SortByChecked()
         End If
     End Sub
     Public Sub SetSelected(indx As Integer, bool As Boolean) Implements NAV4_DBAcc.IdispList.SetSelected
-        If indx > 0 AndAlso indx < Me.Count Then
+        If indx >= 0 AndAlso indx < Me.Count Then
             Me(indx).IsSelected = bool
             SortBySelected()
         End If
