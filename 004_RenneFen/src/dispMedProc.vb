@@ -155,6 +155,7 @@ Public Class dispMedProc : Implements NAV4_DBAcc.IdispRec : Implements Component
                 .IsChecked = lclIsChecked,
                 .Student_Key = lclStudent_Key,
                 .Rec_Key = lclRec_Key,
+                .IsMed = lclIsMed,
                 .Rec_No = lclRec_No,
                 .ReferenceNo = lclReferenceNo,
                 .SchedTime = lclSchedTime,
