@@ -324,8 +324,8 @@ Public Class Hex2ColorConverter
     If IsDBNull(value) OrElse value.ToString.Length = 0 Then Return Brushes.Black
     Dim aBrush As New SolidColorBrush
     Dim r, g, b, a As Integer
-    rgbVals.Hex2Int(value.ToString, r, g, b, a)
-    aBrush.Color = Color.FromScRgb(r, g, b, a)
+    rgbVals.Hex2Int(value.ToString, a, r, g, b)
+    aBrush.Color = Color.FromArgb(CByte(a), CByte(r), CByte(g), CByte(b))
     Return aBrush
   End Function
 
