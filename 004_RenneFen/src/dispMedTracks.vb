@@ -178,7 +178,7 @@ Public Class dispMedTracks
     End Sub
 
     Public Sub SetChecked(ByVal indx As Integer, bool As Boolean) Implements IdispList.SetChecked
-        If indx > 0 Then
+        If indx >= 0 Then
             If indx < Count() Then
                 Me(indx).IsChecked = bool
                 SortByChecked()
@@ -187,7 +187,7 @@ Public Class dispMedTracks
     End Sub
 
     Public Sub SetSelected(ByVal indx As Integer, bool As Boolean) Implements IdispList.SetSelected
-        If indx > 0 Then
+        If indx >= 0 Then
             If indx < Count() Then
                 Me(indx).IsSelected = bool
                 SortBySelected()
