@@ -205,14 +205,14 @@ Public Class dispMeds
     End Sub
 
     Public Sub SetChecked(ByVal indx As Integer, ByVal bool As Boolean) Implements NAV4_DBAcc.IdispList.SetChecked
-        If indx > 0 AndAlso indx < Count() Then
+        If indx >= 0 AndAlso indx < Count() Then
             Me(indx).IsChecked = bool
             SortByChecked()
         End If
     End Sub
 
     Public Sub SetSelected(ByVal indx As Integer, ByVal bool As Boolean) Implements NAV4_DBAcc.IdispList.SetSelected
-        If indx > 0 AndAlso indx < Count() Then
+        If indx >= 0 AndAlso indx < Count() Then
             Me(indx).IsSelected = bool
             SortBySelected()
         End If
