@@ -125,10 +125,9 @@ Public Class dispPriv
     End Sub
     Sub New(ByRef dos As Visit_Review)
         With dos
-            ' hh is the 12-hour clock with no AM/PM marker, so 14:05 and 02:05 both show as
-            ' "02:05". Fields are set directly here, so these values skip the Trim done in the
-            ' setters.
-            lclDateTime = .Date_Time.ToString("MM/dd/yy hh:mm")
+            ' HH is the 24-hour clock, so 14:05 and 02:05 show apart. Fields are set directly
+            ' here, so these values skip the Trim done in the setters.
+            lclDateTime = .Date_Time.ToString("MM/dd/yy HH:mm")
             lclType = .Review_Action
             lclNurseInitials = .NurseInitials
             lclForWhom = .ForWhom
