@@ -153,7 +153,7 @@ Public Class dispProcDtls : Inherits ObservableCollection(Of dispProcDtl) : Impl
 
     ''' <summary>
     ''' Builds keys like "yyyyMMdd|" plus the time padded to 8 characters, so "9:00" becomes "
-    ''' 9:00" and sorts below "   10:00". A blank time is stored as "00:00" without padding.
+    ''' 9:00" and sorts below "   10:00". A blank time is stored as "0:00", padded the same way.
     ''' </summary>
     Public Sub PresentationOrder()
         Dim upbound As Integer = (Count() - 1)
@@ -172,7 +172,7 @@ Public Class dispProcDtls : Inherits ObservableCollection(Of dispProcDtl) : Impl
                 dt = "19000101"
             End If
             If Me.Item(i).Time_of_Day.Trim().Length = 0 Then
-                sorts(i) = dt & "|" & "00:00"
+                sorts(i) = dt & "|" & "0:00".PadLeft(8, " ")
             Else
                 sorts(i) = dt & "|" & Me.Item(i).Time_of_Day.PadLeft(8, " ")
             End If
@@ -372,9 +372,11 @@ justReversit:
             descending = Not descending
 
         Catch ex As Exception
+            SharedFns.SoundBeep()
+            fldName = "Oopsy"
         Finally
-            ' Runs after every Exit Sub and after any caught exception, except for an unknown
-            ' field.
+            ' Runs after every Exit Sub and after any caught exception, but records nothing for
+            ' an unknown field or a caught exception.
             If fldName <> "Oopsy" Then lastSortedBy = fldName
         End Try
     End Sub
