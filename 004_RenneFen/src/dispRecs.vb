@@ -551,12 +551,12 @@ Public Class dispIHPDtl
     Set(value As String)
       lclCreated_By = value.Trim
       NotifyPropertyChanged("Created_By")
-      ' The colour is written to the field, so no Created_ByColor change is raised. FromDate and
-      ' ToDate set their colours through the properties instead.
+      ' The colour is set through the property, so a Created_ByColor change is raised, as FromDate
+      ' and ToDate also do.
       If lclCreated_By.Length = 0 Then
-        lclCreated_ByColor = brush_Required
+        Created_ByColor = brush_Required
       Else
-        lclCreated_ByColor = brush_Window
+        Created_ByColor = brush_Window
       End If
 
     End Set
