@@ -565,7 +565,7 @@ Public Class dispScrnRec
 
                 If String.Compare(lclResult, "Fail", True) = 0 Then
                     lclColumn1_Clr = brush_Error
-                ElseIf String.Compare(lclColumn1, "N/A", True) = 0 Then
+                ElseIf String.Compare(lclResult, "N/A", True) = 0 OrElse String.Compare(lclColumn1, "N/A", True) = 0 Then
                     lclColumn1_Clr = brush_Window
 
                 Else
