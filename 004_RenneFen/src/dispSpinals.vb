@@ -144,11 +144,11 @@ Public Class dispSpinals
             If fldName = PrevFldName AndAlso Not noReverse Then
 Do_Reverse:
                 ' Moves the last item forward each pass: A, B, C, D becomes D, A, B, C, then D, C,
-                ' A, B, then D, C, B, A. Items is used, so no CollectionChanged is raised.
+                ' A, B, then D, C, B, A. The collection's own methods are used, so CollectionChanged is raised.
                 For indx As Integer = fldReversing To 1 Step -1
                     Dim tmpMRR As dispSpinal = Items(fldReversing)
-                    Items.RemoveAt(fldReversing)
-                    Items.Insert(fldReversing - indx, tmpMRR)
+                    Me.RemoveAt(fldReversing)
+                    Me.Insert(fldReversing - indx, tmpMRR)
                 Next
                 Reversed = Not Reversed
                 Exit Sub
