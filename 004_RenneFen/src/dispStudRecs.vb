@@ -452,7 +452,7 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
                         Next
                     Case "STARTTIME"
                         For i As Integer = 0 To maxIndx
-                            fldlst(i) = Items.Item(i).StartTime.ToString("hhMMss")
+                            fldlst(i) = Items.Item(i).StartTime.ToString("HHmmss")
                         Next
                     Case Else
                         SharedFns.SoundBeep()
