@@ -222,15 +222,26 @@ Public Class uc_Docs
             ' The button caption names the direction. "Copy for Student" copies from the system
             ' list to this student. Otherwise the copy goes to the system library under key
             ' 99900000.
+            Dim srcKey As Integer = eDoc.Student_Key
+            Dim srcType As String = eDoc.Document_Type
             If Me.cmd_CopyDocu.Content.ToString.Contains("Student") Then
                eDoc.Student_Key = Me.lclStudKey
                eDoc.Document_Type = lclDocType
             Else
                eDoc.Student_Key = 99900000
+               eDoc.Document_Type = "External Docus"
             End If
             ' The number comes from the database for the target key and type, not from eDocs,
             ' which holds only the list currently shown.
-            eDoc.Seq_No = Get_Next_Doc_SeqNo(eDoc.Student_Key, eDoc.Document_Type)
+            Dim nextSeq As Integer = Get_Next_Doc_SeqNo(eDoc.Student_Key, eDoc.Document_Type)
+            If nextSeq < 1 Then
+               eDoc.Student_Key = srcKey
+               eDoc.Document_Type = srcType
+               SoundBeep()
+               ShowMsg("A maximum of 10 documents can be added to a Visit.", "Document Limit Reached")
+               Exit Sub
+            End If
+            eDoc.Seq_No = nextSeq
             Me.Update_Edoc(eDoc)
             ' Checking the target list raises opt_DocList_Checked, which reloads it with the copy.
             If Me.cmd_CopyDocu.Content.ToString.Contains("Student") Then
@@ -272,11 +283,11 @@ Public Class uc_Docs
                   Exit Sub
                End If
             Next
+         Else
+            localPath = "There was a problem saving this document." & CRLF
+            localPath &= "Document could not be copied!"
+            ShowMsg(localPath, "Internal Error")
          End If
-      Else
-         localPath = "There was a problem saving this document." & CRLF
-         localPath &= "Document could not be copied!"
-         ShowMsg(localPath, "Internal Error")
       End If
    End Sub
 
@@ -1146,16 +1157,16 @@ Public Class uc_Docs
                                      " [" & Me.eDocs(j).Seq_No.ToString & "].")
       ' k is read before RemoveAt below, because eDocs(j) then refers to a different entry. The
       ' database row is deleted first. Then any med or procedure linked by that Seq_No is
-      ' unlinked. The match is on Seq_No alone.
+      ' unlinked, only when the document belongs to this student.
       k = Me.eDocs(j).Seq_No
       For Each medRec As MedGeneral In Me.lclStudRec.Medz
-         If medRec.Doc_Seq_No = k Then
+         If medRec.Doc_Seq_No = k AndAlso Me.eDocs(j).Student_Key = Me.lclStudKey Then
             medRec.Doc_Seq_No = 0
             Me.lclParentForm.StudRecModified("Medz") = True
          End If
       Next
       For Each Proc As Procedure In Me.lclStudRec.Procs
-         If Proc.Doc_Seq_No = k Then
+         If Proc.Doc_Seq_No = k AndAlso Me.eDocs(j).Student_Key = Me.lclStudKey Then
             Proc.Doc_Seq_No = 0
             Me.lclParentForm.StudRecModified("Procs") = True
          End If
