@@ -41,14 +41,14 @@ Partial Public Class StudentInfo
                 ' Positive colors the cell as an error; negative restores the normal color.
                 If itm.ImmCode = 1004 AndAlso col > 0 Then
                     If e.Text = "+" Then
-                        ' Assumes the key comes from the cell's editing TextBox; any other source
-                        ' throws InvalidCastException.
-                        chk = DirectCast(e.OriginalSource, TextBox).Text
+                        ' Starts from the cell's editing TextBox text, or from the cell's stored
+                        ' value when the key comes from any other source.
+                        chk = If(TypeOf e.OriginalSource Is TextBox, DirectCast(e.OriginalSource, TextBox).Text, itm.dateGet(col))
                         chk = chk.Replace("+", "") & "+"
                         itm.setColor(col, RenneFen.brush_Error)
                         x = 1
                     ElseIf e.Text = "-" Then
-                        chk = DirectCast(e.OriginalSource, TextBox).Text
+                        chk = If(TypeOf e.OriginalSource Is TextBox, DirectCast(e.OriginalSource, TextBox).Text, itm.dateGet(col))
                         chk = chk.Replace("-", "") & "-"
                         itm.setColor(col, RenneFen.brush_Window)
                         x = 1
@@ -182,6 +182,7 @@ Partial Public Class StudentInfo
         Dim newResult As String = ""
         Dim grayOut As Boolean = False
         Dim retval As Boolean
+        Dim oldResult As String = ""
 
         'Prime Loop for Validation or Movement
         errMsg = ""
@@ -190,6 +191,12 @@ Partial Public Class StudentInfo
                 newDate = itm.DeferralDate
             Case -2 'Exemption (program) - Force validation
                 retval = dg_Imms_ValidateExempt(itm, errMsg)
+                For i = 0 To cur_stud.Immunz.Count - 1
+                    If cur_stud.Immunz(i).Immuniz_Code = itm.ImmCode Then
+                        einfo = cur_stud.Immunz(i)
+                        Exit For
+                    End If
+                Next
                 ' An exemption type change skips date handling and Is_Good; retval comes from
                 ' dg_Imms_ValidateExempt.
                 GoTo DG_Gray
@@ -259,7 +266,8 @@ Partial Public Class StudentInfo
         'Main Logic
         einfo = New NAV4_DBAcc.Immunization
         ' No record exists yet for this code and column. An empty value needs none, so return.
-        ' Otherwise a new record is added at the end of cur_stud.Immunz, and grayOut marks it as
+        ' Otherwise a new record is added at the end of cur_stud.Immunz once the date passes its
+        ' checks, and grayOut marks it as
         ' new.
         dy = GetImmIndex(itmCode, col)
         If dy = -1 Then
@@ -271,8 +279,7 @@ Partial Public Class StudentInfo
                 .Exemption = itm.Exemption
                 If col <> -1 AndAlso itm.ExemptionDate.Trim.Length > 0 Then .Exemption_Date = itm.ExemptionDate
             End With
-            cur_stud.Immunz.Add(einfo)
-            dy = cur_stud.Immunz.Count - 1
+            dy = cur_stud.Immunz.Count
         Else
             einfo = cur_stud.Immunz(dy)
             If newDate.Length = 0 Then
@@ -293,6 +300,7 @@ Partial Public Class StudentInfo
         If col > 0 Then
             einfo.Treatment_No = col
         End If
+        oldResult = If(einfo.Imm_Result, "")
         einfo.Imm_Result = newResult
 
         'Assure we received a valid date in newDate
@@ -321,6 +329,7 @@ Partial Public Class StudentInfo
                     End If
                 End With
             End If
+            If grayOut Then cur_stud.Immunz.Add(einfo)
             ' The stored text is normalized to M/dd/yyyy plus the sign suffix from Set_Imm_Result,
             ' e.g. 3/5/2021 becomes "3/05/2021".
             newDate = tempdate.ToString("M/dd/yyyy") & Set_Imm_Result(newResult)
@@ -387,7 +396,7 @@ Partial Public Class StudentInfo
                 ' 1/1/1969, and the result sign is the same. This returns before Is_Good, so
                 ' nothing is flagged as changed.
                 If ((einfo.Immunized_On = tempdate) OrElse _
-                    ((einfo.Immunized_On < #1/1/1969#) AndAlso (tempdate < #1/1/1969#))) AndAlso (einfo.Imm_Result.Trim = newResult) Then
+                    ((einfo.Immunized_On < #1/1/1969#) AndAlso (tempdate < #1/1/1969#))) AndAlso (oldResult.Trim = newResult) Then
                     'If Nothing was changed, just exit quietly.
                     If uiTrace Then Logit.LogMulti("StudentInfo.txt_Immun_Date_Validating: Exiting since no valid change was recorded.")
                     Return True
@@ -432,7 +441,7 @@ Partial Public Class StudentInfo
                             End If
                         End With
                     Next i
-                    If (einfo.Treatment_No <> 1 + doList.Count) AndAlso (i - 1 = cur_stud.Immunz.Count()) Then
+                    If (einfo.Treatment_No <> 1 + doList.Count) AndAlso (i = cur_stud.Immunz.Count()) Then
                         SoundBeep()
                         newDate = "There are treatments that have not been entered" & CRLF
                         newDate = newDate & "before this treatment (#" & einfo.Treatment_No.ToString & ")."
