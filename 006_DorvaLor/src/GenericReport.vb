@@ -745,7 +745,11 @@ Imports NAV4_DBAcc.SharedFns
             '** Finally, get the COUNT(*) portion of the select statement
             ' This enables us to get the "number of records" in the recordset
             '
-            s &= "Count(Distinct " & countColumn & ")"
+            If countColumn = "*" Then
+                s &= "Count(*)"
+            Else
+                s &= "Count(Distinct " & countColumn & ")"
+            End If
         Else
             '
             '** IF the Report "Select_String" is used in a "distinct" string
@@ -915,7 +919,7 @@ Imports NAV4_DBAcc.SharedFns
     '*******************************************************************************
     '*******************************************************************************
     Public Function Submit() As NABaseRpt
-        Return Submit(ActiveReport, Nothing)
+        Return Submit(ActiveReport, lclcallingForm)
     End Function
 
     ''' <summary>
