@@ -524,7 +524,7 @@ Public Class IncompRecs
     ''' Refreshes the "no screenings" notice whenever a header or assessment box in the handled list
     ''' changes.
     ''' </summary>
-    Private Sub chk_Scrns_Checked(sender As Object, e As System.Windows.RoutedEventArgs) Handles chk_Scr_Acanth.Checked, chk_Scr_Dental.Checked, chk_Scr_Drug.Checked, chk_Scr_Failed.Checked, chk_Scr_HeadLice.Checked, chk_Scr_Hearing.Checked, chk_Scr_HtWt.Checked, chk_Scr_NoRecs.Checked, chk_Scr_Open.Checked, chk_Scr_Referred.Checked, chk_Scr_Rescreen.Checked, chk_Scr_Spinal.Checked, chk_Scr_Vision.Checked
+    Private Sub chk_Scrns_Checked(sender As Object, e As System.Windows.RoutedEventArgs) Handles chk_Scr_Acanth.Checked, chk_Scr_Dental.Checked, chk_Scr_Drug.Checked, chk_Scr_Failed.Checked, chk_Scr_Failed_Open.Checked, chk_Scr_HeadLice.Checked, chk_Scr_Hearing.Checked, chk_Scr_HtWt.Checked, chk_Scr_NoRecs.Checked, chk_Scr_Open.Checked, chk_Scr_Referred.Checked, chk_Scr_Referred_Open.Checked, chk_Scr_Rescreen.Checked, chk_Scr_Rescreen_Open.Checked, chk_Scr_Spinal.Checked, chk_Scr_Vision.Checked
         lbl_NoScrns.Visibility = SetVisibility("S")
     End Sub
 
@@ -569,7 +569,7 @@ Public Class IncompRecs
         DisplayInfo.Text = dispText
     End Sub
 
-    Private Sub chk_Scrns_Unchecked(sender As Object, e As System.Windows.RoutedEventArgs) Handles chk_Scr_Acanth.Unchecked, chk_Scr_Dental.Unchecked, chk_Scr_Drug.Unchecked, chk_Scr_Failed.Unchecked, chk_Scr_HeadLice.Unchecked, chk_Scr_Hearing.Unchecked, chk_Scr_HtWt.Unchecked, chk_Scr_NoRecs.Unchecked, chk_Scr_Open.Unchecked, chk_Scr_Referred.Unchecked, chk_Scr_Rescreen.Unchecked, chk_Scr_Spinal.Unchecked, chk_Scr_Vision.Unchecked
+    Private Sub chk_Scrns_Unchecked(sender As Object, e As System.Windows.RoutedEventArgs) Handles chk_Scr_Acanth.Unchecked, chk_Scr_Dental.Unchecked, chk_Scr_Drug.Unchecked, chk_Scr_Failed.Unchecked, chk_Scr_Failed_Open.Unchecked, chk_Scr_HeadLice.Unchecked, chk_Scr_Hearing.Unchecked, chk_Scr_HtWt.Unchecked, chk_Scr_NoRecs.Unchecked, chk_Scr_Open.Unchecked, chk_Scr_Referred.Unchecked, chk_Scr_Referred_Open.Unchecked, chk_Scr_Rescreen.Unchecked, chk_Scr_Rescreen_Open.Unchecked, chk_Scr_Spinal.Unchecked, chk_Scr_Vision.Unchecked
         lbl_NoScrns.Visibility = SetVisibility("S")
     End Sub
 
