@@ -69,6 +69,33 @@ Public Class NABaseSQLRpt
         End Set
     End Property
 
+    Private Shared Function TopLevelOrderByPos(ByVal sql As String) As Integer
+        Dim depth As Integer = 0
+        Dim inQuote As Boolean = False
+        For i As Integer = 0 To sql.Length - 1
+            Dim c As Char = sql(i)
+            If c = "'"c Then
+                inQuote = Not inQuote
+            ElseIf Not inQuote Then
+                If c = "("c Then
+                    depth += 1
+                ElseIf c = ")"c Then
+                    depth -= 1
+                ElseIf depth = 0 AndAlso (i = 0 OrElse Not Char.IsLetterOrDigit(sql(i - 1))) AndAlso
+                        String.Compare(sql, i, "Order", 0, 5, StringComparison.OrdinalIgnoreCase) = 0 Then
+                    Dim j As Integer = i + 5
+                    Do While j < sql.Length AndAlso Char.IsWhiteSpace(sql(j))
+                        j += 1
+                    Loop
+                    If j > i + 5 AndAlso String.Compare(sql, j, "By", 0, 2, StringComparison.OrdinalIgnoreCase) = 0 Then
+                        Return i
+                    End If
+                End If
+            End If
+        Next
+        Return -1
+    End Function
+
 
     Public Sub NABaseRpt_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.DataInitialize
 
@@ -78,11 +105,11 @@ Public Class NABaseSQLRpt
             If Not (SQLstmt.Length > 0) Then Exit Sub
 
             'load SQL count to assure records exist
-            Dim sPos As Integer = SQLstmt.IndexOf("Order By")
+            Dim sPos As Integer = TopLevelOrderByPos(SQLstmt)
             Dim strCnt As String
-            ' The count wraps the statement in a derived table, so everything from the first exact
-            ' "Order By" on is dropped. For example, "Select a From t Order By a" becomes "Select
-            ' count(*) From (Select a From t ) as tmp".
+            ' The count wraps the statement in a derived table, so everything from the first
+            ' "Order By" outside any parentheses, in any casing, on is dropped. For example,
+            ' "Select a From t Order By a" becomes "Select count(*) From (Select a From t ) as tmp".
             If sPos > -1 Then
                 strCnt = SQLstmt.Substring(0, sPos)
             Else
