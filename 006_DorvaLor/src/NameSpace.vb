@@ -807,7 +807,8 @@ Public Class clsIMedsSched
         ' A student qualifies through either the medication schedule or the procedure schedule for
         ' that date. The leading "Where " is removed from each part so they can be joined inside
         ' the existing clause.
-        Where = " " & Where & " And ((" & clsSchedMeds.Get_SQL_WhereClauseM(aDate, "", "").Replace("Where ", "") & ") Or (" & clsSchedMeds.Get_SQL_WhereClauseP(aDate, "", "").Replace("Where ", "") & "))"
+        If Where.Length > 0 Then Where = Where & " And " Else Where = "Where "
+        Where = " " & Where & "((" & clsSchedMeds.Get_SQL_WhereClauseM(aDate, "", "").Replace("Where ", "") & ") Or (" & clsSchedMeds.Get_SQL_WhereClauseP(aDate, "", "").Replace("Where ", "") & "))"
 
         Select Case typ
             Case 0
@@ -890,8 +891,8 @@ Public Class clsIMedSumry
         Select Case typ
             Case 0
                 ' Student and medication keys are joined as text so each pair counts once. For
-                ' example, Student_Key 42 and Med_Key 7 give "427".
-                tSelect_Stmt = "Select Count(Distinct Cast(" & tTbl & ".Student_Key as varchar(9)) + Cast(" & tTbl & ".Med_Key as varchar(3)))"
+                ' example, Student_Key 42 and Med_Key 7 give "42-7".
+                tSelect_Stmt = "Select Count(Distinct Cast(" & tTbl & ".Student_Key as varchar(9)) + '-' + Cast(" & tTbl & ".Med_Key as varchar(3)))"
             Case 1
                 tSelect_Stmt = tSelect_Stmt & "Select Distinct " & Share_Rpts.DistinctWithSort(Me.Select_String, Me.sqlClause_OrderBy)
                 ' The custom order, if any, comes first. Med_Code and the newest Brought_Date
