@@ -345,12 +345,12 @@ Public Class RptAAI
 
       lngStudentKey = drInt(dr, "Student_Key")
 
-      ' A matching key means the section is printing again for the student already on the page.
-      ' The record is not advanced, and NewPage is cleared so the overflow does not force another
-      ' break.
+      ' A matching key means the record belongs to the student already on the page.
+      ' The record is advanced without printing again, and NewPage is cleared so the overflow does
+      ' not force another break.
       If llngStudentKey = lngStudentKey Then
         ' Same student (on a flow-over page), don't let one student start on the same page as another:
-        Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection
+        Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord
         Detail.NewPage = GrapeCity.ActiveReports.SectionReportModel.NewPage.None
       Else
 
