@@ -25,7 +25,11 @@ Public Class RptAASumry
          End If
       Next
       If ReportData.SubReportNo = 1 Then
-         restAlt &= " And Alert_Type = 'Comment'"
+         If restAlt.Length > 0 Then
+            restAlt = " And (Alert_Type = 'Comment' Or (1 = 1" & restAlt & "))"
+         Else
+            restAlt &= " And Alert_Type = 'Comment'"
+         End If
          ' This also applies when no ALLERGY_NAME term was given, since the allergy query then
          ' holds only this condition.
          restAll &= " And Alert_Type = 'XComment'"   ' Not valid, but only way I could figure to block from report ! I don't like this plan ...
