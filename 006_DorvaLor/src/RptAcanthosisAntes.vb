@@ -100,12 +100,6 @@ Public Class RptAcanthosisAntes
             Else
                 ' Formats 1234 as "1,234" and 0 as "0".
                 ReadStr = CInt(ReadStr).ToString("###,##0")
-                If ReadStr = "0" Then
-                    ' A grade with no one screened removes the last page and leaves both totals
-                    ' unset.
-                    Document.Pages.RemoveAt(Document.Pages.Count - 1)
-                    Exit Sub
-                End If
             End If
         Catch ex As Exception
             ReadStr = "???"
@@ -153,6 +147,8 @@ Public Class RptAcanthosisAntes
             ReadStr = TotAN.ToString("###,##0")
         Catch ex As Exception
             ReadStr = "???"
+        Finally
+            If Data_Reader IsNot Nothing Then Data_Reader.Close()
         End Try
         txt_TotalWithAN.Text = "   " & ReadStr & "   "
     End Sub
@@ -239,6 +235,10 @@ Public Class RptAcanthosisAntes
 
             Scrns.Clear()
             rtnCode = Scrns.Load_col(ReadStr, False)
+            If rtnCode < 1 Then
+                LayoutAction = LayoutAction.NextRecord
+                Exit Sub
+            End If
             With Scrns(0)
                 ' Only the newest screening decides. A negative one hides the student even if an
                 ' older screening was positive.
