@@ -107,7 +107,11 @@ Public Class RptAcanthosisDtl
                     ss = ""
                 Else
                     ' Administered By..
-                    ss = Share_Rpts.Get_Screener_Name(Scrns(CurrentIndex), stdnts(0).School_No, True)
+                    If stdnts.Count > 0 Then
+                        ss = Share_Rpts.Get_Screener_Name(Scrns(CurrentIndex), stdnts(0).School_No, True)
+                    Else
+                        ss = Share_Rpts.Get_Screener_Name(Scrns(CurrentIndex), dt.School_No, True)
+                    End If
                 End If
                 txt_By.Text = ss
 
@@ -169,6 +173,7 @@ Public Class RptAcanthosisDtl
                     Dim wt As Double = 0
 
                     Share_Rpts.HtWtParse(tStr, ht, wt)
+                    sTemp = ""
                     ' Height and weight are printed, and BP is assessed, only when the parsed
                     ' height is over 24.
                     If ht > 24 Then
