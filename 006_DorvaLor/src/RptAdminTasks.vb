@@ -333,10 +333,10 @@ Public Class RptAdminTasks
             ' field reads as 0.
             visitKey = GenDB.drInt(dr, "Student_Key", 0).ToString & "-" & GenDB.drShrt(dr, "Visit_No", 0).ToString
 
-            ' A repeated visit only sets PrintSection, leaving out MoveLayout and NextRecord, so
-            ' the duplicate row adds no new layout.
+            ' A repeated visit only sets NextRecord, so the duplicate row is skipped without
+            ' printing.
             If checkList.Contains(visitKey) Then
-                Me.LayoutAction = LayoutAction.PrintSection
+                Me.LayoutAction = LayoutAction.NextRecord
             Else
                 checkList.Add(visitKey)
                 Me.LayoutAction = LayoutAction.MoveLayout Or LayoutAction.NextRecord Or LayoutAction.PrintSection
