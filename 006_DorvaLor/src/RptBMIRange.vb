@@ -746,7 +746,7 @@ Public Class RptBMIRange
                 ' Only printed rows are written to the review table.
                 If sts Then Update_RevTbl(skey, ReportData.ReviewType, drShrt(dr, "School_No"), ReportData)
             Else
-                Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection
+                Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord
             End If
 
         Catch ex As Exception
