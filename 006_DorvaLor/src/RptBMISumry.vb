@@ -29,6 +29,7 @@ Public Class RptBMISumry
         Dim cnt As Int32 = 0
         StudentKey = -1
         Try
+            ReDim data_vec(971)
             If dr Is Nothing Then Exit Sub
             If Not dr.HasRows Then Exit Sub
 
