@@ -138,17 +138,21 @@ Public Class RptBMISumryCDC
                                 End If
                             Else
                                 pctile = SharedFns.ParseDbl(b_val)
-                                ' Boundaries are inclusive: exactly 5 is underweight, 85 normal,
-                                ' 95 overweight.
+                                ' Lower boundaries are inclusive: exactly 5 is normal, 85 overweight,
+                                ' 95 obese.
                                 Select Case pctile
-                                    Case Is <= 5.0#
+                                    Case Is < 5.0#
                                         data_vec(baseData1 + gndr + 1) += 1
-                                    Case Is <= 85.0#
+                                        If gndr = 24 Then data_vec(612 + gndr + 1) += 1
+                                    Case Is < 85.0#
                                         data_vec(baseData1 + gndr + 2) += 1
-                                    Case Is <= 95
+                                        If gndr = 24 Then data_vec(612 + gndr + 2) += 1
+                                    Case Is < 95
                                         data_vec(baseData1 + gndr + 3) += 1
+                                        If gndr = 24 Then data_vec(612 + gndr + 3) += 1
                                     Case Else
                                         data_vec(baseData1 + gndr + 4) += 1
+                                        If gndr = 24 Then data_vec(612 + gndr + 4) += 1
                                 End Select
                             End If
                         Else
