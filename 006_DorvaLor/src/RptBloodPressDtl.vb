@@ -72,7 +72,14 @@ Public Class RptBloodPressDtl
         Else
             ' Inserting at co + 6 (the length of "Where ") puts the type filter first, ahead of
             ' the conditions already in the Where phrase.
-            sql = sql.Insert(co + 6, "(Screening_Type = 'Blood Press') And ")
+            ' The existing conditions are bracketed so an Or among them cannot bypass the type filter.
+            Dim ob As Integer = sql.IndexOf("Order By ", co, StringComparison.CurrentCultureIgnoreCase)     'end of the Where phrase
+            If ob = -1 Then
+                sql &= ")"
+            Else
+                sql = sql.Insert(ob, ") ")
+            End If
+            sql = sql.Insert(co + 6, "(Screening_Type = 'Blood Press') And (")
         End If
         Me.RecordCount = Scrns.Load_col(sql)
         Scrns.RemoveDups()     'remove any student_key&date duplicates
@@ -120,7 +127,7 @@ Public Class RptBloodPressDtl
                 If Scrns(CurrentIndex).Administered_By.Trim.Length = 0 Then
                     nm = ""
                 Else
-                    nm = Share_Rpts.Get_Screener_Name(Scrns(CurrentIndex), stdnts(0).School_No, True)
+                    nm = Share_Rpts.Get_Screener_Name(Scrns(CurrentIndex), If(stdnts.Count > 0, stdnts(0).School_No, scrn.School_No), True)
                 End If      'get user First & Last Name
             End If
             Me.txt_By.Text = nm     'send to report
