@@ -44,7 +44,7 @@ Partial Public Class RptBloodPressureDtl
             Dim sDate As String = drDat(drSub, "Visit_Date").ToString("yyyyMMdd") & drShrt(drSub, "Time_In").ToString("0000")
             ' A row whose date and time match the previous row is not laid out as a new line.
             ' Because Revision_No sorts descending, the row kept is the highest revision.
-            If sDate = uniQ_changeID Then Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection : Return
+            If sDate = uniQ_changeID Then Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord : Return
             uniQ_changeID = sDate : Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.MoveLayout Or GrapeCity.ActiveReports.LayoutAction.NextRecord Or GrapeCity.ActiveReports.LayoutAction.PrintSection
             Dim sDay As String
             Dim dDate As Date = drDat(drSub, "Visit_Date", #1/1/1900#)
