@@ -40,6 +40,7 @@ Partial Public Class RptChartBMI
                 ' Empties the collection so that index 0 below can only be the student loaded for
                 ' this key.
                 tStudnts.Clear()
+                Detail.Visible = True
                 ' Fills the section only when the key matches exactly one student.
                 If 1 = tStudnts.Load_col("Student_Key = " & stdList(bo).ToString, False) Then
                     t0 = tStudnts(0).FullName(False)                'Get Students name and format
@@ -392,6 +393,9 @@ Partial Public Class RptChartBMI
 
                         idx += 1          ' Bump to the next screening reading.
                     End While
+                Else
+                    ' A key that does not load exactly one student prints no section.
+                    Detail.Visible = False
                 End If
             End If
 
