@@ -58,7 +58,9 @@ Partial Public Class RptChartHtWt
                     ' same-gender students reuses the image already loaded. A missing file makes
                     ' FromFile throw, which the Catch handles.
                     If ImgPath <> PrevPath Then                                                   'only change if image has changed
+                        Dim oldImg As System.Drawing.Image = Img_Chart.Image
                         Img_Chart.Image = System.Drawing.Image.FromFile(ImgPath)
+                        If oldImg IsNot Nothing Then oldImg.Dispose()
                         PrevPath = ImgPath
                     End If                 'load picture
 
