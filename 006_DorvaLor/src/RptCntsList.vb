@@ -581,7 +581,7 @@ Public Class RptCntsList
                             ' The added leading tilde lets the first value be parsed as an item.
                             ' Example: "A~B" becomes "~A~B" and yields "A" and "B"; without the
                             ' tilde, "A" would be lost.
-                            If Me.rptNo = 10 Then
+                            If Me.rptNo = 10 OrElse (Not lstItem.StartsWith("[") AndAlso Not lstItem.StartsWith("~")) Then
                                 lstItem = "~" & lstItem
                             End If
                             Call GetListItems.AddRange(ParseListItems(lstItem))
