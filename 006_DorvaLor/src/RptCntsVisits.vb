@@ -16,6 +16,8 @@ Public Class RptCntsVisits
 	''' </summary>
 	Private SumryData As List(Of Integer)
     Private dbtyp As Int16 = NA_Globals.DBType
+	Private curItem As Int32 = -1
+	Private curSchl As Int32 = -1
 
 	''' <summary>
 	''' SumryData is rebuilt on every run so rows from an earlier run are not printed again.
@@ -24,6 +26,8 @@ Public Class RptCntsVisits
 
 		ShowRecordCount = False
 		SumryData = New List(Of Integer)
+		curItem = -1
+		curSchl = -1
 		Me.PageSettings.Orientation = PageOrientation.Portrait
 		Me.PrintWidth = 7.5
 	End Sub
@@ -243,8 +247,6 @@ Public Class RptCntsVisits
 
 	Private Sub Detail_Format(sender As Object, e As EventArgs) Handles Detail1.Format, Detail.Format
 
-		Static curItem As Int32 = -1
-        Static curSchl As Int32 = -1
         Dim sItm As String
         Dim ps As Int32
         Dim tSumry As Boolean = False
