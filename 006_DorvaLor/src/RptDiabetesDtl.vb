@@ -37,8 +37,8 @@ Public Class RptDiabetesDtl
       ' Both branches keep Revision_No desc last, which the duplicate check in Detail_Format
       ' relies on.
       If ReportData.OrderBy.ToLower.Contains("visit_date asc") Then
-        sSql &= " Order By log.Visit_Date Asc, log.Time_In asc, log.Revision_No desc"
-      Else : sSql &= " Order By log.Visit_Date desc, log.Time_In desc, log.Revision_No desc"
+        sSql &= " Order By log.Visit_Date Asc, log.Time_In asc, log.Student_Key, log.Visit_No, log.Revision_No desc"
+      Else : sSql &= " Order By log.Visit_Date desc, log.Time_In desc, log.Student_Key, log.Visit_No, log.Revision_No desc"
       End If
 
       SQL_Statement = sSql
@@ -59,10 +59,10 @@ Public Class RptDiabetesDtl
       If drSub Is Nothing Then Exit Sub
 
       ' To break the group ("Detail") for each new VisitSpecial...
-      tmp = drDat(drSub, "Visit_Date").ToString("yyyyMMdd") & drShrt(drSub, "Time_In").ToString("0000")
-      ' Rows sharing a visit date and Time_In are skipped without printing. Because every sort
+      tmp = drDat(drSub, "Visit_Date").ToString("yyyyMMdd") & drShrt(drSub, "Time_In").ToString("0000") & "|" & drInt(drSub, "Student_Key").ToString() & "|" & drShrt(drSub, "Visit_No").ToString()
+      ' Rows sharing a visit date, Time_In, Student_Key and Visit_No are skipped without printing. Because every sort
       ' order ends with Revision_No desc, the row kept is the highest revision. The key is
-      ' yyyyMMdd plus a four-digit time, so 830 becomes 0830.
+      ' yyyyMMdd plus a four-digit time (830 becomes 0830), then Student_Key and Visit_No.
       If cf = tmp Then
         LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord
       Else
