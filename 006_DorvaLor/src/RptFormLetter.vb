@@ -18,7 +18,7 @@ Partial Public Class RptFormLetter
         Dim lc As Integer = tc.IndexOf("<", 0, StringComparison.InvariantCultureIgnoreCase)
         ' A single placeholder is enough to load the student list, so the scan stops at the first
         ' match.
-        Do While lc > 0
+        Do While lc >= 0
             If tc.Substring(lc).StartsWith("<TodaysDate", StringComparison.InvariantCultureIgnoreCase) OrElse
                 tc.Substring(lc).StartsWith("<FullName", StringComparison.InvariantCultureIgnoreCase) _
                 OrElse tc.Substring(lc).StartsWith("<DOB", StringComparison.InvariantCultureIgnoreCase) _
@@ -50,7 +50,7 @@ Partial Public Class RptFormLetter
             ' refilled and no page break is forced.
             If cg = drInt(dr, "Student_Key") Then
                 'another one
-                LayoutAction = ActiveReports.LayoutAction.PrintSection
+                LayoutAction = ActiveReports.LayoutAction.NextRecord
                 Detail.NewPage = ActiveReports.SectionReportModel.NewPage.None
             Else
                 LayoutAction = ActiveReports.LayoutAction.MoveLayout Or ActiveReports.LayoutAction.NextRecord Or ActiveReports.LayoutAction.PrintSection
