@@ -268,10 +268,10 @@ Public Class RptFormLetterFillin
 
             '== See if this student has already been printed
             i = GenDB.drInt(dr, "Student_Key")
-            ' A repeated Student_Key gets no page break and no MoveLayout or NextRecord, so no
+            ' A repeated Student_Key gets no page break and only NextRecord, so no
             ' second letter is laid out for it.
             If report_keys.Contains(i) Then
-                LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection
+                LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord
                 Detail.NewPage = GrapeCity.ActiveReports.SectionReportModel.NewPage.None
             Else
                 report_keys.Add(i)
@@ -281,7 +281,7 @@ Public Class RptFormLetterFillin
                 studCt = studs.Load_col(sWhere, False)
 
                 ' Only an exact single match gets a letter and a review-table entry. Zero or
-                ' several matches only print the section.
+                ' several matches are skipped.
                 If studCt = 1 Then
                     ' Every letter except the one from the first formatted record starts on a new
                     ' page.
@@ -325,7 +325,7 @@ Public Class RptFormLetterFillin
                             ls = Share_Rpts.ReplaceBookmarks(ls, studs(0))
 
                             '== See if the report has an embedded <ImmunizationList> bookmark.
-                            studCt = ls.IndexOf("<ImmunizationsList>")  ' "RichTextBox.Find" does not return ambedded bookmarks
+                            studCt = ls.IndexOf("<ImmunizationsList>", StringComparison.OrdinalIgnoreCase)  ' "RichTextBox.Find" does not return ambedded bookmarks
                             'NOTE: the text inserted in the report body can include RTF formatting.
                             If studCt = -1 Then
                                 Try
@@ -455,7 +455,7 @@ default_NoSubReports:
                     '== record that the student's letter has been printed
                     Share_Rpts.Update_RevTbl(i, ReportData.ReviewType, studs(0).School_No, ReportData)
                 Else
-                    LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection
+                    LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord
                 End If
             End If
 
