@@ -86,7 +86,7 @@ Public Class RptHearingDtl
                     If (lstAdmBy.Length = 0) Then
                         scrnr = ""
                     Else
-                        scrnr = Share_Rpts.Get_Screener_Name(Scrns(CurrentIndex), stdnts(0).School_No, True)
+                        scrnr = Share_Rpts.Get_Screener_Name(Scrns(CurrentIndex), If(stdnts.Count() > 0, stdnts(0).School_No, sc.School_No), True)
                     End If
                 End If
                 Me.txt_By.Text = scrnr
