@@ -150,7 +150,7 @@ Public Class RptHtWtDtl
                     If Scrns(CurrentIndex).Administered_By.Trim.Length = 0 Then
                         txt = ""
                     Else
-                        txt = Share_Rpts.Get_Screener_Name(Scrns(CurrentIndex), stdnts(0).School_No, True)
+                        txt = Share_Rpts.Get_Screener_Name(Scrns(CurrentIndex), If(stdnts.Count > 0, stdnts(0).School_No, .School_No), True)
                     End If
                 End If
 
@@ -191,7 +191,7 @@ Public Class RptHtWtDtl
                 '12/4/17
                 If ht > 24 OrElse wt > 24 Then
                     bmi = Share_Rpts.Calc_BMI(ht, wt)
-                    sd = stdnts(0).Date_of_Birth
+                    If stdnts.Count > 0 Then sd = stdnts(0).Date_of_Birth Else sd = Nothing
                     If sd < #1/3/1900# Then
                         Age = 0
                         txt = "[No d-o-b]"
@@ -245,7 +245,7 @@ Public Class RptHtWtDtl
                             txt = "[" & txt & "%]"
                         End If
                     End If
-                ElseIf bmi = 0.0 Then
+                ElseIf ht = 0.0 AndAlso wt = 0.0 Then
                     txt = ""
                 Else
                     bmi = 0.0
