@@ -169,7 +169,7 @@ Public Class RptImmExcepts
                         ' "42MMR". It is used to suppress a repeat of the same immunization for
                         ' that student.
                         LineSuffix = Student_Key.ToString & ImmData
-                        If Strng_IncItems.Length <> 0 AndAlso (Not Strng_IncItems.Contains(ImmData)) Then
+                        If dg_Immuniz_Array_List.Contains(LineSuffix) Then
                             LayoutAction = LayoutAction.PrintSection
                             ExmptData = "Same as above"
                         Else
