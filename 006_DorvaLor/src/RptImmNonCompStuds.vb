@@ -47,9 +47,9 @@ Public Class RptImmNonCompStuds
             ' SubReportNo selects the variant; ReportStart, CollectData and Detail_Format all
             ' branch on it.
             rptyp = ReportData.SubReportNo
-            ' Dates before 1980, including the 1900-01-01 default, count as not set and become
-            ' today.
-            If asofDate < New Date(1980, 1, 1) Then asofDate = Date.Today
+            ' Dates before 1980, including the 1900-01-01 default, count as not set and take the
+            ' date in NameAddr when it holds one, else today.
+            If asofDate < New Date(1980, 1, 1) Then asofDate = If(ReportData.NameAddr.Length > 0 AndAlso IsDate(ReportData.NameAddr), CDate(ReportData.NameAddr), Date.Today)
             If rptyp = 6 Then
                 lbl_Hdr6.Text = "Schedule             Notes"
             ElseIf rptyp = 7 Then
@@ -295,8 +295,9 @@ Public Class RptImmNonCompStuds
                     Dim noNots As New List(Of String)
                     ' Sentinel entry with a key no student has. A notice is written only when the
                     ' key changes, so without this the last student's notice would never be
-                    ' written. Each student's entries must be consecutive, which holds because
-                    ' Detail_Format adds one whole group at a time.
+                    ' written. Each student's entries must be consecutive, so they are grouped by
+                    ' the key they start with, keeping each student's entries in report order.
+                    ImmNotDat = ImmNotDat.OrderBy(Function(s) s.Split(" "c)(0)).ToList()
                     ImmNotDat.Add("-999 -999 1/1/1900")
                     For j = 0 To ImmNotDat.Count - 1
                         sql = ImmNotDat(j)
@@ -310,7 +311,7 @@ Public Class RptImmNonCompStuds
                                 ' write.
                                 If j = 0 Then stuN = sql
                                 If stuN <> sql Then
-                                    If Not noNots.Contains(sql) Then
+                                    If Not noNots.Contains(stuN) Then
                                         noNots.Add(stuN)
                                         Dim notic As New ImmuNotc()
                                         NotcDB.Clear()
@@ -968,7 +969,7 @@ Public Class RptImmNonCompStuds
                         s1 &= ImmsLst(i1).PadRight(11, " "c)
                     Case 1 'grade
                         If includeSchl Then
-                            s2 = GrdsLst(i1).Substring(0, 2)
+                            s2 = GrdsLst(i1).Substring(GrdsLst(i1).IndexOf(":"c) + 1)
                             s1 &= s2
                         Else
                             s1 &= GrdsLst(i1)
