@@ -93,6 +93,11 @@ Public Class RptImmNonCompSumry
         Me.studFrst = True
         Call CollectData()
 
+        If Me.numrecs = -2 Then
+            Call CancelAR(Me)
+            Exit Sub
+        End If
+
         ' numrecs = -1 is the signal from CollectData that there is no data.
         If Me.numrecs = -1 Then
             ' First issue a message box
@@ -138,6 +143,10 @@ Public Class RptImmNonCompSumry
             End If
 
             Me.curRecI += 1
+            If Me.curRecI >= Me.numImms Then
+                Me.curRecI = 0
+                Me.curRecS += 1
+            End If
 
         Catch ex As Exception
             Call Err_Hndler(ex, ReportData.UserCancelled, "RptImmNonCompSumry:Detail_Format")
@@ -300,8 +309,9 @@ Public Class RptImmNonCompSumry
 
             Catch ex As Exception
                 'If this fails, something is badly wrong. Better to exit 
-                Me.numrecs = -1
-                ' A failed query is reported as "no records" and the report is cancelled.
+                Call Err_Hndler(ex, ReportData.UserCancelled, "RptImmNonCompSumry:CollectData")
+                Me.numrecs = -2
+                ' A failed query is reported as an error and the report is cancelled.
                 Exit Sub
             End Try
 
