@@ -722,14 +722,14 @@ Public Class RptImmNotice
             If naTrace Then Put2File("RptImmNoticeFormat: Student_Key=" & st_key.ToString)
 
             ' A student already printed is skipped by fetching rows until a new Student_Key
-            ' appears. If the data runs out first, the section is still printed but with no page
+            ' appears. If the data runs out first, the section is not printed, with no page
             ' break and no subreports, so nothing new is added for the repeat.
             If unqs.Contains(st_key) Then
                 If naTrace Then Put2File("RptImmNoticeFormat: Already processed this student.")
                 Do
                     NABaseRpt_FetchData(Me, New SectionReport.FetchEventArgs(False))
                     If Me.StopReading Then
-                        Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection
+                        Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord
                         Me.Detail.NewPage = NewPage.None
                         SubImmNotc.Report = Nothing
                         ImmunzDtl.Report = Nothing
