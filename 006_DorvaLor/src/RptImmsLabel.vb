@@ -24,10 +24,9 @@ Public Class RptImmsLabel
     txt_Student_ID.Text = "ID: " + txt_Student_ID.Text
     stu_key = NAV4_DBAcc.SharedFns.ParseInt(txt_Student_Key.Text)
     ' The static list lives as long as this report instance, so each Student_Key gets its full
-    ' layout once. A repeated key only prints the section, without moving the layout or advancing
-    ' the record.
+    ' layout once. A repeated key only advances the record, so it prints no second label.
     If tStuds.Contains(stu_key) Then
-      Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection
+      Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord
       Return
     End If
     tStuds.Add(stu_key)
