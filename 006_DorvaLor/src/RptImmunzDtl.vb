@@ -467,7 +467,7 @@ Partial Public Class RptImmunzDtl
             ' Header column n covers doses n, n+6 and n+12, matching how Detail_Format stacks
             ' them. Counts 7 to 11 add the second ordinal only to columns that hold a seventh or
             ' later dose.
-            If no_cols < 13 Then
+            If no_cols < 12 Then
                 lbl_Date01.Text = "1st"
                 lbl_Date02.Text = "2nd"
                 lbl_Date03.Text = "3rd"
