@@ -41,9 +41,9 @@ Partial Public Class RptImpAss_AttRes
         vsts = New Visit_Logs
         spcl = New Visit_Spcls
 
-        ' The visit log and specials are fetched for the student and visit of the last loaded
+        ' The visit log and specials are fetched for the student and visit of the first loaded
         ' assessment.
-        With ImpAsses.Item(ImpAsses.Count - 1)
+        With ImpAsses.Item(0)
             vsts.Get_Log(.Student_Key, .Visit_No)
             spcl.Get_Spcls(.Student_Key, .Visit_No)
         End With
