@@ -37,8 +37,8 @@ Public Class RptImpAss_Gen
         schls = New NAV4_DBAcc.Schools
         vsts = New NAV4_DBAcc.Visit_Logs
 
-        ' The visit and school come from the last loaded assessment.
-        With ImpAsses(ImpAsses.Count - 1)
+        ' The visit and school come from the first loaded assessment, the one that is printed.
+        With ImpAsses(0)
             vsts.Get_Log(.Student_Key, .Visit_No)
             If vsts.Count > 0 Then
                 schls.Get_Schools(vsts(vsts.Count - 1).School_No)
