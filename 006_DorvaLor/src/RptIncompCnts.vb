@@ -198,6 +198,8 @@ Public Class RptIncompCnts
                         toDate = Date.Today
                      End If
                   End If
+               Else
+                  toDate = asofDate
                End If
             End If
          Else
