@@ -172,6 +172,8 @@ Partial Public Class RptIncompRecs
             Else
               toDate = Date.Today
             End If
+          Else
+            toDate = asofDate
           End If
         End If
       Else
