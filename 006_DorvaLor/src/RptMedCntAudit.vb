@@ -24,6 +24,7 @@ Partial Public Class RptMedCntAudit
     ''' </summary>
     Private vstNos As List(Of Int16)
     Private dosAmts As List(Of Double)
+    Private cumAmt As Double = 0.0
 
     ' end date
     Public Overloads Property End_Date As Date
@@ -81,6 +82,7 @@ Partial Public Class RptMedCntAudit
     Private Sub RptMedCntAudit_ReportStart(sender As Object, e As System.EventArgs) Handles Me.ReportStart
         vstNos = New List(Of Int16)
         dosAmts = New List(Of Double)
+        cumAmt = 0.0
         Dim sSql, fld As String
         fld = SQL_Stmt_Get(ReportData)
         If fld.Length > 0 Then
@@ -155,9 +157,8 @@ Partial Public Class RptMedCntAudit
     End Sub
 
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
-        ' The running total lives across detail rows and is never cleared in ReportStart. It is
+        ' The running total lives across detail rows and is cleared in ReportStart. It is
         ' only right when rows arrive in the order set by the Order By.
-        Static cumAmt As Double = 0.0
         Dim sStr, datDay As String
         Dim ix, dosTm, visNo As Integer
         Dim visStart As Int16
