@@ -175,7 +175,7 @@ Public Class RptMedCodes : Inherits NABaseRpt
 #Region "Med Codes"
     Private Sub proc_Med_Codes(ByRef dr As SqlClient.SqlDataReader)
         Dim itm_cnt As Integer = -2, tot_itms As Integer = -1, itm_nbr As Integer = -1
-        Dim tots As Integer = 0, cur_tot As Integer = 0
+        Dim tots As Integer = 0, cur_tot As Integer = 0, cnt As Integer = 0
         Dim itm As String = ""
 
         While dr.Read
@@ -200,7 +200,7 @@ Public Class RptMedCodes : Inherits NABaseRpt
             ' The label is built after the comparison above, so when the code changes, itm still
             ' holds the previous group's label.
             itm = itm_nbr.ToString & " - " & drStr(dr, "Descrip")
-            ReportData.callingForm.Progress = tots
+            cnt += 1 : ReportData.callingForm.Progress = cnt
         End While
         ' The loop only writes a group out when the next code appears, so the last group is
         ' written here.
