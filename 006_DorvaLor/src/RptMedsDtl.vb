@@ -99,6 +99,8 @@ Public Class RptMedsDtl
                 ' Checked after the removals, because the count has just shrunk.
                 If cnt = rpt_vmeds.Count - 1 Then 'remove last line if needed (not an easy thing)
                     Me.Lin_Med.Visible = False
+                Else
+                    Me.Lin_Med.Visible = True
                 End If
             End If
         Catch ex As Exception
