@@ -35,7 +35,7 @@ Public Class RptMedsLst
             ' Later rows for the same student print without moving the layout and with no
             ' subreport, so each student's header and subreport appear once.
             If ep = drInt(dr, "Student_Key") Then
-                Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection
+                Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord Or GrapeCity.ActiveReports.LayoutAction.PrintSection
                 Me.Detail.NewPage = GrapeCity.ActiveReports.SectionReportModel.NewPage.None
                 RptSubMeds.Report = Nothing
                 Exit Sub
@@ -105,7 +105,7 @@ Public Class RptMedsLst
                 s = "Student_Key = " & ep.ToString
                 ' The report's own filter narrows rows within this student only.
                 If Me.ReportData.BodyText.Trim.Length > 0 Then
-                    s &= " And " & Me.ReportData.BodyText
+                    s &= " And (" & Me.ReportData.BodyText & ")"
                 End If
 
                 ' Types below 5 list medications; other non-Medicaid types list procedures.
