@@ -201,7 +201,7 @@ Partial Public Class RptMoActivity
 					' clause containing "Join Students" and "VL.Student_Key = Std.Student_Key"
 					' exactly as written.
 					sqlStmtTch = sRetVal.Replace("Join Students", "Join Teachers").Replace("VL.Student_Key = Std.Student_Key", "VL.Student_Key = Std.Teacher_Key")
-					sRetVal += " Union " & sqlStmtTch
+					sRetVal += " Union All " & sqlStmtTch
 				End If
 				sRetVal += " Order By " & tblVLog & ".Visit_Date"
 			Case 1 ' Health Room visits with med
@@ -375,7 +375,7 @@ Partial Public Class RptMoActivity
 				' group by
 				sRetVal += " Group By " & tblVLog & ".Visit_Date"
 				' add union
-				sRetVal += " UNION "
+				sRetVal += " UNION ALL "
 				' add referrals from screenings
 				tblListNew = New Collections.ObjectModel.Collection(Of String)
 				' The list is rebuilt from tblListOrig because the visit half above added
