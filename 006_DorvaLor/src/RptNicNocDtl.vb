@@ -74,6 +74,7 @@ Public Class RptNicNocDtl
     Try
       If dr Is Nothing OrElse dr.IsClosed OrElse dr.Read() = False Then
         RecordCount = 0
+        If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
         Txt_NicNoc.Text = ""
       Else
         If SeqNo = 0 Then
