@@ -127,6 +127,9 @@ Public Class RptNurseStats : Inherits NABaseRpt
 
         Catch ex As Exception
 
+            errhdlr.ErrorData(-1, "Error reading Visit data.", ex.Message, "", "RptNurseStats:Get_Data")
+            errhdlr.Display()
+            errhdlr.Clear()
         Finally
             DB_Access.CloseDataReader(dr)
         End Try
@@ -248,6 +251,8 @@ Public Class RptNurseStats : Inherits NABaseRpt
                             End If
                         End If
                     ElseIf SQL_Stmt.ToLower.IndexOf("visit_date >") > -1 Then    ' Date is greater than.
+                        today = Date.Today
+                    Else
                         today = Date.Today
                     End If  ' If posA...    
                 End If  'if sql_stmt.length...
