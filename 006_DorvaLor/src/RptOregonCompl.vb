@@ -730,7 +730,7 @@ BypassReqCheck:
                         If igrade = -9 Then igrade = 13
                         i6 = (igrade + 3) * 110 + 100 + i1
                         totStuds(igrade + 3) += 1
-                        If A1 < 19 Then youngStuds(igrade + 3) -= 1
+                        If A1 < 19 Then youngStuds(igrade + 3) += 1
                     End If
                 End If
             End While
