@@ -163,7 +163,9 @@ Partial Public Class RptOregon_SecH
       exempt = RptStuf.DB_Access.ScalarResult(RptStuf.NA_Globals.DBType, exempt)
       ' The "0" prefix makes an empty scalar result parse as zero.
       adjEnrollment = SharedFns.ParseInt("0" & exempt, 0)
-      ' A count below one is replaced so the rate divisions never divide by zero.
+      ' A count below one is replaced so the rate divisions never divide by zero; the real
+      ' count is put back once the rates are built.
+      Dim enrolled As Integer = adjEnrollment
       If adjEnrollment < 1 Then adjEnrollment = 1000000
       ' Rates are per thousand students. For example, 7 overdue of 1,250 enrolled gives 1000 * 7 /
       ' 1250 = 5.6, which CInt stores as 6.
@@ -177,7 +179,7 @@ Partial Public Class RptOregon_SecH
       RptData(28) = CInt(SharedFns.RoundNum(1000 * RptData(0) / adjEnrollment, 0.1))
       RptData(29) = CInt(SharedFns.RoundNum(1000 * RptData(1) / adjEnrollment, 0.1))
       exempt2 = "Immuniz_Code IN (1001, 1012, 1019, 1011, 1005, 1024, 1006, " &
-       "1007, 1008, 1008, 1025, 1002, 1013, 1014, 1010, 1025)"
+       "1007, 1008, 1009, 1025, 1002, 1013, 1014, 1010, 1025)"
       ' noRecs counts students at K or above with no row for any listed immunization code.
       exempt = "Select Count(Student_Key) From Students" & " Where " & schlClause &
          " And Yr_Started_K <= " & GenDB.Prep_Fld(SharedFns.Get_Yr_Started_K(0))
@@ -201,6 +203,7 @@ Partial Public Class RptOregon_SecH
       RptData(38) = CInt(SharedFns.RoundNum(1000 * RptData(19) / adjEnrollment, 0.1))
       RptData(39) = CInt(SharedFns.RoundNum(1000 * RptData(20) / adjEnrollment, 0.1))
       RptData(40) = CInt(SharedFns.RoundNum(1000 * RptData(6) / adjEnrollment, 0.1))
+      adjEnrollment = enrolled
     Catch ex As Exception
       RptStuf.Err_Hndler(ex, ReportData.UserCancelled, "RptOregon_SecH:CollectData")
     Finally
