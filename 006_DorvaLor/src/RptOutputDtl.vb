@@ -120,7 +120,7 @@ Partial Public Class RptOutputDtl
                     ElseIf imsr1 = 2 Then
                         hndStr = "Incontinent"
                     ElseIf imsr1 = 3 Then
-                        hndStr = "Continent, Inontinent"
+                        hndStr = "Continent, Incontinent"
                     ElseIf imsr1 = 4 Then
                         hndStr = "Gas present"
                     ElseIf imsr1 = 5 Then
@@ -128,7 +128,7 @@ Partial Public Class RptOutputDtl
                     ElseIf imsr1 = 6 Then
                         hndStr = "Incontinent, Gas present"
                     ElseIf imsr1 = 7 Then
-                        hndStr = "Continent, Inontinent, Gas present"
+                        hndStr = "Continent, Incontinent, Gas present"
                     Else
                         hndStr = ""
                     End If
