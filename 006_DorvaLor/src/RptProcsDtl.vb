@@ -86,7 +86,7 @@ Public Class RptProcsDtl
                 RptStuf.rpt_vprocs.RemoveAt(tnlProcs(i))
             Next
             'If we are on the last item then don't show the line
-            If cnt = RptStuf.rpt_vprocs.Count - 1 Then Lin_Proc.Visible = False
+            Lin_Proc.Visible = (cnt <> RptStuf.rpt_vprocs.Count - 1)
         Catch ex As Exception
             Err_Hndler(ex, False, "RptProcsDtl:Format")
         End Try
