@@ -56,7 +56,7 @@ Partial Public Class RptPulseOxDtl : Inherits NABaseSQLRpt
             Dim qu As String = GenDB.drDat(drSub, "Visit_Date").ToString("yyyyMMdd") & GenDB.drShrt(drSub, "Time_In").ToString("0000")
             ' A repeated key skips the fields and Update_RevTbl, so each visit is logged once.
             If qu = dupKy Then
-                LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection
+                LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord
                 Exit Sub
             End If
             dupKy = qu
@@ -91,7 +91,7 @@ Partial Public Class RptPulseOxDtl : Inherits NABaseSQLRpt
             If (iLng > 0) Then qu = iLng.ToString
             dDay = GenDB.drStr(drSub, "MoreData").Trim
             ' MoreData follows a slash, as in "98/RA", or stands alone if Measure_2 is blank.
-            If (dDay.Length > 0) Then qu &= "/" & dDay
+            If (dDay.Length > 0) Then qu &= If(qu.Length > 0, "/", "") & dDay
             txt_Post.Text = qu
 
             txt_Resp.Text = GenDB.drStr(drSub, "ExtraInfo").Trim
