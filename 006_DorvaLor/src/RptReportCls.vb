@@ -498,6 +498,7 @@ Public Class clsIImmNonCompStuds
                 If tmpSortBy.Length = 0 Then : tmpSortBy = "Order By " & tblAbbr & ".Student_Key"
                 Else : tmpSortBy = tmpSortBy & ", " & tblAbbr & ".Student_Key"
                     If tmpSortBy.ToLower.Contains(".immuniz_name") Then
+                        tblAbbr = Table_Abbr("State_Immunizations")
                         tmpSortBy = tmpSortBy.Replace(tblAbbr & ".Immuniz_Name asc,", "")
                         tmpSortBy = tmpSortBy.Replace(", " & tblAbbr & ".Immuniz_Name asc", "")
                         tmpSortBy = tmpSortBy.Replace(tblAbbr & ".Immuniz_Name asc", "")
@@ -506,7 +507,7 @@ Public Class clsIImmNonCompStuds
                         tmpSortBy = tmpSortBy.Replace(tblAbbr & ".Immuniz_Name desc", "")
                         tmpSortBy = tmpSortBy.Trim
                         If Result.EndsWith("Order By") Then
-                            tmpSortBy = "Order By " & tblAbbr & ".Student_Key"
+                            tmpSortBy = "Order By " & Table_Abbr(MainTable) & ".Student_Key"
                         End If
                     End If
                 End If
@@ -839,7 +840,7 @@ Public Class clsIImpAssess
             Case 1
                 tmpSortBy = sqlClause_OrderBy
                 If tmpSortBy.Length > 0 Then : Tmp_Stmt = " " & tmpSortBy
-                Else : Tmp_Stmt = " Order By "
+                Else : Tmp_Stmt = ""
                 End If
                 Result = Result & Tmp_Stmt
                 Ord_Stmt = "Select Distinct " & DistinctWithSort(Select_String, Tmp_Stmt)
