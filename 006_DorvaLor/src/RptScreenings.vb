@@ -221,7 +221,7 @@ Public Class RptScreenings : Inherits NABaseRpt
             ' of that student's rows arrive together. A student whose rows are split up gets a
             ' second page.
             If fo = GenDB.drInt(dr, "Student_Key") Then
-                Me.LayoutAction = LayoutAction.PrintSection
+                Me.LayoutAction = LayoutAction.NextRecord
                 Detail.NewPage = NewPage.None
             Else
                 ' A page break goes before every student except the first, so the report does not
@@ -425,8 +425,8 @@ Public Class RptScreenings : Inherits NABaseRpt
                     End If
                 End If
 
-                ' This resets the action that the repeat-row branch narrowed to PrintSection only,
-                ' so the next row moves the layout and advances the record again.
+                ' This resets the action that the repeat-row branch narrowed to NextRecord only,
+                ' so the next row moves the layout and prints the section again.
                 Me.LayoutAction = LayoutAction.MoveLayout Or LayoutAction.NextRecord Or LayoutAction.PrintSection
                 If Me.ReportData.createFlatFile Then Me.WriteFlatFile()
                 ' A review is recorded only for students who had at least one screening row of a
