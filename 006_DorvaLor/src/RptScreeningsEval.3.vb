@@ -374,9 +374,9 @@ Partial Public Class RptScreeningsEval
                 'process height/weight and latest bmi values if sufficient data
                 If ht > 24 OrElse wt > 20 Then
                     pct = Calc_BMI(ht, wt)
-                    ' CInt rounds to nearest, with .5 going to even, before the integer divide.
-                    ' For example, 62.5 gives CInt 62, then 5 feet with 2.5 inches remaining.
-                    it = CInt(ht) \ 12
+                    ' Math.Floor drops the fraction before the integer divide.
+                    ' For example, 71.6 gives 71, then 5 feet with 11.6 inches remaining.
+                    it = CInt(Math.Floor(ht)) \ 12
                     ag = "Height: " & it.ToString & "' " & RoundNum(ht - (it * 12), 0.005).ToString & """ (" & RoundNum(ht, 0.005).ToString & """)"
                     ag &= "    Weight: " & wt.ToString & " lbs."
                     ag &= "    BMI: " & pct.ToString("#0.0")
