@@ -146,9 +146,9 @@ Imports System.Windows.Forms
             Else
                 For i As Integer = 0 To oIni.Count - 1
                     scrn = oIni(i).Key_Value
-                    ' List.Contains compares case-sensitively, even under Option Compare Text. So
-                    ' "Vision" and "vision" would both be kept.
-                    If Not scrns.Contains(scrn) Then
+                    ' List.Contains compares case-sensitively, even under Option Compare Text, so
+                    ' the test uses the = operator, which follows Option Compare Text.
+                    If Not scrns.Exists(Function(s) s = scrn) Then
                         scrns.Add(scrn)
                     End If
                 Next
