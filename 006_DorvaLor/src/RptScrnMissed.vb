@@ -28,7 +28,7 @@ Partial Public Class RptScrnMissed
             stuKey = drInt(dr, "Student_Key")
             If lstStu.Contains(stuKey) Then
                 ' A repeated key exits before any text box is refilled or the row counter moves.
-                Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection
+                Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord
                 Exit Sub
             Else
                 lstStu.Add(stuKey)
