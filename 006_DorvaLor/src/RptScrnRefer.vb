@@ -458,7 +458,7 @@ Public Class RptScrnRefer
             last_screen_type = screeningtype
 
             If skip Then
-                Me.LayoutAction = LayoutAction.PrintSection
+                Me.LayoutAction = LayoutAction.NextRecord
             Else
                 Me.LayoutAction = LayoutAction.MoveLayout Or LayoutAction.NextRecord Or LayoutAction.PrintSection
                 ' Only printed rows are counted and written to the review table at the end of this
