@@ -30,7 +30,7 @@ Public Class RptScrnScolioForm
             ' record counter, so each student gets one row only when rows arrive grouped by
             ' Student_Key. gh starts at 0, so a first key of 0 counts as a repeat.
             If gh = drInt(dr, "Student_Key") Then
-                LayoutAction = LayoutAction.PrintSection
+                LayoutAction = LayoutAction.NextRecord Or LayoutAction.PrintSection
                 Detail.NewPage = GrapeCity.ActiveReports.SectionReportModel.NewPage.None
                 Exit Sub
             Else
