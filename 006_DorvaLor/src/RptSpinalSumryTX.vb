@@ -1041,8 +1041,8 @@ CleanUp:
                txt_Grade.Font = FntSt
 
             Else
-               ' A block whose label slot is 0 prints as an empty section.
-               If data_vec(pos) = 0 Then
+               ' A block whose label slot is 0 and that holds no counts prints as an empty section.
+               If data_vec(pos) = 0 AndAlso Not BlockHasCounts(pos) Then
                   'do nothing
                   Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection
                   ' Exit Sub inside the Try still runs Finally, so row_idx advances and the next
@@ -1130,4 +1130,14 @@ CleanUp:
          row_idx += 1
       End Try
    End Sub
+
+   ''' <summary>
+   ''' True when any of slots 1..14 of the block starting at pos is non-zero.
+   ''' </summary>
+   Private Function BlockHasCounts(ByVal pos As Integer) As Boolean
+      For i As Integer = 1 To 14
+         If data_vec(pos + i) <> 0 Then Return True
+      Next
+      Return False
+   End Function
 End Class
