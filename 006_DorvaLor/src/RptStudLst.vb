@@ -61,7 +61,7 @@ Public Class RptStudLst
                 fVal &= f & "; "
                 uses_CustomYN_4 = True
             End If
-            f = DB_Access.Get_from_Lists(SharedFns.GetINISource("Global:Custom"), "Global", "Custom2", "").Trim
+            f = DB_Access.Get_from_Lists(SharedFns.GetINISource("Global:Custom2"), "Global", "Custom2", "").Trim
             If f.Length = 0 Then
                 uses_Custom2 = False
             Else
