@@ -186,7 +186,7 @@ Partial Public Class RptStudent
                 uses_Custom = True
             End If
 
-            lclCust = DB_Access.Get_from_Lists(NAV4_DBAcc.SharedFns.GetINISource("Global:Custom"), "Global", "Custom2", "").Trim
+            lclCust = DB_Access.Get_from_Lists(NAV4_DBAcc.SharedFns.GetINISource("Global:Custom2"), "Global", "Custom2", "").Trim
             If lclCust.Length = 0 Then
                 lbl_Dtl9.Visible = False
                 uses_Custom2 = False
