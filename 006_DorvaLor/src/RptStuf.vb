@@ -475,6 +475,8 @@ Module RptStuf
                         If allTxt.Length = 0 OrElse selStart = 0 Then
                             allTxt = allTxt.Trim.Replace("-", "")
                             allTxt = "-" & allTxt
+                            keyTxt = ""
+                            selLen = 0
                         Else
                             retVal = -1
                         End If
@@ -865,7 +867,7 @@ Module RptStuf
                 addrStr &= area & "  "
             End If
             area = Lcl_School.Nurse_Phone.Trim
-            If area.Length > 0 Then area = Lcl_School.Phone
+            If area.Length = 0 Then area = Lcl_School.Phone
             If area.Length > 0 Then
                 If addrStr.Length > 0 Then addrStr &= CRLF
                 addrStr &= area & "  "
@@ -1273,7 +1275,7 @@ Module RptStuf
                             dia = Calc_BMI(pttrn, sys)
                             ' Feet come from integer division of the inches: 62 inches gives 5'
                             ' with 2" left.
-                            Dim hts As Integer = pttrn \ 12
+                            Dim hts As Integer = CInt(Math.Floor(pttrn)) \ 12
 
                             outRes = "Height: " & hts.ToString & "' " & CStr(NAS.RoundNum(pttrn - (hts * 12), 0.005)) & """ (" & CStr(NAS.RoundNum(pttrn, 0.005)) & """)"
                             outRes &= "    Weight: " & sys.ToString & " lbs."
@@ -1398,7 +1400,7 @@ Module RptStuf
                             Dim hts As Integer
 
                             outRes &= CRLF & Space(20)
-                            hts = pttrn \ 12
+                            hts = CInt(Math.Floor(pttrn)) \ 12
 
                             outRes = outRes & "Height: " & hts.ToString & "' " & CStr(NAS.RoundNum(pttrn - (hts * 12), 0.005)) & """ (" & CStr(NAS.RoundNum(pttrn, 0.005)) & """)"
                             outRes &= "    Weight: " & sys.ToString & " lbs."
@@ -1629,6 +1631,7 @@ Module RptStuf
                 SQL = SQL.Replace("Distinct", "")
                 Try
                     Ina_Retrieve = Ina_Retrieve(SQL)
+                    Exit Function
                 Catch ex As Exception
                     Throw
                 End Try
@@ -1670,6 +1673,7 @@ Module RptStuf
                     tw = System.Windows.Forms.TextRenderer.MeasureText(txt.Substring(0, ndx), fnt).Width / dpi
                     Do While tw > wid
                         ndx = txt.LastIndexOf(" "c, ndx - 1)
+                        If ndx = -1 Then ndx = txt.IndexOf(" "c) : Exit Do
                         tw = System.Windows.Forms.TextRenderer.MeasureText(txt.Substring(0, ndx), fnt).Width / dpi
                     Loop
 
@@ -1847,7 +1851,7 @@ Module RptStuf
                 If retClause.Contains(" ") OrElse retClause.Contains(")") Then
                     ndx = retClause.IndexOf(" "c)
                     ndx3 = retClause.IndexOf(")")
-                    If ndx3 > -1 AndAlso ndx3 < ndx Then ndx = ndx3
+                    If ndx3 > -1 AndAlso (ndx = -1 OrElse ndx3 < ndx) Then ndx = ndx3
                     retClause = retClause.Substring(0, ndx)
                 End If
                 retClause = colName & " = " & retClause
@@ -1857,7 +1861,7 @@ Module RptStuf
                 If retClause.Contains(" ") OrElse retClause.Contains(")") Then
                     ndx = retClause.IndexOf(" "c)
                     ndx3 = retClause.IndexOf(")")
-                    If ndx3 > -1 AndAlso ndx3 < ndx Then ndx = ndx3
+                    If ndx3 > -1 AndAlso (ndx = -1 OrElse ndx3 < ndx) Then ndx = ndx3
                     retClause = retClause.Substring(0, ndx)
                 End If
                 retClause = colName & " <> " & retClause
@@ -1877,7 +1881,7 @@ Module RptStuf
                 If retClause.Contains(" ") OrElse retClause.Contains(")") Then
                     ndx = retClause.IndexOf(" "c)
                     ndx3 = retClause.IndexOf(")")
-                    If ndx3 > -1 AndAlso ndx3 < ndx Then ndx = ndx3
+                    If ndx3 > -1 AndAlso (ndx = -1 OrElse ndx3 < ndx) Then ndx = ndx3
                     retClause = retClause.Substring(0, ndx)
                 End If
                 retClause = colName & " = " & retClause
@@ -1887,7 +1891,7 @@ Module RptStuf
                 If retClause.Contains(" ") OrElse retClause.Contains(")") Then
                     ndx = retClause.IndexOf(" "c)
                     ndx3 = retClause.IndexOf(")")
-                    If ndx3 > -1 AndAlso ndx3 < ndx Then ndx = ndx3
+                    If ndx3 > -1 AndAlso (ndx = -1 OrElse ndx3 < ndx) Then ndx = ndx3
                     retClause = retClause.Substring(0, ndx)
                 End If
                 retClause = colName & " <> " & retClause
@@ -1974,7 +1978,7 @@ Module RptStuf
                     "Error: " & ex.Message, "Report Error")
         End Try
 
-        If ((RptIParms.Destination And 1) = 1) AndAlso Not rptobj.ByPassRptForm Then ShowViewer(RptIParms, rptobj)
+        If rptobj IsNot Nothing AndAlso ((RptIParms.Destination And 1) = 1) AndAlso Not rptobj.ByPassRptForm Then ShowViewer(RptIParms, rptobj)
 
         If rptobj Is Nothing Then Exit Sub
 
