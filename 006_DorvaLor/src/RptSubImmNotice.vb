@@ -322,7 +322,7 @@ Public Class RptSubImmNotice
                             dueStr = wkstg.Substring(3, i - 3) & ";"
                         Else
                             'else use run date as of date
-                            dueStr = " " & Date.Today.ToString("MM/dd/yy") & ";"
+                            dueStr = " " & asofDate.ToString("MM/dd/yy") & ";"
                         End If
                         wkstg = ""
                         ' The "998" entry is replaced by one "code date;" item per immunization
@@ -339,10 +339,12 @@ Public Class RptSubImmNotice
                         If wkstg.Length > 0 Then
                             p = CInt(first_num(wkstg))
                             prt_lst.Add(Immunz_All.Get_Name(CShort(p)))
-                            ' When the entry as a whole does not parse as a date, the As_of_Date
+                            ' When the text after the code does not parse as a date, the As_of_Date
                             ' value is printed instead.
-                            If IsDate(wkstg) Then
-                                D = CDate(wkstg)
+                            Dim dueTxt As String = wkstg.Trim
+                            dueTxt = dueTxt.Substring(dueTxt.IndexOf(" "c) + 1).Trim
+                            If IsDate(dueTxt) Then
+                                D = CDate(dueTxt)
                                 wkstg = " " & D.ToString("M/dd/yy") & " "
                             Else
                                 wkstg = " " & asofDate.ToString("M/dd/yy") & " "
