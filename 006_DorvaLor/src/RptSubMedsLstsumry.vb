@@ -423,7 +423,7 @@ Partial Public Class RptSubMedsLstSumry
             Else
                 ' Without MoveLayout the next section is laid out in the same place, so a hidden
                 ' entry takes no space.
-                Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection
+                Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord Or GrapeCity.ActiveReports.LayoutAction.PrintSection
             End If
             meds = Nothing
         Catch ex As Exception
