@@ -111,9 +111,9 @@ Partial Public Class RptSubMedsSched
                         sVal = SchedMed.ReasonMissed
                     End If
                 Else
-                    ' PrintSection alone marks this row as a not-given PRN. The check below relies
+                    ' NextRecord and PrintSection without MoveLayout mark this row as a not-given PRN. The check below relies
                     ' on this to skip the supply level and the review update.
-                    Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection
+                    Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord Or GrapeCity.ActiveReports.LayoutAction.PrintSection
                 End If
             Else
                 sVal = SharedFns.FmtTime(SchedMed.Admin_Time)
@@ -174,9 +174,9 @@ Partial Public Class RptSubMedsSched
             'Therefore, if the patient missed a dosage, it should
             '  lower their current level below the review level.
             iVal = Convert.ToDouble(SchedMed.Current_Level)
-            ' This must match the value set above exactly. A row flagged PrintSection only never
+            ' This must match the value set above exactly. A row flagged NextRecord and PrintSection only never
             ' updates the review table.
-            If (Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection) Then
+            If (Me.LayoutAction = (GrapeCity.ActiveReports.LayoutAction.NextRecord Or GrapeCity.ActiveReports.LayoutAction.PrintSection)) Then
                 'No Change: This value never positively given and negatively recorded
                 iVal = 0.0
             Else
