@@ -153,15 +153,15 @@ Public Class RptSubVisitSumry
                 End If
                 If Lcl_Str.Length > 0 Then
                     Me.txt_Notes.Text = Lcl_Str
-                    ' Only rows with a medication advance the layout and the record and bump the
-                    ' parent's counter; rows without one print in place without moving on.
+                    ' Only rows with a medication advance the layout and print and bump the
+                    ' parent's counter; rows without one move to the next record without printing.
                     Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.MoveLayout Or GrapeCity.ActiveReports.LayoutAction.NextRecord Or GrapeCity.ActiveReports.LayoutAction.PrintSection
                     With CType(Me.ParentReport, NABaseRpt)
                         If .ShowRecordCount Then .CurrentRecord += 1
                     End With
                 Else
                     Me.txt_Notes.Text = ""
-                    Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection
+                    Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord
                 End If
 
             ElseIf Rpt_Type = 3 Then                                'Health Room visit report  - Extreme caution here
@@ -265,6 +265,12 @@ Public Class RptSubVisitSumry
                             Lcl_Str = Tmp_Str
                         End If
 
+                    ElseIf Tmp_Str.Length > 0 Then
+                        If Lcl_Str.Length > 0 Then
+                            Lcl_Str = Lcl_Str & CRLF & Tmp_Str
+                        Else
+                            Lcl_Str = Tmp_Str
+                        End If
                     End If
 
                     '-------------------------------------------------------------------------------------------------
@@ -284,7 +290,7 @@ Public Class RptSubVisitSumry
                             If Tmp_Str.Length > 0 Then
                                 Tmp_Str = Tmp_Str & "; "
                             End If
-                            Tmp_Str = Tmp_Str & "Blood glucose, repeat: " & Tmp_Int.ToString & ";"
+                            Tmp_Str = Tmp_Str & "Blood glucose, repeat: " & Tmp_Int.ToString
                         End If
 
                         Msr_Str = Lcl_Spcl.ExtraInfo.Trim
