@@ -107,7 +107,11 @@ Public Class RptVisionDtl
                         If Scrns(CurrentIndex).Administered_By.Trim.Length = 0 Then
                             sTemp = ""
                         Else
-                            sTemp = Get_Screener_Name(Scrns(CurrentIndex), stdnts.Item(0).School_No, True)
+                            If stdnts.Count > 0 Then
+                                sTemp = Get_Screener_Name(Scrns(CurrentIndex), stdnts.Item(0).School_No, True)
+                            Else
+                                sTemp = Get_Screener_Name(Scrns(CurrentIndex), .School_No, True)
+                            End If
                         End If
                     End If
                     txt_By.Text = sTemp
