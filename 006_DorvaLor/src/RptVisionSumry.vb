@@ -267,8 +267,8 @@ Partial Public Class RptVisionSumry : Inherits NABaseRpt
               End If
 
               ' Far rows set these flags. Once the far row records an under-care class, the near
-              ' row records none in either table.
-              If Not rec_none AndAlso Not rec_near AndAlso Not is_tx_uc_blank Then
+              ' row records none in the both table.
+              If vision_offset = 1 OrElse (Not rec_none AndAlso Not rec_near AndAlso Not is_tx_uc_blank) Then
 
                 cur_condition = drStr(dr, "Under_Care").Trim.ToLower
 
@@ -280,7 +280,7 @@ Partial Public Class RptVisionSumry : Inherits NABaseRpt
                     data_vec(cur_pos + 612 + 10 + step_cnt) += 1
                     rec_none = True
                   Else
-                    If Not rec_none Then
+                    If Not (rec_none OrElse rec_near OrElse is_tx_uc_blank) Then
                       data_vec(cur_pos + 306 + 10 + step_cnt) += 1
                     End If
                   End If
@@ -291,7 +291,7 @@ Partial Public Class RptVisionSumry : Inherits NABaseRpt
                     data_vec(cur_pos + 612 + 12 + step_cnt) += 1
                     rec_near = True
                   Else
-                    If Not rec_near Then
+                    If Not (rec_none OrElse rec_near OrElse is_tx_uc_blank) Then
                       data_vec(cur_pos + 306 + 12 + step_cnt) += 1
                     End If
                   End If
@@ -302,7 +302,7 @@ Partial Public Class RptVisionSumry : Inherits NABaseRpt
                     data_vec(cur_pos + 612 + 14 + step_cnt) += 1
                     is_tx_uc_blank = True
                   Else
-                    If Not is_tx_uc_blank Then
+                    If Not (rec_none OrElse rec_near OrElse is_tx_uc_blank) Then
                       data_vec(cur_pos + 306 + 14 + step_cnt) += 1
                     End If
                   End If
