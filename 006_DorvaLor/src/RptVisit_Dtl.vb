@@ -1519,6 +1519,21 @@ Public Class RptVisit_Dtl
                     ' student, so staff and then Administration are tried next.
                     ix_stud = stdnts.Load_col("Student_Key = " & v.Student_Key.ToString, False)
 
+                    Me.lbl_Bod8.Visible = True
+                    Me.lbl_Bod11.Visible = True
+                    Me.lbl_Bod12.Visible = True
+                    Me.lbl_Bod17.Visible = True
+                    Me.lbl_Bod19.Visible = True
+                    Me.lbl_Bod23.Visible = True
+                    Me.lbl_Bod37.Visible = True
+                    Me.lbl_Bod29.Visible = True
+                    Me.txt_Grade.Visible = True
+                    Me.MedsDtl.Visible = True
+                    Me.txt_Release.Visible = True
+                    Me.Label2.Visible = True
+                    Me.lbl_Bod9.Text = "Student's Explanation (Subjective)"
+                    Me.lbl_Bod10.Text = "Observations (Objective)"
+
                     If ix_stud > 0 Then
                         With stdnts(0)
                             Me.txt_StudentID.Text = .Student_ID
@@ -1577,12 +1592,13 @@ Public Class RptVisit_Dtl
                                 Me.txt_Release.Visible = False
                                 Me.Label2.Visible = False
                                 ' These two headings are renamed for Administration visits.
-                                ' Nothing shown here sets them back to their designer text.
+                                ' They are set back to their designer text at the start of each visit.
                                 Me.lbl_Bod9.Text = "Task Type"
                                 Me.lbl_Bod10.Text = "Tasks & Actions"
                             Else
                                 'no longer appears on teachers list
                                 fullName = ""
+                                Me.txt_Grade.Text = ""
                             End If
                         End If
                     End If
@@ -1701,6 +1717,7 @@ Public Class RptVisit_Dtl
                     ' visible even when the visit has no special readings.
                     If v.Pain_Level_In > 0 AndAlso v.Pain_Level_In < Me.painScl.Count Then
                         chgTI = True
+                        Me.lbl_Bod5.Visible = (v.Student_Key <> RptStuf.Lcl_School.School_No)
                     Else
                         Me.lbl_Bod5.Visible = False
                     End If
@@ -1708,6 +1725,7 @@ Public Class RptVisit_Dtl
 
                     If v.Pain_Level_Out > 0 AndAlso v.Pain_Level_Out < Me.painScl.Count Then
                         chgTI = True
+                        Me.lbl_Bod6.Visible = (v.Student_Key <> RptStuf.Lcl_School.School_No)
                     Else
                         Me.lbl_Bod6.Visible = False
                     End If
@@ -1744,6 +1762,9 @@ Public Class RptVisit_Dtl
                         Me.txt_Temp_0.Visible = True
                     End If
                     Me.txt_Temp_0.Text = info2
+                    Me.txt_PainIn.Visible = True
+                    Me.txt_PainOut.Visible = True
+                    Me.txt_Temp_1.Visible = True
 
                     ' ix_stud now holds the count of special-reading rows. At 0 every asthma,
                     ' diabetes, vital-sign and oximeter control is hidden. Pain and temperature
