@@ -25,7 +25,7 @@ Partial Public Module Share_Rpts
         ' When rptNo is 0, or there is at most one log, only the last log in the collection is
         ' formatted. Otherwise every log from index 0 on is formatted.
         If rptNo = 0 OrElse vsts.Count <= 1 Then
-            st = vsts.Count - 1
+            st = Math.Max(vsts.Count - 1, 0)
         Else
             st = 0
         End If
