@@ -120,10 +120,10 @@ Partial Public Module Share_Rpts
                     If valu.StartsWith("0") Then code_value = 0 Else code_value = 1 ' Any positive result is fail
                 End If
             Case "Dental", "Head Lice"
-                If "PASS|OK".Contains(valu.Trim.ToUpper) = False Then code_value = 1 ' Any result that is not PASS or OK is Fail
+                If "|PASS|OK|".Contains("|" & valu.Trim.ToUpper & "|") = False Then code_value = 1 ' Any result that is not PASS or OK is Fail
             Case "Drug"
                 ' The empty branch leaves code 0 for negative, PASS or OK results.
-                If valu.Trim.ToUpper.StartsWith("NEG") OrElse "PASS|OK".Contains(valu.Trim.ToUpper) Then
+                If valu.Trim.ToUpper.StartsWith("NEG") OrElse "|PASS|OK|".Contains("|" & valu.Trim.ToUpper & "|") Then
                 Else
                     code_value = 1
                 End If
@@ -135,7 +135,7 @@ Partial Public Module Share_Rpts
                     code_value = BP_Assess.Assessment_No(BP_Assess.Assessment_Percentiles(gndr, CShort(age), ht, ParseInt("0" & pcent, 0), ParseInt("0" & z_value, 0)), "B")
                 End If
             Case Else
-                If "PASS|OK".Contains(valu.Trim.ToUpper) = False Then code_value = 1 ' Any result that is BLANK, NOT TESTED or ABSENT is Failure Status
+                If "|PASS|OK|".Contains("|" & valu.Trim.ToUpper & "|") = False Then code_value = 1 ' Any result that is BLANK, NOT TESTED or ABSENT is Failure Status
         End Select
         Return code_value
     End Function
