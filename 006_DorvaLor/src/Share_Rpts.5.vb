@@ -184,7 +184,7 @@ Partial Public Module Share_Rpts
             Case "TCH"
                 Select Case rt
                     Case "STD", "SWT", "VWN"
-                        Select Case lt
+                        Select Case rt
                             Case "STD", "SWT"
                                 retStr = retStr & lk & "School_No = "
                                 retStr = retStr & rk & "School_No And "
@@ -247,7 +247,7 @@ Partial Public Module Share_Rpts
 
                 Select Case rt
 
-                    Case "STD", "SWT", "HDV", "VWN", "IMN", "VID", "ALR", "ALT", "II", "MG", "MGD", "MGT", "SCR", "VMD", "VNN", "VSP", "VIA", "VL", "VRV", "PRC", "VPR", "IHP"
+                    Case "STD", "SWT", "HDV", "VWN", "IMN", "ALR", "ALT", "II", "MG", "MGD", "MGT", "SCR", "VMD", "VNN", "VSP", "VIA", "VL", "VRV", "PRC", "VPR", "IHP"
 
                         retStr &= lk & "Student_Key = "
                         retStr &= rk & "Student_Key"
@@ -288,7 +288,7 @@ Partial Public Module Share_Rpts
 
             Case "VHR"
                 Select Case rt
-                    Case "STD", "SWT", "VID", "ALR", "ALT", "II", "IWN", "IMN", "IMM", "MG", "MGD", "MGT", "SCR", "PRC", "VPR", "IHP"
+                    Case "STD", "SWT", "VID", "ALR", "ALT", "II", "IWN", "IMN", "IMM", "MG", "MGD", "MGT", "SCR", "PRC", "IHP"
                         retStr &= lk & "Stud_Key = "
                         retStr &= rk & "Student_Key"
 
@@ -298,7 +298,7 @@ Partial Public Module Share_Rpts
 
                     ' VHR against visit tables maps Stud_Key, Vst_No and Rev_No to Student_Key,
                     ' Visit_No and Revision_No.
-                    Case "VL", "VWN", "VMD", "VNN", "VSP", "VIA"
+                    Case "VL", "VWN", "VMD", "VNN", "VSP", "VIA", "VPR"
                         retStr &= lk & "Stud_Key = "
                         retStr &= rk & "Student_Key And "
                         retStr &= lk & "Vst_No = "
@@ -329,7 +329,7 @@ Partial Public Module Share_Rpts
             Case "VID"
 
                 Select Case rt
-                    Case "STD", "SWT", "HDV", "VWN", "IMN", "VID", "ALR", _
+                    Case "STD", "SWT", "HDV", "VWN", "IMN", "ALR", _
                         "ALT", "II", "MG", "MGD", "MGT", "SCR", "VMD", "VNN", "VSP", "VIA", "VL", "VRV", "PRC", "VPR", "IHP"
 
                         retStr &= lk & "Student_Key = "
