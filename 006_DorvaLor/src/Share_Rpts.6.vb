@@ -221,7 +221,7 @@ Partial Public Module Share_Rpts
                     ' second click on the same named box between 150 and 1500 ms after the
                     ' previous call puts the caret at the end instead of selecting all. E.g. a
                     ' last call at 12,300 gives a window of 12,450 to 13,800.
-                    If t_LastName = txtBox.Name AndAlso li_last < li_elapsed AndAlso li_next > li_elapsed Then
+                    If t_LastName = txtBox.Name AndAlso If(li_last < li_next, li_last < li_elapsed AndAlso li_next > li_elapsed, li_last < li_elapsed OrElse li_next > li_elapsed) Then
 
                         'Within range, put the cursor after the last char rather than select all text
                         txtBox.Select(li_caret, 0)
@@ -656,6 +656,8 @@ Partial Public Module Share_Rpts
                 If .Teacher_Key < 1 Then
                     'Not assigned to a teacher.
                     nt = " "
+                    NewTxt = ReplaceString(NewTxt, "<TeacherName_FF>", nt)
+                    NewTxt = ReplaceString(NewTxt, "<TeacherName>", nt)
                 Else
                     If NewTxt.ToLower.Contains("<teachername_ff") Then
                         nt = Teacherlst_All.Get_Teacher_Rec(.Teacher_Key).FullName(True)
