@@ -438,7 +438,7 @@ Partial Public Module Share_Rpts
         Dim stimer As DateTime = Date.Now
         stimer = Date.Now
         Threading.Thread.Sleep(CInt(secs * 1000))
-        Return Date.Now.Subtract(stimer).Milliseconds * 0.001 'elapsed time (short)
+        Return Date.Now.Subtract(stimer).TotalMilliseconds * 0.001 'elapsed time (short)
     End Function
 
     Public Function Did_Pass(ByVal txt As String, ByVal lim As Integer) As Boolean
@@ -541,14 +541,16 @@ Partial Public Module Share_Rpts
                 timin = 0 : Return timout
             Else
                 elap = 5 'assume 5 mins
-                timin = timout - 5
+                inmin = ((timout \ 100) * 60) + (timout Mod 100) - 5
+                timin = ((inmin \ 60) * 100) + (inmin Mod 60)
             End If
         ElseIf timout <= 0 OrElse timout > 2400 Then
             If timin > 2355 Then
-                timout = 2400 : Return (timout - timin)
+                timout = 2400 : Return 1440 - (((timin \ 100) * 60) + (timin Mod 100))
             Else
                 elap = 5 'assume 5 mins
-                timout = timin + 5
+                inmin = ((timin \ 100) * 60) + (timin Mod 100) + 5
+                timout = ((inmin \ 60) * 100) + (inmin Mod 60)
             End If
         Else
             ' Reversed times are swapped in the caller's variables too.
