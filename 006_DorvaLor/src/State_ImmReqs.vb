@@ -434,7 +434,7 @@ Public Module State_ImmReqs
                         ret_code = NAV4_DBAcc.ImmVaccine.Category.Complete
                         full_explanation = "Complete"
                     ElseIf grd < 0 Then
-                        ret_code = NAV4_DBAcc.ImmVaccine.Category.Complete
+                        ret_code = NAV4_DBAcc.ImmVaccine.Category.Up_To_Date
                         full_explanation = "Up-to-date (4th, before K)"
                     Else
                         ret_code = NAV4_DBAcc.ImmVaccine.Category.Incomplete
@@ -447,8 +447,8 @@ Public Module State_ImmReqs
                     ElseIf grd > 6 Then
                         ' 19 yr olds can be current without 5 yr booster
                         If As_of_Date.AddYears(-5) < dtes.Item(dtes.Count - 1) Then
-                            ret_code = NAV4_DBAcc.ImmVaccine.Category.Complete
-                            full_explanation = "Complete"
+                            ret_code = NAV4_DBAcc.ImmVaccine.Category.Up_To_Date
+                            full_explanation = "Up-to-date (< 5yrs after 3rd)"
                         Else
                             ret_code = NAV4_DBAcc.ImmVaccine.Category.Incomplete
                             full_explanation = "Incomplete (Tdap due)"
