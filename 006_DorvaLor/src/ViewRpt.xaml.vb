@@ -63,7 +63,7 @@ Public Class ViewRpt
         Dim vfmt As Integer
         Dim j As Integer
         Dim winCnt As Integer
-        Dim Ofrm As Forms.Form
+        Dim Ofrm As Window
 
         brdr = Forms.SystemInformation.Border3DSize.Height * 2
         ' One step is a title bar plus two 3D borders, e.g. caption 23 and border 2 give 23 + 4 =
@@ -82,9 +82,9 @@ Public Class ViewRpt
         ' At most ten passes, so a window moves at most ten steps from its start.
         Do
             winCnt = 0
-            For i = 0 To Forms.Application.OpenForms.Count - 1
-                Ofrm = Forms.Application.OpenForms.Item(i)
-                If Ofrm.Name = "ViewRpt" AndAlso Not Forms.Application.OpenForms.Item(i).Equals(Me) Then
+            For i = 0 To System.Windows.Application.Current.Windows.Count - 1
+                Ofrm = System.Windows.Application.Current.Windows.Item(i)
+                If TypeOf Ofrm Is ViewRpt AndAlso Not Ofrm.Equals(Me) Then
                     winCnt += 1
                     ' A viewer whose Top lies within one step above or below ntop counts as
                     ' overlapping, so this spot is taken.
@@ -97,7 +97,7 @@ Public Class ViewRpt
 
             ' i equals Count only when the For ran to its end without Exit For, so no other viewer
             ' is near ntop and this spot is free.
-            If winCnt = 0 OrElse i = Forms.Application.OpenForms.Count Then 'first such window or the last checked point in search was not an other similar window
+            If winCnt = 0 OrElse i = System.Windows.Application.Current.Windows.Count Then 'first such window or the last checked point in search was not an other similar window
                 Exit Do
             Else  'did find a preceding window; incr vertic & interior pos and restart search
                 ntop += vfmt
