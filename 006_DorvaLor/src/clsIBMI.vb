@@ -411,7 +411,9 @@ Public Class clsIBMISumry
                 ss = ss & " SELECT " & MT & ".Student_Key " & sqlClause_From
 
                 ss = ss & " " & sw & MT & ".Student_Key Not In (Select Distinct"
-                ss = ss & " Student_Key From Screenings " & fl & " Screening_Type = 'Ht/Wt')) as tmp"
+                ss = ss & " Student_Key From Screenings " & fl & " Screening_Type = 'Ht/Wt')"
+                ss = ss & " And (" & MT & ".Yr_Started_K Is Not Null And "
+                ss = ss & MT & ".Yr_Started_K > 1980)) as tmp"
 
             Case 1
                 ss = "Select " & sqlClause_Select & " " & sqlClause_From
@@ -539,7 +541,9 @@ Public Class clsIBMISumryCDC
                 ss = ss & " " & sw & MT & ".Student_Key Not In (Select Distinct"
                 ' UNION removes duplicates, so Count(*) over the derived table tmp counts each
                 ' Student_Key once, screened or not.
-                ss = ss & " Student_Key From Screenings " & fl & " Screening_Type = 'Ht/Wt')) as tmp"
+                ss = ss & " Student_Key From Screenings " & fl & " Screening_Type = 'Ht/Wt')"
+                ss = ss & " And (" & MT & ".Yr_Started_K Is Not Null And "
+                ss = ss & MT & ".Yr_Started_K > 1980)) as tmp"
 
             Case 1
                 ss = "Select " & sqlClause_Select & " " & sqlClause_From
