@@ -64,7 +64,9 @@ Public Class clsIHearingSumry
                 sqlstring &= " Union"
                 sqlstring &= " SELECT " & tbla & ".Student_Key " & sqlClause_From
                 sqlstring &= " " & string1 & tbla & ".Student_Key Not In (Select Distinct"
-                sqlstring &= " Student_Key From Screenings " & string2 & " Screening_Type = '" & BodyText & "')) as tmp"
+                sqlstring &= " Student_Key From Screenings " & string2 & " Screening_Type = '" & BodyText & "')"
+                sqlstring &= " And (" & tbla & ".Yr_Started_K Is Not Null And "
+                sqlstring &= tbla & ".Yr_Started_K > 1980)) as tmp"
 
             Case 1
                 sqlstring = "Select " & sqlClause_Select & " " & sqlClause_From
