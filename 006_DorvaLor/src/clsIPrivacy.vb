@@ -61,7 +61,8 @@ Public Class clsIPrivacy
                         strOrderBy = strOrderBy.Replace(" ," & strTbl & ".Visit_Date desc", "")
                         strOrderBy = strOrderBy.Replace(strTbl & ".Visit_Date asc", "")
                         strOrderBy = strOrderBy.Replace(strTbl & ".Visit_Date desc", "")
-                        strOrderBy = strOrderBy & ", " & strTbl & ".Visit_Date desc, " & strTbl & ".Time_In"
+                        strOrderBy = strOrderBy.TrimEnd(" "c, ","c)
+                        strOrderBy = strOrderBy & If(strOrderBy.ToLower.EndsWith("order by"), " ", ", ") & strTbl & ".Visit_Date desc, " & strTbl & ".Time_In"
                     ElseIf Not strOrderBy.ToLower.Contains("visit_date") Then
                         ' If Time_In was chosen without Visit_Date, the same is done, stripping
                         ' Time_In instead.
@@ -71,7 +72,8 @@ Public Class clsIPrivacy
                         strOrderBy = strOrderBy.Replace(" ," & strTbl & ".Time_In desc", "")
                         strOrderBy = strOrderBy.Replace(strTbl & ".Time_In asc", "")
                         strOrderBy = strOrderBy.Replace(strTbl & ".Time_In desc", "")
-                        strOrderBy = strOrderBy & ", " & strTbl & ".Visit_Date desc, " & strTbl & ".Time_In"
+                        strOrderBy = strOrderBy.TrimEnd(" "c, ","c)
+                        strOrderBy = strOrderBy & If(strOrderBy.ToLower.EndsWith("order by"), " ", ", ") & strTbl & ".Visit_Date desc, " & strTbl & ".Time_In"
                     End If
                 Else
                     ' The default sort is newest visit first, then earliest Time_In within a day.
