@@ -76,7 +76,7 @@ Public Class clsIScrnAbnOpen
                 ' S.Screening_Date".
                 orderby = orderby.Trim()
                 If orderby.EndsWith(",") Then orderby = orderby.Substring(0, orderby.Length - 1)
-                SqlStmt &= orderby
+                SqlStmt &= " " & orderby
                 ' Rebuilt from the final orderby so the Distinct select matches the order appended
                 ' above.
                 SelectClause = "Select Distinct " & DistinctWithSort(Select_String, orderby)
