@@ -75,7 +75,7 @@ Public Class clsIScrnAbnOther
                 ' "Order By S.Screening_Date".
                 orderby = orderby.Trim()
                 If orderby.EndsWith(",") Then orderby = orderby.Substring(0, orderby.Length - 1)
-                SqlStmt &= orderby
+                SqlStmt &= " " & orderby
                 ' Built from the final orderby, so the Distinct select includes every sort column,
                 ' the appended date among them.
                 SelectClause = "Select Distinct " & DistinctWithSort(Select_String, orderby)
