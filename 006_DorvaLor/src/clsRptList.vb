@@ -263,9 +263,9 @@ Public Class clsRptList
         Dim wrkRpt As New GenericReport
         Dim tmpRpt As GenericReport
 
-        ' Returns a new blank GenericReport unless Index is from 1 to Count - 1 of the inherited
+        ' Returns a new blank GenericReport unless Index is from 0 to Count - 1 of the inherited
         ' list.
-        If Index > 0 And Index < Me.Count() Then
+        If Index >= 0 And Index < Me.Count() Then
             tmpRpt = Me.Item(Index)
             wrkRpt.ReportType = tmpRpt.ReportType
             wrkRpt.ReportSubType = tmpRpt.ReportSubType
