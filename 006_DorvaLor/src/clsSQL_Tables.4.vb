@@ -318,7 +318,7 @@ Partial Public Class clsSQL_Tables
         ' If no pair starts from the main table, the first listed table that canJoinTables links
         ' directly to it is put in front as the first pair. The two inserts at 0 run in reverse so
         ' the main table ends at index 0. If no table joins, nothing is added.
-        If Not tblsToInclude.Contains(mainTbl) Then
+        If Not tblsToInclude.Contains(mainTbl, StringComparer.OrdinalIgnoreCase) Then
 
             For ii = 1 To tblList.Count - 1
                 If canJoinTables(tblList(0), tblList(ii)) Then
