@@ -54,7 +54,7 @@ Public Class clsINurseStats
             Case 0
                 ' Student_Key and Visit_No are joined into one string so each visit counts once,
                 ' however many joined rows it has.
-                strSelect = "Select Count(Distinct Cast(" & strTblVL & ".Student_Key as varchar(9)) + Cast(" & strTblVL & ".Visit_No as varchar(4)))"
+                strSelect = "Select Count(Distinct Cast(" & strTblVL & ".Student_Key as varchar(9)) + '|' + Cast(" & strTblVL & ".Visit_No as varchar(4)))"
                 ' The count must not get the Order By, since Visit_Date outside an aggregate is
                 ' invalid beside Count.
                 strTblVL = ""
@@ -126,7 +126,7 @@ Public Class clsINurseStats1
 
         Select Case typ
             Case 0
-                strSelect = "Select Count(Distinct Cast(" & strTblVL & ".Student_Key as varchar(9)) + Cast(" & strTblVL & ".Visit_No as varchar(4)))"
+                strSelect = "Select Count(Distinct Cast(" & strTblVL & ".Student_Key as varchar(9)) + '|' + Cast(" & strTblVL & ".Visit_No as varchar(4)))"
                 strTblVL = ""
             Case 1
                 strSelect = sqlClause_Select
