@@ -51,7 +51,7 @@ Public Partial Class RptAsthmaDtl
       ' A row whose date and time key matches the previous row's is not filled in, so only the
       ' first row of each date and time prints. A Time_In of 905 adds "0905" to the key.
       If msOldVstDt = lsDt Then
-        Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection
+        Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord
         Exit Sub
       Else
         msOldVstDt = lsDt
