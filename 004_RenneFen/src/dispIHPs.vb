@@ -151,14 +151,14 @@ Public Class dispIHPs : Inherits ObservableCollection(Of dispIHP) : Implements N
     End Sub
 
     Public Sub SetChecked(indx As Integer, bool As Boolean) Implements NAV4_DBAcc.IdispList.SetChecked
-        If indx > 0 AndAlso indx < Count() Then
+        If indx >= 0 AndAlso indx < Count() Then
             Me(indx).IsChecked = bool
             SortByChecked()
         End If
     End Sub
 
     Public Sub SetSelected(indx As Integer, bool As Boolean) Implements NAV4_DBAcc.IdispList.SetSelected
-        If indx > 0 AndAlso indx < Count() Then
+        If indx >= 0 AndAlso indx < Count() Then
             Me(indx).IsSelected = bool
             SortBySelected()
         End If

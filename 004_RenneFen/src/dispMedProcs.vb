@@ -177,16 +177,16 @@ Public Class dispMedProcs
   End Sub
 
   Public Sub SetChecked(ByVal indx As Integer, ByVal bool As Boolean) Implements NAV4_DBAcc.IdispList.SetChecked
-    ' Only indices 1 to Count-1 are applied; any other index leaves the list unchanged and
+    ' Only indices 0 to Count-1 are applied; any other index leaves the list unchanged and
     ' unsorted.
-    If indx > 0 AndAlso indx < Me.Count Then
+    If indx >= 0 AndAlso indx < Me.Count Then
       Me.Item(indx).IsChecked = bool
       SortByChecked()
     End If
   End Sub
 
   Public Sub SetSelected(ByVal indx As Integer, ByVal bool As Boolean) Implements NAV4_DBAcc.IdispList.SetSelected
-    If indx > 0 AndAlso indx < Me.Count Then
+    If indx >= 0 AndAlso indx < Me.Count Then
       Me.Item(indx).IsSelected = bool
       SortBySelected()
     End If

@@ -187,14 +187,14 @@ Public Class dispProcs : Inherits ObservableCollection(Of dispProc)
     End Sub
 
     Public Sub SetChecked(indx As Integer, bool As Boolean) Implements IdispList.SetChecked
-        If indx <= 0 OrElse indx >= Count() Then Return
+        If indx < 0 OrElse indx >= Count() Then Return
         Me(indx).IsChecked = bool
         ' Re-sorts so checked items come first.
         Call SortByChecked()
     End Sub
 
     Public Sub SetSelected(indx As Integer, bool As Boolean) Implements IdispList.SetSelected
-        If indx <= 0 OrElse indx >= Count() Then Return
+        If indx < 0 OrElse indx >= Count() Then Return
         Me(indx).IsSelected = bool
         ' Re-sorts so selected items come first.
         Call SortBySelected()

@@ -361,9 +361,9 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
     End Sub
 
     Sub SetChecked(ByVal indx As Integer, ByVal bool As Boolean) Implements IdispList.SetChecked
-        ' Only indexes 1 through Count-1 are accepted. The list is re-sorted afterwards, so an
+        ' Only indexes 0 through Count-1 are accepted. The list is re-sorted afterwards, so an
         ' index held by the caller may no longer point at the same entry.
-        If indx > 0 AndAlso indx < Count() Then
+        If indx >= 0 AndAlso indx < Count() Then
             MyBase.Item(indx).IsChecked = bool
             SortByChecked()
         End If
@@ -371,7 +371,7 @@ Partial Public Class dispStudRecs : Inherits ObservableCollection(Of dispStudRec
     Overloads Sub SetSelected(ByVal indx As Integer, ByVal bool As Boolean) Implements IdispList.SetSelected
         ' Uses the same index range as SetChecked. Selected entries move to the top
         ' afterwards, so held indexes can change.
-        If indx > 0 AndAlso indx < Count() Then
+        If indx >= 0 AndAlso indx < Count() Then
             MyBase.Item(indx).IsSelected = bool
             SortBySelected()
         End If

@@ -140,7 +140,7 @@ Public Class dispPrivs
         Next oldndx
     End Sub
     Public Sub SetChecked(indx As Integer, bool As Boolean) Implements NAV4_DBAcc.IdispList.SetChecked
-        If indx > 0 AndAlso indx < Me.Count() Then
+        If indx >= 0 AndAlso indx < Me.Count() Then
             Me.Item(indx).IsChecked = bool
 
             Me.SortByChecked()
@@ -148,7 +148,7 @@ Public Class dispPrivs
     End Sub
 
     Public Sub SetSelected(indx As Integer, bool As Boolean) Implements NAV4_DBAcc.IdispList.SetSelected
-        If indx > 0 AndAlso indx < Me.Count() Then
+        If indx >= 0 AndAlso indx < Me.Count() Then
             Me.Item(indx).IsSelected = bool
 
             Me.SortBySelected()
