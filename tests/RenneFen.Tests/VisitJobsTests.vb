@@ -42,4 +42,10 @@ Public Class VisitJobsTests
         Assert.Equal("[No Show] missed insulin", Generic.VisitDescrip(vst))
     End Sub
 
+    <Fact>
+    Public Sub PrivacyHistoryRow_TellsAnAfternoonReviewFromAMorningOne()
+        Dim rev As New Visit_Review With {.Date_Time = #3/05/2021 2:05:00 PM#, .Reason = "Parent asked"}
+        Assert.Equal("03/05/21 14:05: Parent asked", New dispPriv(rev).Text)
+    End Sub
+
 End Class
