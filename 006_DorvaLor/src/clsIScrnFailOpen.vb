@@ -76,7 +76,7 @@ Public Class clsIScrnFailOpen
                 ' Order By S.Screening_Date, " into "Order By S.Screening_Date".
                 orderby = orderby.Trim()
                 If orderby.EndsWith(",") Then orderby = orderby.Substring(0, orderby.Length - 1)
-                SqlStmt &= orderby
+                SqlStmt &= " " & orderby
                 ' Built from the final orderby so the Distinct select matches the appended order.
                 SelectClause = "Select Distinct " & DistinctWithSort(Select_String, orderby)
         End Select
