@@ -41,6 +41,11 @@ Public Class RuleTests
         Dim tbls As New ObjectModel.Collection(Of String) From {"Students", "Visit_Log"}
         Dim from As String = New sqlItems().SQL_From(tbls)
         Assert.Equal("From Students As Std (NoLock) Left Join Visit_Log as VL (NoLock) On Std.Student_Key = VL.Student_Key", from.Trim)
+        ' The main table named in capitals, as the table list spells it: each table is joined once.
+        tbls = New ObjectModel.Collection(Of String) From {"STUDENTS", "Visit_Log", "Visit_Meds"}
+        from = New sqlItems().SQL_From(tbls)
+        Assert.Contains("Left Join Visit_Meds", from)
+        Assert.DoesNotContain("Join Students", from)
     End Sub
 
     <Fact>
