@@ -57,6 +57,11 @@ Public Class ReportFamilyTests
         ' Attendance lists each visit of the school day; the med-code summary names the code.
         Assert.Contains("Doe, Jane ID101", fx.Run("Visit_Attendance"))
         Assert.Contains("45 - Asthma", fx.Run("MedCodes"))
+        ' The privacy review sorted by the visit date alone lists the visits.
+        Dim crit As New sqlItems
+        crit.Add(New sqlItem(0) With {.Type = sqlItem.sqlItemType.SQL, .Level = 1, .DataType = sqlItem.sqlItemDataType.shortDate,
+                                      .TableName = "Visit_Log", .ColumnName = "Visit_Date", .SortOrder = 1, .SortDirection = "desc"})
+        Assert.Contains("Doe, Jane", fx.Run("Visit_Privacy", crit))
     End Sub
 
     <Fact>
