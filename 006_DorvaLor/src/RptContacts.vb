@@ -124,7 +124,7 @@ Public Class RptContacts
             ' The joins can repeat a person; each one prints once.
             ky = drInt(dr, "Student_Key")
             If unqs.Contains(ky) Then
-                LayoutAction = LayoutAction.PrintSection
+                LayoutAction = LayoutAction.NextRecord
                 Exit Sub
             End If
             unqs.Add(ky)

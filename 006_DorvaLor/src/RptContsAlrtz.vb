@@ -35,7 +35,7 @@ Public Class RptContsAlrtz
             ce = drInt(dr, "Student_Key")
             If unqs.Contains(ce) = True Then
                 'Duplicate, don't include in report
-                LayoutAction = LayoutAction.PrintSection
+                LayoutAction = LayoutAction.NextRecord
                 Exit Sub
             Else
                 'Not a duplicate

@@ -75,7 +75,7 @@ Public Class RptGenStudLst
             ' A student prints once even if the data holds several rows for them; later rows are
             ' skipped and not logged.
             If StudsLst.Contains(StudNo) Then
-                Me.LayoutAction = LayoutAction.PrintSection
+                Me.LayoutAction = LayoutAction.NextRecord
                 Exit Sub
             End If
             StudsLst.Add(StudNo)

@@ -223,10 +223,10 @@ Public Class RptGeneric
         spclFile += "." + ((drShrt(dr, "Med_Key") * 100) + drInt(dr, "Med_No")).ToString
       End If
 
-      ' A key that was already handled gets PrintSection only, so its student and detail are not
+      ' A key that was already handled gets NextRecord only, so its student and detail are not
       ' printed again.
       If (pvKeys.Contains(spclFile) = True) Then        '   if student/record already printed, don't print again
-        Me.LayoutAction = LayoutAction.PrintSection
+        Me.LayoutAction = LayoutAction.NextRecord
         Me.Detail.NewPage = NewPage.None
       Else
         vstCnt += 1

@@ -159,7 +159,7 @@ Public Class RptImmExcepts
                     If List_Last_Students.Contains(ImmData) OrElse
                         (Strng_IncItems.Length <> 0 AndAlso IsNegIndic = Strng_IncItems.Contains(LineSuffix)) Then
                         ' == Will exclude those set out in print screen ==
-                        LayoutAction = LayoutAction.PrintSection
+                        LayoutAction = LayoutAction.NextRecord
                         '===========================================================================
                         ExmptData = "Not included in report"
                     Else
@@ -170,11 +170,11 @@ Public Class RptImmExcepts
                         ' that student.
                         LineSuffix = Student_Key.ToString & ImmData
                         If dg_Immuniz_Array_List.Contains(LineSuffix) Then
-                            LayoutAction = LayoutAction.PrintSection
+                            LayoutAction = LayoutAction.NextRecord
                             ExmptData = "Same as above"
                         Else
                             ' Only rows that print a line advance the layout and the record.
-                            ' Skipped rows set PrintSection alone.
+                            ' Skipped rows set NextRecord alone.
                             LayoutAction = LayoutAction.MoveLayout Or LayoutAction.NextRecord Or LayoutAction.PrintSection
                             dg_HasDetailLines = True
                             '====================================== Increment record and layout action count
@@ -209,14 +209,14 @@ Public Class RptImmExcepts
                     ImmData = " " & drShrt(dr, "Immuniz_Code").ToString & ","
                     If Strng_IncItems.Length <> 0 AndAlso IsNegIndic = Strng_IncItems.Contains(ImmData) Then
                         ' == Will exclude those set out in print screen ==
-                        LayoutAction = LayoutAction.PrintSection
+                        LayoutAction = LayoutAction.NextRecord
                         '===========================================================================
                         ExmptData = "Not included in report"
                     Else
                         ImmData = drStr(dr, "Immuniz_Name").Trim
                         LineSuffix = Student_Key.ToString & ImmData
                         If dg_Immuniz_Array_List.Contains(LineSuffix) Then
-                            LayoutAction = LayoutAction.PrintSection
+                            LayoutAction = LayoutAction.NextRecord
                             ExmptData = "Same as above"
                         Else
                             LayoutAction = LayoutAction.MoveLayout Or LayoutAction.NextRecord Or LayoutAction.PrintSection

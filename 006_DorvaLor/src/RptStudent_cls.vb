@@ -30,11 +30,11 @@ Partial Public Class RptStudent
       Dim key As Integer = fldInt(Me, "Student_Key")
       If naTrace Then Logit.LogMulti("RptStudent:Format - Student Key = " & key.ToString)
       catloc = 4
-      ' A second Format call for the same student prints the section again without MoveLayout or
-      ' NextRecord. Its sub-reports are cleared so they are attached only once per student.
+      ' A further row for the same student only advances the record, printing nothing. Its
+      ' sub-reports are cleared so they are attached only once per student.
       If gkey = key Then
         catloc = 5
-        LayoutAction = LayoutAction.PrintSection
+        LayoutAction = LayoutAction.NextRecord
         Detail.NewPage = NewPage.None
         ImmunzDtl.Report = Nothing
         VisionDtl.Report = Nothing
