@@ -484,7 +484,7 @@ Public Class RptDrugDtl
                     If Scrns(CurrentIndex).Administered_By.Trim.Length = 0 Then
                         screener1 = ""
                     Else
-                        screener1 = Get_Screener_Name(Scrns(CurrentIndex), stdnts(0).School_No, True)
+                        screener1 = Get_Screener_Name(Scrns(CurrentIndex), If(stdnts.Count > 0, stdnts(0).School_No, .School_No), True)
                     End If
                 End If
                 txt_By.Text = screener1
