@@ -40,6 +40,7 @@ Partial Public Class RptChartHtWt
                 StopReading = True
             Else
                 tStudnts.Clear()
+                Detail.Visible = True
                 ' The page is filled only when exactly one student row matches the key.
                 If tStudnts.Load_col("Student_Key = " & stdList(std_Index).ToString, False) = 1 Then
                     StdName = tStudnts(0).FullName(False)
@@ -240,6 +241,9 @@ Partial Public Class RptChartHtWt
                                 pt_W14.Top = bmiY : pt_W14.Left = htX : pt_W14.Visible = True
                         End Select
                     Next ix
+                Else
+                    ' A key that does not load exactly one student prints no section.
+                    Detail.Visible = False
                 End If
             End If
             ' The index advances even when no single student loaded, so the next call moves on to
