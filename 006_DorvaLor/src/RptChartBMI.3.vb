@@ -63,7 +63,9 @@ Partial Public Class RptChartBMI
                     If t2 <> bn Then     'Image does not need to be set on sequential reports
                         ' Image.FromFile throws when the file is missing. That exception is caught
                         ' below, and the section for this student is not finished.
+                        Dim oldImg As System.Drawing.Image = Img_Chart.Image
                         Img_Chart.Image = System.Drawing.Image.FromFile(t2)
+                        If oldImg IsNot Nothing Then oldImg.Dispose()
                         bn = t2
                     End If
                     ' Every row and point is blanked first. Otherwise a student with fewer
