@@ -17,6 +17,7 @@ Public Class RptCntsList
     Dim rptType As String
     Dim hasDelim As Boolean
     Dim orderByItem As Boolean
+    Dim Detail_ctr As Integer = -1, list_ctr As Integer = -1
 
     Private Sub RptCntsList_ReportStart(sender As Object, e As EventArgs) Handles Me.ReportStart
         Dim cptn As String = ""
@@ -239,12 +240,13 @@ Public Class RptCntsList
 
         Me.lbl_Hdr2.Text = "   " & cptn
         Me.SumryData = New List(Of Integer)
+        Detail_ctr = -1
+        list_ctr = -1
     End Sub
 
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As EventArgs) Handles Detail.Format
-        ' Static keeps both counters across Format calls for the life of this report object. A
-        ' value of -1 means nothing has been printed yet.
-        Static Detail_ctr As Integer = -1, list_ctr As Integer = -1
+        ' Both counters are reset in ReportStart for each run. A value of -1 means nothing has
+        ' been printed yet.
         Try
             Detail_ctr += 1
             ReportData.callingForm.Progress = Detail_ctr + 1
