@@ -97,6 +97,10 @@ Public Class ReportFamilyTests
         html = fx.Run("ImmExceptsExemp")
         Assert.Contains("Exempt: Medical (09/02/24)", html)
         Assert.DoesNotContain("Doe, Jane", html)
+        ' A code filter that names the exempted immunization keeps its line.
+        Dim exemp As GenericReport = clsRptList.Get_RptByName("ImmExceptsExemp")
+        exemp.BodyText = "(1001)"
+        Assert.Contains("Exempt: Medical (09/02/24)", fx.Run(exemp))
 
         ' The state compliance reports read the state's rules file; here a rule of one DTaP dose.
         Dim rules As String() = {"[Index]", "Num=1", "Code1=1001", "[1001]", "Num=1", "Required=Y",
