@@ -130,6 +130,13 @@ Public Class ReportFamilyTests
     End Sub
 
     <Fact>
+    Public Sub Letters_a_placeholder_at_the_very_start_is_filled_in()
+        Dim rpt As GenericReport = clsRptList.Get_RptByName("FormLetter")
+        rpt.BodyText = "<NurseName> will see you."
+        Assert.Contains("Nora Nurse will see you.", fx.Run(rpt))
+    End Sub
+
+    <Fact>
     Public Sub Teachers_the_teacher_list_uses_the_contacts_layout()
         Dim html As String = fx.Run("Teachers")
         Assert.Contains("Tanner, Tess T (Grade 2)", html)
