@@ -49,6 +49,16 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub GetSQLStatement_leaves_no_empty_or_unjoined_sort()
+        ' With no sort chosen, the assessment list has no Order By at all.
+        Assert.DoesNotContain("Order By", clsRptList.Get_RptByName("ImpAssess").GetSQLStatement(1))
+        ' The non-compliant list drops an immunization-name sort, since that table is not joined.
+        Dim rpt As GenericReport = clsRptList.Get_RptByName("ImmNonCompStuds")
+        rpt.sqlClause_OrderBy = "Order By " & Share_Rpts.Table_Abbr("State_Immunizations") & ".Immuniz_Name asc"
+        Assert.DoesNotContain("Immuniz_Name", rpt.GetSQLStatement(1))
+    End Sub
+
+    <Fact>
     Public Sub State_rules_rank_the_immunization_categories()
         Dim why As String = ""
         ' A permanent medical exemption outranks an incomplete series, which outranks up to date.
