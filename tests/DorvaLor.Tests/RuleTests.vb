@@ -78,6 +78,23 @@ Public Class RuleTests
         Assert.Equal(1, Share_Rpts.Is_Abnormal_Screening("Spinal", "6"))
         Assert.Equal(2, Share_Rpts.Is_Abnormal_Screening("Spinal", "8"))
         Assert.Equal(3, Share_Rpts.Is_Abnormal_Screening("Spinal", "curved"))
+        ' A blank dental result is no pass.
+        Assert.Equal(0, Share_Rpts.Is_Abnormal_Screening("Dental", "OK"))
+        Assert.Equal(1, Share_Rpts.Is_Abnormal_Screening("Dental", ""))
+    End Sub
+
+    <Fact>
+    Public Sub Elapsed_Time_keeps_a_missing_time_on_the_clock()
+        ' A missing start is five minutes before the end, a missing end five after the start.
+        Dim tin As Integer = 0, tout As Integer = 1002
+        Assert.Equal(5, Share_Rpts.Elapsed_Time(tin, tout))
+        Assert.Equal(957, tin)
+        tin = 1058 : tout = 0
+        Assert.Equal(5, Share_Rpts.Elapsed_Time(tin, tout))
+        Assert.Equal(1103, tout)
+        ' After 23:55 the end is midnight.
+        tin = 2358 : tout = 0
+        Assert.Equal(2, Share_Rpts.Elapsed_Time(tin, tout))
     End Sub
 End Class
 
