@@ -22,8 +22,9 @@ Public Class ReportFamilyTests
         Assert.Contains("*Doe, Mary", html)
         Assert.Contains("555-0101 (H)", html)
         Assert.Contains("Roe, Rick", html)
-        ' The page reads as it prints.
+        ' The page reads as it prints; the school's phone stands in for the nurse's.
         Assert.Contains("Page 1 of 1", html)
+        Assert.Contains("503-555-0100", html)
     End Sub
 
     <Fact>
@@ -62,6 +63,8 @@ Public Class ReportFamilyTests
         crit.Add(New sqlItem(0) With {.Type = sqlItem.sqlItemType.SQL, .Level = 1, .DataType = sqlItem.sqlItemDataType.shortDate,
                                       .TableName = "Visit_Log", .ColumnName = "Visit_Date", .SortOrder = 1, .SortDirection = "desc"})
         Assert.Contains("Doe, Jane", fx.Run("Visit_Privacy", crit))
+        ' The referring teacher's visits and their complaints.
+        Assert.Contains("Tanner 2 Other - 2", fx.Run("TchrCmplnt"))
     End Sub
 
     <Fact>

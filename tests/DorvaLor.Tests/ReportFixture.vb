@@ -48,8 +48,8 @@ Public Class ReportFixture
     End Sub
 
     Private Sub Seed()
-        Exec("INSERT INTO Schools (School_No, School_Name, Address1, City, State, Zip, Nurse_Name) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6)",
-             1, "Lincoln Elementary", "1 School St", "Salem", "OR", "97301", "Nora Nurse")
+        Exec("INSERT INTO Schools (School_No, School_Name, Address1, City, State, Zip, Nurse_Name, Phone) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7)",
+             1, "Lincoln Elementary", "1 School St", "Salem", "OR", "97301", "Nora Nurse", "503-555-0100")
         Exec("INSERT INTO Teachers (School_No, Teacher_Key, Last_Name, First_Name, Middle_Initial, Grade) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)",
              1, 7, "Tanner", "Tess", "T", 2)
         Dim yrK As Integer = Date.Today.Year - 2 - If(Date.Today.Month < 8, 1, 0)
