@@ -12,7 +12,7 @@ Public Class RptScrnScolioForm
             If ReportData.SubReportNo = 1 Then
                 ' In blank-form mode, reading stops once CurrentRecord exceeds 10.
                 If CurrentRecord > 10 Then
-                    LayoutAction = LayoutAction.PrintSection
+                    LayoutAction = LayoutAction.NextRecord Or LayoutAction.PrintSection
                     StopReading = True : Exit Sub ' Don't change any field values on the next page
                 End If
 
