@@ -1026,7 +1026,7 @@ CleanUp:
             'do nothing
             StopReading = True
             ' Rows beyond the 33rd stop further reading.
-            Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection
+            Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord Or GrapeCity.ActiveReports.LayoutAction.PrintSection
 
          Else
             ' Row n reads block n, so row 32 lands on the total block at 480.
