@@ -45,7 +45,7 @@ Partial Public Class RptMoActivity
         Dim StuWTchrsTblAbbr As String = Share_Rpts.Table_Abbr("StudentsWithTeachers") + "."
         Dim VLogTblAbbr As String = Share_Rpts.Table_Abbr("Visit_Log") + "."
         ' School_No references on the teacher table are first mapped onto Visit_Log. Only other
-        ' teacher-table columns in the filter then set includeTchrs.
+        ' teacher-table columns in the filter then clear includeTchrs, as the teacher queries drop that table.
         Dim sqlStmtNoTchrs As String = sqlStmt.Replace(StuWTchrsTblAbbr + "School_No", VLogTblAbbr + "School_No")   ' Note: "Schools.School_No = StudentsWithTeachers.School_No" won't remain if temp tbl gets excluded
         includeTchrs = Not sqlStmtNoTchrs.Contains(StuWTchrsTblAbbr)
 
