@@ -39,7 +39,7 @@ Public Class RptOregonComplSub3
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
         Try
             If (fh * 4) >= lcl_Data.Count Then
-                LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection
+                LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord Or GrapeCity.ActiveReports.LayoutAction.PrintSection
                 StopReading = True
                 Exit Sub
             End If

@@ -142,7 +142,7 @@ Public Class RptTexasCompl
             ' -9 is out of range here, so reaching it ends the report instead of printing a grade
             ' page for it.
             If shl >= grds.Count OrElse grds(shl) > 12 OrElse grds(shl) < -3 Then
-                LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection
+                LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord Or GrapeCity.ActiveReports.LayoutAction.PrintSection
                 Detail.NewPage = NewPage.None
                 StopReading = True
             Else
