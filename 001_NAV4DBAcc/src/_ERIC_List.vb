@@ -56,29 +56,29 @@ Public Class Visit_Logs
     ''' call.
     ''' </summary>
     Public Overrides Function AssureKeyIsSet(ByRef rec As Visit_Log) As Integer
-        Dim MyDepVal As Integer = 0
+        Dim rtnVal As Integer = 0
         If rec.Visit_No < 1 Then
-            MyDepVal = Get_Next_Key(rec.Student_Key)
-            rec.Visit_No = CShort(MyDepVal)
+            rtnVal = Get_Next_Key(rec.Student_Key)
+            rec.Visit_No = CShort(rtnVal)
         End If
         rec.Last_Changed = DateTime.Now
-        Return MyDepVal
+        Return rtnVal
     End Function
 
     Public Overrides Function AssureKeyIsSet(ByRef rec As Visit_Log, nextKy As Integer) As Integer
-        Dim MyDepVal As Integer = 0
+        Dim rtnVal As Integer = 0
         ' nextKy 0 means look the number up. Any other value is used as given and must fit Int16,
         ' since CShort throws above 32767.
         If nextKy = 0 Then
-            MyDepVal = AssureKeyIsSet(rec)
+            rtnVal = AssureKeyIsSet(rec)
         Else
             If rec.Visit_No < 1 Then
                 rec.Visit_No = CShort(nextKy)
-                MyDepVal = nextKy
+                rtnVal = nextKy
             End If
             rec.Last_Changed = DateTime.Now
         End If
-        Return MyDepVal
+        Return rtnVal
     End Function
 
 #Region " Data Update Methods"
@@ -203,16 +203,16 @@ Public Class Visit_Logs
     ''' Linear search in which the first match wins; -1 means none was found.
     ''' </summary>
     Public Function Get_Index(student_ky As Int32, num As Int16, rev_no As Int16) As Integer
-        Dim t, MyDepVal As Integer : MyDepVal = -1
+        Dim t, rtnVal As Integer : rtnVal = -1
         For t = 0 To Count() - 1
             With Item(t)
                 If .Student_Key = student_ky AndAlso
             .Visit_No = num AndAlso .Revision_No = rev_no Then
-                    MyDepVal = t : Exit For
+                    rtnVal = t : Exit For
                 End If
             End With
         Next
-        Return MyDepVal
+        Return rtnVal
     End Function
 
     Public Function Get_Log(student_ky As Int32) As Int32
@@ -273,13 +273,13 @@ Public Class Visit_Logs
         FetchTime = DateTime.Now
         ' Load_col gets a full SELECT from the HiRevNo branch, but only a condition with an Order
         ' By from the other.
-        Dim MyDepVal As Int32 = Load_col(hld, dbtyp)
+        Dim rtnVal As Int32 = Load_col(hld, dbtyp)
         TableName = tmp
-        Return MyDepVal
+        Return rtnVal
     End Function
 
     Public Function Get_Next_Key(ByRef stud_ky As Int32) As Int16
-        Dim MyDepVal As Int16 = 1
+        Dim rtnVal As Int16 = 1
         Dim sql As String
         Dim dr As SqlClient.SqlDataReader = Nothing
         Try
@@ -292,13 +292,13 @@ Public Class Visit_Logs
                 ' 8. No rows or a NULL max leaves 1. A max of 32767 has no Int16 successor: the
                 ' conversion overflows, the catch sets 1, and the handler decides whether to
                 ' rethrow.
-                MyDepVal = CType(CatchNullS(dr, 0) + 1, Int16)
+                rtnVal = CType(CatchNullS(dr, 0) + 1, Int16)
                 ' A zero or negative stored maximum would give a result below 1, so numbering
                 ' restarts at 1.
-                If MyDepVal < 1 Then MyDepVal = 1
+                If rtnVal < 1 Then rtnVal = 1
             End If
         Catch ex As Exception
-            MyDepVal = 1
+            rtnVal = 1
             rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.ShowMsgRethrow, 235124,
                                       "Error determining next Medications key.", ex, "No remedy is available.",
                                       lclClsName & ":Get_Next_Key")
@@ -306,7 +306,7 @@ Public Class Visit_Logs
         Finally
             DB_Access.CloseDataReader(dr)
         End Try
-        Return MyDepVal
+        Return rtnVal
     End Function
 
 
@@ -809,7 +809,7 @@ Public Class Visit_Meds
     Public Function Get_Index(student_ky As Int32, num As Int16, rev_no As Int16, medKey As Int16,
                               medNo As Int32) As Integer
         Dim t As Integer
-        Dim MyDepVal As Int16 = -1
+        Dim rtnVal As Int16 = -1
         Try
             For t = 0 To Count() - 1
                 With Item(t)
@@ -824,13 +824,13 @@ Public Class Visit_Meds
                                 If .Med_No <> medNo Then
                                     Continue For
                                 Else
-                                    MyDepVal = CShort(t) : Exit For
+                                    rtnVal = CShort(t) : Exit For
                                 End If
                             Else
-                                MyDepVal = CShort(t) : Exit For
+                                rtnVal = CShort(t) : Exit For
                             End If
                         Else
-                            MyDepVal = CShort(t) : Exit For
+                            rtnVal = CShort(t) : Exit For
                         End If
                     End If
                 End With
@@ -841,7 +841,7 @@ Public Class Visit_Meds
                                                 "No remedy is available.", lclClsName & ":DB_Delete")
             If rethrow Then Throw
         End Try
-        Return MyDepVal
+        Return rtnVal
     End Function
 
     Public Function Get_Meds(student_ky As Int32) As Int32
