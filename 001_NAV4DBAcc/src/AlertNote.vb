@@ -36,7 +36,7 @@ Public Class AlertNote
             If IsDBNull(Value) Then
                 lclAlert_No = -1S
             Else
-                lclAlert_No = CShort(Value)
+                lclAlert_No = Value
             End If
         End Set
     End Property
@@ -49,7 +49,7 @@ Public Class AlertNote
             If IsDBNull(Value) Then
                 lclConfidential = False
             Else
-                lclConfidential = CBool(Value)
+                lclConfidential = Value
             End If
         End Set
     End Property
@@ -62,7 +62,7 @@ Public Class AlertNote
             If IsDBNull(Value) Then
                 lclDateOfEntry = CDate("1/1/1900")
             Else
-                lclDateOfEntry = CDate(Value)
+                lclDateOfEntry = Value
             End If
         End Set
     End Property
@@ -75,7 +75,7 @@ Public Class AlertNote
             If IsDBNull(Value) Then
                 lclLast_Changed = CDate("1/1/1900")
             Else
-                lclLast_Changed = CDate(Value)
+                lclLast_Changed = Value
             End If
         End Set
     End Property
@@ -122,7 +122,7 @@ Public Class AlertNote
             If IsDBNull(Value) Then
                 lclSchool_No = -1S
             Else
-                lclSchool_No = CShort(Value)
+                lclSchool_No = Value
             End If
         End Set
     End Property
@@ -135,7 +135,7 @@ Public Class AlertNote
             If IsDBNull(Value) Then
                 lclSeq_No = -1S
             Else
-                lclSeq_No = CShort(Value)
+                lclSeq_No = Value
             End If
         End Set
     End Property
@@ -148,7 +148,7 @@ Public Class AlertNote
             If IsDBNull(Value) Then
                 lclStudent_Key = -1S
             Else
-                lclStudent_Key = CInt(Value)
+                lclStudent_Key = Value
             End If
         End Set
     End Property

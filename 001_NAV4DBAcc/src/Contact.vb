@@ -113,7 +113,7 @@ Public Class Contact
             If IsDBNull(Value) Then
                 lclContact_Key = -1S
             Else
-                lclContact_Key = CInt(Value)
+                lclContact_Key = Value
             End If
         End Set
     End Property
@@ -201,7 +201,7 @@ Public Class Contact
                 ' 1/1/1900.
                 lclLast_Changed = DateTime.Now
             Else
-                lclLast_Changed = CDate(Value)
+                lclLast_Changed = Value
             End If
         End Set
     End Property
@@ -229,7 +229,7 @@ Public Class Contact
             If IsDBNull(Value) Then
                 lclLivesWith = False
             Else
-                lclLivesWith = CBool(Value)
+                lclLivesWith = Value
             End If
         End Set
     End Property

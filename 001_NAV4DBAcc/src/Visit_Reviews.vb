@@ -104,7 +104,7 @@ Public Class Visit_Reviews
     Public Overrides Sub DB_Delete(ByVal dbtyp As Short, ByVal key1 As Integer, ByVal key2 As String, ByVal key3 As Integer)
         ' Student_Key, Visit_No, Request_No, Date_Time
         ' Shortcut default data delete approach,  calls the 'specialized' logic.       
-        Me.DB_Delete(dbtyp, key1, CInt(0), key3)  ' delete all of the visit's review actions for a single visit number.
+        Me.DB_Delete(dbtyp, key1, 0, key3)  ' delete all of the visit's review actions for a single visit number.
     End Sub
 
     ''' <summary>
@@ -113,7 +113,7 @@ Public Class Visit_Reviews
     Public Overrides Sub DB_Delete(ByVal dbtyp As Short, ByVal key1 As Integer, ByVal key2 As Integer, ByVal key3 As String)
         ' Student_Key, Visit_No, Request_No, Date_Time,Sent...
         ' Shortcut default data delete approach,  calls the 'specialized' logic.
-        Me.DB_Delete(dbtyp, key1, key2, CInt(0))  ' delete all of the visit's review actions for a single visit number.
+        Me.DB_Delete(dbtyp, key1, key2, 0)  ' delete all of the visit's review actions for a single visit number.
     End Sub
 
     ''' <summary>
@@ -122,7 +122,7 @@ Public Class Visit_Reviews
     Public Overrides Sub DB_Delete(ByVal dbtyp As Short, ByVal key1 As Integer, ByVal key2 As String, ByVal key3 As String)
         ' Student_Key, Visit_No, Request_No...
         ' Shortcut default data delete approach,  calls the 'specialized' logic.
-        Me.DB_Delete(dbtyp, key1, CInt(0), CInt(0))  ' delete all of the visit's review actions for a single visit number.
+        Me.DB_Delete(dbtyp, key1, 0, 0)  ' delete all of the visit's review actions for a single visit number.
     End Sub
 
 
