@@ -152,7 +152,7 @@ Public Class dbselect
 
                 ' sp_databases is a SQL Server system procedure that returns one row per
                 ' database in the DATABASE_NAME column.
-                DtRdr = DB_Access.Run_SQL_Select(2, "sp_databases")
+                DtRdr = DB_Access.Run_SQL_Select(DBTypes.SQLServer, "sp_databases")
 
                 If DtRdr.HasRows Then
                     cbo_Database.IsEnabled = True

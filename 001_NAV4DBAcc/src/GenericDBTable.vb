@@ -289,7 +289,7 @@ Public MustInherit Class GenericDBTable(Of ItemType As {IDBTable, New})
                   DB_Add_SubTables(dbtyp, add_rec)
                   If lclMirror Then
                      Try
-                        DB_AddRec(add_rec, 1)
+                        DB_AddRec(add_rec, DBTypes.MSAccess)
                      Catch ex
                         StartDB.DB_Access.Error_Hndlr.Clear()
                      End Try
@@ -400,8 +400,8 @@ Public MustInherit Class GenericDBTable(Of ItemType As {IDBTable, New})
 
                StartDB.DB_Access.Run_SQL_Cmd(typ, DelKey, rc, aff, 0)  'remove ALL items from file
                'Keep others updated too if required!!!!
-               If typ <> 1 AndAlso lclMirror Then
-                  StartDB.DB_Access.Run_SQL_Cmd(1, DelKey, rc)  'remove ALL items from file
+               If typ <> DBTypes.MSAccess AndAlso lclMirror Then
+                  StartDB.DB_Access.Run_SQL_Cmd(DBTypes.MSAccess, DelKey, rc)  'remove ALL items from file
                End If
                SafeNativeMethods.Do_Events()
                For i = 0 To Me.Count - 1
@@ -466,7 +466,7 @@ Public MustInherit Class GenericDBTable(Of ItemType As {IDBTable, New})
                      DB_Update_SubTables(dbtyp, newitm)
                      If lclMirror Then
                         Try
-                           DB_UpdRec(newitm, 1)
+                           DB_UpdRec(newitm, DBTypes.MSAccess)
                         Catch ex
                            StartDB.DB_Access.Error_Hndlr.Clear()
                         End Try

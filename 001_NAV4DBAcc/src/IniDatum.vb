@@ -248,9 +248,9 @@ Public Class Ini_Data
         ' dbtyp 1 reads the current school's settings and 2 reads the global ones under school
         ' 999. Any other value returns 0 before Clear, so the collection keeps whatever it
         ' already held.
-        If dbtyp = 1 Then
+        If dbtyp = DBTypes.MSAccess Then
             sWhere = "School_No = " & StartDB.DB_Access.School_No.ToString()
-        ElseIf dbtyp = 2 Then
+        ElseIf dbtyp = DBTypes.SQLServer Then
             sWhere = "School_No = 999"
         Else
             Return 0
@@ -276,11 +276,11 @@ Public Class Ini_Data
         'Since these settings are probably being retrieved from SQL, 
         '  it is important to remember that this command must be run in a
         '  synchronous environment.
-        If recs = 0 AndAlso dbtyp = 1 Then
+        If recs = 0 AndAlso dbtyp = DBTypes.MSAccess Then
             'didn't find it... does the global file have one?
             'if so, grab that, instead.
             sWhere1 = sWhere1.Replace(sWhere, "School_No = 999")
-            recs = Load_col(sWhere1, 2S)
+            recs = Load_col(sWhere1, DBTypes.SQLServer)
         End If
 
         ' This is whatever Load_col reported for the last load tried, which is the global one

@@ -15,7 +15,7 @@ Imports System
   Private lclVersionNo_rpt As String = "3.00"
   Private lclVersionDate_rpt As Date = #01/25/2006#
   Private lclCurDB As String = ""
-  Private lclDBType As Short = 1 ' 1 = Access; 2 = SQL Server
+  Private lclDBType As Short = DBTypes.MSAccess ' 1 = Access; 2 = SQL Server
   Private lclisSQLAzure As Boolean = False  ' When true, it starts linking to the laesser functions.
   Private lclConnectionStringMain As String = ""
   Private lclIsAdministrator As Boolean = False
@@ -205,9 +205,9 @@ Imports System
         lclCheck = "0" & SafeNativeMethods.Get_INI_Val(lclIniFile, "Database", "Database_Type")
         If IsNumeric(lclCheck) = True Then
           lclDBType = CShort(Fix(Val(lclCheck) Mod 10))
-          If lclDBType <> 1 AndAlso lclDBType <> 2 Then lclDBType = 1
+          If lclDBType <> DBTypes.MSAccess AndAlso lclDBType <> DBTypes.SQLServer Then lclDBType = DBTypes.MSAccess
         Else
-          lclDBType = 1
+          lclDBType = DBTypes.MSAccess
         End If
 
         lclCheck = SafeNativeMethods.Get_INI_Val(lclIniFile, "Database", "Using_NICNOC")
