@@ -352,10 +352,10 @@ Public Class Acc_DB : Implements IDisposable
             Else
                 Exit Sub
             End If
-            SqlStmt &= " And Section_Name = " & Prep_Fld(section_name, 32)
+            SqlStmt &= " And Section_Name = " & Prep_Fld(section_name, Fld_Type.LengthVarChar)
             ' An empty key_name deletes every key in the section.
             If key_name.Length > 0 Then
-                SqlStmt &= " And Key_Name = " & Prep_Fld(key_name, 32)
+                SqlStmt &= " And Key_Name = " & Prep_Fld(key_name, Fld_Type.LengthVarChar)
             End If
 
             Run_SQL_Cmd(NA_Globals.DBType, SqlStmt, rc, ra)
@@ -399,8 +399,8 @@ Public Class Acc_DB : Implements IDisposable
             Else
                 Return "N/A"
             End If
-            Sqlstmt &= " And Section_Name = " & Prep_Fld(section_name, 32)
-            Sqlstmt &= " And Key_Name = " & Prep_Fld(key_name, 32)
+            Sqlstmt &= " And Section_Name = " & Prep_Fld(section_name, Fld_Type.LengthVarChar)
+            Sqlstmt &= " And Key_Name = " & Prep_Fld(key_name, Fld_Type.LengthVarChar)
 
             rdr = Run_SQL_Select(NA_Globals.DBType, Sqlstmt)
 
@@ -418,8 +418,8 @@ Public Class Acc_DB : Implements IDisposable
                 ' school has no row of its own.
                 Sqlstmt = "SELECT Key_Value FROM Lists (Nolock) Where"
                 Sqlstmt &= " School_No = 999"
-                Sqlstmt &= " And Section_Name = " & Prep_Fld(section_name, 32)
-                Sqlstmt &= " And Key_Name = " & Prep_Fld(key_name, 32)
+                Sqlstmt &= " And Section_Name = " & Prep_Fld(section_name, Fld_Type.LengthVarChar)
+                Sqlstmt &= " And Key_Name = " & Prep_Fld(key_name, Fld_Type.LengthVarChar)
 
                 rdr = Run_SQL_Select(NA_Globals.DBType, Sqlstmt)
 
@@ -486,16 +486,16 @@ Public Class Acc_DB : Implements IDisposable
             TryAddStmt = "Insert Into Lists Values (" & SchlNo & ", "
             ' This INSERT names no columns, so it depends on Lists having exactly these four
             ' columns in this order.
-            TryAddStmt &= Prep_Fld(section_name, 32) & ", "
-            TryAddStmt &= Prep_Fld(key_name, 32) & ", "
+            TryAddStmt &= Prep_Fld(section_name, Fld_Type.LengthVarChar) & ", "
+            TryAddStmt &= Prep_Fld(key_name, Fld_Type.LengthVarChar) & ", "
             TryAddStmt &= Prep_Fld(key_value, 4096) & ")"
 
             ' SQL Update Command - if row already exists
             UpdtStmt = "Update Lists"
             UpdtStmt &= " Set Key_Value = " & Prep_Fld(key_value, 4096)
             UpdtStmt &= " Where School_No = " & SchlNo
-            UpdtStmt &= " And Section_Name = " & Prep_Fld(section_name, 32)
-            UpdtStmt &= " And Key_Name = " & Prep_Fld(key_name, 32)
+            UpdtStmt &= " And Section_Name = " & Prep_Fld(section_name, Fld_Type.LengthVarChar)
+            UpdtStmt &= " And Key_Name = " & Prep_Fld(key_name, Fld_Type.LengthVarChar)
 
             If tryAddFirst Then
                 SqlStmt = TryAddStmt
@@ -503,8 +503,8 @@ Public Class Acc_DB : Implements IDisposable
                 ' RowsExist returns False on any error, so a failed lookup leads to an INSERT.
                 If RowsExist(NA_Globals.DBType, "Lists",
                             "School_No = " & SchlNo &
-                            " And Section_Name = " & Prep_Fld(section_name, 32) &
-                            " And Key_Name = " & Prep_Fld(key_name, 32)) Then
+                            " And Section_Name = " & Prep_Fld(section_name, Fld_Type.LengthVarChar) &
+                            " And Key_Name = " & Prep_Fld(key_name, Fld_Type.LengthVarChar)) Then
 
                     ' Update List table with new value
                     SqlStmt = UpdtStmt

@@ -400,7 +400,7 @@ Public NotInheritable Class FormLetters
                 SqlLetter &= " VALUES (" & GenDB.Prep_Fld(nam, 64)
                 SqlLetter &= ", " & GenDB.Prep_Fld(strLetter, 8000)
                 SqlLetter &= ", " & GenDB.Prep_Fld(schlNo)
-                SqlLetter &= ", " & GenDB.Prep_Fld(flTyp, 32)
+                SqlLetter &= ", " & GenDB.Prep_Fld(flTyp, GenDB.Fld_Type.LengthVarChar)
                 If StartDB.NA_Globals.VersionNo_db > "4.09.00" Then
                     SqlLetter &= ", " & GenDB.Prep_Fld(Letter + 1)
                 End If

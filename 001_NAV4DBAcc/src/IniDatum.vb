@@ -258,12 +258,12 @@ Public Class Ini_Data
 
         'get the section.
         sWhere1 = sWhere & " And Section_Name = " & _
-                  GenDB.Prep_Fld(Section.Trim(), 32S)
+                  GenDB.Prep_Fld(Section.Trim(), GenDB.Fld_Type.LengthVarChar)
 
         'add the key_name, if specified.
         If key.Trim.Length > 0 Then
             sWhere1 = sWhere1 & " AND Key_Name = " & _
-                    GenDB.Prep_Fld(key.Trim(), 32S)
+                    GenDB.Prep_Fld(key.Trim(), GenDB.Fld_Type.LengthVarChar)
         Else
             sWhere1 = sWhere1 & ""
         End If
