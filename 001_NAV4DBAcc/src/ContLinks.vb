@@ -386,7 +386,6 @@ Public Class ContLinks
     Public Function Get_Links(ByVal src_ky As Integer, ByVal src_typ As String, ByVal dbtyp As Short) As Integer
 
         Dim SQLStr As String = ""
-        Dim numRecs As Integer
 
         Try
 
@@ -400,8 +399,7 @@ Public Class ContLinks
             ' The order clause travels inside the filter string passed to Load_col. It sorts
             ' by Contact_Type descending; Sort can reorder the result afterwards.
             SQLStr &= " Order By Contact_Type Desc"
-            numRecs = Me.Load_col(SQLStr, dbtyp)
-            Return numRecs
+            Return Me.Load_col(SQLStr, dbtyp)
 
         Catch ex As Exception
             rethrow = StartDB.DB_Access.Error_Hndlr.HandleError(

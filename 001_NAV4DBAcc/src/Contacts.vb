@@ -284,8 +284,7 @@ Public Class Contacts
             Dim SQLStr As String = "Contact_Key = " & cont_ky.ToString
 
             Me.FetchTime = DateTime.Now
-            Dim numRecs As Integer = Me.Load_col(SQLStr, dbtyp)
-            Return numRecs
+            Return Me.Load_col(SQLStr, dbtyp)
 
         Catch ex As Exception
             rethrow = StartDB.DB_Access.Error_Hndlr.HandleError(
