@@ -202,18 +202,18 @@ Partial Public Class Procedures
                 db = dbtyp
             End If
 
-            Dim cnt As String = "DELETE FROM " & lclTableName
-            cnt &= " WHERE Student_Key = " & student_ky.ToString()
+            Dim delSql As String = "DELETE FROM " & lclTableName
+            delSql &= " WHERE Student_Key = " & student_ky.ToString()
 
             ' Seq_No narrows the delete only when Proc_No is positive, and it applies whenever it
             ' is 0 or more. Only -1 leaves every sequence of that procedure included.
             If Proc_No > 0 Then
-                cnt &= " AND Proc_No = " & Proc_No.ToString()
-                If Seq_No > -1 Then cnt &= " AND Seq_No = " & Seq_No.ToString()
+                delSql &= " AND Proc_No = " & Proc_No.ToString()
+                If Seq_No > -1 Then delSql &= " AND Seq_No = " & Seq_No.ToString()
             End If
 
             '* no need to delete Orders - handled on entity
-            StartDB.DB_Access.Run_SQL_Cmd(db, cnt, RecsAffctd)
+            StartDB.DB_Access.Run_SQL_Cmd(db, delSql, RecsAffctd)
 
         Catch ex As Exception
             rethrow = StartDB.DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.TellUser, 235147,
@@ -836,9 +836,9 @@ Partial Public Class Schools
     Public Overrides Sub DB_Delete(dbtyp As Short, school_ky As Integer, key2 As Integer, key3 As Integer)
 
         Try
-            Dim cnt As String = "DELETE FROM " & lclTableName
-            cnt &= " WHERE School_No = " & school_ky.ToString()
-            DB_Delete_Sub(dbtyp, cnt, school_ky, key2, key3)
+            Dim delSql As String = "DELETE FROM " & lclTableName
+            delSql &= " WHERE School_No = " & school_ky.ToString()
+            DB_Delete_Sub(dbtyp, delSql, school_ky, key2, key3)
 
         Catch ex As Exception
             rethrow = StartDB.DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.TellUser, 235114,
