@@ -374,8 +374,8 @@ Imports System.Runtime.InteropServices
   End Function
 
   ''' <summary>
-  ''' An assess_dat before 1/3/1900 means no date limit. maxIdx holds a Treatment_No, not an
-  ''' index, and starts at 0, so treatment 0 rows never match. Example: treatment 1 in January and
+  ''' An assess_dat before 1/3/1900 means no date limit. maxTrtNo holds the highest Treatment_No
+  ''' so far and starts at 0, so treatment 0 rows never match. Example: treatment 1 in January and
   ''' treatment 2 in March, with assess_dat in February, give the index of treatment 1.
   ''' </summary>
   Public Function Find_Last_Treatment_Index(ByVal imm_cod As Short, _
@@ -384,15 +384,15 @@ Imports System.Runtime.InteropServices
     'It finds the index of the valid rec with the largest Treatment_No.
     Dim i As Integer
     Dim idx As Integer = -1
-    Dim maxIdx As Integer = 0
-    Dim checkDate As Boolean = assess_dat < #1/3/1900#
+    Dim maxTrtNo As Integer = 0
+    Dim noDateLimit As Boolean = assess_dat < #1/3/1900#
 
     For i = 0 To Count() - 1
       With Me(i)
-        If imm_cod = .Immuniz_Code AndAlso maxIdx < .Treatment_No _
+        If imm_cod = .Immuniz_Code AndAlso maxTrtNo < .Treatment_No _
                    AndAlso .Immunized_On > #1/3/1900# Then
-          If checkDate OrElse (.Immunized_On <= assess_dat) Then
-            maxIdx = .Treatment_No
+          If noDateLimit OrElse (.Immunized_On <= assess_dat) Then
+            maxTrtNo = .Treatment_No
             idx = i
           End If
         End If
