@@ -288,15 +288,15 @@ Public Class To_Dos
 
     Public Shared Function Get_Next_Seq_No(schlNo As Short, inits As String) As Short
         Get_Next_Seq_No = 1
-        Dim dp As String
+        Dim sql As String
         Dim dr As SqlClient.SqlDataReader = Nothing
 
         Try
-            dp = "SELECT max(Seq_No) AS MaxNo"
-            dp &= " FROM To_Do (Nolock)"
-            dp &= " WHERE School_No = " & schlNo.ToString
-            dp &= " And Initials = " & Prep_Fld(inits.Trim)
-            dr = DB_Access.Run_SQL_Select(NA_Globals.DBType, dp)
+            sql = "SELECT max(Seq_No) AS MaxNo"
+            sql &= " FROM To_Do (Nolock)"
+            sql &= " WHERE School_No = " & schlNo.ToString
+            sql &= " And Initials = " & Prep_Fld(inits.Trim)
+            dr = DB_Access.Run_SQL_Select(NA_Globals.DBType, sql)
             If dr.HasRows Then
                 If dr.Read Then
                     If Not IsDBNull(CatchNullS(dr, 0)) Then

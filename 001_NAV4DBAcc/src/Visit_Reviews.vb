@@ -128,12 +128,12 @@ Public Class Visit_Reviews
 
     Public Overrides Sub DB_Delete(ByVal dbtyp As Short, ByVal student_ky As Integer, ByVal num As Integer, ByVal key3 As Integer)
         Try
-            Dim nm As String = "DELETE FROM " & lclTableName
-            nm &= " WHERE Student_Key = " & student_ky.ToString
+            Dim delSql As String = "DELETE FROM " & lclTableName
+            delSql &= " WHERE Student_Key = " & student_ky.ToString
             ' A num of 0 or less leaves out the visit filter and deletes all of the student's
             ' reviews.
-            If num > 0 Then nm &= " AND Visit_No = " & num.ToString
-            DB_Delete_Sub(dbtyp, nm, student_ky, num, key3)
+            If num > 0 Then delSql &= " AND Visit_No = " & num.ToString
+            DB_Delete_Sub(dbtyp, delSql, student_ky, num, key3)
         Catch ex As Exception
             Me.rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.rethrw, 235014,
                                                                     "Error deleting records from database.", ex,
