@@ -47,16 +47,16 @@ Public Class dispClrList
 
 	Public Shadows Property AllEnabled(cbo As ComboBox) As Boolean
 		Get
-			Dim BB As Boolean = True
+			Dim allOn As Boolean = True
 			For idx As Integer = 0 To Count() - 1
 				If Me(idx).IsEnabled Then
 					' keep checking
 				Else
-					BB = False
+					allOn = False
 					Exit For
 				End If
 			Next
-			Return BB
+			Return allOn
 		End Get
 		Set(value As Boolean)
 			For idx = 0 To Count() - 1
@@ -67,16 +67,16 @@ Public Class dispClrList
 	End Property
     Public Shadows Property AllEnabled(lv As ListView) As Boolean 'change in allEnabled will effect ALL records
         Get
-            Dim BB As Boolean = True
+            Dim allOn As Boolean = True
             For idx As Integer = 0 To Count() - 1
                 If Me(idx).IsEnabled Then
                     ' keep checking
                 Else
-                    BB = False
+                    allOn = False
                     Exit For
                 End If
             Next
-            Return BB
+            Return allOn
         End Get
         Set(value As Boolean)
             For idx = 0 To Count() - 1
