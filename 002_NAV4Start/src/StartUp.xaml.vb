@@ -239,7 +239,7 @@ Public Class StartUp
     Public Sub CheckAndStart()
 
         Dim tmp = ""
-        Dim num4pgm As Integer
+        Dim ipos As Integer
 
         Try
 
@@ -281,13 +281,13 @@ Public Class StartUp
 
             ' Determine pathname to .ini file
             ' --------------------------------
-            num4pgm = cmdLine.ToUpper.IndexOf("/F")
-            If num4pgm > -1 AndAlso num4pgm < cmdLine.Length - 2 Then
-                UpdFromNet.iniFile = cmdLine.Substring(num4pgm + 2).Trim
+            ipos = cmdLine.ToUpper.IndexOf("/F")
+            If ipos > -1 AndAlso ipos < cmdLine.Length - 2 Then
+                UpdFromNet.iniFile = cmdLine.Substring(ipos + 2).Trim
                 UpdFromNet.iniFile = UpdFromNet.iniFile.Replace("""", "")
-                num4pgm = UpdFromNet.iniFile.IndexOf("/"c)
-                If num4pgm > 0 Then
-                    UpdFromNet.iniFile = UpdFromNet.iniFile.Substring(0, num4pgm).Trim
+                ipos = UpdFromNet.iniFile.IndexOf("/"c)
+                If ipos > 0 Then
+                    UpdFromNet.iniFile = UpdFromNet.iniFile.Substring(0, ipos).Trim
                 End If
             Else
                 UpdFromNet.iniFile = UpdFromNet.AppPath_data + "NursesAide.ini"
