@@ -111,19 +111,19 @@ Module UpdFromNet
    End Sub
    '----------------------------------------------------------------
    Public Function GetDataDir() As String
-      Dim d4 As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData
-      Dim ipos As Integer = d4.IndexOf("\Application Data")
+      Dim dataDir As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData
+      Dim ipos As Integer = dataDir.IndexOf("\Application Data")
       If ipos > -1 Then
-         d4 = d4.Substring(0, ipos + 17) & "\Nurse's Aide\"
+         dataDir = dataDir.Substring(0, ipos + 17) & "\Nurse's Aide\"
       Else
-         ipos = d4.IndexOf("\AppData")
+         ipos = dataDir.IndexOf("\AppData")
          If ipos > -1 Then
-            d4 = d4.Substring(0, ipos + 8) & "\Nurse's Aide\"
-            If Not Directory.Exists(d4) Then d4 = d4.Replace("\AppData\", "\AppData\Roaming\")
+            dataDir = dataDir.Substring(0, ipos + 8) & "\Nurse's Aide\"
+            If Not Directory.Exists(dataDir) Then dataDir = dataDir.Replace("\AppData\", "\AppData\Roaming\")
          End If
       End If
-      If Not d4.EndsWith("\") Then d4 &= "\"
-      Return d4
+      If Not dataDir.EndsWith("\") Then dataDir &= "\"
+      Return dataDir
    End Function
    '----------------------------------------------------------------
    Public Sub Put2LogFile(ByVal txt As String)
