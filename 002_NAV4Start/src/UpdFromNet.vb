@@ -205,8 +205,7 @@ Module UpdFromNet
                If Not fn.ToUpper.EndsWith("_OLD") Then
                   If File.Exists(srcPath & fn) Then
                      ftm1 = File.GetLastWriteTime(srcPath & fn)
-                     Dim fiLen1 As FileInfo = New FileInfo(srcPath & fn)
-                     flen1 = fiLen1.Length
+                     flen1 = New FileInfo(srcPath & fn).Length
                   Else
                      ftm1 = New Date(1980, 1, 1)
                      flen1 = 0
@@ -217,8 +216,7 @@ Module UpdFromNet
                   If File.Exists(fn_d) Then
                      If My.Computer.FileSystem.GetFileInfo(fn_d).Length > 0 Then
                         ftm2 = File.GetLastWriteTime(fn_d)
-                        Dim fiLen2 As FileInfo = New FileInfo(fn_d)
-                        flen2 = fiLen2.Length
+                        flen2 = New FileInfo(fn_d).Length
                         destExists = True
                      Else
                         ftm2 = New Date(1980, 1, 1)
