@@ -75,8 +75,7 @@ Public Class StartUp
             Case Is < 4000
 
                 If idx > 0 AndAlso idx <= fils2Trans.Count Then
-                    filenm = "Transferring file " + CStr(idx) + " of " + CStr(fils2Trans.Length)
-                    progFrm.files_Text = filenm
+                    progFrm.files_Text = "Transferring file " + CStr(idx) + " of " + CStr(fils2Trans.Length)
                 End If
 
             Case Else
