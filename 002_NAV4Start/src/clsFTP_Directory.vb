@@ -51,12 +51,12 @@ Public Class clsFTP_Directory
     Private Function GetFileOrDir(ByVal type As clsFTP_File.DirectoryEntryTypes, ByVal ext As String) As clsFTP_Directory
         Dim lst As New clsFTP_Directory
 
-        For Each clsFTP_File As clsFTP_File In Me
-            If clsFTP_File.FileType = type Then
+        For Each ftpFile As clsFTP_File In Me
+            If ftpFile.FileType = type Then
                 If ext = "" Then
-                    lst.Add(clsFTP_File)
-                ElseIf ext = clsFTP_File.Extension Then
-                    lst.Add(clsFTP_File)
+                    lst.Add(ftpFile)
+                ElseIf ext = ftpFile.Extension Then
+                    lst.Add(ftpFile)
                 End If
             End If
         Next
