@@ -6,9 +6,9 @@ Public Class Application
     Private Sub Application_DispatcherUnhandledException(ByVal sender As System.Object, ByVal e As System.Windows.Threading.DispatcherUnhandledExceptionEventArgs) Handles Me.DispatcherUnhandledException
         Try
             ' Carriage return plus line feed, used to break the error text into separate lines.
-            Dim msg As String = Convert.ToChar(13) + Convert.ToChar(10)
-            Dim errWindow As String = "A Nurse's Aide Float Message error has occurred: " + msg
-            errWindow += e.Exception.Message + msg + msg
+            Dim crlf As String = Convert.ToChar(13) + Convert.ToChar(10)
+            Dim errWindow As String = "A Nurse's Aide Float Message error has occurred: " + crlf
+            errWindow += e.Exception.Message + crlf + crlf
             errWindow += e.Exception.StackTrace
 
             ' This one message is only written to the console, so the user sees no error box for
