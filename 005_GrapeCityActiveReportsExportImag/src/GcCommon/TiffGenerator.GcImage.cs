@@ -38,8 +38,7 @@ namespace GrapeCity.ActiveReports.Export.Image.GcCommon
 			if (_info.Compression == TiffCompressionType.Ccitt3)
 			{
 				_bitmap.ShrinkARGBFormat(1, _info.Dithering ? DitheringMethod.FloydSteinberg : DitheringMethod.None);
-				var bilevelBitmap = _bitmap.ToBilevelBitmap();
-				writer.AppendFrame(bilevelBitmap);
+				writer.AppendFrame(_bitmap.ToBilevelBitmap());
 			}
 			else
 			{

@@ -84,8 +84,7 @@ namespace GrapeCity.ActiveReports.Export.Image.GcCommon
 				case ImageFormats.Jpeg:
 					// Maps the 0–100 quality to the 0–1 range of the JPEG options. For example, 85
 					// becomes 0.85.
-					var jpegQuality = _bitmapInfo.JpegQuality / 100f;
-					var option = new Documents.Imaging.Windows.JpegOptions() {ImageQuality = jpegQuality};
+					var option = new Documents.Imaging.Windows.JpegOptions() {ImageQuality = _bitmapInfo.JpegQuality / 100f};
 					_bitmap.SaveAsJpeg(outputStream, option);
 					return;
 				case ImageFormats.Bmp:
