@@ -30,8 +30,7 @@ Public Class StartUp
     End Sub
 
     Private Sub bgWorker_DoWork(sender As Object, e As DoWorkEventArgs) Handles bgWorker.DoWork
-        Dim worker As BackgroundWorker = CType(sender, BackgroundWorker)
-        Doit(worker)
+        Doit(CType(sender, BackgroundWorker))
     End Sub
 
     Private Sub bgWorker_ProgressChanged(sender As Object, e As ProgressChangedEventArgs) Handles bgWorker.ProgressChanged
