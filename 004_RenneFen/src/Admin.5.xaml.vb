@@ -22,7 +22,7 @@ Partial Public Class Admin
 
         ' A static flag blocks reentry while the file dialog is open. The Finally block clears it,
         ' even on Exit Sub.
-        Static lg As Boolean
+        Static grpBusy As Boolean
         Dim tstr1 As String = ""
         Dim tstr2 As String = ""
         Dim tstr3 As String = ""
@@ -30,10 +30,10 @@ Partial Public Class Admin
         Dim ndx As Integer
         Dim FD1 As OpenFileDialog = New OpenFileDialog
 
-        If lg = True Then Exit Sub
+        If grpBusy = True Then Exit Sub
 
         Try
-            lg = True
+            grpBusy = True
             ' A name ending in "Export" means the export file (0). Any other button means the
             ' backup file (1).
             If CType(eventSender, Button).Name.EndsWith("Export") Then
@@ -106,7 +106,7 @@ Partial Public Class Admin
         Finally
 
             ' Reset all flags.
-            lg = False
+            grpBusy = False
 
         End Try
 
@@ -329,7 +329,7 @@ Partial Public Class Admin
 
     Private Sub cmd_ListSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.RoutedEventArgs) Handles cmd_ListSave.Click
 
-        Static lh As Boolean
+        Static listSaveBusy As Boolean
         Dim tstr1 As String
         Dim tstr2 As String
         Dim tstr = ""
@@ -344,13 +344,13 @@ Partial Public Class Admin
 
         ' Entry point for this procedure. Exclude reentry, though most likely cause would be 
         ' from triggered events shared with other routines.
-        If lh = True Then Exit Sub
+        If listSaveBusy = True Then Exit Sub
 
         ' Set cursor to busy status.
         Me.Cursor = Cursors.Wait
 
         Try
-            lh = True
+            listSaveBusy = True
 
             ilist = Get_lst_ItemKey(lst_Lists, lst_Lists.SelectedIndex)
 
@@ -364,7 +364,7 @@ Partial Public Class Admin
                 If ilist = 19 Then  ' Note, this list has a different separator.
                     tstr = ":-"     ' characters used to separate code and description in list items.
                 ElseIf tstr2.Length = 0 OrElse tstr2 = "???" Then
-                    ' Exit Sub still runs the Finally block, so the cursor and the lh flag are
+                    ' Exit Sub still runs the Finally block, so the cursor and the listSaveBusy flag are
                     ' restored.
                     Exit Sub
                 End If
@@ -483,7 +483,7 @@ Partial Public Class Admin
                         End If
 
                         ' Do_Events lets the window process messages in the middle of the
-                        ' transaction. The lh flag keeps a second click from starting another
+                        ' transaction. The listSaveBusy flag keeps a second click from starting another
                         ' save.
                         SafeNativeMethods.Do_Events()
                     Next
@@ -537,7 +537,7 @@ Partial Public Class Admin
         Finally
             Me.Cursor = wait_curs
             ' Reset all flags.
-            lh = False
+            listSaveBusy = False
         End Try
 
     End Sub

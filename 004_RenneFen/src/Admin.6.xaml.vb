@@ -61,7 +61,7 @@ Partial Public Class Admin
         End Try
     End Sub
 
-    Private lp As Boolean
+    Private browseBusy As Boolean
     Private Sub cmd_Brws_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.RoutedEventArgs) Handles cmd_Brws.Click
         Dim fname As String = ""
         Dim fpath As String = ""
@@ -71,11 +71,11 @@ Partial Public Class Admin
         Dim objOpenFileDialog As OpenFileDialog = New Microsoft.Win32.OpenFileDialog
 
         ' Re-entry guard. A second click while the dialog is open returns at once. The Finally
-        ' clears lp on every exit, including the Return when no option is selected.
-        If lp Then
+        ' clears browseBusy on every exit, including the Return when no option is selected.
+        If browseBusy Then
             Return
         Else
-            lp = True
+            browseBusy = True
         End If
         Try
             ffltr = cbo_DB_Loc.Text.Trim
@@ -183,7 +183,7 @@ Partial Public Class Admin
             rethrow = errhdlr.HandleError(ErrActions.Resume_OK, 235207, "Error locating database file.", ex, "No remedy is available.", "Admin:cmd_Brws_Click")
             If rethrow Then Throw
         Finally
-            lp = False
+            browseBusy = False
         End Try
     End Sub
 
@@ -365,7 +365,7 @@ Partial Public Class Admin
         End Try
     End Sub
 
-    Private lq As Boolean
+    Private openDBBusy As Boolean
     Private Sub cmd_OpenDB_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.RoutedEventArgs) Handles cmd_OpenDB.Click
         Dim src As String = ""
         Dim tgt As String = ""
@@ -377,12 +377,12 @@ Partial Public Class Admin
         Dim ExtNm As String = ""
         Dim UserStr As String
 
-        ' Re-entry guard for the long database operations. The outer Finally clears lq and resets
+        ' Re-entry guard for the long database operations. The outer Finally clears openDBBusy and resets
         ' the cursor on every exit, including the early Returns.
-        If lq Then
+        If openDBBusy Then
             Return
         Else
-            lq = True
+            openDBBusy = True
         End If
         Try
             If opt_Databases_0.IsChecked Then   ' Db Backup
@@ -559,7 +559,7 @@ Partial Public Class Admin
                     msg &= "You may need to adjust the settings in the Nurse's Aide configuration file."
                     ShowMsg(msg, "Cannot Upload database")
                     ' This Return leaves through both the inner and the outer Finally, so the
-                    ' global is restored and the cursor and lq are reset.
+                    ' global is restored and the cursor and openDBBusy are reset.
                     Return
                 Finally
                     NA_Globals.ConnectionStringMain = src
@@ -585,7 +585,7 @@ Partial Public Class Admin
             Return
         Finally
             Me.Cursor = Cursors.Arrow
-            lq = False
+            openDBBusy = False
         End Try
 
 
