@@ -265,9 +265,9 @@ Partial Public Class Admin
             If sch <> selsch AndAlso ProjStuf.CurrentUser <> ProjStuf.UserType.None AndAlso ProjStuf.CurrentUser <> ProjStuf.UserType.StandAlone Then
                 Dim noPermission As Boolean = selsch = 999
                 If Not noPermission Then
-                    Dim sees As New Schools
-                    Dim schCnt As Integer = sees.Get_Schools(CShort(selsch))
-                    If schCnt = 0 OrElse sees(0).Nurse_Initials <> ProjStuf.NA_Globals.NursesInitials Then noPermission = True
+                    Dim selSchls As New Schools
+                    Dim schCnt As Integer = selSchls.Get_Schools(CShort(selsch))
+                    If schCnt = 0 OrElse selSchls(0).Nurse_Initials <> ProjStuf.NA_Globals.NursesInitials Then noPermission = True
                 End If
                 If noPermission Then
                     selitem = "You are not allowed to delete this letter."

@@ -486,11 +486,11 @@ Partial Public Class ControlPanel
         End If
     End Sub
 
-    Sub Change_WindowSize(ByVal typ As String, ByVal direxion As String)
+    Sub Change_WindowSize(ByVal typ As String, ByVal direction As String)
         ' "+" grows and "-" shrinks by one row height; any other direction does nothing.
-        If direxion = "+" Then
+        If direction = "+" Then
             Call Change_WindowSize(typ, lb_ItemHeight)
-        ElseIf direxion = "-" Then
+        ElseIf direction = "-" Then
             Call Change_WindowSize(typ, lb_ItemHeight * -1)
         End If
 

@@ -393,8 +393,8 @@ Public Class clsClrSchemes
     ''' trimmed and compared ignoring case.
     ''' </summary>
     Function Get_Index(ByVal schlNo As Integer, ByVal txt As String) As Integer
-        Dim boo1 As Boolean
-        boo1 = (schlNo > 0) AndAlso (schlNo < 1000)
+        Dim oneSchl As Boolean
+        oneSchl = (schlNo > 0) AndAlso (schlNo < 1000)
 
         Dim tmpNo As Integer
         Dim retNo As Integer
@@ -405,9 +405,9 @@ Public Class clsClrSchemes
 
         txt = txt.Trim
         For tmp = 0 To Count() - 1
-            If Not boo1 OrElse schlNo = MyBase.Item(tmp).School_No Then
+            If Not oneSchl OrElse schlNo = MyBase.Item(tmp).School_No Then
                 If String.Compare(txt, MyBase.Item(tmp).CS_Name, StringComparison.InvariantCultureIgnoreCase) = 0 Then
-                    If boo1 Then Return tmp
+                    If oneSchl Then Return tmp
                     If tmpNo >= MyBase.Item(tmp).School_No Then
                         tmpNo = MyBase.Item(tmp).School_No
                         retNo = tmp

@@ -233,7 +233,7 @@ Partial Public Class Admin
         ' Now add in clauses to get selected students and exclude test students
         Dim auxWhere As String = ""
         Dim temp As String
-        Dim afx As String
+        Dim schlFltr As String
 
         ' Each clause is prefixed with "|" and joined with " And ", for example "|a And |b".
         If chk_StudList.IsChecked.GetValueOrDefault Then
@@ -262,11 +262,11 @@ Partial Public Class Admin
                 ' these four visit reports.
                 If NA_Globals.IsAdministrator = False OrElse rptdat.ReportName <> "Visit_Dtl" AndAlso rptdat.ReportName <> "Visit_Sumry" AndAlso rptdat.ReportName <> "Visit_Hist" AndAlso rptdat.ReportName <> "Visit_Mid" Then
                     temp = Table_Abbr("Visit_Log") & ".Visit_Type <> 'Admin'"
-                    afx = allSchls.SQL_WhichSchool(Table_Abbr("Visit_Log") & ".")
+                    schlFltr = allSchls.SQL_WhichSchool(Table_Abbr("Visit_Log") & ".")
                     ' A filter without " > 0" names specific schools; its negation is added with
                     ' School_No rewritten as Student_Key.
-                    If Not afx.Contains(" > 0") Then
-                        temp = temp & " And (Not " & afx & ")"
+                    If Not schlFltr.Contains(" > 0") Then
+                        temp = temp & " And (Not " & schlFltr & ")"
                         temp = temp.Replace("School_No", "Student_Key")
                     End If
                     If auxWhere.Length > 0 Then auxWhere &= " And "
@@ -282,8 +282,8 @@ Partial Public Class Admin
             NA_Globals.WhichSchool = "Current"
             Dim wrkstr = Table_Abbr("Visit_Log")
             temp = wrkstr & ".Visit_Type = 'Admin' And "
-            afx = allSchls.SQL_WhichSchool(wrkstr & ".")
-            temp &= afx.Replace("School_No", "Student_Key")
+            schlFltr = allSchls.SQL_WhichSchool(wrkstr & ".")
+            temp &= schlFltr.Replace("School_No", "Student_Key")
             NA_Globals.WhichSchool = savedSetting
             If auxWhere.Length > 0 Then auxWhere &= " And "
             auxWhere &= "|" & temp
@@ -322,14 +322,14 @@ Partial Public Class Admin
                     wrk = allSchls.Contains(999)
                 ElseIf whatTble <> "Students" AndAlso rpt_SelFlds.Find_Index(whatTble, "School_No") = -1 Then
                     wht = Table_Abbr(whatTble) & ".School_No IN("
-                    afx = rpt_SelFlds.Item(AddedSchoolSelection).DataSelected
+                    schlFltr = rpt_SelFlds.Item(AddedSchoolSelection).DataSelected
                     ' Each "[" is followed by a school number. For example, "[12 North] [999
                     ' Test]" gives "School_No IN(12, 999)". The appended space keeps Substring in
                     ' range when "[" is the last character.
-                    Dim indx = afx.IndexOf("["c)
+                    Dim indx = schlFltr.IndexOf("["c)
                     While indx > -1
-                        wht &= First_Word((afx & " ").Substring(indx + 1)) & ", "
-                        indx = afx.IndexOf("["c, indx + 1)
+                        wht &= First_Word((schlFltr & " ").Substring(indx + 1)) & ", "
+                        indx = schlFltr.IndexOf("["c, indx + 1)
                     End While
                     If wht.EndsWith(", ") Then
                         wht = wht.Substring(0, wht.Length - 2) & ")"
@@ -353,10 +353,10 @@ Partial Public Class Admin
                 If Not rptdat.TableList.Contains("Students") Then
                     rptdat.TableList.Add("Students")
                 End If
-                Dim sclTste = " Visit_Dtl Visit_Hist Visit_Mid Visit_Sumry Asthma BloodPress Diabetes PulseOx Visit_TchrSumry NurseStats NurseStats1"
+                Dim visitSchlRpts = " Visit_Dtl Visit_Hist Visit_Mid Visit_Sumry Asthma BloodPress Diabetes PulseOx Visit_TchrSumry NurseStats NurseStats1"
                 ' String.Contains is a substring test on this space-separated list and ignores
                 ' Option Compare Text.
-                If sclTste.Contains(rptdat.ReportName) AndAlso wht.StartsWith(Table_Abbr("Visit_Log")) = False Then
+                If visitSchlRpts.Contains(rptdat.ReportName) AndAlso wht.StartsWith(Table_Abbr("Visit_Log")) = False Then
                     wht = "(" & wht & " Or " & Table_Abbr("Visit_Log") & ".School_No IN(" & allSchls.ListofActiveSchools & "))"
                     If String.Compare(rptdat.ReportName, "Visit_TchrSumry", StringComparison.InvariantCultureIgnoreCase) = 0 Then
                         ' Visit_TchrSumry filters on the teacher's school rather than the

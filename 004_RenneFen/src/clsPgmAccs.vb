@@ -285,35 +285,35 @@ Friend Class clsPgmAccs
                                 ' Report names come from Open_IRpts for each of the six types, in
                                 ' this order.
                                 For shrtKeyNdx = 0 To 5
-                                    Dim pk8 As String = ""
+                                    Dim rptTypeKey As String = ""
                                     Select Case shrtKeyNdx
                                         Case 0
                                             reports = Open_IRpts.Get_RptNames(INAReport.INARptType.rtStudent, 0, False)
-                                            pk8 = "rStd"
-                                            Add(New clsPgmAcc(pk8, 1)) ' Default to Reports allowed
+                                            rptTypeKey = "rStd"
+                                            Add(New clsPgmAcc(rptTypeKey, 1)) ' Default to Reports allowed
                                         Case 1
                                             reports = Open_IRpts.Get_RptNames(INAReport.INARptType.rtVisit, 0, False)
-                                            pk8 = "rVst"
-                                            Add(New clsPgmAcc(pk8, 1)) ' Default to Reports allowed
+                                            rptTypeKey = "rVst"
+                                            Add(New clsPgmAcc(rptTypeKey, 1)) ' Default to Reports allowed
                                         Case 2
                                             reports = Open_IRpts.Get_RptNames(INAReport.INARptType.rtAdmin, 0, False)
-                                            pk8 = "rAdm"
-                                            Add(New clsPgmAcc(pk8, 1)) ' Default to Reports allowed
+                                            rptTypeKey = "rAdm"
+                                            Add(New clsPgmAcc(rptTypeKey, 1)) ' Default to Reports allowed
                                         Case 3
                                             reports = Open_IRpts.Get_RptNames(INAReport.INARptType.rtLetter, 0, False)
-                                            pk8 = "rLtr"
-                                            Add(New clsPgmAcc(pk8, 1)) ' Default to Reports allowed
+                                            rptTypeKey = "rLtr"
+                                            Add(New clsPgmAcc(rptTypeKey, 1)) ' Default to Reports allowed
                                         Case 4
                                             reports = Open_IRpts.Get_RptNames(INAReport.INARptType.rtImmunization, 0, False)
-                                            pk8 = "rImm"
-                                            Add(New clsPgmAcc(pk8, 1)) ' Default to Reports allowed
+                                            rptTypeKey = "rImm"
+                                            Add(New clsPgmAcc(rptTypeKey, 1)) ' Default to Reports allowed
                                         Case 5
                                             reports = Open_IRpts.Get_RptNames(INAReport.INARptType.rtScreening, 0, False)
-                                            pk8 = "rScr"
-                                            Add(New clsPgmAcc(pk8, 1)) ' Default to Reports allowed
+                                            rptTypeKey = "rScr"
+                                            Add(New clsPgmAcc(rptTypeKey, 1)) ' Default to Reports allowed
                                     End Select
                                     For groupLvl = 0 To reports.Count - 1
-                                        Add(New clsPgmAcc(pk8 & "_" & reports.Item(groupLvl), reportLvl))
+                                        Add(New clsPgmAcc(rptTypeKey & "_" & reports.Item(groupLvl), reportLvl))
                                     Next
                                 Next
 

@@ -64,14 +64,14 @@ Public Class dispAA2Notes
     Public Property AllEnabled(ByVal cbo As ComboBox) As Boolean
         Get
             ' An empty list reports True.
-            Dim anl As Boolean = True
+            Dim allEnbld As Boolean = True
             For t As Integer = 0 To Count() - 1
                 If MyBase.Item(t).IsEnabled = False Then
-                    anl = False
+                    allEnbld = False
                     Exit For
                 End If
             Next t
-            Return anl
+            Return allEnbld
         End Get
         Set(ByVal value As Boolean)
             For t As Integer = 0 To Count() - 1
@@ -85,14 +85,14 @@ Public Class dispAA2Notes
 #Region " listview "
     Public Property AllEnabled(ByVal lv As ListView) As Boolean
         Get
-            Dim anl As Boolean = True
+            Dim allEnbld As Boolean = True
             For t As Integer = 0 To Count() - 1
                 If MyBase.Item(t).IsEnabled = False Then
-                    anl = False
+                    allEnbld = False
                     Exit For
                 End If
             Next t
-            Return anl
+            Return allEnbld
         End Get
         Set(ByVal value As Boolean)
             For t As Integer = 0 To Count() - 1

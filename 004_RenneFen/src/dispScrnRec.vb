@@ -122,18 +122,18 @@ Public Class dispScrnRec
     End Sub
 
     Public Sub New(ByRef stud As Student, ByRef scrn As Screening)
-        Dim self As Student = stud
-        lclStudent_Key = self.Student_Key
+        Dim curStud As Student = stud
+        lclStudent_Key = curStud.Student_Key
 
-        gndr = self.Gender
+        gndr = curStud.Gender
         ' A birth date before 1900 is treated as unknown and leaves all ages at 0. Because
         ' clamping keeps known ages at 3 or above, ageYrs = 0 always means an unknown birth date.
-        If self.Date_of_Birth < #1/1/1900# Then
+        If curStud.Date_of_Birth < #1/1/1900# Then
             ageInMos = 0
             ageYrs = 0
             ageMos = 0
         Else
-            ageInMos = Calc_Age(self.Date_of_Birth, scrn.Screening_Date)
+            ageInMos = Calc_Age(curStud.Date_of_Birth, scrn.Screening_Date)
             ageYrs = ageInMos \ 12
             ' Age is clamped to 3 through 18 years, and months reset to 0 when clamped. For
             ' example, 40 months gives 3y 4m, 30 months gives 3y 0m, and 230 months gives 18y 0m.
@@ -147,8 +147,8 @@ Public Class dispScrnRec
                 ageMos = ageInMos Mod 12
             End If
         End If
-        allScrns = self.Screenz
-        self = Nothing
+        allScrns = curStud.Screenz
+        curStud = Nothing
 
         ' Disect out a single Screening_Type for this specific child
         Dim lscrnOne As Screening = scrn
