@@ -1018,9 +1018,9 @@ Partial Public Class AdminCP
         wkTxt = "Select Count(*) as Cnt From Students (Nolock) " & list
         StudRec = DB_Access.Run_SQL_Select(NA_Globals.DBType, wkTxt)
         ' An empty result counts as zero.
-        If CBool(StudRec.HasRows) Then
-          If DirectCast(StudRec, SqlClient.SqlDataReader).Read Then
-            Cnt = CInt(GenDB.CatchNullI(DirectCast(StudRec, SqlClient.SqlDataReader), 0))
+        If StudRec.HasRows Then
+          If StudRec.Read Then
+            Cnt = GenDB.CatchNullI(StudRec, 0)
           Else
             Cnt = 0
           End If

@@ -373,7 +373,7 @@ Public Class clsClrSchemes
                 If nxtNo = 0 AndAlso curNm = baseNm Then
                     nxtNo = 1
                 Else
-                    numVal = CInt(SharedFns.ParseInt(curNm.Substring(baseNm.Length), 0))
+                    numVal = SharedFns.ParseInt(curNm.Substring(baseNm.Length), 0)
                     If numVal >= nxtNo Then nxtNo = numVal + 1
                 End If
             End If
@@ -462,7 +462,7 @@ Public Class clsClrSchemes
                 tmpVal = ProjStuf.DB_Access.Get_from_Lists(ProjStuf.NA_Globals.DBType, "ColorIndex", ">" & fldNm, "")
                 ' ColorIndex is a position in the in-use list, not in this collection. Unparseable
                 ' or out-of-range values mean no current scheme.
-                tmpVal2 = CInt(SharedFns.ParseInt(tmpVal, -1))
+                tmpVal2 = SharedFns.ParseInt(tmpVal, -1)
 
                 If tmpVal2 > -1 Then
                     If tmpVal2 >= 0 AndAlso tmpVal2 <= inuseArr.GetUpperBound(0) Then

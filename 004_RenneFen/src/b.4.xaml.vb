@@ -303,7 +303,7 @@ Partial Public Class Admin
         If lst_num < 100 AndAlso Not lst_num = 3 Then
             ListNm = GetListName(lst_num)
             MedType = INILists.GetSource(ListNm)
-            SelItmIndx = lst_Load_from_INI(CShort(MedType), lst_List, ListNm, False)
+            SelItmIndx = lst_Load_from_INI(MedType, lst_List, ListNm, False)
             ' When the load returns 0, lists 39, 40 and 44 are filled with built-in defaults
             ' instead of being left empty.
             If SelItmIndx = 0 Then

@@ -191,7 +191,7 @@ Friend Class clsOrderedList
             DB_Access.Transaction("Begin")
             ' School numbers outside 1..998 are saved under 999.
             If DB_Access.School_No > 0 AndAlso DB_Access.School_No < 999 Then
-                SchoolNo = CShort(DB_Access.School_No).ToString()
+                SchoolNo = DB_Access.School_No.ToString()
             Else
                 SchoolNo = "999"
             End If

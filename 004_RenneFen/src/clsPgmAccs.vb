@@ -177,7 +177,7 @@ Friend Class clsPgmAccs
             Try
                 ' The sentinel makes the report branch run even when no report names follow, which
                 ' is how "all reports allowed" is read back.
-                Dim sections() As String = CStr(newVal & " EndOfString").Split(" "c)
+                Dim sections() As String = (newVal & " EndOfString").Split(" "c)
                 Clear()
 
                 UB = sections.GetUpperBound(0)

@@ -342,7 +342,7 @@ same2:
                 Case "COLUMN1"
                     ' Only Column1 goes through fmtDate4Sort. The other text fields sort as raw
                     ' strings.
-                    For y = 0 To cols : lclShapes(y) = SharedFns.fmtDate4Sort(CStr(Me.Item(y).Column1)) : Next
+                    For y = 0 To cols : lclShapes(y) = SharedFns.fmtDate4Sort(Me.Item(y).Column1) : Next
                 Case "COLUMN2"
                     For y = 0 To cols : lclShapes(y) = Me.Item(y).Column2 : Next
                 Case Else
