@@ -332,7 +332,7 @@ Sect_End:
         lv_FldsList.ItemsSource = disp_FldsList
 
         If rpt_SelFlds.Count() = 0 Then
-            Dim themSl As New sqlItem(-1) : set_Operation(themSl)
+            set_Operation(New sqlItem(-1))
         Else
             lv_FldsList.SelectedIndex = 0
         End If
@@ -464,7 +464,7 @@ Sect_End:
                 If lv_FldsList.Items.Count > 0 Then
                     indx = 0
                 Else
-                    Dim themSl As New sqlItem(-1) : Set_SelectedItem(themSl, True, False)
+                    Set_SelectedItem(New sqlItem(-1), True, False)
                 End If
             End If
             ' Going through -1 makes SelectionChanged fire even when indx equals the current

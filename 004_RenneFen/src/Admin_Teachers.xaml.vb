@@ -636,12 +636,9 @@ Partial Public Class Admin
     Private Sub txt_MedDesc_PreviewLostKeyboardFocus(sender As Object, e As KeyboardFocusChangedEventArgs) _
         Handles txt_MedDesc.PreviewLostKeyboardFocus
 
-        Dim MD As String
-
         If Me.txt_MedDesc.IsReadOnly Then Return
-        MD = Me.txt_MedDesc.Text
         ' Only the in-memory record is updated here; nothing is written to the database.
-        Me.cur_med.Description = MD
+        Me.cur_med.Description = Me.txt_MedDesc.Text
 
     End Sub
     Private Sub txt_Bldg_GotFocus(eventSender As Object, eventArgs As EventArgs) _

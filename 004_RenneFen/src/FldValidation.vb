@@ -28,7 +28,6 @@ Module FldValidation
         '   returns a value of False.  If input is ok, then a value of True is returned after the
         '   input has been re-displayed in the control in the correct numeric format (as if input 
         '   is an integer, then all tenths, hundreths, etc. are removed from the input)
-        Dim inpOK As Boolean
         Dim msg As String
 
         Dim inpStr As String = cntrl.Text.Trim
@@ -71,8 +70,7 @@ Module FldValidation
             ' The box is rewritten in canonical form, so "007" shows as "7".
             cntrl.Text = numVal.ToString            ' display in the control
         End If
-        inpOK = True
-        Return inpOK
+        Return True
     End Function
 
     '-----------------------------------------------------------------
@@ -86,7 +84,6 @@ Module FldValidation
         '   returns a value of False.  If input is ok, then a value of True is returned after the
         '   input has been re-displayed in the control in the correct numeric format (as if input 
         '   is an integer, then all tenths, hundreths, etc. are removed from the input)
-        Dim inpOK As Boolean
         Dim msg As String
 
         Dim inpStr As String = cntrl.Text.Trim
@@ -126,8 +123,7 @@ Module FldValidation
             ' The box is rewritten from the parsed Double, so ".5" shows as "0.5".
             cntrl.Text = numVal.ToString             ' display in the control
         End If
-        inpOK = True
-        Return inpOK
+        Return True
     End Function
 
     '-----------------------------------------------------------------
@@ -141,7 +137,6 @@ Module FldValidation
         '   returns a value of False.  If input is ok, then a value of True is returned after the
         '   input has been re-displayed in the control in the correct numeric format (as if input 
         '   is an integer, then all tenths, hundreths, etc. are removed from the input)
-        Dim inpOK As Boolean
         Dim msg As String
         ' This overload has no control, so it neither refocuses nor rewrites anything. The caller
         ' must do both if needed.
@@ -174,8 +169,7 @@ Module FldValidation
                 Return False
             End If
         End If
-        inpOK = True
-        Return inpOK
+        Return True
     End Function
 
     '----------------------------------------------------------------- 

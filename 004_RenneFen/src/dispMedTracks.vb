@@ -20,8 +20,7 @@ Public Class dispMedTracks
                     ' copied. Every med matching both key and number adds its rows.
                     stud.Medz(s).Tracking.DateSort()
                     For t = 0 To stud.Medz(s).Tracking.Count - 1
-                        Dim trak = New dispMedTrack(stud.Medz(s).Tracking(t))
-                        MyBase.Add(trak)
+                        MyBase.Add(New dispMedTrack(stud.Medz(s).Tracking(t)))
                     Next
                 End If
             End If
@@ -269,8 +268,6 @@ rev_seq:
 
             Dim intIndexes(indx) As Integer                 'zero-based!
             Dim strItems(indx) As String
-            Dim ercd As Integer = 0
-            Dim ern As String = ""
 
             ' Keys are fixed-width strings so one string sort orders numbers and dates. Med_Key 7
             ' becomes "0007" and sorts before 12 as "0012", and 2.5 becomes "0002.500".
