@@ -721,7 +721,6 @@ Partial Public Class Admin
         If prog_ctrl Then Exit Sub
 
         Dim NewInit As String
-        Dim NewName As String
 
         NewInit = Get_cbo_SelectedText(cbo_NurseInits)
         NewInit = NewInit.ToUpper

@@ -186,7 +186,7 @@ Partial Public Class StudentInfo
 
 
     Private Sub Update_HtWt_Acanth(ht As Double, wt As Double, fromdate As Date)
-        Dim Gender As String, Percent As String, AvgText As String, CentText As String, Avg As String
+        Dim Gender As String, Percent As String, AvgText As String, CentText As String
         Dim eAge As Integer, yAge As Integer
         Dim HwData_Pull As Boolean
         Dim bgBrush As Brush
@@ -249,7 +249,7 @@ Partial Public Class StudentInfo
 
     End Sub
     Private Sub Update_HtWt_BP(ht As Double, wt As Double, fromdate As Date)
-        Dim Gender As String, Percent As String, AvgText As String, CentText As String, Avg As String
+        Dim Gender As String, Percent As String, AvgText As String, CentText As String
         Dim eAge As Integer, yAge As Integer
         Dim HwData_Pull As Boolean
         Dim bgBrush As Brush
@@ -340,7 +340,7 @@ Partial Public Class StudentInfo
 #Region " Visits"
     Private Function BuildVisitSelect() As String
         Dim prefix = " .Student_Key = ", Datecrit1 As String, Datecrit2 As String
-        Dim Datecrit As String, fromDate As Date, Typ As String
+        Dim Datecrit As String, fromDate As Date
         Dim v As String, SelectText As String
         Dim t = cur_stud.Student_Key
 

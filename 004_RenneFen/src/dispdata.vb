@@ -155,7 +155,7 @@ Public Class dispPrivs
         End If
     End Sub
     Public Sub SortByChecked() Implements NAV4_DBAcc.IdispList.SortByChecked
-        Dim last, last2, ndx As Integer
+        Dim last, ndx As Integer
         Dim aPriv As dispPriv
 
         last = 0
@@ -180,7 +180,7 @@ Public Class dispPrivs
         ' so repeated calls on one field alternate direction.
         Static prevReversed As Boolean = False
 
-        Dim ndx, last, last2 As Integer
+        Dim ndx, last As Integer
         Dim wasChecked As Boolean
         Dim hold_Strs() As String
         Dim hold_SortNdx() As Integer
@@ -306,7 +306,7 @@ Re_Sort:
     End Sub
 
     Public Sub SortBySelected() Implements NAV4_DBAcc.IdispList.SortBySelected
-        Dim last, last2, ndx As Integer
+        Dim last, ndx As Integer
         Dim aPriv As dispPriv
 
         last = 0
