@@ -108,19 +108,19 @@ Partial Public Class Admin
     End Function
 
     ''' <summary>
-    ''' The Static flag nb blocks re-entrance and is cleared in Finally, so every exit inside Try,
+    ''' The Static flag printBusy blocks re-entrance and is cleared in Finally, so every exit inside Try,
     ''' including the early Exit Sub paths, resets it. errloc records the last step reached and is
     ''' shown in the error message.
     ''' </summary>
     Private Sub PrintReport()
-        Static nb As Boolean ' 'non-busy', don't want re-entrance
+        Static printBusy As Boolean ' don't want re-entrance
         Dim errloc As Integer = 1, msg As String = ""
         Dim ndx As Integer, rptNum As Integer
         Dim rptBoxInfo As GenericReport = Nothing
-        If nb Then Exit Sub
+        If printBusy Then Exit Sub
 
         Try
-            nb = True : errloc = 1
+            printBusy = True : errloc = 1
             If lst_Reports.SelectedItems.Count = 0 Then
                 msg = "Please select the report that you want to create."
                 ShowMsg(msg, "Report Not Selected") : lst_Reports.Focus() : Exit Sub
@@ -153,7 +153,7 @@ Partial Public Class Admin
             End If
 
             errloc = 8 : rptBoxInfo = Build_SQL_Clauses(rptNum)
-            ' A Nothing result ends the run without a message; Finally still clears nb.
+            ' A Nothing result ends the run without a message; Finally still clears printBusy.
             errloc = 9 : If rptBoxInfo Is Nothing Then Exit Sub
 
             errloc = 10 : msg = "Form Letter"
@@ -222,7 +222,7 @@ Partial Public Class Admin
                 ex, "No remedy is available.", "Admin:PrintReport")
             If rethrow Then Throw
         Finally
-            rptBoxInfo = Nothing : nb = False
+            rptBoxInfo = Nothing : printBusy = False
         End Try
     End Sub
 
