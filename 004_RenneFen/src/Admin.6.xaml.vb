@@ -549,9 +549,9 @@ Partial Public Class Admin
                 ' database can be reached; the switch to it happens later, and only if the user
                 ' agrees.
                 src = NA_Globals.ConnectionStringMain
-                ' The 2 passed here is the same value written as Database_Type at the INI step
+                ' DBTypes.SQLServer here is the same 2 that is written as Database_Type at the INI step
                 ' below, so the connection tested is the one the program will use after a restart.
-                UserStr = GenDB.Build_ConnectionString(CShort(2), NA_Globals.IniFile)
+                UserStr = GenDB.Build_ConnectionString(DBTypes.SQLServer, NA_Globals.IniFile)
                 Try
                     DB_Access.EstablishConnection(UserStr)
                 Catch ex As Exception
@@ -596,8 +596,8 @@ Partial Public Class Admin
     ''' (the connection strings of database types 2 and 1 of the .ini file).
     ''' </summary>
     Private Sub Sync_DBs()
-        Dim netConn As String = GenDB.Build_ConnectionString(CShort(2), NA_Globals.IniFile)
-        Dim lclConn As String = GenDB.Build_ConnectionString(CShort(1), NA_Globals.IniFile)
+        Dim netConn As String = GenDB.Build_ConnectionString(DBTypes.SQLServer, NA_Globals.IniFile)
+        Dim lclConn As String = GenDB.Build_ConnectionString(DBTypes.MSAccess, NA_Globals.IniFile)
         If netConn.Length = 0 OrElse lclConn.Length = 0 Then
             ShowMsg("The network and local databases must both be set up in the configuration file.", "Cannot Synchronize")
             Return

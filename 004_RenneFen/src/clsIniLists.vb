@@ -41,7 +41,7 @@ Friend Class clsIniLists
 
         ' For DBType 1 nothing is loaded and iniAccs stays empty. GetSource then answers from
         ' numSchools alone.
-        If NA_Globals.DBType = 1 Then
+        If NA_Globals.DBType = DBTypes.MSAccess Then
             'If a demo version, just set alwaysUseLocal. Then set up the single
             '   item code table first (since we validate data entries before table is created)
             alwaysUseLocal = True
@@ -73,7 +73,7 @@ Friend Class clsIniLists
         '   ONLY have customer entries loaded from the database (or also check the server for those
         '   few items on the server.
         '*****************************************************************************************
-        lst = DB_Access.Get_from_Lists(1, "Backup", "UseServerSched", "Y")
+        lst = DB_Access.Get_from_Lists(DBTypes.MSAccess, "Backup", "UseServerSched", "Y")
         ' Backup keys are forced to local unless UseServerSched starts with Y or T. The added
         ' space keeps Substring from failing on an empty value, which counts as local.
         load_Local = Not ("YT".Contains(String.Concat(lst, " ").Substring(0, 1)))
