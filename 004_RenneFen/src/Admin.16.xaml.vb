@@ -409,8 +409,8 @@ Inherits System.Windows.Window
                     'identify information about the selected report
                     i1 = Get_lst_ItemKey(lst_Reports, itmRpts)
                     selRpt = Open_IRpts.Get_Rpt(i1)
-                    ' A report with AllowedSorts other than 0 enables the matched row below.
-                    allowSortOnly = (Not selRpt.AllowedSorts = 0)
+                    ' A report with AllowedSorts other than None enables the matched row below.
+                    allowSortOnly = (Not selRpt.AllowedSorts = INAReport.INASrtOrder.None)
                 End If
                 reportsProtected = False
                 ' Only these columns can show the "report on selected" checkbox, and only for the
