@@ -92,7 +92,7 @@ Partial Public Class Admin
                 CS_Current = CS_ColorSchemes(VIndx)
                 CS_name = CS_Current.CS_Name
 
-                If CurrentUser = 0 OrElse CurrentUser = UserType.StandAlone Then
+                If CurrentUser = UserType.NotDefined OrElse CurrentUser = UserType.StandAlone Then
                     If CS_Current.Status > 0 Then
                         cmd_Clr_SaveAs.Content = "_Save"
                         cmd_Clr_SaveAs.ToolTip = "Press this button to save this color scheme."

@@ -728,7 +728,7 @@ Partial Public Class ControlPanel
         Dim jtSchlCnt As Int32
 
 
-        If CurrentUser <> 0 Then
+        If CurrentUser <> UserType.NotDefined Then
             jtSchlCnt = allSchls.Count()
             If jtSchlCnt > 1 Then
                 prog_version &= "    Schools: " & allSchls.ListofActiveSchools

@@ -54,10 +54,10 @@ Partial Public Class Admin
             If (lst_Lists.SelectedIndex < 0) OrElse (lst_Lists.SelectedIndex >= lst_Lists.Items.Count) Then Exit Sub
             SelItmIndx = lst_List.SelectedIndex
             If Me.opt_ListType_0.IsChecked = True Then
-                ' AndAlso binds tighter than OrElse, so this reads as (CurrentUser = 0) OrElse
-                ' ((UserLevel <= 1 OrElse StandAlone) AndAlso access = 2). User 0 may always edit,
+                ' AndAlso binds tighter than OrElse, so this reads as (CurrentUser = NotDefined) OrElse
+                ' ((UserLevel <= 1 OrElse StandAlone) AndAlso access = 2). A NotDefined user may always edit,
                 ' and everyone else also needs "tADM_Lists" access level 2.
-                sub_prod = (CurrentUser = 0) OrElse ((NA_Globals.UserLevel <= 1) OrElse (CurrentUser = UserType.StandAlone)) AndAlso (UserAccess.GetAccess("tADM_Lists") = 2)
+                sub_prod = (CurrentUser = UserType.NotDefined) OrElse ((NA_Globals.UserLevel <= 1) OrElse (CurrentUser = UserType.StandAlone)) AndAlso (UserAccess.GetAccess("tADM_Lists") = 2)
                 txt_Edit.Tag = "Text"
                 If sub_prod Then
                     ' List key 3 is the Medications list, whose rows map to MedItem records.
@@ -186,10 +186,10 @@ Partial Public Class Admin
                     DisplayInfo.Text = .Description
                 End With
                 '------------------------------------------------------------
-                sub_prod = (CurrentUser = 0) OrElse ((NA_Globals.UserLevel <= 1) OrElse (CurrentUser = UserType.StandAlone)) AndAlso (UserAccess.GetAccess("tADM_Lists") = 2)
+                sub_prod = (CurrentUser = UserType.NotDefined) OrElse ((NA_Globals.UserLevel <= 1) OrElse (CurrentUser = UserType.StandAlone)) AndAlso (UserAccess.GetAccess("tADM_Lists") = 2)
                 ' The sub_prod just above groups the same as the one at the top of this
-                ' handler: (CurrentUser = 0) OrElse ((UserLevel <= 1 OrElse StandAlone) AndAlso
-                ' access = 2). Everyone but user 0 needs access level 2.
+                ' handler: (CurrentUser = NotDefined) OrElse ((UserLevel <= 1 OrElse StandAlone) AndAlso
+                ' access = 2). Everyone but a NotDefined user needs access level 2.
                 txt_Edit.IsReadOnly = Not sub_prod
                 cbo_Edit.IsReadOnly = Not sub_prod
                 If ListNm = "Data_Source" Then
