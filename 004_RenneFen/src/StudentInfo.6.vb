@@ -148,7 +148,7 @@ Partial Public Class StudentInfo
         Cols = txt.Split(">"c)
         If Cols.Length > 0 Then
           DxNdx = SharedFns.ParseInt(Cols(0), 0)
-          If DxNdx > 0 AndAlso DgsLst.Contains(CInt(DxNdx)) Then
+          If DxNdx > 0 AndAlso DgsLst.Contains(DxNdx) Then
             ' Only the last record is compared, so rows for one diagnosis merge only when they are
             ' adjacent. "3>12|4>9|3>15" gives three diagnosis records, two of them for diagnosis
             ' 3.
@@ -170,7 +170,7 @@ Partial Public Class StudentInfo
             If Cols.Length > 1 Then
               dxTxt = Cols(1)
               OutNdx = SharedFns.ParseInt(GetLeadingNos(dxTxt, True), 0)
-              If OutNdx > 0 AndAlso OtcmsLst.Contains(CInt(OutNdx)) Then
+              If OutNdx > 0 AndAlso OtcmsLst.Contains(OutNdx) Then
                 ' As with diagnoses, only the last outcome is compared. The indicators in brackets
                 ' are read only when the outcome record is new, so a repeated outcome row adds
                 ' just its intervention. For "3>12[1 2]>5[7 8]|3>12[9]>6" the result is diagnosis

@@ -506,7 +506,7 @@ Partial Public Class StudentInfo
                 cur_stud.School_No = SharedFns.ParseInt(quser)
             ElseIf cur_stud.School_No < 1 Then
                 ' With a single school, the student takes the local school number.
-                cur_stud.School_No = CShort(Lcl_School.School_No)
+                cur_stud.School_No = Lcl_School.School_No
             End If
             ' For a record not yet saved, the database access is pointed at the student's school
             ' before the insert.

@@ -104,7 +104,7 @@ Partial Public Class VisitDtl
 
             lbl_PFR_0.Background = CType(brush_Acceptable, Brush)
             lbl_PFR_1.Background = CType(brush_Required, Brush)
-            lbl_PFR_2.Background = CType(brush_Error, Brush)
+            lbl_PFR_2.Background = brush_Error
             lv_Complaints_0.Tag = ""
             lv_Complaints_1.Tag = ""
             lv_Interventions.Tag = ""
@@ -229,7 +229,7 @@ Partial Public Class VisitDtl
                             ' A birth date on or before 1/1/1940 is left blank.
                             If .Date_of_Birth > #1/1/1940# Then strDefault &= .Date_of_Birth.ToString("M/d/yy")
                             strDefault &= "    Student ID: " & .Student_ID
-                            If .School_No = 999 Then txt_Student.Background = CType(brush_Error, Brush)
+                            If .School_No = 999 Then txt_Student.Background = brush_Error
                         End With
                         If uiTrace Then Logit.LogMulti("VisitDtl.VisitDtl_Load: Student record loaded")
                     Else
