@@ -176,11 +176,11 @@ Partial Public Class VisitDtl
 
     Private Sub AssureNotesSet()
         'Compile details on this visit from Meds and Procs to enter into the Short Description for this visit.
-        Dim star As String = cur_visit.ShortDescrip.Trim
-        Dim start As String
-        Dim stop_ As String
+        Dim shortDesc As String = cur_visit.ShortDescrip.Trim
+        Dim explNotes As String
+        Dim medProcTxt As String
 
-        If star.Trim.Length > 0 Then
+        If shortDesc.Trim.Length > 0 Then
             Dim indx As Integer
 
             Dim chk As Integer = 0
@@ -196,65 +196,65 @@ Partial Public Class VisitDtl
 
                 'Remove "Med given(xxx)  y; Daily med(xxx)  y; Procedure(xxx)  y" from Short Descrip 
                 '  since it will be recreated below as needed (xxx is the med code, y is Intervention)
-                indx = star.IndexOf(looktxt)
+                indx = shortDesc.IndexOf(looktxt)
                 Do While indx > -1
                     ' "Med given(" is 10 characters and "Daily med (" is 11, so indx + 9 + chk is
                     ' the position of the opening paren in both passes. For example, with "Med
                     ' given(X)" at indx 0 the paren is at 9, and with "Daily med (X)" it is at 10.
-                    endndx = FindClosingParen(star, indx + 9 + chk, "~")
+                    endndx = FindClosingParen(shortDesc, indx + 9 + chk, "~")
                     If endndx = -1 Then
                         ' With no closing paren found, the rest of the text from the label onward
                         ' is dropped.
-                        endndx = star.Length - 1
+                        endndx = shortDesc.Length - 1
                     End If
                     ' Cuts out everything from the label through its closing paren. The appended
                     ' space keeps the start index in range when endndx is the last character. Any
                     ' leftover space is trimmed below.
-                    star = star.Substring(0, indx) & (star & " ").Substring(endndx + 1)
-                    indx = star.IndexOf(looktxt)
+                    shortDesc = shortDesc.Substring(0, indx) & (shortDesc & " ").Substring(endndx + 1)
+                    indx = shortDesc.IndexOf(looktxt)
                 Loop
                 chk += 1
             Loop While chk < 2
 
             'Remove "Procedure(xxx)" from Short Descrip since it will be recreated below as needed  
-            indx = star.IndexOf("Procedure(")
+            indx = shortDesc.IndexOf("Procedure(")
             Do While indx > -1
                 ' "Procedure(" is 10 characters, so indx + 9 is its opening paren.
-                endndx = FindClosingParen(star, indx + 9, "~")
+                endndx = FindClosingParen(shortDesc, indx + 9, "~")
                 If endndx = -1 Then
-                    endndx = star.Length - 1
+                    endndx = shortDesc.Length - 1
                 End If
-                star = star.Substring(0, indx) & (star & " ").Substring(endndx + 1)
-                indx = star.IndexOf("Procedure(")
+                shortDesc = shortDesc.Substring(0, indx) & (shortDesc & " ").Substring(endndx + 1)
+                indx = shortDesc.IndexOf("Procedure(")
             Loop
         End If
-        star = star.Trim
+        shortDesc = shortDesc.Trim
 
         ' Removing the med and procedure entries can leave leading semicolons. Strip them so the
         ' summary does not start with one.
-        Do While star.StartsWith(";")
-            star = (star & " ").Substring(1).Trim
+        Do While shortDesc.StartsWith(";")
+            shortDesc = (shortDesc & " ").Substring(1).Trim
         Loop
 
-        start = cur_visit.Student_Explanation.Trim & cur_visit.Notes.Trim
-        stop_ = MedProcText(star, start)
+        explNotes = cur_visit.Student_Explanation.Trim & cur_visit.Notes.Trim
+        medProcTxt = MedProcText(shortDesc, explNotes)
 
         ' This fallback applies only when the explanation, notes, rebuilt text and remaining
         ' summary are all empty. It then uses the interventions of the first med record only.
-        If start.Length = 0 AndAlso stop_.Length = 0 AndAlso star.Length = 0 AndAlso
+        If explNotes.Length = 0 AndAlso medProcTxt.Length = 0 AndAlso shortDesc.Length = 0 AndAlso
             meds_lst.Count > 0 Then
             'Not short descrip. Must be revision
             If Not meds_lst(0).Interventions.Length = 0 Then
-                stop_ = meds_lst(0).Interventions
+                medProcTxt = meds_lst(0).Interventions
                 ' Brackets become separators, e.g. "[A][B]" turns into "A; B; " before StrDeb.
-                stop_ = StrDeb(stop_.Replace("[", "").Replace("]", "; "))
+                medProcTxt = StrDeb(medProcTxt.Replace("[", "").Replace("]", "; "))
             End If
         End If
 
         ' Under Option Compare Text this <> ignores case. A change that only alters letter case is
         ' not written back and does not set "Log".
-        If cur_visit.ShortDescrip <> (star & "  " & stop_.Trim).Trim Then
-            cur_visit.ShortDescrip = (star & "  " & stop_.Trim).Trim
+        If cur_visit.ShortDescrip <> (shortDesc & "  " & medProcTxt.Trim).Trim Then
+            cur_visit.ShortDescrip = (shortDesc & "  " & medProcTxt.Trim).Trim
             Me("Log") = True
         End If
 
