@@ -561,13 +561,13 @@ Partial Class StudentInfo
     ''' January and 2 for March.
     ''' </summary>
     Private Sub reorderImmDoses(ByRef immz As Immunizations, immCod As Short)
-        Dim deadSk As New List(Of Integer)
+        Dim keptIdx As New List(Of Integer)
         Dim dates As New Collection(Of String)
         Dim rplLp As Integer
         Dim sDt As String
 
         ' Walking backwards means that on a duplicate date, the record with the higher index is
-        ' kept. Each index already stored in deadSk is above the one removed, so every stored
+        ' kept. Each index already stored in keptIdx is above the one removed, so every stored
         ' index drops by one.
         For indx = immz.Count - 1 To 0 Step -1
             If immz(indx).Immuniz_Code = immCod Then
@@ -577,16 +577,16 @@ Partial Class StudentInfo
                 sDt = dt.ToString("yyyyMMdd")
                 If dates.Contains(sDt) Then
                     immz.RemoveAt(indx)
-                    For rplLp = 0 To deadSk.Count - 1
-                        deadSk(rplLp) -= 1
+                    For rplLp = 0 To keptIdx.Count - 1
+                        keptIdx(rplLp) -= 1
                     Next
                 ElseIf dates.Count = 0 Then
-                    deadSk.Add(indx)
+                    keptIdx.Add(indx)
                     dates.Add(sDt)
                 Else
-                    ' Inserting at the front keeps deadSk and dates in ascending index order and
+                    ' Inserting at the front keeps keptIdx and dates in ascending index order and
                     ' paired position for position.
-                    deadSk.Insert(0, indx)
+                    keptIdx.Insert(0, indx)
                     dates.Insert(0, sDt)
                 End If
             End If
@@ -597,7 +597,7 @@ Partial Class StudentInfo
             For indx = 0 To dates.Count - 1
                 ' A dose's Treatment_No is its date's 1-based rank among the distinct dates kept
                 ' for this vaccine.
-                immz(deadSk(indx)).Treatment_No = CShort(sortDates.IndexOf(dates(indx)) + 1)
+                immz(keptIdx(indx)).Treatment_No = CShort(sortDates.IndexOf(dates(indx)) + 1)
             Next
             immz.Sort()
         End If
