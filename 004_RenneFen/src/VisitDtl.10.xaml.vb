@@ -577,7 +577,7 @@ Good_Day:
                     ' "Sliding" as its dosage.
                     If String.Compare(the_dosage, "Sliding", True) = 0 AndAlso Not med_prev_expired Then 'sliding scale med; get dosage info
                         Dim tim As Integer = Cur_Med.Med_Time
-                        Dim tin As Integer = 0
+                        Dim bgReading As Integer = 0
                         Dim diff As Integer = 0
                         ' With no med time yet, two is added to Time_In as the time passed to the
                         ' scale calculation.
@@ -587,7 +587,7 @@ Good_Day:
                         ' MoreData gives the limit, and it defaults to 0 when it does not parse.
                         For x = 0 To spcls_lst.Count - 1
                             If spcls_lst(x).Visit_Type.ToUpper = "DIABETES" AndAlso spcls_lst(x).Measure_1 > 0 Then
-                                tin = spcls_lst(x).Measure_1            'grab first ta value
+                                bgReading = spcls_lst(x).Measure_1            'grab first ta value
                                 diff = ParseInt(spcls_lst(x).MoreData, 0)     'and insulin limit, if any (optional)
                                 Exit For
                             End If
@@ -596,7 +596,7 @@ Good_Day:
                         ' The combined Med_No is split into its upper part and its remainder; for
                         ' example 30002 is passed as 3 and 2.
                         Dim dur As Decimal = CalcSlidingScale(Cur_Med.Student_Key, Cur_Med.Med_Key, Cur_Med.Med_No \ 10000,
-                                                              Cur_Med.Med_No Mod 10000, tim, tin, diff)
+                                                              Cur_Med.Med_No Mod 10000, tim, bgReading, diff)
                         ' A result of -3 cancels the selection. Resetting ItemsSource makes the
                         ' list redraw with the item unchecked.
                         If dur = -3 Then                    'process adjustments underway; DC this process
