@@ -66,14 +66,14 @@ Partial Public Class StudentInfo
         dg_Procs.CurrentCellChanged,
         dg_IHPs.CurrentCellChanged
 
-        Dim udrw As DataGrid
+        Dim dg As DataGrid
 
-        udrw = CType(sender, DataGrid)
+        dg = CType(sender, DataGrid)
         ' With no current column there is no cell to describe or refocus.
-        If udrw.CurrentColumn Is Nothing Then
+        If dg.CurrentColumn Is Nothing Then
             Exit Sub
         End If
-        Select Case udrw.Name
+        Select Case dg.Name
             Case "dg_ScrnHist"
                 Dim scrnDsp As dispScrnRec
                 Dim termColumn As Integer
@@ -362,7 +362,7 @@ Partial Public Class StudentInfo
 
 
         End Select
-        udrw = Nothing
+        dg = Nothing
     End Sub
 
     ''' <summary>
