@@ -1154,7 +1154,7 @@ Public Class ToDo_Clock
         Dim sKeyStr As String
         Dim entry_ceiling As Integer
         Dim entry_ptr As Integer
-        Dim devStu As Integer
+        Dim studIdx As Integer
 
 
         ' Only checked items are handled, and the check is cleared first so the row does not stay
@@ -1191,9 +1191,9 @@ Public Class ToDo_Clock
                     Form2Front(My.Application.Windows(entry_ptr))
                 Else
                     ' Nothing opens if the student key is not in studlst_All.
-                    devStu = studlst_All.Find_Index(itm.Key)
-                    If devStu >= 0 Then
-                        Dim wndtgl As String = studlst_All.Item(devStu).Student_Name
+                    studIdx = studlst_All.Find_Index(itm.Key)
+                    If studIdx >= 0 Then
+                        Dim wndtgl As String = studlst_All.Item(studIdx).Student_Name
                         wndtgl &= "|" & sKeyStr
                         Call Send2Detail(itm.Key, CShort("0" & (itm.Tag & " ").Substring(1).Trim))
                         ' Visits marked "On-Going" stay on the clock after they are opened.
