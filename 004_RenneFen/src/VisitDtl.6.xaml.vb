@@ -718,11 +718,11 @@ Partial Public Class VisitDtl
         Dim vMedDose As dispMedDose = disp_MedDoses(selIndex)
         ' Notes are saved only for a checked dose.
         If Not vMedDose.IsChecked Then Exit Sub
-        Dim LPC As Visit_Med = Me.Set_CurMed(vMedDose)
+        Dim visMed As Visit_Med = Me.Set_CurMed(vMedDose)
         Dim the_Str As String = txt_Med_Notes.Text.Trim
-        If LPC.Notes = the_Str Then Exit Sub
-        LPC.Notes = the_Str
-        LPC = Nothing
+        If visMed.Notes = the_Str Then Exit Sub
+        visMed.Notes = the_Str
+        visMed = Nothing
         Me("Med") = True
         Me.Set_Buttons()
     End Sub
@@ -743,12 +743,12 @@ Partial Public Class VisitDtl
         If selIndex = -1 Then Exit Sub
         Dim vProcDtl As dispProcDtl = disp_ProcDtls(selIndex)
         If Not vProcDtl.IsChecked Then Exit Sub
-        Dim LPC As Visit_Proc = Me.Set_CurProc(vProcDtl)
+        Dim visProc As Visit_Proc = Me.Set_CurProc(vProcDtl)
         ' Procedure notes are stored untrimmed, so a change in spaces alone counts as a change.
         Dim the_Str As String = txt_Proc_Notes.Text
-        If LPC.Notes = the_Str Then Exit Sub
-        LPC.Notes = the_Str
-        LPC = Nothing
+        If visProc.Notes = the_Str Then Exit Sub
+        visProc.Notes = the_Str
+        visProc = Nothing
         Me("Proc") = True
         Me.Set_Buttons()
     End Sub
