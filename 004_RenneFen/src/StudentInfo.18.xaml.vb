@@ -31,7 +31,6 @@ Partial Public Class StudentInfo
     ' 5/05/16 Disable data-entry when viewing a prehistoric site.
 
     Dim iRow As Integer
-    Dim col As Integer
     Dim mTrk As New dispMedTrack
 
     If e.Key = Key.Up OrElse e.Key = Key.Down Then
@@ -194,7 +193,7 @@ Partial Public Class StudentInfo
     ' 5/05/16 Disable data-entry when viewing a prehistoric site.
 
     Dim sNew As String = ""
-    Dim iRslt As Integer, iCol As Integer
+    Dim iCol As Integer
     Dim mTrk As New dispMedTrack
 
     If Me.dg_MedTrack.IsReadOnly Then Return

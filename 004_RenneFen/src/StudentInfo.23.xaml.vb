@@ -391,7 +391,7 @@ Partial Public Class StudentInfo
         '  3. Set lvFillList, one digit per listview in use
         ' lvFillList values:  0=ins_type,1=customs,2 =custom2,3=custom4     [these are the indices of disp_SL_CustomX]
         '=================================================================================================================
-        Dim listname As String, listHdr As String
+        Dim listname As String
         Dim listnum As Integer = 0
 
         'Setup listview#0 with the one list=Ins_type. We want this first.

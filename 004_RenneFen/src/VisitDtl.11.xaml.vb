@@ -861,7 +861,6 @@ Partial Public Class VisitDtl
                     opt_Type_1.Checked
         Dim Indx As Integer
         Dim chkd As RadioButton
-        Dim tmp As Integer
 
         Indx = -1
         chkd = Nothing

@@ -587,7 +587,6 @@ Partial Public Class VisitDtl
             Dim pu_str As String = txt_BPWeight.Text
             If pu_str.Length = 0 Then pu_str = "0"
             Dim value As Double = ParseDbl(pu_str) Mod 1000
-            Dim pw_str As String
             Dim pr_str As String
             Dim pp_str As String
             If value = 0 Then

@@ -293,7 +293,6 @@ Public Class uc_Docs
 
    Private Sub cmd_FindDocu_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles cmd_FindDocu.Click
       Dim fullFname As String
-      Dim FnOnly As String
       Dim FnExt As String
       Dim specDir As String = ""
       Dim WillBeDirSpec As String = ""
