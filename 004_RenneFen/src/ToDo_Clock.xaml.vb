@@ -1193,8 +1193,6 @@ Public Class ToDo_Clock
                     ' Nothing opens if the student key is not in studlst_All.
                     studIdx = studlst_All.Find_Index(itm.Key)
                     If studIdx >= 0 Then
-                        Dim wndtgl As String = studlst_All.Item(studIdx).Student_Name
-                        wndtgl &= "|" & sKeyStr
                         Call Send2Detail(itm.Key, CShort("0" & (itm.Tag & " ").Substring(1).Trim))
                         ' Visits marked "On-Going" stay on the clock after they are opened.
                         If Not itm.Text.Contains("On-Going") Then
@@ -1312,12 +1310,10 @@ Public Class ToDo_Clock
     ''' <remarks>NOTE: To-Dos with a status of "Completed" or "Cancelled" only turn up 
     ''' when a wider timeframe is selected.</remarks>
     Private Sub Load_Types()
-        Dim sk As Integer
         Dim Vdta As String
         Dim dv As dispVisit
         Dim td_sel As String
         Dim TD_SelectInx As Integer
-        Dim td_Typ As String
         Dim schlStr As String
         Dim chkType As Boolean
         Static in_Load_Types As Boolean = False
