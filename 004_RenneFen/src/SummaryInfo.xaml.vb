@@ -160,7 +160,7 @@ Partial Public Class StudentInfo
 
         e.Handled = True
         If Looping OrElse prog_ctrl OrElse StartUp_Shutdown OrElse Me.cbo_AA2.IsReadOnly Then Exit Sub
-        If NA_Globals.UserLevel = AccessLevel.ViewOnly Then     '17.06.27     INC0048098
+        If NA_Globals.UserLevel = AccessLevel.ViewOnly Then     '17.06.27
             Exit Sub
         End If
         Try
