@@ -173,12 +173,12 @@ Partial Class StudentInfo
             tab_SI_Immunizations.Foreground = tab_SI_General.Foreground
         Else
             Dim SomeDue As Boolean = False
-            Dim SomePastDue As Boolean = False
-            Dim RetBool3 As Boolean = False
+            Dim hasExemption As Boolean = False
+            Dim hasNonComp As Boolean = False
             tab_SI_Immunizations.FontWeight = FontWeights.Bold
-            disp_Imms.Load(cur_stud, Date.Today, ImmNotes, SomeDue, SomePastDue, RetBool3)
-            ' RetBool3 takes priority over SomeDue, so brush_Error wins over brush_Required.
-            If RetBool3 Then
+            disp_Imms.Load(cur_stud, Date.Today, ImmNotes, SomeDue, hasExemption, hasNonComp)
+            ' hasNonComp takes priority over SomeDue, so brush_Error wins over brush_Required.
+            If hasNonComp Then
                 tab_SI_Immunizations.Foreground = brush_Error
             ElseIf SomeDue Then
                 tab_SI_Immunizations.Foreground = brush_Required
