@@ -110,13 +110,13 @@ Partial Public Class VisitDtl
     Private Sub PeakFlow_Ranges(num As Integer)
         If num > 79 Then ' it only applies to six years and older
             Dim ans As String
-            ' Bands split at 90% and 50% of num. For num 300: pchild 270 and phalf 150 give
+            ' Bands split at 90% and 50% of num. For num 300: pNinety 270 and phalf 150 give
             ' "271-300", "151-270" and "0-150". num 79 or less clears all three labels.
-            Dim pchild As Double = RoundNum(num * 0.9, 1)
+            Dim pNinety As Double = RoundNum(num * 0.9, 1)
             Dim phalf As Double = RoundNum(num * 0.5, 1)
-            ans = (pchild + 1).ToString("##0") & "-" & num.ToString
+            ans = (pNinety + 1).ToString("##0") & "-" & num.ToString
             lbl_PFR_0.Content = ans
-            ans = (phalf + 1).ToString("##0") & "-" & pchild.ToString("##0")
+            ans = (phalf + 1).ToString("##0") & "-" & pNinety.ToString("##0")
             lbl_PFR_1.Content = ans
             ans = "0-" & phalf.ToString("##0")
             lbl_PFR_2.Content = ans
