@@ -27,7 +27,7 @@ Partial Public Class StudentInfo
         ' make sure we don't reenter the method.
         If inMethod Then Return
 
-        Dim fName As Boolean
+        Dim backupRestored As Boolean
         Dim Ret_Stat As Boolean
         Dim Err_Msg As String
         Dim loc As Integer = 0
@@ -38,7 +38,7 @@ Partial Public Class StudentInfo
                 Logit.LogMulti("StudentInfo.cbo_Students_SelectionChanged: Entering.")
             End If
 
-            fName = False
+            backupRestored = False
             e.Handled = True
 
             ' This is a single-pass block. Exit Do skips the title and tab refill but still runs
@@ -454,7 +454,7 @@ Partial Public Class StudentInfo
 
                             loc = 53
                             ' make sure that any undeleted record is restored
-                            fName = Check4BackupRec(cur_stud)
+                            backupRestored = Check4BackupRec(cur_stud)
 
                             Set_Access(NA_Globals.UserLevel)
 
@@ -603,7 +603,7 @@ Partial Public Class StudentInfo
                 loc = 65
                 ' This marks the whole form as changed only when a backup record was restored into
                 ' it.
-                StudRecModified("All") = fName
+                StudRecModified("All") = backupRestored
             Loop While False
 
             If uiTrace Then
@@ -618,7 +618,7 @@ Partial Public Class StudentInfo
 
             loc = 66
             ' reset all changed values in the current tab, deleting local backup data.
-            If Not fName Then
+            If Not backupRestored Then
                 If uiTrace Then
                     Logit.LogMulti("StudentInfo.cbo_Students_SelectionChanged: Deleting local backup record.")
                 End If
