@@ -1078,7 +1078,7 @@ Public Module State_ImmReqs
         Dim caseNum As Integer
         ' Codes 2, 12 and 22 all reduce to 2 under Mod 10, the non-medical code in the table
         ' below. Any of them counts as a non-medical exemption.
-        Dim x3 As Boolean = tcol.Contains(2) OrElse tcol.Contains(12) OrElse tcol.Contains(22)
+        Dim nonMedEx As Boolean = tcol.Contains(2) OrElse tcol.Contains(12) OrElse tcol.Contains(22)
 
         ' With an empty list no branch sets another value and the loop below does nothing, so the
         ' result is Not_Reqd.
@@ -1095,13 +1095,13 @@ Public Module State_ImmReqs
             caseNum = NAV4_DBAcc.ImmVaccine.Category.Insufficient
         ElseIf tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Incomplete) Then
             caseNum = NAV4_DBAcc.ImmVaccine.Category.Incomplete
-        ElseIf x3 AndAlso (Not tcol.Contains(3)) AndAlso (Not tcol.Contains(4)) Then
+        ElseIf nonMedEx AndAlso (Not tcol.Contains(3)) AndAlso (Not tcol.Contains(4)) Then
             caseNum = NAV4_DBAcc.ImmVaccine.Category.Non_Med '2
-        ElseIf tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.No_Record) AndAlso (Not x3) AndAlso (Not tcol.Contains(3)) AndAlso (Not tcol.Contains(4)) AndAlso (Not tcol.Contains(5)) AndAlso (Not tcol.Contains(6)) Then
+        ElseIf tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.No_Record) AndAlso (Not nonMedEx) AndAlso (Not tcol.Contains(3)) AndAlso (Not tcol.Contains(4)) AndAlso (Not tcol.Contains(5)) AndAlso (Not tcol.Contains(6)) Then
             caseNum = NAV4_DBAcc.ImmVaccine.Category.No_Record
-        ElseIf tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Up_To_Date) AndAlso (Not x3) AndAlso (Not tcol.Contains(3)) AndAlso (Not tcol.Contains(4)) AndAlso (Not tcol.Contains(7)) Then
+        ElseIf tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Up_To_Date) AndAlso (Not nonMedEx) AndAlso (Not tcol.Contains(3)) AndAlso (Not tcol.Contains(4)) AndAlso (Not tcol.Contains(7)) Then
             caseNum = NAV4_DBAcc.ImmVaccine.Category.Up_To_Date
-        ElseIf tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Complete) AndAlso (Not x3) AndAlso (Not tcol.Contains(3)) AndAlso (Not tcol.Contains(4)) AndAlso (Not tcol.Contains(7)) Then
+        ElseIf tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Complete) AndAlso (Not nonMedEx) AndAlso (Not tcol.Contains(3)) AndAlso (Not tcol.Contains(4)) AndAlso (Not tcol.Contains(7)) Then
             caseNum = NAV4_DBAcc.ImmVaccine.Category.Complete
         Else
             ' Fallback when no rule above matched. Codes reduce with Mod 10, no-record-like 0 is
