@@ -1095,13 +1095,13 @@ Public Module State_ImmReqs
             caseNum = NAV4_DBAcc.ImmVaccine.Category.Insufficient
         ElseIf tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Incomplete) Then
             caseNum = NAV4_DBAcc.ImmVaccine.Category.Incomplete
-        ElseIf nonMedEx AndAlso (Not tcol.Contains(3)) AndAlso (Not tcol.Contains(4)) Then
+        ElseIf nonMedEx AndAlso (Not tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Insufficient)) AndAlso (Not tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Incomplete)) Then
             caseNum = NAV4_DBAcc.ImmVaccine.Category.Non_Med '2
-        ElseIf tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.No_Record) AndAlso (Not nonMedEx) AndAlso (Not tcol.Contains(3)) AndAlso (Not tcol.Contains(4)) AndAlso (Not tcol.Contains(5)) AndAlso (Not tcol.Contains(6)) Then
+        ElseIf tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.No_Record) AndAlso (Not nonMedEx) AndAlso (Not tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Insufficient)) AndAlso (Not tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Incomplete)) AndAlso (Not tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Up_To_Date)) AndAlso (Not tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Complete)) Then
             caseNum = NAV4_DBAcc.ImmVaccine.Category.No_Record
-        ElseIf tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Up_To_Date) AndAlso (Not nonMedEx) AndAlso (Not tcol.Contains(3)) AndAlso (Not tcol.Contains(4)) AndAlso (Not tcol.Contains(7)) Then
+        ElseIf tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Up_To_Date) AndAlso (Not nonMedEx) AndAlso (Not tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Insufficient)) AndAlso (Not tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Incomplete)) AndAlso (Not tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.No_Record)) Then
             caseNum = NAV4_DBAcc.ImmVaccine.Category.Up_To_Date
-        ElseIf tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Complete) AndAlso (Not nonMedEx) AndAlso (Not tcol.Contains(3)) AndAlso (Not tcol.Contains(4)) AndAlso (Not tcol.Contains(7)) Then
+        ElseIf tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Complete) AndAlso (Not nonMedEx) AndAlso (Not tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Insufficient)) AndAlso (Not tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.Incomplete)) AndAlso (Not tcol.Contains(NAV4_DBAcc.ImmVaccine.Category.No_Record)) Then
             caseNum = NAV4_DBAcc.ImmVaccine.Category.Complete
         Else
             ' Fallback when no rule above matched. Codes reduce with Mod 10, no-record-like 0 is
