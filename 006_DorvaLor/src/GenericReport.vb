@@ -66,8 +66,8 @@ Imports NAV4_DBAcc.SharedFns
 
     Public Sub init()
         activeRpt = New NABaseRpt
-        rptyp = 0
-        subtyp = 0
+        rptyp = INAReport.INARptType.None
+        subtyp = INAReport.INARptSubType.None
         lvl = 0
         rptnam = ""
         ttl = ""
@@ -97,8 +97,8 @@ Imports NAV4_DBAcc.SharedFns
         sqlClause_OrdrBy = ""
         addr = ""
         body = ""
-        dest = 1
-        expFmt = 2
+        dest = INAReport.INADestination.naViewer
+        expFmt = INAReport.INARptFormat.Html
         '
         '** we will use "rptxxx.htm" for report filenames as a default for the time
         ' being.  The filename must be specified at report generation time.

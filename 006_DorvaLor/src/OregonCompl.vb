@@ -55,8 +55,8 @@ Public Class clsIOregonComplSub3
         MyBase.ActiveReport = Nothing
         MyBase.ReportName = "OregonComplSub3"
 
-        ReportType = 16
-        ReportSubType = 0
+        ReportType = INAReport.INARptType.naImmunization
+        ReportSubType = INAReport.INARptSubType.None
 
         SubReportNo = 0
 

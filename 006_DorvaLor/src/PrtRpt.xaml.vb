@@ -622,12 +622,12 @@ Public Class PrtRpt
             If Opt_Dest_0.IsChecked Then
                 ' The destination codes are 1 for screen, 2 for printer and 4 for file. The same
                 ' values are combined as bits for the e-mail copy further down.
-                RptIParms.Destination = 1
+                RptIParms.Destination = INAReport.INADestination.naViewer
             ElseIf Opt_Dest_1.IsChecked Then
-                RptIParms.Destination = 2
+                RptIParms.Destination = INAReport.INADestination.Printer
                 prtName = pName
             ElseIf Opt_Dest_2.IsChecked Then
-                RptIParms.Destination = 4
+                RptIParms.Destination = INAReport.INADestination.ToDisk
                 sPrivWho = txt_Filename.Text.Trim
                 If sPrivWho.Length = 0 Then
                     sPrivWho = AppPath_data & "Reports\NA_Rpt_" & System.DateTime.Now.ToString("yy-MM-dd_HH-mm-ss")
@@ -636,21 +636,21 @@ Public Class PrtRpt
                 ' These export codes do not follow the option indices: txt is 0 and rtf is 1. If
                 ' no format is checked, the previous ExportFmt is kept.
                 If Opt_Exts_0.IsChecked Then
-                    RptIParms.ExportFmt = 1
+                    RptIParms.ExportFmt = INAReport.INARptFormat.Rtf
                 ElseIf Opt_Exts_1.IsChecked Then
-                    RptIParms.ExportFmt = 0
+                    RptIParms.ExportFmt = INAReport.INARptFormat.Text
                 ElseIf Opt_Exts_2.IsChecked Then
-                    RptIParms.ExportFmt = 2
+                    RptIParms.ExportFmt = INAReport.INARptFormat.Html
                 ElseIf Opt_Exts_3.IsChecked Then
-                    RptIParms.ExportFmt = 3
+                    RptIParms.ExportFmt = INAReport.INARptFormat.Pdf
                 ElseIf Opt_Exts_4.IsChecked Then
-                    RptIParms.ExportFmt = 4
+                    RptIParms.ExportFmt = INAReport.INARptFormat.Excel
                 ElseIf Opt_Exts_5.IsChecked Then
-                    RptIParms.ExportFmt = 5
+                    RptIParms.ExportFmt = INAReport.INARptFormat.Tiff
                 End If
 
             Else
-                RptIParms.Destination = 1
+                RptIParms.Destination = INAReport.INADestination.naViewer
             End If
             If chk_RptCrit.IsChecked Then
                 Dim newpar As GenericReport = clsRptList.Get_RptByName("rptCrit")
@@ -801,7 +801,7 @@ Public Class PrtRpt
                     End If
                     ' When the user already chose File, that file is attached as is. Otherwise a
                     ' separate time-stamped HTML or PDF file is produced just for the e-mail.
-                    If RptIParms.Destination = 4 Then            ' attach this file
+                    If RptIParms.Destination = INAReport.INADestination.ToDisk Then            ' attach this file
                         emFN = RptIParms.FileName.Trim
                     Else
                         emFN = RptStuf.AppPath_data & "Reports\"
@@ -813,17 +813,17 @@ Public Class PrtRpt
 
                         ' PDF is the default, because SetUp_Emails checks Opt_Email_PDF.
                         If Opt_Email_HTML.IsChecked Then
-                            RptIParms.ExportFmt = 2   'HTML
+                            RptIParms.ExportFmt = INAReport.INARptFormat.Html
                             emFN = emFN & ".HTML"
                         Else
-                            RptIParms.ExportFmt = 3   'pdf
+                            RptIParms.ExportFmt = INAReport.INARptFormat.Pdf
                             emFN = emFN & ".PDF"
                         End If
                         RptIParms.FileName = emFN
                         ' Destination is used as bit flags, so screen (1) plus file output becomes
                         ' 1 Or 4 = 5, and printer becomes 2 Or 4 = 6. The report is shown or
                         ' printed and also written to the file that gets attached.
-                        RptIParms.Destination = RptIParms.Destination Or 4
+                        RptIParms.Destination = RptIParms.Destination Or INAReport.INADestination.ToDisk
                     End If ' attach this file
                 End If ' valid e-mail address
             End If ' has sender e-mail
