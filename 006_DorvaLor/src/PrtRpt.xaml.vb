@@ -1465,7 +1465,7 @@ Public Class PrtRpt
         Dim smptPswd As String
         Dim smptID As String
         Try
-            Dim nof_addr() As String
+            Dim toAddrs() As String
             Dim indx As Integer
             Dim SmptPort As Integer
 
@@ -1480,9 +1480,9 @@ Public Class PrtRpt
                 .CC.Add(emFrom)
                 .SendTo = New List(Of String)
                 ' The recipient string is split on ";" and blank entries are skipped.
-                nof_addr = emList.Split(";"c)
-                For indx = 0 To nof_addr.GetUpperBound(0)
-                    emErr = nof_addr(indx).Trim
+                toAddrs = emList.Split(";"c)
+                For indx = 0 To toAddrs.GetUpperBound(0)
+                    emErr = toAddrs(indx).Trim
                     If emErr.Length > 0 Then
                         .SendTo.Add(emErr)
                     End If

@@ -145,7 +145,7 @@ Partial Public Module Share_Rpts
             Try
                 ' The object is built only to test the format; the constructor throws on a
                 ' malformed address.
-                Dim barr As New System.Net.Mail.MailAddress(emAddr)
+                Dim parsedAddr As New System.Net.Mail.MailAddress(emAddr)
                 Return True
             Catch ex As Exception
                 Return False

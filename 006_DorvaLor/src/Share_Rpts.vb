@@ -49,7 +49,7 @@ Partial Public Module Share_Rpts
     End Function
 
     Public Function BloodSugar2Number(ByVal inpStr As String) As Integer
-        Dim bs As Integer, pfxStr As Integer = 0
+        Dim bs As Integer, plusAdd As Integer = 0
 
         inpStr = inpStr.Replace(" ", "").ToUpper()
         If inpStr.Length = 0 Then Return 0
@@ -62,7 +62,7 @@ Partial Public Module Share_Rpts
         ' "250+" becomes 1250 and "40-" becomes -40.
         If inpStr.Contains("+") Then
             inpStr = inpStr.Replace("+", "")
-            pfxStr = 1000
+            plusAdd = 1000
         ElseIf inpStr.Contains("-") Then
             inpStr = "-" & inpStr.Replace("-", "")
         End If
@@ -73,7 +73,7 @@ Partial Public Module Share_Rpts
         If bs = -999999 Then
             Return 0
         Else
-            Return bs + pfxStr
+            Return bs + plusAdd
         End If
     End Function
 
