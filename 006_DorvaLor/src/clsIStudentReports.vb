@@ -716,7 +716,7 @@ Public Class clsIVisit_Attendance : Inherits GenericReport
                 ' DISTINCT requires for every ORDER BY column.
                 tmpHead = "Select Distinct " & Share_Rpts.DistinctWithSort(Select_String, sortClause)
 
-                'Need to handle epic-2565 sorting bug - adjust sort
+                'Need to handle sorting bug - adjust sort
                 If sortClause.Length > 0 Then
                     ' The checks are substring matches that ignore case, so any sort column
                     ' containing 'visit_date' or 'time_in' counts as present. Example: 'Order
@@ -835,7 +835,7 @@ Public Class clsIVisit_Dtl : Inherits GenericReport
 
                 Dim sortClause As String = sqlClause_OrderBy
 
-                'Need to handle epic-2565 sorting bug - adjust sort
+                'Need to handle sorting bug - adjust sort
                 If sortClause.Length > 0 Then
                     If sortClause.ToLower.Contains("visit_date") = False Then
                         sortClause &= ", " & tLog & "Visit_Date desc"
@@ -974,7 +974,7 @@ Public Class clsIVisit_Mid : Inherits GenericReport
                 'Was having problems with DISTINCT
                 tmp = "Select Distinct " & Share_Rpts.DistinctWithSort(Select_String, sortClause)
 
-                'Need to handle epic-2565 sorting bug - adjust sort
+                'Need to handle sorting bug - adjust sort
                 If sortClause.Length > 0 Then
                     If sortClause.ToLower.Contains("visit_date") = False Then
                         sortClause &= ", " & tblAbbr & ".Visit_Date desc"
@@ -1106,7 +1106,7 @@ Public Class clsIVisit_Sumry : Inherits GenericReport
                 'Was having problems with DISTINCT
                 tmp = "Select Distinct " & Share_Rpts.DistinctWithSort(Select_String, sortClause)
 
-                'Need to handle epic-2565 sorting bug - adjust sort
+                'Need to handle sorting bug - adjust sort
                 If sortClause.Length > 0 Then
                     If sortClause.ToLower.Contains("visit_date") = False Then
                         sortClause &= ", " & tblAbbr & ".Visit_Date desc"
@@ -1207,7 +1207,7 @@ Public Class clsIVisit_TchrSumry : Inherits GenericReport
                 ' Visit_Date and Time_In, which this report's Select_String does not hold.
                 Dim sortClause As String = sqlClause_OrderBy
 
-                'Need to handle epic-2565 sorting bug - adjust sort
+                'Need to handle sorting bug - adjust sort
                 If sortClause.Length > 0 Then
                     If sortClause.ToLower.Contains("visit_date") = False Then
                         sortClause &= ", " & tblAbbr & ".Visit_Date desc"
