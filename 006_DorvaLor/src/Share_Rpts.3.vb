@@ -275,14 +275,12 @@ Partial Public Module Share_Rpts
          Student_data.Clear()
          If Student_data.Get_Students(stud_key) = 1 Then
             With Student_data.Item(0)
-               Dim stKEY = .Student_Key
                Dim stGNDR = .Gender
                Dim DOB = .Date_of_Birth
                Dim asof_date = As_of_Date
 
                Dim non_CompLst = New List(Of String)
                Dim MsgParts() As String
-               Dim eligibleFor As String
                Dim ImmStatus As String = ""
                Dim ImmDue As Date
                Dim grade As Integer = .Yr_Started_K
@@ -312,7 +310,6 @@ Partial Public Module Share_Rpts
 
                   Else
                      '---------------------------------------------
-                     Dim ImmNos = New List(Of Integer)
                      For Cx = 0 To Immunz_All.Count - 1
                         With Immunz_All(Cx)
                            If UsingGroups Then

@@ -651,7 +651,6 @@ Partial Public Module Share_Rpts
     Public Function fmt_TN_Lst(ByRef tnl As List(Of TxtNum), ByVal showNums As Boolean) As String
         Dim strb As String = "", mx As Integer, mn As Integer
         If tnl.Count = 0 Then Return strb
-        Dim nums As New List(Of Integer)
 
         ' mx ends up holding the smallest Number and mn the largest, so the loop below walks the
         ' numbers in ascending order.

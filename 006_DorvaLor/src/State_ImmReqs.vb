@@ -844,7 +844,6 @@ Public Module State_ImmReqs
             End If
 
             Dim dtes As Collection(Of Date) = ImmReqs.Get_Reqs(imm_cod).Get_Dates(Imms, CShort(18), As_of_Date, dob)
-            Dim num_doses As Integer = dtes.Count
             Dim year_after_birth As Date = dob.AddYears(1)
             Dim dose_limit As Integer = dtes.Count
 

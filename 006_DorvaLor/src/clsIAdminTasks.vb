@@ -49,7 +49,6 @@ Public Class clsIAdminTasks
         ss = RptStuf.SQL_Stmt_Get(Me).Trim
 
         Dim MT As String = Table_Abbr(MainTable)
-        Dim VMT As String = Table_Abbr("Visit_Meds")
         Dim ky As String = ""
         Dim wh As String = ""
 
