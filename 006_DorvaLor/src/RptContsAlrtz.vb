@@ -11,7 +11,7 @@ Imports NAV4_DBAcc
 Public Class RptContsAlrtz
     Private unqs As List(Of Integer)
     Private genAlrtz As AlertGenerals
-    Private ce As Integer
+    Private studKey As Integer
 
     Private Sub RptContsAlrtz_ReportStart(sender As Object, e As EventArgs) Handles Me.ReportStart
         unqs = New List(Of Integer)
@@ -23,36 +23,36 @@ Public Class RptContsAlrtz
         Dim ii As Integer = 0
         Dim jj As Integer
         Dim kk As Integer
-        Dim sss As String
+        Dim lastName As String
         Dim tmp As String = Nothing
-        Dim xx As String
+        Dim midInit As String
         Dim yy As String
 
         Try
             If dr Is Nothing Then Exit Sub
 
             '-------- Check for duplicates
-            ce = drInt(dr, "Student_Key")
-            If unqs.Contains(ce) = True Then
+            studKey = drInt(dr, "Student_Key")
+            If unqs.Contains(studKey) = True Then
                 'Duplicate, don't include in report
                 LayoutAction = LayoutAction.NextRecord
                 Exit Sub
             Else
                 'Not a duplicate
-                unqs.Add(ce)
+                unqs.Add(studKey)
             End If
             '-----------------------------
 
             CurrentRecord += 1
             '------- Name ------
-            sss = drStr(dr, "Last_Name").Trim
+            lastName = drStr(dr, "Last_Name").Trim
             yy = drStr(dr, "First_Name").Trim
-            xx = drStr(dr, "Middle_Initial").Trim
-            yy = SharedFns.Bld_Name(sss, yy, xx)
+            midInit = drStr(dr, "Middle_Initial").Trim
+            yy = SharedFns.Bld_Name(lastName, yy, midInit)
             txt_Name.Text = yy
 
             '------- Contacts -----
-            yy = "Source_Key = " & ce.ToString
+            yy = "Source_Key = " & studKey.ToString
             yy &= " And Source_Type = 'S'"
             If DB_Access.RowsExist(NA_Globals.DBType, "Contact_Keys", yy) = True Then
                 Dim sr As New RptSubContactsAbbr()
@@ -65,7 +65,7 @@ Public Class RptContsAlrtz
 
             '------- Alerts -----
             genAlrtz.Clear()
-            yy = "Student_Key = " & ce.ToString
+            yy = "Student_Key = " & studKey.ToString
             yy &= " And Alert_Type IN('Alert', 'Allergy')"
             kk = genAlrtz.Load_col(yy)
 
