@@ -15,10 +15,10 @@ Public Class RptImmExcepts
         Static List_Last_Students As List(Of String) = Nothing
         Dim ImmData As String
         Dim ExmptData As String
-        Dim Iterations As Integer
+        Dim wrkInt As Integer
         Dim Student_Key As Integer
         Dim LineSuffix As String
-        Dim MoveIt As Date
+        Dim wrkDate As Date
         Static IsNegIndic As Boolean = False
         Try
             If dr Is Nothing Then Exit Sub
@@ -59,13 +59,13 @@ Public Class RptImmExcepts
                     ' Normalizes the filter so every code sits between a space and a comma. "(Not
                     ' 3, 5)" becomes " Not 3, 5," and "(3, 5)" becomes " 3, 5,", so a code matches
                     ' as " 3," wherever it is in the list.
-                    Iterations = Strng_IncItems.IndexOf("(")
-                    If Iterations > -1 Then
-                        Strng_IncItems = " " & (Strng_IncItems & " ").Substring(Iterations + 1)
+                    wrkInt = Strng_IncItems.IndexOf("(")
+                    If wrkInt > -1 Then
+                        Strng_IncItems = " " & (Strng_IncItems & " ").Substring(wrkInt + 1)
                     End If
-                    Iterations = Strng_IncItems.IndexOf(")")
-                    If Iterations > -1 Then
-                        Strng_IncItems = Strng_IncItems.Substring(0, Iterations) & ","
+                    wrkInt = Strng_IncItems.IndexOf(")")
+                    If wrkInt > -1 Then
+                        Strng_IncItems = Strng_IncItems.Substring(0, wrkInt) & ","
                     End If
                 End If
 
@@ -94,23 +94,23 @@ Public Class RptImmExcepts
                 ' student.
                 List_Last_Students = New List(Of String)
                 dg_Immuniz_Array_List.Clear()
-                Iterations = drShrt(dr, "Yr_Started_K")
-                If Iterations = 0 Then
+                wrkInt = drShrt(dr, "Yr_Started_K")
+                If wrkInt = 0 Then
                     ImmData = ""
                 Else
-                    Iterations = Calc_Grade(Iterations)
+                    wrkInt = Calc_Grade(wrkInt)
                 End If
                 ' Administrators see the school number before the grade, e.g. "12:5". Grades
                 ' outside 1 to 12 go through Convert_Grade.
                 If dg_Is_Administrator Then
-                    If Iterations < 1 Or Iterations > 12 Then
-                        ImmData = Convert_Grade(Iterations)
+                    If wrkInt < 1 Or wrkInt > 12 Then
+                        ImmData = Convert_Grade(wrkInt)
                     Else
-                        ImmData = Iterations.ToString
+                        ImmData = wrkInt.ToString
                     End If
                     ImmData = drShrt(dr, "School_No").ToString & ":" & ImmData
                 Else
-                    ImmData = Convert_Grade(Iterations)
+                    ImmData = Convert_Grade(wrkInt)
                 End If
                 txt_Grade.Text = ImmData
 
@@ -131,10 +131,10 @@ Public Class RptImmExcepts
                 End If
                 txt_Student.Text = ImmData
 
-                MoveIt = drDat(dr, "Date_of_Birth")
+                wrkDate = drDat(dr, "Date_of_Birth")
                 ' Dates on or before 1/1/1900 are treated as missing.
-                If MoveIt > #1/1/1900# Then
-                    ExmptData = MoveIt.ToString("MM/dd/yy")
+                If wrkDate > #1/1/1900# Then
+                    ExmptData = wrkDate.ToString("MM/dd/yy")
                 Else
                     ExmptData = "[Unknown]"
                 End If
@@ -197,9 +197,9 @@ Public Class RptImmExcepts
                             End If
                             ExmptData = "Exempt: " & ExmptData
 
-                            MoveIt = drDat(dr, "Exemption_Date")
-                            If MoveIt > #1/1/1900# Then
-                                ExmptData &= " (" & MoveIt.ToString("MM/dd/yy") & ")"
+                            wrkDate = drDat(dr, "Exemption_Date")
+                            If wrkDate > #1/1/1900# Then
+                                ExmptData &= " (" & wrkDate.ToString("MM/dd/yy") & ")"
                             End If
                         End If
                     End If
@@ -227,7 +227,7 @@ Public Class RptImmExcepts
 
                             ' The deferral date is the fallback due date, used unless the branch
                             ' below sets one and leaves the Select.
-                            MoveIt = drDat(dr, "Deferral_Date")
+                            wrkDate = drDat(dr, "Deferral_Date")
                             ExmptData = drStr(dr, "Exemption").Trim
 
                             ' For conscientious, philosophical or religious exemptions with a
@@ -238,10 +238,10 @@ Public Class RptImmExcepts
                                ExmptData.ToUpper.StartsWith("PHILOS") OrElse
                                ExmptData.ToUpper.StartsWith("RELIG") Then
                                 If ImmRex.ConsExmptMos > 0 Then
-                                    MoveIt = drDat(dr, "Exemption_Date")
-                                    If MoveIt >= #9/1/2003# Then
-                                        MoveIt = MoveIt.AddMonths(ImmRex.ConsExmptMos)
-                                        ExmptData = "Due: " & MoveIt.ToString("MM/dd/yy") & " (" & ExmptData & ")"
+                                    wrkDate = drDat(dr, "Exemption_Date")
+                                    If wrkDate >= #9/1/2003# Then
+                                        wrkDate = wrkDate.AddMonths(ImmRex.ConsExmptMos)
+                                        ExmptData = "Due: " & wrkDate.ToString("MM/dd/yy") & " (" & ExmptData & ")"
                                         Exit Select
                                     Else
                                         ExmptData = "Due: ???"
@@ -250,11 +250,11 @@ Public Class RptImmExcepts
                                 End If
                             End If
 
-                            If MoveIt > #1/1/1900# Then
+                            If wrkDate > #1/1/1900# Then
                                 If ExmptData.Length > 0 Then
-                                    ExmptData = "Due: " & MoveIt.ToString("MM/dd/yy") & " (" & ExmptData & ")"
+                                    ExmptData = "Due: " & wrkDate.ToString("MM/dd/yy") & " (" & ExmptData & ")"
                                 Else
-                                    ExmptData = "Due: " & MoveIt.ToString("MM/dd/yy")
+                                    ExmptData = "Due: " & wrkDate.ToString("MM/dd/yy")
                                 End If
                             Else
                                 ExmptData = "Due: ???"
@@ -276,10 +276,10 @@ Public Class RptImmExcepts
 
             ' The student key is copied before Student_Key is reused for the review type. Every
             ' formatted row is recorded as reviewed, including rows left out of the report.
-            Iterations = Student_Key
+            wrkInt = Student_Key
             Student_Key = ReportData.ReviewType
 
-            Update_RevTbl(Iterations, Student_Key, drShrt(dr, "School_No"), ReportData)
+            Update_RevTbl(wrkInt, Student_Key, drShrt(dr, "School_No"), ReportData)
 
 
         Catch myEx As Exception
