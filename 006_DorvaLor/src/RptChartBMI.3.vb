@@ -9,14 +9,14 @@ Partial Public Class RptChartBMI
     ''' <summary>
     ''' Full path of the chart image currently shown in Img_Chart. Compared before reloading.
     ''' </summary>
-    Private bn As String
+    Private chartFile As String
     ''' <summary>
     ''' Also serves as the index of the next key in stdList.
     ''' </summary>
-    Private bo As Integer           'Report count
+    Private stdIdx As Integer           'Report count
 
     ''' <summary>
-    ''' Runs once per student. Each pass fills the section for stdList(bo) and then advances bo,
+    ''' Runs once per student. Each pass fills the section for stdList(stdIdx) and then advances stdIdx,
     ''' until every key has been used.
     ''' </summary>
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
@@ -34,7 +34,7 @@ Partial Public Class RptChartBMI
         Try
             ' Once every key has been used, tell the report engine to stop producing detail
             ' sections.
-            If stdList.Count <= bo Then
+            If stdList.Count <= stdIdx Then
                 StopReading = True
             Else
                 ' Empties the collection so that index 0 below can only be the student loaded for
@@ -42,7 +42,7 @@ Partial Public Class RptChartBMI
                 tStudnts.Clear()
                 Detail.Visible = True
                 ' Fills the section only when the key matches exactly one student.
-                If 1 = tStudnts.Load_col("Student_Key = " & stdList(bo).ToString, False) Then
+                If 1 = tStudnts.Load_col("Student_Key = " & stdList(stdIdx).ToString, False) Then
                     t0 = tStudnts(0).FullName(False)                'Get Students name and format
                     t1 = tStudnts(0).Date_of_Birth
                     ' DOB is shown with a two-digit year, such as 3/7/09.
@@ -60,13 +60,13 @@ Partial Public Class RptChartBMI
                     End If
                     ' Reads the image file only when the chart changes from the previous student.
                     ' A run of same-gender students loads it once.
-                    If t2 <> bn Then     'Image does not need to be set on sequential reports
+                    If t2 <> chartFile Then     'Image does not need to be set on sequential reports
                         ' Image.FromFile throws when the file is missing. That exception is caught
                         ' below, and the section for this student is not finished.
                         Dim oldImg As System.Drawing.Image = Img_Chart.Image
                         Img_Chart.Image = System.Drawing.Image.FromFile(t2)
                         If oldImg IsNot Nothing Then oldImg.Dispose()
-                        bn = t2
+                        chartFile = t2
                     End If
                     ' Every row and point is blanked first. Otherwise a student with fewer
                     ' screenings would show the previous student's leftover rows and dots.
@@ -403,7 +403,7 @@ Partial Public Class RptChartBMI
 
             ' Advances on every pass that does not throw, including when the key did not load
             ' exactly one student, so that key is skipped.
-            bo += 1
+            stdIdx += 1
 
         Catch ex As Exception
             ' Errors from loading, parsing or the image file go to the shared handler, tagged with

@@ -18,7 +18,7 @@ Public Class RptChartHtWt_BMI
 
     Private sqlTxt As String
     Private stdList As List(Of Integer)
-    Private bt As Integer
+    Private stdIdx As Integer
 
     Public Sub New()
         MyBase.New()
@@ -230,13 +230,13 @@ Public Class RptChartHtWt_BMI
 
         Try
 
-            ' bt is the index of the next student in stdList and moves on once per Detail pass;
+            ' stdIdx is the index of the next student in stdList and moves on once per Detail pass;
             ' once it passes the end of the list, reading stops.
-            If stdList.Count > bt Then
+            If stdList.Count > stdIdx Then
 
                 ' The filter for this student is set on ReportData before it is merged into each
                 ' subreport's data object, so both charts get the same student key.
-                RptStuf.SQL_Stmt_Set(ReportData, sqlTxt & stdList(bt).ToString)
+                RptStuf.SQL_Stmt_Set(ReportData, sqlTxt & stdList(stdIdx).ToString)
 
                 Dim XsubRpHtWt As New RptChartHtWt
                 XsubRpHtWt.UserData = ReportData.KeyName
@@ -253,7 +253,7 @@ Public Class RptChartHtWt_BMI
             Else
                 StopReading = True
             End If
-            bt += 1
+            stdIdx += 1
 
         Catch ex As Exception
             RptStuf.Err_Hndler(ex, ReportData.UserCancelled, "RptChartHtWt_BMI:Detail")

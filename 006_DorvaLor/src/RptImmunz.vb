@@ -94,20 +94,20 @@ Public Class RptImmunz
     End Sub
 
 
-    Private ec As Integer
+    Private recIdx As Integer
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As EventArgs) Handles Detail.Format
         Try
 
-            ' ec counts Detail passes; once it reaches RptDat.Count the report stops instead of
+            ' recIdx counts Detail passes; once it reaches RptDat.Count the report stops instead of
             ' indexing past the list.
-            If RptDat.Count > ec Then
+            If RptDat.Count > recIdx Then
                 'If this isn't the first student printing on this page, start a new page.   
-                If ec > 0 Then
+                If recIdx > 0 Then
                     ' Every student after the first starts on a new page, giving one page per
                     ' student.
                     Detail.NewPage = NewPage.Before
                 End If
-                Dim dat As clsRptImmzRec = RptDat(ec)
+                Dim dat As clsRptImmzRec = RptDat(recIdx)
 
                 Dim outStr As String
                 If dat.Student_ID.Length > 0 Then
@@ -165,9 +165,9 @@ Public Class RptImmunz
                 If is_Oregon Then
                     rpt.As_of_Date = asofDate
                     Immunz.Get_Immuns(sID)
-                    ' dat was set to Nothing above, so the record is fetched again by ec before ec
+                    ' dat was set to Nothing above, so the record is fetched again by recIdx before recIdx
                     ' is incremented.
-                    Dim dat2 As clsRptImmzRec = RptDat(ec)
+                    Dim dat2 As clsRptImmzRec = RptDat(recIdx)
                     Dim age As Integer = NAV4_DBAcc.SharedFns.Calc_Age(dat2.Date_of_Birth, As_of_Date)
                     Dim imm As String = ""
                     State_ImmReqs.Det_OR_Overall_Cat(Immunz, dat2.Date_of_Birth, dat2.Enrolled, gr, age, As_of_Date, imm)
@@ -178,7 +178,7 @@ Public Class RptImmunz
                 Do_Events()
 
                 'add a Report_Progress entry
-                Share_Rpts.Update_RevTbl(sID, ReportData.ReviewType, RptDat(ec).School_No, ReportData)
+                Share_Rpts.Update_RevTbl(sID, ReportData.ReviewType, RptDat(recIdx).School_No, ReportData)
             Else    'no more records
                 ' Stop reading and print this final pass without a page break, so no blank
                 ' trailing page is forced.
@@ -186,7 +186,7 @@ Public Class RptImmunz
                 LayoutAction = LayoutAction.PrintSection
                 Detail.NewPage = NewPage.None
             End If
-            ec += 1
+            recIdx += 1
         Catch ex As Exception
             RptStuf.Err_Hndler(ex, ReportData.UserCancelled, "RptImmunz:Detail_Format")
         End Try
