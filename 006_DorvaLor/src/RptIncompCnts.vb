@@ -289,16 +289,16 @@ Public Class RptIncompCnts
                   If anyImms Then   '  ** Immunization counters **
                      ' BodyText, when set, is appended as an extra SQL condition on the student's
                      ' immunizations. When blank, all of the student's immunizations are loaded.
-                     Dim imxes As String = ReportData.BodyText.Trim()
-                     Dim unrst As Boolean = (imxes.Length = 0) 'unrestricted
+                     Dim immRestrict As String = ReportData.BodyText.Trim()
+                     Dim unrst As Boolean = (immRestrict.Length = 0) 'unrestricted
                      Do_Events()
                      ' The same collection is cleared and reloaded for each student.
                      Imms.Clear()
-                     If imxes.Length = 0 Then
+                     If immRestrict.Length = 0 Then
                         Imms.Get_Immuns(stdnt)
                      Else
                         sql = "Student_Key = " & stdnt.ToString
-                        sql &= " And " & imxes
+                        sql &= " And " & immRestrict
                         Imms.Load_col(sql)
                      End If
                      '
@@ -322,7 +322,7 @@ Public Class RptIncompCnts
                            Dim birth As Date = GenDB.drDat(rr, "Date_of_Birth")
                            Dim enrol As Date = GenDB.drDat(rr, "Enrolled")
                            sql = ChkImms(Imms, sch, birth, indi, enrol,
-                                         asofDate, imxes)
+                                         asofDate, immRestrict)
                            ' Any non-empty result from ChkImms counts the student as
                            ' non-compliant, once.
                            If sql.Length > 0 Then SumryData(schNdx * 88 + immsNonComp) += 1
@@ -334,7 +334,7 @@ Public Class RptIncompCnts
                            For indi = 0 To Imms.Count - 1
                               With Imms(indi)
                                  ' -- check if restricted and correct immun -- 
-                                 If Not unrst AndAlso Not imxes.Contains(.Immuniz_Code.ToString) Then Continue For
+                                 If Not unrst AndAlso Not immRestrict.Contains(.Immuniz_Code.ToString) Then Continue For
                                  '
                                  If .Deferral_Date > #1/3/1900# AndAlso
                                        .Deferral_Date < asofDate AndAlso

@@ -274,10 +274,10 @@ Partial Public Class RptIncompRecs
     Dim ans, nmtitl As String
     ans = ""
 
-    Dim lnkster As String = ""
+    Dim wrkStr As String = ""
     If contsNoRecs Then
-      lnkster = "Source_Key = " & studKey.ToString
-      If Not DB_Access.RowsExist(dbtyp, "Contact_Keys", lnkster) Then
+      wrkStr = "Source_Key = " & studKey.ToString
+      If Not DB_Access.RowsExist(dbtyp, "Contact_Keys", wrkStr) Then
         If ans.Length > 0 Then ans += CRLF
         ans += "No Contact records"
       End If
@@ -298,9 +298,9 @@ Partial Public Class RptIncompRecs
       If selcol.Length = 0 Then
         Imms.Get_Immuns(studKey)
       Else
-        lnkster = "Student_Key = " & studKey.ToString
-        lnkster &= " And " & selcol
-        Imms.Load_col(lnkster)
+        wrkStr = "Student_Key = " & studKey.ToString
+        wrkStr &= " And " & selcol
+        Imms.Load_col(wrkStr)
       End If
       ' When there are no immunizations, this message takes the place of the non-compliance and
       ' next-due checks.
@@ -309,10 +309,10 @@ Partial Public Class RptIncompRecs
         ans &= "No Immunization records"
       Else
         If immsNonComp Then
-          lnkster = ChkImms(Imms, gndr, dob, grd, enrld, asofDate, selcol)
-          If lnkster.Length > 0 Then
+          wrkStr = ChkImms(Imms, gndr, dob, grd, enrld, asofDate, selcol)
+          If wrkStr.Length > 0 Then
             If ans.Length > 0 Then ans += CRLF
-            ans += lnkster
+            ans += wrkStr
           End If
         End If
         If immsNextDue Then
@@ -349,66 +349,66 @@ Partial Public Class RptIncompRecs
       Scrns.Clear()
       Scrns.Get_Scrns(studKey)
       If scrVision Then
-        lnkster = Chk_Recs("Vision")
-        If lnkster.Length > 0 Then
+        wrkStr = Chk_Recs("Vision")
+        If wrkStr.Length > 0 Then
           If ans.Length > 0 Then ans += CRLF
-          ans += lnkster
+          ans += wrkStr
         End If
       End If
       If scrHearing Then
-        lnkster = Chk_Recs("Hearing")
-        If lnkster.Length > 0 Then
+        wrkStr = Chk_Recs("Hearing")
+        If wrkStr.Length > 0 Then
           If ans.Length > 0 Then ans += CRLF
-          ans += lnkster
+          ans += wrkStr
         End If
       End If
       If scrSpinal Then
-        lnkster = Chk_Recs("Spinal")
-        If lnkster.Length > 0 Then
+        wrkStr = Chk_Recs("Spinal")
+        If wrkStr.Length > 0 Then
           If ans.Length > 0 Then ans += CRLF
-          ans += lnkster
+          ans += wrkStr
         End If
       End If
       If scrHtWt Then
-        lnkster = Chk_Recs("Ht/Wt")
-        If lnkster.Length > 0 Then
+        wrkStr = Chk_Recs("Ht/Wt")
+        If wrkStr.Length > 0 Then
           If ans.Length > 0 Then ans += CRLF
-          ans += lnkster
+          ans += wrkStr
         End If
       End If
       If scrAcanth Then
-        lnkster = Chk_Recs("Acanthosis")
-        If lnkster.Length > 0 Then
+        wrkStr = Chk_Recs("Acanthosis")
+        If wrkStr.Length > 0 Then
           If ans.Length > 0 Then ans += CRLF
-          ans += lnkster
+          ans += wrkStr
         End If
       End If
       If scrHeadLice Then
-        lnkster = Chk_Recs("Head Lice")
-        If lnkster.Length > 0 Then
+        wrkStr = Chk_Recs("Head Lice")
+        If wrkStr.Length > 0 Then
           If ans.Length > 0 Then ans += CRLF
-          ans += lnkster
+          ans += wrkStr
         End If
       End If
       If scrDental Then
-        lnkster = Chk_Recs("Dental")
-        If lnkster.Length > 0 Then
+        wrkStr = Chk_Recs("Dental")
+        If wrkStr.Length > 0 Then
           If ans.Length > 0 Then ans += CRLF
-          ans += lnkster
+          ans += wrkStr
         End If
       End If
       If scrBloodPress Then
-        lnkster = Chk_Recs("Blood Press")
-        If lnkster.Length > 0 Then
+        wrkStr = Chk_Recs("Blood Press")
+        If wrkStr.Length > 0 Then
           If ans.Length > 0 Then ans += CRLF
-          ans += lnkster
+          ans += wrkStr
         End If
       End If
       If scrDrug Then
-        lnkster = Chk_Recs("Drug")
-        If lnkster.Length > 0 Then
+        wrkStr = Chk_Recs("Drug")
+        If wrkStr.Length > 0 Then
           If ans.Length > 0 Then ans += CRLF
-          ans += lnkster
+          ans += wrkStr
         End If
       End If
 
@@ -417,10 +417,10 @@ Partial Public Class RptIncompRecs
     ' Contacts are added only for students already listed for some other reason.
     If includConts AndAlso ans.Length > 0 Then
       Dim oths As String
-      lnkster = "Source_Key = " & studKey.ToString
-      lnkster &= " And Source_Type = 'S'"
+      wrkStr = "Source_Key = " & studKey.ToString
+      wrkStr &= " And Source_Type = 'S'"
       rpt_clinks.Clear()
-      If rpt_clinks.Load_col(lnkster) > 0 Then
+      If rpt_clinks.Load_col(wrkStr) > 0 Then
         ans &= CRLF
         rpt_clinks.Sort(4)
         Dim strTitle, strInfo As String
