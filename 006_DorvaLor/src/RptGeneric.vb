@@ -205,32 +205,32 @@ Public Class RptGeneric
     Static pvKeys As New List(Of String)
     Static cur_Stud_cnt As Int32
     Static cur_Stud_Key As Int32
-    Dim spclFile As String
+    Dim wrkStr As String
     Dim iRow As Int32
     Dim Stud_Key As Int32
-    Dim vStudentID As String
+    Dim wrkStr2 As String
     Dim noClause As String = ""
 
     Try
       If (Me.dr Is Nothing) Then Return
 
       Stud_Key = drInt(dr, "Student_Key")
-      spclFile = Stud_Key.ToString
+      wrkStr = Stud_Key.ToString
 
       If (Me.ReportData.SubReportNo = 9) Then
-        spclFile += "." + drShrt(dr, "IHP_No").ToString
+        wrkStr += "." + drShrt(dr, "IHP_No").ToString
       ElseIf (Me.ReportData.SubReportNo = 5) Then
-        spclFile += "." + ((drShrt(dr, "Med_Key") * 100) + drInt(dr, "Med_No")).ToString
+        wrkStr += "." + ((drShrt(dr, "Med_Key") * 100) + drInt(dr, "Med_No")).ToString
       End If
 
       ' A key that was already handled gets NextRecord only, so its student and detail are not
       ' printed again.
-      If (pvKeys.Contains(spclFile) = True) Then        '   if student/record already printed, don't print again
+      If (pvKeys.Contains(wrkStr) = True) Then        '   if student/record already printed, don't print again
         Me.LayoutAction = LayoutAction.NextRecord
         Me.Detail.NewPage = NewPage.None
       Else
         vstCnt += 1
-        pvKeys.Add(spclFile)
+        pvKeys.Add(wrkStr)
 
         Me.LayoutAction = LayoutAction.MoveLayout Or LayoutAction.NextRecord Or LayoutAction.PrintSection
         iRow = Me.studCol.IndexOf(Stud_Key)
@@ -249,64 +249,64 @@ Public Class RptGeneric
           End If
           noClause = Me.vstCol(iRow).Split(Chr(44))(cur_Stud_cnt).Trim
           noClause = "IHP_No = " + noClause
-          spclFile = "SELECT Count(*) FROM IHPs (Nolock)" +
+          wrkStr = "SELECT Count(*) FROM IHPs (Nolock)" +
             " Where Student_Key = " + Stud_Key.ToString +
             " And " + noClause
-          spclFile = DB_Access.ScalarResult(NA_Globals.DBType, spclFile)
-          iRow = ParseInt(spclFile)
+          wrkStr = DB_Access.ScalarResult(NA_Globals.DBType, wrkStr)
+          iRow = ParseInt(wrkStr)
 
         ElseIf (Me.ReportData.SubReportNo = 5) Then     '   meds
           ' studCol.IndexOf finds only the student's first med group, so the group is found again
           ' by its full key.
-          iRow = mKyCol.IndexOf(spclFile)
+          iRow = mKyCol.IndexOf(wrkStr)
           noClause = "Visit_No In(" + Me.vstCol(iRow) + ")"
 
-          spclFile = "SELECT Count(*) FROM Visit_Meds as Vmd (Nolock) Left Join Visit_Log as VL (Nolock)"
-          spclFile += " On Vmd.Student_Key = VL.Student_Key"
-          spclFile += " And Vmd.Visit_No = VL.Visit_No"
-          spclFile += " And Vmd.Revision_No = VL.Revision_No"
+          wrkStr = "SELECT Count(*) FROM Visit_Meds as Vmd (Nolock) Left Join Visit_Log as VL (Nolock)"
+          wrkStr += " On Vmd.Student_Key = VL.Student_Key"
+          wrkStr += " And Vmd.Visit_No = VL.Visit_No"
+          wrkStr += " And Vmd.Revision_No = VL.Revision_No"
 
-          spclFile += " Where Vmd.Student_Key = " + Stud_Key.ToString
-          spclFile += " And Vmd." + noClause
-          spclFile += " And Vmd.Med_Key > 0"
+          wrkStr += " Where Vmd.Student_Key = " + Stud_Key.ToString
+          wrkStr += " And Vmd." + noClause
+          wrkStr += " And Vmd.Med_Key > 0"
 
-          spclFile = DB_Access.ScalarResult(NA_Globals.DBType, spclFile)
-          iRow = ParseInt(spclFile)
+          wrkStr = DB_Access.ScalarResult(NA_Globals.DBType, wrkStr)
+          iRow = ParseInt(wrkStr)
 
         Else
           noClause = "Visit_No In(" + Me.vstCol(iRow) + ")"
 
-          spclFile = "SELECT * FROM Visit_Special as VSp (Nolock) Left Join Visit_Log as VL (Nolock)"
-          spclFile += " On VSp.Student_Key = VL.Student_Key"
-          spclFile += " And VSp.Visit_No = VL.Visit_No"
+          wrkStr = "SELECT * FROM Visit_Special as VSp (Nolock) Left Join Visit_Log as VL (Nolock)"
+          wrkStr += " On VSp.Student_Key = VL.Student_Key"
+          wrkStr += " And VSp.Visit_No = VL.Visit_No"
 
-          spclFile += " Where VSp.Student_Key = " + Stud_Key.ToString
-          spclFile += " And Vsp." + noClause
-          spclFile += " And VSp.Visit_Type = '"
+          wrkStr += " Where VSp.Student_Key = " + Stud_Key.ToString
+          wrkStr += " And Vsp." + noClause
+          wrkStr += " And VSp.Visit_Type = '"
           If (Me.ReportData.SubReportNo = 0) Then
-            spclFile += "Asthma'"
+            wrkStr += "Asthma'"
           ElseIf (Me.ReportData.SubReportNo = 1) Then
-            spclFile += "Diabetes'"
+            wrkStr += "Diabetes'"
           ElseIf (Me.ReportData.SubReportNo = 2) OrElse (Me.ReportData.SubReportNo = 12) Then
-            spclFile += "Blood Pressure'"
+            wrkStr += "Blood Pressure'"
           ElseIf (Me.ReportData.SubReportNo = 3) Then
-            spclFile += "Pulse Ox'"
+            wrkStr += "Pulse Ox'"
           ElseIf (Me.ReportData.SubReportNo = 4) Then
             ' Drops the trailing "= '" so the type test becomes an IN list.
-            spclFile = spclFile.Substring(0, spclFile.Length - 3) + "IN('Bowel', 'Urinary')"
+            wrkStr = wrkStr.Substring(0, wrkStr.Length - 3) + "IN('Bowel', 'Urinary')"
           Else
-            spclFile += "Unknown'"
+            wrkStr += "Unknown'"
           End If
 
           ' The order of the detail rows follows the report's visit-date sort.
           If (Me.ReportData.OrderBy.ToLower.Contains("visit_date asc") = True) Then
-            spclFile += " Order By VL.Visit_Date Asc, VL.Revision_No desc, VL.Visit_Type"
+            wrkStr += " Order By VL.Visit_Date Asc, VL.Revision_No desc, VL.Visit_Type"
           Else
-            spclFile += " Order By VL.Visit_No desc, VL.Revision_No desc, VL.Visit_Type"
+            wrkStr += " Order By VL.Visit_No desc, VL.Revision_No desc, VL.Visit_Type"
           End If
 
           ' The result is used as a row count; 0 means nothing to print.
-          iRow = Me.spcls.Load_col(spclFile)
+          iRow = Me.spcls.Load_col(wrkStr)
 
         End If
 
@@ -320,41 +320,41 @@ Public Class RptGeneric
           Me.lbl_StudID.Text = drStr(dr, "Student_ID").Trim
 
           tempStr = drStr(dr, "Last_Name").Trim
-          spclFile = drStr(dr, "First_Name").Trim
-          vStudentID = drStr(dr, "Middle_Initial").Trim
-          Me.Cur_Stud_Name = Bld_Name(tempStr, spclFile, vStudentID)
+          wrkStr = drStr(dr, "First_Name").Trim
+          wrkStr2 = drStr(dr, "Middle_Initial").Trim
+          Me.Cur_Stud_Name = Bld_Name(tempStr, wrkStr, wrkStr2)
 
           Me.lbl_StudName.Text = " " + Me.Cur_Stud_Name + " "
           ' Birth dates before 1/3/1900 are shown as blanks.
           If (drDat(dr, "Date_of_Birth") < #1/3/1900#) Then
-            spclFile = Space(12)
+            wrkStr = Space(12)
           Else
-            spclFile = " " + drDat(dr, "Date_of_Birth").ToString("M/dd/yy")
+            wrkStr = " " + drDat(dr, "Date_of_Birth").ToString("M/dd/yy")
           End If
-          Me.lbl_DOB.Text = spclFile
+          Me.lbl_DOB.Text = wrkStr
 
           tempStr = drStr(dr, "Gender")
           If (tempStr = "M") OrElse (tempStr = "m") Then
-            spclFile = " Male "
+            wrkStr = " Male "
           ElseIf (tempStr = "F") OrElse (tempStr = "f") Then
-            spclFile = " Female "
+            wrkStr = " Female "
           Else                                                          '   if no gender, space out to accomodate bottom line
-            spclFile = Space(12)
+            wrkStr = Space(12)
           End If
-          Me.lbl_Gender.Text = spclFile
+          Me.lbl_Gender.Text = wrkStr
 
           ' noClause already holds "IHP_No = n" or "Visit_No In(...)". Only the table alias
           ' prefix differs for each sub-report.
-          spclFile = "Student_Key = " + Stud_Key.ToString
+          wrkStr = "Student_Key = " + Stud_Key.ToString
           If (Me.ReportData.SubReportNo = 9) Then
-            spclFile += " And " + noClause
+            wrkStr += " And " + noClause
           ElseIf (Me.ReportData.SubReportNo = 5) Then
-            spclFile += " And Vmd." + noClause
+            wrkStr += " And Vmd." + noClause
           Else
-            spclFile += " And spcl." + noClause
+            wrkStr += " And spcl." + noClause
           End If
 
-          SQL_Stmt_Set(Me.ReportData, spclFile)
+          SQL_Stmt_Set(Me.ReportData, wrkStr)
 
           ' The previous student's sub-report is cleared before a new one is assigned.
           Me.SubRptDtl.Report = Nothing
@@ -383,9 +383,9 @@ Public Class RptGeneric
             sub_rpt.ReportData = Me.ReportData
             sub_rpt.Student_Key = Stud_Key
             tempStr = ReportData.BodyText
-            Parse_VisitDates(tempStr, spclFile, vStudentID)
-            sub_rpt.Start_Date = CDate(spclFile)
-            sub_rpt.End_Date = CDate(vStudentID)
+            Parse_VisitDates(tempStr, wrkStr, wrkStr2)
+            sub_rpt.Start_Date = CDate(wrkStr)
+            sub_rpt.End_Date = CDate(wrkStr2)
             ' With no upper date in the filter, End_Date defaults to tomorrow, which is after
             ' today and so becomes 1/1/1900.
             If (sub_rpt.End_Date > Date.Today) Then sub_rpt.End_Date = #1/1/1900#
