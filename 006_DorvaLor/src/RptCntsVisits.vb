@@ -149,14 +149,14 @@ Public Class RptCntsVisits
                         Do_Events()
                         parmtr = Proc.Get_Procs(stdnt_key, visit_no)
                         If parmtr > 0 Then
-                            Dim dosing As Boolean = False
+                            Dim anyProc As Boolean = False
                             For ix = 0 To Proc.Count - 1
                                 If Proc(ix).Proc_No > 0 Then
-                                    dosing = True
+                                    anyProc = True
                                     Exit For
                                 End If
                             Next
-                            If dosing Then
+                            If anyProc Then
                                 SumryData(curSumry + 4) += 1
                             End If
                         End If

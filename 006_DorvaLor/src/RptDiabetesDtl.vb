@@ -50,7 +50,7 @@ Public Class RptDiabetesDtl
 
   'Write the VisitSpecial data to the report.
   Private Sub Detail_Format(sender As Object, e As EventArgs) Handles Detail.Format
-    Static cf As String
+    Static prevKey As String
     Dim tmp As String, mnth As String, indx As Integer
     Dim stud_Key As Integer, vst_No As Short, rev_No As Short, schlNo As Short
     Dim dtVD As Date
@@ -63,10 +63,10 @@ Public Class RptDiabetesDtl
       ' Rows sharing a visit date, Time_In, Student_Key and Visit_No are skipped without printing. Because every sort
       ' order ends with Revision_No desc, the row kept is the highest revision. The key is
       ' yyyyMMdd plus a four-digit time (830 becomes 0830), then Student_Key and Visit_No.
-      If cf = tmp Then
+      If prevKey = tmp Then
         LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord
       Else
-        cf = tmp
+        prevKey = tmp
         LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection Or GrapeCity.ActiveReports.LayoutAction.MoveLayout Or GrapeCity.ActiveReports.LayoutAction.NextRecord
 
         'Split the day of the week into its own column...

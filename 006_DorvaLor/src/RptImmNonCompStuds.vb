@@ -490,8 +490,8 @@ Public Class RptImmNonCompStuds
                             NotifDat.Add(checkDate.ToString("M/d/yy"))
                         End If
                     Else
-                        ' tbAcc keeps type 10 from listing the same code twice.
-                        Dim tbAcc As New List(Of Integer)
+                        ' listedCodes keeps type 10 from listing the same code twice.
+                        Dim listedCodes As New List(Of Integer)
                         '***go throuth report tables and get appropriate notifications based on report type
                         For k = 0 To Immunz_All.Count - 1
                             Dim immun = Immunz_All.Item(k)
@@ -630,10 +630,10 @@ Public Class RptImmNonCompStuds
                             ElseIf immun.Required OrElse rptyp = 10 Then 'all other immunizations
                                 If tchrData Then
                                     If rptyp = 10 Then 'immunization report
-                                        If tbAcc.Contains(CInt(immun.Immuniz_Code)) Then
+                                        If listedCodes.Contains(CInt(immun.Immuniz_Code)) Then
                                             tchrData = False
                                         Else
-                                            tbAcc.Add(CInt(immun.Immuniz_Code))
+                                            listedCodes.Add(CInt(immun.Immuniz_Code))
                                             ' Type 10 shows the last treatment up to the
                                             ' assessment date: an exemption with its date, a
                                             ' deferral's due date, the dose date, or N/A.
