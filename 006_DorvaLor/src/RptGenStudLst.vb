@@ -43,11 +43,9 @@ Public Class RptGenStudLst
         Dim rtrn As Integer
         Dim FullTx As String
         Dim Temp1 As String
-        Dim Temp2 As String
         Dim TempNo As Integer
         Dim Wrk1 As String
         Dim Wrk2 As String
-        Dim Wrk3 As String
         Dim WktDt As DateTime
         Dim ndx2 As Integer
         Dim ndx3 As Short
