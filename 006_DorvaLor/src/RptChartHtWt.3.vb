@@ -30,9 +30,9 @@ Partial Public Class RptChartHtWt
         Dim NxtWt1 As Double
         Dim NxtBMI As String
 
-        Dim wtLBs As Int32
+        Dim ageMos As Int32
         Dim d As Double
-        Dim htX, wtY, bmiY As Single
+        Dim ageX, htY, wtY As Single
         Dim isBoy As Boolean
 
         Try
@@ -125,18 +125,18 @@ Partial Public Class RptChartHtWt
                             NxtHt = NxtHt1.ToString
                             NxtWt = NxtWt1.ToString
 
-                            wtLBs = NAV4_DBAcc.SharedFns.Calc_Age(DOB, .Screening_Date)
+                            ageMos = NAV4_DBAcc.SharedFns.Calc_Age(DOB, .Screening_Date)
 
                             ' The value is used as months. Above 240 the age text is left blank,
                             ' but the value still drives the point's horizontal position.
-                            If wtLBs > (12 * 20) Then       'greater than 20 years
+                            If ageMos > (12 * 20) Then       'greater than 20 years
                                 NxtAge = ""                                   'display nothing
                             Else
                                 ' Ages from 18 to 20 years are held at 18 years plus the month
                                 ' remainder to stay on the chart. For example, 230 months becomes
                                 ' 216 + 2 = 218, shown as "18y 2m".
-                                If wtLBs > (12 * 18) Then wtLBs = 12 * 18 + (wtLBs Mod 12)  'chart is 0 - 18 years
-                                NxtAge = (wtLBs \ 12).ToString & "y " & (wtLBs Mod 12).ToString("0") & "m"
+                                If ageMos > (12 * 18) Then ageMos = 12 * 18 + (ageMos Mod 12)  'chart is 0 - 18 years
+                                NxtAge = (ageMos \ 12).ToString & "y " & (ageMos Mod 12).ToString("0") & "m"
                             End If
 
                         End With
@@ -157,16 +157,16 @@ Partial Public Class RptChartHtWt
                             ' These constants are tuned to each chart picture; changing a picture
                             ' means retuning them. For a boy at 120 months: 10 * 0.299 + 0.45 -
                             ' 0.0417 = 3.398.
-                            htX = wtLBs / 12.0! * 0.299 + 0.45 - (12.5 / 300)
+                            ageX = ageMos / 12.0! * 0.299 + 0.45 - (12.5 / 300)
                             ' Top shrinks as height grows, and 76 maps to 0.528 for boys. For
                             ' example, 50 gives 26 / 7.1 + 0.57 - 0.0417 = 4.190.
-                            wtY = (76 - NxtHt1) / 7.1 + 0.57 - (12.5 / 300)
+                            htY = (76 - NxtHt1) / 7.1 + 0.57 - (12.5 / 300)
                             ' For example, 100 gives 130 / 39.2 + 3.52 - 0.0417 = 6.795.
-                            bmiY = (230 - NxtWt1) / 39.2 + 3.52 - (12.5 / 300)
+                            wtY = (230 - NxtWt1) / 39.2 + 3.52 - (12.5 / 300)
                         Else
-                            htX = wtLBs / 12.0! * 0.294 + 0.43 - (12.5 / 300)
-                            wtY = (76 - NxtHt1) / 7.1 + 0.5 - (12.5 / 300)
-                            bmiY = (230 - NxtWt1) / 39.2 + 3.42 - (12.5 / 300)
+                            ageX = ageMos / 12.0! * 0.294 + 0.43 - (12.5 / 300)
+                            htY = (76 - NxtHt1) / 7.1 + 0.5 - (12.5 / 300)
+                            wtY = (230 - NxtWt1) / 39.2 + 3.42 - (12.5 / 300)
                         End If
 
                         ' Only readings 0 to 8 fill text rows. Readings 9 to 14 are plotted only,
@@ -175,70 +175,70 @@ Partial Public Class RptChartHtWt
                             Case 0
                                 txt_Date0.Text = sNxtDate : txt_Age0.Text = NxtAge : txt_Wt0.Text = NxtWt
                                 txt_Ht0.Text = NxtHt : txt_BMI0.Text = NxtBMI
-                                pt_H0.Top = wtY : pt_H0.Left = htX : pt_H0.Visible = True
+                                pt_H0.Top = htY : pt_H0.Left = ageX : pt_H0.Visible = True
 
-                                pt_W0.Top = bmiY : pt_W0.Left = htX : pt_W0.Visible = True
+                                pt_W0.Top = wtY : pt_W0.Left = ageX : pt_W0.Visible = True
                             Case 1
                                 txt_Date1.Text = sNxtDate : txt_Age1.Text = NxtAge : txt_Wt1.Text = NxtWt
                                 txt_Ht1.Text = NxtHt : txt_BMI1.Text = NxtBMI
-                                pt_H1.Top = wtY : pt_H1.Left = htX : pt_H1.Visible = True
+                                pt_H1.Top = htY : pt_H1.Left = ageX : pt_H1.Visible = True
 
-                                pt_W1.Top = bmiY : pt_W1.Left = htX : pt_W1.Visible = True
+                                pt_W1.Top = wtY : pt_W1.Left = ageX : pt_W1.Visible = True
                             Case 2
                                 txt_Date2.Text = sNxtDate : txt_Age2.Text = NxtAge : txt_Wt2.Text = NxtWt
                                 txt_Ht2.Text = NxtHt : txt_BMI2.Text = NxtBMI
-                                pt_H2.Top = wtY : pt_H2.Left = htX : pt_H2.Visible = True
+                                pt_H2.Top = htY : pt_H2.Left = ageX : pt_H2.Visible = True
 
-                                pt_W2.Top = bmiY : pt_W2.Left = htX : pt_W2.Visible = True
+                                pt_W2.Top = wtY : pt_W2.Left = ageX : pt_W2.Visible = True
                             Case 3
                                 txt_Date3.Text = sNxtDate : txt_Age3.Text = NxtAge : txt_Wt3.Text = NxtWt
                                 txt_Ht3.Text = NxtHt : txt_BMI3.Text = NxtBMI
-                                pt_H3.Top = wtY : pt_H3.Left = htX : pt_H3.Visible = True
+                                pt_H3.Top = htY : pt_H3.Left = ageX : pt_H3.Visible = True
 
-                                pt_W3.Top = bmiY : pt_W3.Left = htX : pt_W3.Visible = True
+                                pt_W3.Top = wtY : pt_W3.Left = ageX : pt_W3.Visible = True
                             Case 4
                                 txt_Date4.Text = sNxtDate : txt_Age4.Text = NxtAge : txt_Wt4.Text = NxtWt
                                 txt_Ht4.Text = NxtHt : txt_BMI4.Text = NxtBMI
-                                pt_H4.Top = wtY : pt_H4.Left = htX : pt_H4.Visible = True
-                                pt_W4.Top = bmiY : pt_W4.Left = htX : pt_W4.Visible = True
+                                pt_H4.Top = htY : pt_H4.Left = ageX : pt_H4.Visible = True
+                                pt_W4.Top = wtY : pt_W4.Left = ageX : pt_W4.Visible = True
                             Case 5
                                 txt_Date5.Text = sNxtDate : txt_Age5.Text = NxtAge : txt_Wt5.Text = NxtWt
                                 txt_Ht5.Text = NxtHt : txt_BMI5.Text = NxtBMI
-                                pt_H5.Top = wtY : pt_H5.Left = htX : pt_H5.Visible = True
-                                pt_W5.Top = bmiY : pt_W5.Left = htX : pt_W5.Visible = True
+                                pt_H5.Top = htY : pt_H5.Left = ageX : pt_H5.Visible = True
+                                pt_W5.Top = wtY : pt_W5.Left = ageX : pt_W5.Visible = True
                             Case 6
                                 txt_Date6.Text = sNxtDate : txt_Age6.Text = NxtAge : txt_Wt6.Text = NxtWt
                                 txt_Ht6.Text = NxtHt : txt_BMI6.Text = NxtBMI
-                                pt_H6.Top = wtY : pt_H6.Left = htX : pt_H6.Visible = True
-                                pt_W6.Top = bmiY : pt_W6.Left = htX : pt_W6.Visible = True
+                                pt_H6.Top = htY : pt_H6.Left = ageX : pt_H6.Visible = True
+                                pt_W6.Top = wtY : pt_W6.Left = ageX : pt_W6.Visible = True
                             Case 7
                                 txt_Date7.Text = sNxtDate : txt_Age7.Text = NxtAge : txt_Wt7.Text = NxtWt
                                 txt_Ht7.Text = NxtHt : txt_BMI7.Text = NxtBMI
-                                pt_H7.Top = wtY : pt_H7.Left = htX : pt_H7.Visible = True
-                                pt_W7.Top = bmiY : pt_W7.Left = htX : pt_W7.Visible = True
+                                pt_H7.Top = htY : pt_H7.Left = ageX : pt_H7.Visible = True
+                                pt_W7.Top = wtY : pt_W7.Left = ageX : pt_W7.Visible = True
                             Case 8
                                 txt_Date8.Text = sNxtDate : txt_Age8.Text = NxtAge : txt_Wt8.Text = NxtWt
                                 txt_Ht8.Text = NxtHt : txt_BMI8.Text = NxtBMI
-                                pt_H8.Top = wtY : pt_H8.Left = htX : pt_H8.Visible = True
-                                pt_W8.Top = bmiY : pt_W8.Left = htX : pt_W8.Visible = True
+                                pt_H8.Top = htY : pt_H8.Left = ageX : pt_H8.Visible = True
+                                pt_W8.Top = wtY : pt_W8.Left = ageX : pt_W8.Visible = True
                             Case 9
-                                pt_H9.Top = wtY : pt_H9.Left = htX : pt_H9.Visible = True
-                                pt_W9.Top = bmiY : pt_W9.Left = htX : pt_W9.Visible = True
+                                pt_H9.Top = htY : pt_H9.Left = ageX : pt_H9.Visible = True
+                                pt_W9.Top = wtY : pt_W9.Left = ageX : pt_W9.Visible = True
                             Case 10
-                                pt_H10.Top = wtY : pt_H10.Left = htX : pt_H10.Visible = True
-                                pt_W10.Top = bmiY : pt_W10.Left = htX : pt_W10.Visible = True
+                                pt_H10.Top = htY : pt_H10.Left = ageX : pt_H10.Visible = True
+                                pt_W10.Top = wtY : pt_W10.Left = ageX : pt_W10.Visible = True
                             Case 11
-                                pt_H11.Top = wtY : pt_H11.Left = htX : pt_H11.Visible = True
-                                pt_W11.Top = bmiY : pt_W11.Left = htX : pt_W11.Visible = True
+                                pt_H11.Top = htY : pt_H11.Left = ageX : pt_H11.Visible = True
+                                pt_W11.Top = wtY : pt_W11.Left = ageX : pt_W11.Visible = True
                             Case 12
-                                pt_H12.Top = wtY : pt_H12.Left = htX : pt_H12.Visible = True
-                                pt_W12.Top = bmiY : pt_W12.Left = htX : pt_W12.Visible = True
+                                pt_H12.Top = htY : pt_H12.Left = ageX : pt_H12.Visible = True
+                                pt_W12.Top = wtY : pt_W12.Left = ageX : pt_W12.Visible = True
                             Case 13
-                                pt_H13.Top = wtY : pt_H13.Left = htX : pt_H13.Visible = True
-                                pt_W13.Top = bmiY : pt_W13.Left = htX : pt_W13.Visible = True
+                                pt_H13.Top = htY : pt_H13.Left = ageX : pt_H13.Visible = True
+                                pt_W13.Top = wtY : pt_W13.Left = ageX : pt_W13.Visible = True
                             Case 14
-                                pt_H14.Top = wtY : pt_H14.Left = htX : pt_H14.Visible = True
-                                pt_W14.Top = bmiY : pt_W14.Left = htX : pt_W14.Visible = True
+                                pt_H14.Top = htY : pt_H14.Left = ageX : pt_H14.Visible = True
+                                pt_W14.Top = wtY : pt_W14.Left = ageX : pt_W14.Visible = True
                         End Select
                     Next ix
                 Else
