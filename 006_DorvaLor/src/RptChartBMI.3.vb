@@ -27,7 +27,7 @@ Partial Public Class RptChartBMI
         Dim t2 As String
         Dim boy As Boolean
         Dim t3, t4, t5 As String
-        Dim hm, vm, t6, t7 As String
+        Dim vm, t6, t7 As String
         Dim lm, tp, tm As Double
         Dim lp, tq As Single
 
@@ -222,8 +222,7 @@ Partial Public Class RptChartBMI
                         Else
                             tm = 0.0
                         End If
-                        hm = tm.ToString("##0.0")
-                        vm = hm
+                        vm = tm.ToString("##0.0")
                         ' X position is age in years / 3.05 + 0.01 - 1/24. For example, 120 months
                         ' gives 10 / 3.05 + 0.01 - 0.0417 = 3.247. These constants match the chart
                         ' image's layout, so moving or rescaling Img_Chart means recomputing them.

@@ -148,10 +148,7 @@ Partial Public Class RptChartHtWt
                             d = NxtWt1 / 2.2046 / ((NxtHt1 / 39.37) ^ 2)
                         Else : d = 0.0#
                         End If
-                        ' StdName is reused here as scratch text; the name has already been
-                        ' written to txt_Name.
-                        StdName = d.ToString("##0.0")
-                        NxtBMI = StdName
+                        NxtBMI = d.ToString("##0.0")
 
                         If isBoy Then
                             ' These constants are tuned to each chart picture; changing a picture
