@@ -27,7 +27,7 @@ Public Class RptBMISumryCDC
     End Sub
 
     Private Sub RptBMISumry_DataInitialize(sender As Object, e As System.EventArgs) Handles MyBase.DataInitialize
-        Dim id, b_val As String
+        Dim gender, b_val As String
         Dim str_null1 As String = ""
         Dim str_null2 As String = ""
         Dim row_Val, col_Val As Integer                         ' Loop Variables
@@ -85,11 +85,11 @@ Public Class RptBMISumryCDC
                     num_rows += 3
                 End If
                 '
-                id = NAV4_DBAcc.GenDB.drStr(dr, "Gender", "X").Trim
+                gender = NAV4_DBAcc.GenDB.drStr(dr, "Gender", "X").Trim
                 ' Appending "X" keeps Substring from failing on an empty value, which then lands
                 ' in the unknown sub-block.
-                id = (id & "X").Substring(0, 1).ToUpper
-                Select Case id
+                gender = (gender & "X").Substring(0, 1).ToUpper
+                Select Case gender
                     Case "F"
                         gndr = 0
                     Case "M"
@@ -128,7 +128,7 @@ Public Class RptBMISumryCDC
                         ' Under 36 months there is no percentile lookup and the student counts as
                         ' not screened.
                         If age > 35 Then
-                            HWs.InterpolateStats(id, CShort(age \ 12), age Mod 12, "B", BMI, str_null1, b_val, str_null2)
+                            HWs.InterpolateStats(gender, CShort(age \ 12), age Mod 12, "B", BMI, str_null1, b_val, str_null2)
                             b_val = b_val.Replace("%", "")
                             If b_val = "?" Then
                                 '  May have over-interpolated percentiles in either direction.
