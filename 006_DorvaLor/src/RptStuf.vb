@@ -1113,7 +1113,7 @@ Module RptStuf
         Static prvScrnType As String = ""
         Static prvScrnDate As String = ""
         Static prvScrnMeas As String = ""
-        Dim pttrn, sys As Double
+        Dim ht, wt As Double
         Dim dia As Double
         Static screenList As New NAV4_DBAcc.Screenings
         Dim retVal As Boolean = False
@@ -1262,23 +1262,23 @@ Module RptStuf
 
                     Case "HT/WT"
                         outScrnType = "Ht/Wt"
-                        pttrn = 0.0
-                        sys = 0.0
-                        If scrn.Screening_Value.Length > 0 Then scrn.HtWtParse(pttrn, sys)
+                        ht = 0.0
+                        wt = 0.0
+                        If scrn.Screening_Value.Length > 0 Then scrn.HtWtParse(ht, wt)
 
                         ' Either a height over 24 or a weight over 20 is enough to print the
                         ' figures; the Acanthosis case needs both.
-                        If pttrn > 24.0 OrElse sys > 20.0 Then
+                        If ht > 24.0 OrElse wt > 20.0 Then
                             Dim stdnts As New NAV4_DBAcc.Students
                             Dim wts As New NAV4_DBAcc.HtsWts
 
-                            dia = Calc_BMI(pttrn, sys)
+                            dia = Calc_BMI(ht, wt)
                             ' Feet come from integer division of the inches: 62 inches gives 5'
                             ' with 2" left.
-                            Dim hts As Integer = CInt(Math.Floor(pttrn)) \ 12
+                            Dim hts As Integer = CInt(Math.Floor(ht)) \ 12
 
-                            outRes = "Height: " & hts.ToString & "' " & CStr(NAS.RoundNum(pttrn - (hts * 12), 0.005)) & """ (" & CStr(NAS.RoundNum(pttrn, 0.005)) & """)"
-                            outRes &= "    Weight: " & sys.ToString & " lbs."
+                            outRes = "Height: " & hts.ToString & "' " & CStr(NAS.RoundNum(ht - (hts * 12), 0.005)) & """ (" & CStr(NAS.RoundNum(ht, 0.005)) & """)"
+                            outRes &= "    Weight: " & wt.ToString & " lbs."
                             outRes &= "    BMI: " & dia.ToString("#0.0")
 
                             ' A BMI of 1.0 or less is shown but not looked up as a percentile.
@@ -1375,17 +1375,17 @@ Module RptStuf
                         ' If this record's own height or weight is below the limits, both are
                         ' taken from the Ht/Wt screening GetClosestScreening picks for this date
                         ' and 120. A result of -1 keeps this record's values.
-                        .HtWtParse(True, pttrn, sys)
-                        If pttrn < 24.0 OrElse sys < 20.0 Then
+                        .HtWtParse(True, ht, wt)
+                        If ht < 24.0 OrElse wt < 20.0 Then
                             Dim pastScrn As New NAV4_DBAcc.Screenings
                             Dim cnt As Integer
                             If 0 < pastScrn.Get_Scrns(StudKey, "Ht/Wt") Then
                                 cnt = pastScrn.GetClosestScreening(strdt, 120, "Ht/Wt")
                                 If cnt > -1 Then
                                     With pastScrn(cnt)
-                                        pttrn = 0.0
-                                        sys = 0.0
-                                        If .Screening_Value.Length > 0 Then .HtWtParse(pttrn, sys)
+                                        ht = 0.0
+                                        wt = 0.0
+                                        If .Screening_Value.Length > 0 Then .HtWtParse(ht, wt)
                                     End With
                                 End If
                             End If
@@ -1393,17 +1393,17 @@ Module RptStuf
 
                         ' Unlike the Ht/Wt case, both a height over 24 and a weight over 20 are
                         ' needed here.
-                        If pttrn > 24.0 AndAlso sys > 20.0 Then
-                            dia = Calc_BMI(pttrn, sys)
+                        If ht > 24.0 AndAlso wt > 20.0 Then
+                            dia = Calc_BMI(ht, wt)
                             Dim stdnts As New NAV4_DBAcc.Students
                             Dim wts As New NAV4_DBAcc.HtsWts
                             Dim hts As Integer
 
                             outRes &= CRLF & Space(20)
-                            hts = CInt(Math.Floor(pttrn)) \ 12
+                            hts = CInt(Math.Floor(ht)) \ 12
 
-                            outRes = outRes & "Height: " & hts.ToString & "' " & CStr(NAS.RoundNum(pttrn - (hts * 12), 0.005)) & """ (" & CStr(NAS.RoundNum(pttrn, 0.005)) & """)"
-                            outRes &= "    Weight: " & sys.ToString & " lbs."
+                            outRes = outRes & "Height: " & hts.ToString & "' " & CStr(NAS.RoundNum(ht - (hts * 12), 0.005)) & """ (" & CStr(NAS.RoundNum(ht, 0.005)) & """)"
+                            outRes &= "    Weight: " & wt.ToString & " lbs."
                             outRes &= "    BMI: " & dia.ToString("#0.0")
                             If 0 < stdnts.Get_Students(.Student_Key) Then
                                 ageMos = NAS.Calc_Age(stdnts(0).Date_of_Birth, .Screening_Date)
@@ -1484,13 +1484,13 @@ Module RptStuf
 
                         ' ageYrs and gndr are only set inside the BMI block above. Without a
                         ' usable height, weight and student record, this assessment is skipped.
-                        If tmpStr.Length > 0 AndAlso pttrn > 24.0 AndAlso ageYrs > 2 Then
+                        If tmpStr.Length > 0 AndAlso ht > 24.0 AndAlso ageYrs > 2 Then
                             If BP_Assess Is Nothing Then BP_Assess = New NAV4_DBAcc.BloodPressures
 
                             NAS.BP_Parse(tmpStr, lnsStur, eyeCond)
                             ' '0' is prefixed so a blank systolic or diastolic part still has
                             ' digits to parse.
-                            pipeNdx = BP_Assess.Assessment_Percentiles(gndr, ageYrs, pttrn, NAS.ParseInt("0" & lnsStur, 0), NAS.ParseInt("0" & eyeCond, 0))
+                            pipeNdx = BP_Assess.Assessment_Percentiles(gndr, ageYrs, ht, NAS.ParseInt("0" & lnsStur, 0), NAS.ParseInt("0" & eyeCond, 0))
                             tmpStr = BP_Assess.Assessment_Text(pipeNdx)
                             ' "Stage 1 h..." and "Stage 2 h..." both become "H...", so both stages
                             ' read the same here. The Blood Press case keeps the full text.
@@ -1558,12 +1558,12 @@ Module RptStuf
                                     ageYrs = ageMos \ 12
                                     gndr = stdnts(0).Gender
 
-                                    HtWtParse(lnsStur, pttrn, dia)
-                                    If pttrn > 24.0 AndAlso ageYrs > 2 Then
+                                    HtWtParse(lnsStur, ht, dia)
+                                    If ht > 24.0 AndAlso ageYrs > 2 Then
                                         If BP_Assess Is Nothing Then BP_Assess = New NAV4_DBAcc.BloodPressures
 
                                         NAS.BP_Parse(.Screening_Value, lnsStur, eyeCond)
-                                        ageMos = BP_Assess.Assessment_Percentiles(gndr, ageYrs, pttrn, NAS.ParseInt("0" & lnsStur, 0), NAS.ParseInt("0" & eyeCond, 0))
+                                        ageMos = BP_Assess.Assessment_Percentiles(gndr, ageYrs, ht, NAS.ParseInt("0" & lnsStur, 0), NAS.ParseInt("0" & eyeCond, 0))
                                         outRes &= " (" & BP_Assess.Assessment_Text(ageMos) & ")"
                                     End If
                                 End If
