@@ -1125,7 +1125,7 @@ Module RptStuf
         Dim gndr As String = ""
         Dim stTyp As String = ""
         Dim stListItms As String = ""
-        Dim lnsStur As String = ""
+        Dim wrkStr As String = ""
         Dim eyeCond As String = ""
         Dim status As String = ""
         Dim tmpStr As String = ""
@@ -1186,14 +1186,14 @@ Module RptStuf
                                 ' VisionParse's first output is shown as the left eye and its
                                 ' second as the right eye. The third is shown only when
                                 ' ShowVisBothEyes is set.
-                                scrn.VisionParse(lnsStur, eyeCond, status)
-                                If lnsStur.Length = 0 AndAlso eyeCond.Length = 0 AndAlso status.Length = 0 Then
+                                scrn.VisionParse(wrkStr, eyeCond, status)
+                                If wrkStr.Length = 0 AndAlso eyeCond.Length = 0 AndAlso status.Length = 0 Then
                                     outRes = ""
                                 Else
                                     If eyeCond.Length > 0 Then outRes = "Right eye: " & eyeCond
-                                    If lnsStur.Length > 0 Then
+                                    If wrkStr.Length > 0 Then
                                         If outRes.Length > 0 Then outRes &= "   "
-                                        outRes &= "Left eye: " & lnsStur
+                                        outRes &= "Left eye: " & wrkStr
                                     End If
                                     If status.Length > 0 AndAlso NA_Globals.ShowVisBothEyes Then
                                         If outRes.Length > 0 Then outRes &= "   "
@@ -1243,19 +1243,19 @@ Module RptStuf
                             ' characters.
                             For Idx As Integer = 0 To 4
                                 If stListItms.Substring(Idx * 2, 1) <> "." Then
-                                    lnsStur = NAS.BLZ(stListItms.Substring(Idx * 2 + 12, 2)) & "00 Hz:  Right ear - "
-                                    If stListItms.Substring(Idx * 2 + 1, 1) = "Y" Then lnsStur &= "Pass" Else lnsStur &= "Fail"
+                                    wrkStr = NAS.BLZ(stListItms.Substring(Idx * 2 + 12, 2)) & "00 Hz:  Right ear - "
+                                    If stListItms.Substring(Idx * 2 + 1, 1) = "Y" Then wrkStr &= "Pass" Else wrkStr &= "Fail"
                                     If stListItms.Substring(Idx * 2, 1) = "Y" Then
-                                        lnsStur &= "    Left ear - Pass"
+                                        wrkStr &= "    Left ear - Pass"
                                     Else
-                                        lnsStur &= "    Left ear - Fail"
+                                        wrkStr &= "    Left ear - Fail"
                                     End If
                                     If outRes.Length > 0 Then
                                         status = ""
                                         If outRes.Substring(0, 1) <> " " Then status = " "
                                         outRes &= CRLF & "                  " & status
                                     End If
-                                    outRes &= lnsStur
+                                    outRes &= wrkStr
                                 End If
                             Next
                         End If
@@ -1287,10 +1287,10 @@ Module RptStuf
                                 ageYrs = ageMos \ 12
 
                                 stTyp = ""
-                                lnsStur = ""
+                                wrkStr = ""
                                 status = stdnts(0).Gender
 
-                                wts.InterpolateStats(status, ageYrs, ageMos Mod 12, "B", dia, stTyp, tmpStr, lnsStur)
+                                wts.InterpolateStats(status, ageYrs, ageMos Mod 12, "B", dia, stTyp, tmpStr, wrkStr)
 
                                 ' A percentile that doesn't parse becomes -1, and then no
                                 ' percentile or weight status is added.
@@ -1298,7 +1298,7 @@ Module RptStuf
                                 If dia >= 0 Then
                                     outRes &= " [" & dia.ToString("##0") & "%]"
 
-                                    lnsStur = DB_Access.Get_from_Lists(NA_Globals.DBType, "Global", "Wt_Text", "").Trim
+                                    wrkStr = DB_Access.Get_from_Lists(NA_Globals.DBType, "Global", "Wt_Text", "").Trim
 
                                     ' Select Case takes the first matching range, so shared bounds
                                     ' fall to the earlier case. Exactly 5 is Underweight, 95 gets
@@ -1309,7 +1309,7 @@ Module RptStuf
                                             status = "Underweight"
                                         Case 95.0 To 100.0
                                             ' A non-blank Wt_Text setting replaces the word Obese.
-                                            If lnsStur.Length = 0 Then status = "Obese" Else status = lnsStur
+                                            If wrkStr.Length = 0 Then status = "Obese" Else status = wrkStr
                                             unMet = True
                                         Case 85.0 To 95.0
                                             status = "Overweight"
@@ -1413,22 +1413,22 @@ Module RptStuf
                                 If ageYrs > 18 Then ageYrs = 18
 
                                 stTyp = ""
-                                lnsStur = ""
+                                wrkStr = ""
                                 gndr = stdnts(0).Gender
 
-                                wts.InterpolateStats(gndr, ageYrs, ageMos Mod 12, "B", dia, stTyp, tmpStr, lnsStur)
+                                wts.InterpolateStats(gndr, ageYrs, ageMos Mod 12, "B", dia, stTyp, tmpStr, wrkStr)
 
                                 dia = NAS.ParseDbl(tmpStr.Trim.Replace("%", ""), -1)
                                 If dia >= 0 Then
                                     outRes &= " [" & dia.ToString("##0") & "%]"
 
-                                    lnsStur = DB_Access.Get_from_Lists(NA_Globals.DBType, "Global", "Wt_Text", "").Trim
+                                    wrkStr = DB_Access.Get_from_Lists(NA_Globals.DBType, "Global", "Wt_Text", "").Trim
 
                                     Select Case dia
                                         Case 0.0 To 5.0
                                             tmpStr = "Underweight"
                                         Case 95.0 To 100.0
-                                            If lnsStur.Length = 0 Then tmpStr = "Obese" Else tmpStr = lnsStur
+                                            If wrkStr.Length = 0 Then tmpStr = "Obese" Else tmpStr = wrkStr
                                             unMet = True
                                         Case 85.0 To 95.0
                                             tmpStr = "Overweight"
@@ -1452,12 +1452,12 @@ Module RptStuf
                         pipeNdx = tmpStr.IndexOf("|"c)
                         If pipeNdx > -1 Then tmpStr = tmpStr.Substring(0, pipeNdx)
                         If .Condition.Trim.Length > 0 AndAlso tmpStr.Length > 0 Then
-                            NAS.BP_Parse(.Condition.Trim, lnsStur, eyeCond)
+                            NAS.BP_Parse(.Condition.Trim, wrkStr, eyeCond)
                             Dim val1, val2 As Integer
-                            val1 = NAS.ParseInt(lnsStur, 0) : val2 = NAS.ParseInt(eyeCond, 0)
-                            NAS.BP_Parse(tmpStr, lnsStur, eyeCond)
+                            val1 = NAS.ParseInt(wrkStr, 0) : val2 = NAS.ParseInt(eyeCond, 0)
+                            NAS.BP_Parse(tmpStr, wrkStr, eyeCond)
                             Dim val1b, val2b As Integer
-                            val1b = NAS.ParseInt(lnsStur, 0) : val2b = NAS.ParseInt(eyeCond, 0)
+                            val1b = NAS.ParseInt(wrkStr, 0) : val2b = NAS.ParseInt(eyeCond, 0)
                             ' Readings of 30 or less count as missing. When both readings of a
                             ' value are above 30, the result is their integer mean; when only the
                             ' second is, it is used; when neither is, the value becomes 0. For
@@ -1487,10 +1487,10 @@ Module RptStuf
                         If tmpStr.Length > 0 AndAlso ht > 24.0 AndAlso ageYrs > 2 Then
                             If BP_Assess Is Nothing Then BP_Assess = New NAV4_DBAcc.BloodPressures
 
-                            NAS.BP_Parse(tmpStr, lnsStur, eyeCond)
+                            NAS.BP_Parse(tmpStr, wrkStr, eyeCond)
                             ' '0' is prefixed so a blank systolic or diastolic part still has
                             ' digits to parse.
-                            pipeNdx = BP_Assess.Assessment_Percentiles(gndr, ageYrs, ht, NAS.ParseInt("0" & lnsStur, 0), NAS.ParseInt("0" & eyeCond, 0))
+                            pipeNdx = BP_Assess.Assessment_Percentiles(gndr, ageYrs, ht, NAS.ParseInt("0" & wrkStr, 0), NAS.ParseInt("0" & eyeCond, 0))
                             tmpStr = BP_Assess.Assessment_Text(pipeNdx)
                             ' "Stage 1 h..." and "Stage 2 h..." both become "H...", so both stages
                             ' read the same here. The Blood Press case keeps the full text.
@@ -1540,16 +1540,16 @@ Module RptStuf
                             ageMos = tmpStr.IndexOf("|")
                             If ageMos = -1 Then
                                 If tmpStr.Contains(":") Then
-                                    lnsStur = tmpStr
+                                    wrkStr = tmpStr
                                     tmpStr = ""
                                 Else
-                                    lnsStur = ""
+                                    wrkStr = ""
                                 End If
                             Else
-                                lnsStur = (tmpStr & " ").Substring(ageMos + 1).Trim
+                                wrkStr = (tmpStr & " ").Substring(ageMos + 1).Trim
                                 tmpStr = tmpStr.Substring(0, ageMos)
                             End If
-                            If lnsStur.Length > 0 Then
+                            If wrkStr.Length > 0 Then
                                 Dim stdnts As New NAV4_DBAcc.Students
                                 Dim wts As New NAV4_DBAcc.HtsWts
 
@@ -1558,12 +1558,12 @@ Module RptStuf
                                     ageYrs = ageMos \ 12
                                     gndr = stdnts(0).Gender
 
-                                    HtWtParse(lnsStur, ht, dia)
+                                    HtWtParse(wrkStr, ht, dia)
                                     If ht > 24.0 AndAlso ageYrs > 2 Then
                                         If BP_Assess Is Nothing Then BP_Assess = New NAV4_DBAcc.BloodPressures
 
-                                        NAS.BP_Parse(.Screening_Value, lnsStur, eyeCond)
-                                        ageMos = BP_Assess.Assessment_Percentiles(gndr, ageYrs, ht, NAS.ParseInt("0" & lnsStur, 0), NAS.ParseInt("0" & eyeCond, 0))
+                                        NAS.BP_Parse(.Screening_Value, wrkStr, eyeCond)
+                                        ageMos = BP_Assess.Assessment_Percentiles(gndr, ageYrs, ht, NAS.ParseInt("0" & wrkStr, 0), NAS.ParseInt("0" & eyeCond, 0))
                                         outRes &= " (" & BP_Assess.Assessment_Text(ageMos) & ")"
                                     End If
                                 End If
