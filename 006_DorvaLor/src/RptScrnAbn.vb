@@ -326,7 +326,7 @@ Public Class RptScrnAbn
         Dim clmidt, bptxt, vdet As String
         Dim scrdt As DateTime
         Dim shwit As Boolean
-        Dim rv, bmi As Double
+        Dim ht, wt As Double
         Dim age, strva, riskcat As Integer
         Dim stuid As Integer
 
@@ -373,16 +373,16 @@ Public Class RptScrnAbn
                                 age = Calc_Age(drDat(dr, "Date_of_Birth"), scrdt)
                             End If
                             If clmidt = "BLOOD PRESS" Then
-                                rv = 0
-                                bmi = 0
-                                HtWtParse(drStr(dr, "ExtraInfo"), rv, bmi)
-                                riskcat = Is_Abnormal_Screening("Blood Press", scrs, mnm, age \ 12, rv)
+                                ht = 0
+                                wt = 0
+                                HtWtParse(drStr(dr, "ExtraInfo"), ht, wt)
+                                riskcat = Is_Abnormal_Screening("Blood Press", scrs, mnm, age \ 12, ht)
                                 ' Blood pressure needs a risk category above 1, while Ht/Wt prints
                                 ' on any nonzero category.
                                 shwit = 1 < riskcat
                                 ' The percentile text replaces Result in the referral column. It
-                                ' is only built when rv is over 24 and a birth date exists.
-                                If rv > 24 AndAlso age > 0 Then
+                                ' is only built when ht is over 24 and a birth date exists.
+                                If ht > 24 AndAlso age > 0 Then
                                     fnm = ""
                                     lnm = ""
                                     If BP_Assess Is Nothing Then BP_Assess = New NAV4_DBAcc.BloodPressures
@@ -390,7 +390,7 @@ Public Class RptScrnAbn
                                     ' Prefixing "0" keeps each BP part numeric: "85" becomes "085"
                                     ' and an empty part becomes "0".
                                     strva = BP_Assess.Assessment_Percentiles(mnm, CShort(Calc_Age(drDat(dr, "Date_of_Birth"), scrdt) \ 12),
-                                            rv, ParseInt("0" & fnm, 0), ParseInt("0" & lnm, 0))
+                                            ht, ParseInt("0" & fnm, 0), ParseInt("0" & lnm, 0))
                                     bptxt = BP_Assess.Assessment_Text(strva)
                                     ' Shortened to fit the Referred / Result column.
                                     bptxt = bptxt.Replace("hypertensive", "HT")
@@ -512,14 +512,14 @@ Public Class RptScrnAbn
                     ' 3×height flag + weight flag. For example, "60:150." with riskcat 7 prints
                     ' 60"+, 150- lbs.
                     Case "HT/WT"
-                        rv = 0
-                        bmi = 0
-                        HtWtParse(scrs, rv, bmi)
+                        ht = 0
+                        wt = 0
+                        HtWtParse(scrs, ht, wt)
                         If scrs.EndsWith(".") Then
                             scrs = scrs.Substring(0, scrs.Length - 1)
                         End If
-                        If rv = 0 Then
-                            ' When rv is 0 the height prints as 0.
+                        If ht = 0 Then
+                            ' When ht is 0 the height prints as 0.
                             scrs = scrs.Replace(":", "0"", ")
                         ElseIf riskcat >= 6 Then
                             scrs = scrs.Replace(":", """+, ")
@@ -528,8 +528,8 @@ Public Class RptScrnAbn
                         Else
                             scrs = scrs.Replace(":", """, ")
                         End If
-                        If bmi = 0 Then
-                            ' When bmi is 0 the weight prints as 0.
+                        If wt = 0 Then
+                            ' When wt is 0 the weight prints as 0.
                             scrs &= "0"
                         ElseIf riskcat Mod 3 = 1 Then
                             scrs &= "-"
