@@ -322,8 +322,8 @@ Public Class RptScrnAbn
         '-- set / report abnormal screenings
         Static mn, du As Integer
         Static dm As String
-        Dim brth, scrs, fnm, mnm, lnm As String
-        Dim clmidt, bptxt, vdet As String
+        Dim txt, scrs, fnm, mnm, lnm As String
+        Dim scrnType, bptxt, vdet As String
         Dim scrdt As DateTime
         Dim shwit As Boolean
         Dim ht, wt As Double
@@ -342,7 +342,7 @@ Public Class RptScrnAbn
             End If
 
             bptxt = ""
-            clmidt = ""
+            scrnType = ""
             ' Option Compare Text makes this "N/A" test case-insensitive, and the same holds for
             ' the dm comparison below.
             If drInt(dr, "Student_Key") = 0 OrElse drStr(dr, "Result").Trim = "N/A" Then
@@ -355,8 +355,8 @@ Public Class RptScrnAbn
                     '-- skip to the next one
                     shwit = False
                 Else
-                    clmidt = drStr(dr, "Screening_Type").ToUpper()
-                    Select Case clmidt
+                    scrnType = drStr(dr, "Screening_Type").ToUpper()
+                    Select Case scrnType
                         Case "HT/WT", "BLOOD PRESS"
                             scrs = drStr(dr, "Screening_Value").Trim
                             mnm = drStr(dr, "Gender")
@@ -372,7 +372,7 @@ Public Class RptScrnAbn
                                 ' Ht/Wt, and divided by 12 for BP (130 months gives 10).
                                 age = Calc_Age(drDat(dr, "Date_of_Birth"), scrdt)
                             End If
-                            If clmidt = "BLOOD PRESS" Then
+                            If scrnType = "BLOOD PRESS" Then
                                 ht = 0
                                 wt = 0
                                 HtWtParse(drStr(dr, "ExtraInfo"), ht, wt)
@@ -441,39 +441,39 @@ Public Class RptScrnAbn
                 age = drShrt(dr, "Yr_Started_K")
                 ' A Yr_Started_K of 0 leaves the grade blank.
                 If age = 0 Then
-                    brth = ""
+                    txt = ""
                 Else
                     age = Calc_Grade(age)
-                    brth = Convert_Grade(age)
+                    txt = Convert_Grade(age)
                 End If
-                txt_Grade.Text = brth
+                txt_Grade.Text = txt
                 scrs = drStr(dr, "Last_Name").Trim
                 fnm = drStr(dr, "First_Name").Trim
                 mnm = drStr(dr, "Middle_Initial").Trim
-                brth = Bld_Name(scrs, fnm, mnm)
+                txt = Bld_Name(scrs, fnm, mnm)
                 mnm = drStr(dr, "Student_ID").Trim
                 ' The 1/1/1900 default falls below the 1/3/1900 test, so a missing birth date is
                 ' left off the name block.
                 scrdt = drDat(dr, "Date_of_Birth", #1/1/1900#)
                 If mnm.Length > 0 AndAlso scrdt > #1/3/1900# Then
-                    brth &= CRLF & mnm & ", " & scrdt.ToString("M/d/yy")
+                    txt &= CRLF & mnm & ", " & scrdt.ToString("M/d/yy")
                 ElseIf mnm.Length > 0 Then
-                    brth &= CRLF & mnm
+                    txt &= CRLF & mnm
                 ElseIf scrdt > #1/3/1900# Then
-                    brth &= CRLF & scrdt.ToString("M/d/yy")
+                    txt &= CRLF & scrdt.ToString("M/d/yy")
                 End If
-                txt_StudentName.Text = brth
+                txt_StudentName.Text = txt
                 txt_Gender.Text = drStr(dr, "Gender")
                 If drDat(dr, "Screening_Date") < #1/3/1900# Then
-                    brth = ""
+                    txt = ""
                 Else
                     scrdt = drDat(dr, "Screening_Date")
-                    brth = scrdt.ToString("M/dd/yy")
+                    txt = scrdt.ToString("M/dd/yy")
                 End If
-                txt_ScrDate.Text = brth
+                txt_ScrDate.Text = txt
                 '-- screening abnormalities
                 scrs = drStr(dr, "Screening_Value").Trim
-                Select Case clmidt
+                Select Case scrnType
                     Case "VISION"
                         '-- reformat
                         vdet = ""
@@ -559,7 +559,7 @@ Public Class RptScrnAbn
                 Else
                     scrs = "No"
                 End If
-                If clmidt = "BLOOD PRESS" AndAlso bptxt.Trim.Length > 0 Then
+                If scrnType = "BLOOD PRESS" AndAlso bptxt.Trim.Length > 0 Then
                     mnm = bptxt
                 Else
                     mnm = drStr(dr, "Result").Trim
@@ -569,8 +569,8 @@ Public Class RptScrnAbn
                 scrs = drStr(dr, "TLast_Name").Trim
                 fnm = drStr(dr, "TFirst_Name").Trim
                 mnm = drStr(dr, "TMiddle_Initial").Trim
-                brth = Bld_Name(scrs, fnm, mnm)
-                txt_TeacherName.Text = brth
+                txt = Bld_Name(scrs, fnm, mnm)
+                txt_TeacherName.Text = txt
 
                 '-- report status (if needed)
                 Update_RevTbl(stuid, ReportData.ReviewType, drShrt(dr, "School_No"), ReportData)
