@@ -39,23 +39,23 @@ Public Class RptMedCodes : Inherits NABaseRpt
             Err_Hndler(ex, ReportData.UserCancelled, "RptMedCodes:DataInitialize")
         End Try
     End Sub
-    Dim em As Integer
+    Dim rowIdx As Integer
 #End Region
 
     Private Sub Detail_Format(sender As Object, e As EventArgs) Handles Detail.Format
         Try
-            If em >= lst.Count Then
+            If rowIdx >= lst.Count Then
                 StopReading = True : Exit Sub
             End If
             CurrentRecord += 1
-            txt_MedCode.Text = lst(em)
-            txt_NoStuds.Text = tot_studs(em).ToString("##,##0")
-            txt_NoMins.Text = fmt_HrsMins(tot_mins(em))
+            txt_MedCode.Text = lst(rowIdx)
+            txt_NoStuds.Text = tot_studs(rowIdx).ToString("##,##0")
+            txt_NoMins.Text = fmt_HrsMins(tot_mins(rowIdx))
             ' Totals build up only as rows are formatted, so the footer shows just what was
             ' printed.
-            ttl_studs += tot_studs(em) : ttl_mins += tot_mins(em)
-            em += 1
-            If em >= lst.Count Then StopReading = True : Exit Sub
+            ttl_studs += tot_studs(rowIdx) : ttl_mins += tot_mins(rowIdx)
+            rowIdx += 1
+            If rowIdx >= lst.Count Then StopReading = True : Exit Sub
         Catch ex As Exception
             Err_Hndler(ex, ReportData.UserCancelled, "RptMedCodes:DataInitialize")
         End Try

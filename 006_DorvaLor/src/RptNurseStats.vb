@@ -316,22 +316,22 @@ Public Class RptNurseStats : Inherits NABaseRpt
         ShowRecordCount = False
     End Sub
 
-    Private fd As Integer
+    Private rowIdx As Integer
 
     Private Sub Detail_Format(sender As Object, e As EventArgs) Handles Detail.Format
         Dim dtmsg As String = ""
 
         Try
-            ' fd counts rows formatted so far and picks the frame. Reading stops once every frame
+            ' rowIdx counts rows formatted so far and picks the frame. Reading stops once every frame
             ' has printed.
-            If fd >= numRecs Then
+            If rowIdx >= numRecs Then
                 StopReading = True
             Else
 
                 If ReportData.SubReportNo = 1 Then
                     dtmsg = dats(0).ToString("M/d/yy") & " - " & dats(1).ToString("M/d/yy")
                 Else
-                    Select Case fd
+                    Select Case rowIdx
                         Case 0
                             dtmsg = "This Day ("
                         Case 1
@@ -347,27 +347,27 @@ Public Class RptNurseStats : Inherits NABaseRpt
                     End Select
 
 
-                    Dim dtString As String = dats(fd * 2).ToString("M/d/yy")
+                    Dim dtString As String = dats(rowIdx * 2).ToString("M/d/yy")
                     dtmsg &= dtString
 
                     ' This Day covers a single date, so it shows no end date.
-                    If fd > 0 Then
-                        dtString = dats(fd * 2 + 1).ToString("M/d/yy")
+                    If rowIdx > 0 Then
+                        dtString = dats(rowIdx * 2 + 1).ToString("M/d/yy")
                         dtmsg &= " - " & dtString
                     End If
                     dtmsg &= ")"
                 End If      ' If ...subreportNo = 1 Then
 
                 txt_DateRange.Text = dtmsg
-                txt_NoStudents.Text = mins(fd * 6).ToString("###,##0") & " / " & mins(fd * 6 + 1).ToString("###,##0")
-                txt_StudentMins.Text = fmt_HrsMins(mins(fd * 6 + 2))
-                txt_StaffMins.Text = fmt_HrsMins(mins(fd * 6 + 3))
-                txt_NurseMins.Text = fmt_HrsMins(mins(fd * 6 + 4))
-                txt_Admin.Text = fmt_HrsMins(mins(fd * 6 + 5))
+                txt_NoStudents.Text = mins(rowIdx * 6).ToString("###,##0") & " / " & mins(rowIdx * 6 + 1).ToString("###,##0")
+                txt_StudentMins.Text = fmt_HrsMins(mins(rowIdx * 6 + 2))
+                txt_StaffMins.Text = fmt_HrsMins(mins(rowIdx * 6 + 3))
+                txt_NurseMins.Text = fmt_HrsMins(mins(rowIdx * 6 + 4))
+                txt_Admin.Text = fmt_HrsMins(mins(rowIdx * 6 + 5))
             End If
 
-            fd += 1
-            If fd >= numRecs Then
+            rowIdx += 1
+            If rowIdx >= numRecs Then
                 StopReading = True
             End If
         Catch ex As Exception

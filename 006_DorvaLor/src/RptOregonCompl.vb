@@ -151,9 +151,9 @@ Partial Public Class RptOregonCompl
     '**********************************************************************
     '   Format
     '**********************************************************************
-    Dim fe As Integer
+    Dim grdsIdx As Integer
     ''' <summary>
-    ''' Runs once per entry in grds, with fe selecting the grade. The first call also binds both
+    ''' Runs once per entry in grds, with grdsIdx selecting the grade. The first call also binds both
     ''' subreports and fills the summary subreport.
     ''' </summary>
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
@@ -189,10 +189,10 @@ Partial Public Class RptOregonCompl
             End If
 
             ' If no grade has data, the report stops at once.
-            If fe >= grds.Count Then
+            If grdsIdx >= grds.Count Then
                 Me.StopReading = True
             Else
-                grds2 = grds(fe)
+                grds2 = grds(grdsIdx)
                 ' -9 maps to bucket 13, which is totStuds index 16. Example: grade 2 starts at
                 ' (2+3)*110 = 550.
                 If grds2 < -3 OrElse 12 < grds2 Then
@@ -228,8 +228,8 @@ Partial Public Class RptOregonCompl
         Finally
             ' Advances even after an error, so a failing grade cannot repeat forever. Stops once
             ' the last grade has been bound.
-            fe += 1
-            If fe >= grds.Count Then Me.StopReading = True
+            grdsIdx += 1
+            If grdsIdx >= grds.Count Then Me.StopReading = True
         End Try
 
     End Sub

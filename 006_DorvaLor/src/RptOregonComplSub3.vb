@@ -35,17 +35,17 @@ Public Class RptOregonComplSub3
         ReportData.RetrieveData(1, lcl_SQL)
         dr = ReportData.Recordset
     End Sub
-    Private fh As Integer
+    Private rowIdx As Integer
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
         Try
-            If (fh * 4) >= lcl_Data.Count Then
+            If (rowIdx * 4) >= lcl_Data.Count Then
                 LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord Or GrapeCity.ActiveReports.LayoutAction.PrintSection
                 StopReading = True
                 Exit Sub
             End If
             ' Data is flat, four entries per student: key, name, grade, then a code where "7"
             ' ticks the no-record box.
-            Dim stu_key As Integer = fh * 4
+            Dim stu_key As Integer = rowIdx * 4
             Dim lcl_add As String = Get_Student_Address(CInt(lcl_Data(stu_key)))
             txt_Parent.Text = lcl_add
             ' Row height in inches is (carriage returns + 2) / 5, so an address with 3 returns
@@ -70,8 +70,8 @@ Public Class RptOregonComplSub3
         Finally
             ' This advances even when formatting fails, so a bad entry is skipped instead of
             ' retried.
-            fh += 1
-            If (fh * 4) >= lcl_Data.Count Then
+            rowIdx += 1
+            If (rowIdx * 4) >= lcl_Data.Count Then
                 StopReading = True
             End If
         End Try
