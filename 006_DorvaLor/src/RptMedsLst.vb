@@ -23,18 +23,18 @@ Public Class RptMedsLst
         End If
     End Sub
 
-    Private eo As Integer
-    Private ep As Integer
+    Private fmtCnt As Integer
+    Private lastStudKey As Integer
 
     Private Sub Detail_Format(sender As Object, e As EventArgs) Handles Detail.Format
 
         Try
             If dr Is Nothing Then Exit Sub
 
-            eo += 1
+            fmtCnt += 1
             ' Later rows for the same student print without moving the layout and with no
             ' subreport, so each student's header and subreport appear once.
-            If ep = drInt(dr, "Student_Key") Then
+            If lastStudKey = drInt(dr, "Student_Key") Then
                 Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord Or GrapeCity.ActiveReports.LayoutAction.PrintSection
                 Me.Detail.NewPage = GrapeCity.ActiveReports.SectionReportModel.NewPage.None
                 RptSubMeds.Report = Nothing
@@ -43,7 +43,7 @@ Public Class RptMedsLst
 
 
             'start of new client...
-            ep = drInt(dr, "Student_Key")
+            lastStudKey = drInt(dr, "Student_Key")
             Me.LayoutAction = GrapeCity.ActiveReports.LayoutAction.MoveLayout Or GrapeCity.ActiveReports.LayoutAction.NextRecord Or GrapeCity.ActiveReports.LayoutAction.PrintSection
             If ReportData.createFlatFile Then WriteFlatFile()
 
@@ -84,7 +84,7 @@ Public Class RptMedsLst
 
                 Dim sr As New RptMedicaidLstVeltazo
                 sr.ReportData = MergeRptData(New clsIMedicaidListVeltazo, Me.ReportData)
-                s = "Student_Key = " & ep.ToString
+                s = "Student_Key = " & lastStudKey.ToString
                 sr.Tag = s
                 RptSubMeds.Report = sr
             Else
@@ -102,7 +102,7 @@ Public Class RptMedsLst
 
                 'notice that MedGenerals REQUIRE Student_Key <> 0
                 'so they are always selected to the student level of detail
-                s = "Student_Key = " & ep.ToString
+                s = "Student_Key = " & lastStudKey.ToString
                 ' The report's own filter narrows rows within this student only.
                 If Me.ReportData.BodyText.Trim.Length > 0 Then
                     s &= " And (" & Me.ReportData.BodyText & ")"

@@ -24,13 +24,13 @@ Partial Public Class RptMedsSched
     End Sub
 
 
-    Private eq As Integer
+    Private fmtCnt As Integer
     Private Sub Detail_Format(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Detail.Format
         Try
-            eq += 1
-            ' eq counts Detail formats, so the sub-report's Tag is set to "1" only on the first
+            fmtCnt += 1
+            ' fmtCnt counts Detail formats, so the sub-report's Tag is set to "1" only on the first
             ' pass; later formats leave it as is.
-            If eq = 1 Then rpt.Tag = eq.ToString
+            If fmtCnt = 1 Then rpt.Tag = fmtCnt.ToString
             StopReading = True
         Catch ex As Exception
             RptStuf.Err_Hndler(ex, ReportData.UserCancelled, "RptMedSched:Detail_Format")

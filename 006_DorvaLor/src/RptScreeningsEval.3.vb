@@ -13,7 +13,7 @@ Partial Public Class RptScreeningsEval
     Private Sub Detail_Format(sender As Object, e As EventArgs) Handles Detail.Format
         ' Static keeps its value across Format events for the whole report run. It counts only
         ' records that pass the Nothing check.
-        Static fr As Integer = 0  ' KEEP Static declarations at beginning 
+        Static fmtCnt As Integer = 0  ' KEEP Static declarations at beginning 
         Dim reg As String, fs As String, mi As String, gnd As String, dt As String, ag As String
         Dim gc As Integer, pct As Double, it As Integer, ix As Integer
         Dim is_Abn As Integer, age_months As Integer, age_years As Integer
@@ -39,7 +39,7 @@ Partial Public Class RptScreeningsEval
             ' Reset per record so sections that compute no age never see the previous student's
             ' value.
             age_years = 0
-            fr += 1
+            fmtCnt += 1
             '----------------------------------------------------------
 
             If GenDB.drStr(dr, "Student_ID").Trim.Length > 0 Then
