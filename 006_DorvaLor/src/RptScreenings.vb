@@ -205,10 +205,10 @@ Public Class RptScreenings : Inherits NABaseRpt
 
 
     ''' <summary>
-    ''' fo holds the Student_Key of the last student formatted. fp counts the students formatted so
+    ''' lastStudKey holds the Student_Key of the last student formatted. studCnt counts the students formatted so
     ''' far.
     ''' </summary>
-    Private fo, fp As Integer
+    Private lastStudKey, studCnt As Integer
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
         Dim OutStr As String = ""
         Dim Wrk_MI As String = ""
@@ -220,14 +220,14 @@ Public Class RptScreenings : Inherits NABaseRpt
             ' setup and the review record. Each student is therefore handled once, but only if all
             ' of that student's rows arrive together. A student whose rows are split up gets a
             ' second page.
-            If fo = GenDB.drInt(dr, "Student_Key") Then
+            If lastStudKey = GenDB.drInt(dr, "Student_Key") Then
                 Me.LayoutAction = LayoutAction.NextRecord
                 Detail.NewPage = NewPage.None
             Else
                 ' A page break goes before every student except the first, so the report does not
                 ' open with a blank page.
-                If fp > 0 Then Detail.NewPage = NewPage.Before
-                fp += 1
+                If studCnt > 0 Then Detail.NewPage = NewPage.Before
+                studCnt += 1
 
                 ' A blank ID becomes 20 spaces so the underlined field still prints at a fixed
                 ' width.
@@ -274,15 +274,15 @@ Public Class RptScreenings : Inherits NABaseRpt
                 ' This is set when any subreport below finds data for the student, and it decides
                 ' whether the review is recorded.
                 Dim rowExists As Boolean = False
-                fo = GenDB.drInt(dr, "Student_Key")
+                lastStudKey = GenDB.drInt(dr, "Student_Key")
                 ' OutStr now holds the student filter that is passed to each subreport through
                 ' Tag, for example "Student_Key = 1234".
-                OutStr = "Student_Key = " & fo.ToString
+                OutStr = "Student_Key = " & lastStudKey.ToString
 
 
                 If scrn_type = 0 OrElse scrn_type = 1 Then
 
-                    If RowsExist(fo, "Vision") Then
+                    If RowsExist(lastStudKey, "Vision") Then
                         Dim _rpt As New RptVisionDtl
                         ' Each student gets a new subreport instance with its own ReportData
                         ' merged from this report's ReportData.
@@ -290,138 +290,138 @@ Public Class RptScreenings : Inherits NABaseRpt
                         VisionDtl.Report = _rpt
                         _rpt.Tag = OutStr
                         rowExists = True
-                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: Vision data for student " & fo.ToString)
+                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: Vision data for student " & lastStudKey.ToString)
                     Else
                         ' Clearing the subreport keeps the previous student's subreport from
                         ' printing when this student has no rows of the type.
                         VisionDtl.Report = Nothing
-                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: NO Vision data for student " & fo.ToString)
+                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: NO Vision data for student " & lastStudKey.ToString)
                     End If
                 End If
 
                 If scrn_type = 0 OrElse scrn_type = 2 Then
 
-                    If RowsExist(fo, "Hearing") Then
+                    If RowsExist(lastStudKey, "Hearing") Then
                         Dim rpt1 As New RptHearingDtl
                         rpt1.ReportData = RptStuf.MergeRptData(New clsIScreenings, Me.ReportData)
                         HearingDtl.Report = rpt1
                         rpt1.Tag = OutStr
                         rowExists = True
-                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: Hearing data for student " & fo.ToString)
+                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: Hearing data for student " & lastStudKey.ToString)
                     Else
                         HearingDtl.Report = Nothing
-                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: NO Hearing data for student " & fo.ToString)
+                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: NO Hearing data for student " & lastStudKey.ToString)
                     End If
                 End If
 
                 If scrn_type = 0 OrElse scrn_type = 3 Then
 
-                    If RowsExist(fo, "Spinal") Then
+                    If RowsExist(lastStudKey, "Spinal") Then
                         Dim _rpt As New RptScrnListTypeDtl
                         _rpt.ScreeningType = "Spinal"
                         _rpt.ReportData = RptStuf.MergeRptData(New clsIScreenings, Me.ReportData)
                         SpinalDtl.Report = _rpt
                         _rpt.Tag = OutStr
                         rowExists = True
-                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: Spinal data for student " & fo.ToString)
+                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: Spinal data for student " & lastStudKey.ToString)
                     Else
                         SpinalDtl.Report = Nothing
-                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: NO Spinal data for student " & fo.ToString)
+                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: NO Spinal data for student " & lastStudKey.ToString)
                     End If
                 End If
 
                 If scrn_type = 0 OrElse scrn_type = 4 Then
 
-                    If RowsExist(fo, "Ht/Wt") Then
+                    If RowsExist(lastStudKey, "Ht/Wt") Then
                         Dim rpt11 As New RptHtWtDtl
                         rpt11.ReportData = RptStuf.MergeRptData(New clsIScreenings, Me.ReportData)
                         HtWtDtl.Report = rpt11
                         rpt11.Tag = OutStr
                         rowExists = True
-                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: Ht/Wt data for student " & fo.ToString)
+                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: Ht/Wt data for student " & lastStudKey.ToString)
                     Else
                         HtWtDtl.Report = Nothing
-                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: NO Ht/Wt data for student " & fo.ToString)
+                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: NO Ht/Wt data for student " & lastStudKey.ToString)
                     End If
                 End If
 
                 If scrn_type = 0 OrElse scrn_type = 5 Then
 
-                    If RowsExist(fo, "Acanthosis") Then
+                    If RowsExist(lastStudKey, "Acanthosis") Then
                         Dim rpt12 As New RptAcanthosisDtl
                         rpt12.ReportData = RptStuf.MergeRptData(New clsIScreenings, Me.ReportData)
                         AcanthosisDtl.Report = rpt12
                         rpt12.Tag = OutStr
                         rowExists = True
-                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: Acanthosis data for student " & fo.ToString)
+                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: Acanthosis data for student " & lastStudKey.ToString)
                     Else
                         AcanthosisDtl.Report = Nothing
-                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: NO Acanthosis data for student " & fo.ToString)
+                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: NO Acanthosis data for student " & lastStudKey.ToString)
                     End If
                 End If
 
 
                 If scrn_type = 0 OrElse scrn_type = 6 Then
 
-                    If RowsExist(fo, "Dental") Then
+                    If RowsExist(lastStudKey, "Dental") Then
                         Dim _rpt16 As New RptScrnListTypeDtl
                         _rpt16.ScreeningType = "Dental"
                         _rpt16.ReportData = RptStuf.MergeRptData(New clsIScreenings, Me.ReportData)
                         DentalDtl.Report = _rpt16
                         _rpt16.Tag = OutStr
                         rowExists = True
-                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: Dental data for student " & fo.ToString)
+                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: Dental data for student " & lastStudKey.ToString)
                     Else
                         DentalDtl.Report = Nothing
-                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: NO Dental data for student " & fo.ToString)
+                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: NO Dental data for student " & lastStudKey.ToString)
                     End If
                 End If
 
 
                 If scrn_type = 0 OrElse scrn_type = 7 Then
 
-                    If RowsExist(fo, "Head Lice") Then
+                    If RowsExist(lastStudKey, "Head Lice") Then
                         Dim _rpt13 As New RptScrnListTypeDtl
                         _rpt13.ScreeningType = "Head Lice"
                         _rpt13.ReportData = RptStuf.MergeRptData(New clsIScreenings, Me.ReportData)
                         HeadLiceDtl.Report = _rpt13
                         _rpt13.Tag = OutStr
                         rowExists = True
-                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: Head Lice data for student " & fo.ToString)
+                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: Head Lice data for student " & lastStudKey.ToString)
                     Else
                         HeadLiceDtl.Report = Nothing
-                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: NO Head Lice data for student " & fo.ToString)
+                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: NO Head Lice data for student " & lastStudKey.ToString)
                     End If
                 End If
 
 
                 If scrn_type = 0 OrElse scrn_type = 8 Then
 
-                    If RowsExist(fo, "Blood Press") Then
+                    If RowsExist(lastStudKey, "Blood Press") Then
                         Dim rpt14 As New RptBloodPressDtl
                         rpt14.ReportData = RptStuf.MergeRptData(New clsIScreenings, Me.ReportData)
                         BloodPressDtl.Report = rpt14
                         rpt14.Tag = OutStr
                         rowExists = True
-                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: Blood Pressure data for student " & fo.ToString)
+                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: Blood Pressure data for student " & lastStudKey.ToString)
                     Else
                         BloodPressDtl.Report = Nothing
-                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: NO Blood Pressure data for student " & fo.ToString)
+                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: NO Blood Pressure data for student " & lastStudKey.ToString)
                     End If
                 End If
 
 
                 If scrn_type = 0 OrElse scrn_type = 9 Then
-                    If RowsExist(fo, "Drug") Then
+                    If RowsExist(lastStudKey, "Drug") Then
                         Dim rpt15 As New RptDrugDtl
                         rpt15.ReportData = RptStuf.MergeRptData(New clsIScreenings, Me.ReportData)
                         DrugDtl.Report = rpt15
                         rpt15.Tag = OutStr
                         rowExists = True
-                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: Drug data for student " & fo.ToString)
+                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: Drug data for student " & lastStudKey.ToString)
                     Else
                         DrugDtl.Report = Nothing
-                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: NO Drug data for student " & fo.ToString)
+                        If RptStuf.naTrace Then RptStuf.Logit.LogMulti("RptScreenings.Format: NO Drug data for student " & lastStudKey.ToString)
                     End If
                 End If
 
@@ -431,7 +431,7 @@ Public Class RptScreenings : Inherits NABaseRpt
                 If Me.ReportData.createFlatFile Then Me.WriteFlatFile()
                 ' A review is recorded only for students who had at least one screening row of a
                 ' type shown on this report.
-                If rowExists Then Share_Rpts.Update_RevTbl(fo, Me.ReportData.ReviewType, GenDB.drShrt(dr, "School_No"), Me.ReportData)
+                If rowExists Then Share_Rpts.Update_RevTbl(lastStudKey, Me.ReportData.ReviewType, GenDB.drShrt(dr, "School_No"), Me.ReportData)
             End If
         Catch ex As Exception
             ' Formatting errors go to Err_Hndler along with the user-cancel flag rather than

@@ -73,7 +73,7 @@ Partial Public Class RptScreeningsEval
     ''' Key of the student whose screenings are loaded in scrns. PageStart compares it with the
     ''' current row to find out whether the student has changed.
     ''' </summary>
-    Dim fq As Integer
+    Dim lastStudKey As Integer
 
     Private Sub RptScreeningsEval_PageStart(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PageStart
         ' With no current row, the page keeps its previous visibility settings and nothing is
@@ -85,10 +85,10 @@ Partial Public Class RptScreeningsEval
         showSect = "YYYYYYYYY"
         ' Screenings are reloaded and section visibility is reset only when the student changes,
         ' so later pages of the same student keep the visibility set on that student's first page.
-        If fq <> drInt(dr, "Student_Key") Then
-            fq = drInt(dr, "Student_Key")
+        If lastStudKey <> drInt(dr, "Student_Key") Then
+            lastStudKey = drInt(dr, "Student_Key")
             Dim sql As String
-            sql = "Student_Key = " & fq.ToString
+            sql = "Student_Key = " & lastStudKey.ToString
 
             ' Clearing first stops the previous student's screenings from being picked by
             ' MostRecentScrn for this student.
@@ -105,7 +105,7 @@ Partial Public Class RptScreeningsEval
             If scrn_type = 0 OrElse scrn_type = 1 Then
                 ' A section counts as present only when the screening returned belongs to this
                 ' student's key.
-                useSect = (MostRecentScrn(scrns, "Vision", "Near").Student_Key = fq)
+                useSect = (MostRecentScrn(scrns, "Vision", "Near").Student_Key = lastStudKey)
                 lbl_VisN_Hdr.Visible = useSect
                 lbl_VisN_Concern.Visible = useSect
                 lbl_VisN_Referred.Visible = useSect
@@ -115,15 +115,15 @@ Partial Public Class RptScreeningsEval
                 lbl_VisN_NotesLbl.Visible = useSect
                 lbl_VisN_Notes.Visible = useSect
                 If useSect Then
-                    If naTrace Then Logit.LogMulti("RptScreenings.Format: Vision (Near) data for student " & fq.ToString)
+                    If naTrace Then Logit.LogMulti("RptScreenings.Format: Vision (Near) data for student " & lastStudKey.ToString)
                 Else
                     ' Each RepChar index must match the section's position in showSect, or the
                     ' wrong section is marked as empty.
                     showSect = RepChar(showSect, 0, "N"c)
-                    If naTrace Then Logit.LogMulti("RptScreenings.Format: NO Vision (Near) data for student " & fq.ToString)
+                    If naTrace Then Logit.LogMulti("RptScreenings.Format: NO Vision (Near) data for student " & lastStudKey.ToString)
                 End If
 
-                useSect = (MostRecentScrn(scrns, "Vision", "Far").Student_Key = fq)
+                useSect = (MostRecentScrn(scrns, "Vision", "Far").Student_Key = lastStudKey)
                 lbl_VisF_Hdr.Visible = useSect
                 lbl_VisF_Concern.Visible = useSect
                 lbl_VisF_Referred.Visible = useSect
@@ -133,13 +133,13 @@ Partial Public Class RptScreeningsEval
                 lbl_VisF_NotesLbl.Visible = useSect
                 lbl_VisF_Notes.Visible = useSect
                 If useSect Then
-                    If naTrace Then Logit.LogMulti("RptScreenings.Format: Vision (Far) data for student " & fq.ToString)
+                    If naTrace Then Logit.LogMulti("RptScreenings.Format: Vision (Far) data for student " & lastStudKey.ToString)
                 Else
                     showSect = RepChar(showSect, 1, "N"c)
-                    If naTrace Then Logit.LogMulti("RptScreenings.Format: NO Vision (Far) data for student " & fq.ToString)
+                    If naTrace Then Logit.LogMulti("RptScreenings.Format: NO Vision (Far) data for student " & lastStudKey.ToString)
                 End If
 
-                useSect = (MostRecentScrn(scrns, "Vision", "Color").Student_Key = fq)
+                useSect = (MostRecentScrn(scrns, "Vision", "Color").Student_Key = lastStudKey)
                 lbl_VisC_Hdr.Visible = useSect
                 lbl_VisC_Concern.Visible = useSect
                 lbl_VisC_Referred.Visible = useSect
@@ -149,15 +149,15 @@ Partial Public Class RptScreeningsEval
                 lbl_VisC_NotesLbl.Visible = useSect
                 lbl_VisC_Notes.Visible = useSect
                 If useSect Then
-                    If naTrace Then Logit.LogMulti("RptScreenings.Format: Vision (Color) data for student " & fq.ToString)
+                    If naTrace Then Logit.LogMulti("RptScreenings.Format: Vision (Color) data for student " & lastStudKey.ToString)
                 Else
                     showSect = RepChar(showSect, 2, "N"c)
-                    If naTrace Then Logit.LogMulti("RptScreenings.Format: NO Vision (Color) data for student " & fq.ToString)
+                    If naTrace Then Logit.LogMulti("RptScreenings.Format: NO Vision (Color) data for student " & lastStudKey.ToString)
                 End If
             End If
 
             If scrn_type = 0 OrElse scrn_type = 2 Then
-                useSect = (MostRecentScrn(scrns, "Hearing", "").Student_Key = fq)
+                useSect = (MostRecentScrn(scrns, "Hearing", "").Student_Key = lastStudKey)
                 lbl_Hear_Hdr.Visible = useSect
                 lbl_Hear_Concern.Visible = useSect
                 lbl_Hear_Referred.Visible = useSect
@@ -167,15 +167,15 @@ Partial Public Class RptScreeningsEval
                 lbl_Hear_NotesLbl.Visible = useSect
                 lbl_Hear_Notes.Visible = useSect
                 If useSect Then
-                    If naTrace Then Logit.LogMulti("RptScreenings.Format: Hearing data for student " & fq.ToString)
+                    If naTrace Then Logit.LogMulti("RptScreenings.Format: Hearing data for student " & lastStudKey.ToString)
                 Else
                     showSect = RepChar(showSect, 3, "N"c)
-                    If naTrace Then Logit.LogMulti("RptScreenings.Format: NO Hearing data for student " & fq.ToString)
+                    If naTrace Then Logit.LogMulti("RptScreenings.Format: NO Hearing data for student " & lastStudKey.ToString)
                 End If
             End If
 
             If scrn_type = 0 OrElse scrn_type = 4 Then
-                useSect = (MostRecentScrn(scrns, "Ht/Wt", "").Student_Key = fq)
+                useSect = (MostRecentScrn(scrns, "Ht/Wt", "").Student_Key = lastStudKey)
                 lbl_HtWt_Hdr.Visible = useSect
                 lbl_HtWt_Concern.Visible = useSect
                 lbl_HtWt_Referred.Visible = useSect
@@ -185,15 +185,15 @@ Partial Public Class RptScreeningsEval
                 lbl_HtWt_NotesLbl.Visible = useSect
                 lbl_HtWt_Notes.Visible = useSect
                 If useSect Then
-                    If naTrace Then Logit.LogMulti("RptScreenings.Format: Ht/Wt data for student " & fq.ToString)
+                    If naTrace Then Logit.LogMulti("RptScreenings.Format: Ht/Wt data for student " & lastStudKey.ToString)
                 Else
                     showSect = RepChar(showSect, 4, "N"c)
-                    If naTrace Then Logit.LogMulti("RptScreenings.Format: NO Ht/Wt data for student " & fq.ToString)
+                    If naTrace Then Logit.LogMulti("RptScreenings.Format: NO Ht/Wt data for student " & lastStudKey.ToString)
                 End If
             End If
 
             If scrn_type = 0 OrElse scrn_type = 3 Then
-                useSect = (MostRecentScrn(scrns, "Spinal", "").Student_Key = fq)
+                useSect = (MostRecentScrn(scrns, "Spinal", "").Student_Key = lastStudKey)
                 lbl_Spinal_Hdr.Visible = useSect
                 lbl_Spinal_Concern.Visible = useSect
                 lbl_Spinal_Referred.Visible = useSect
@@ -203,15 +203,15 @@ Partial Public Class RptScreeningsEval
                 lbl_Spinal_NotesLbl.Visible = useSect
                 lbl_Spinal_Notes.Visible = useSect
                 If useSect Then
-                    If naTrace Then Logit.LogMulti("RptScreenings.Format: Spinal data for student " & fq.ToString)
+                    If naTrace Then Logit.LogMulti("RptScreenings.Format: Spinal data for student " & lastStudKey.ToString)
                 Else
                     showSect = RepChar(showSect, 5, "N"c)
-                    If naTrace Then Logit.LogMulti("RptScreenings.Format: NO Spinal data for student " & fq.ToString)
+                    If naTrace Then Logit.LogMulti("RptScreenings.Format: NO Spinal data for student " & lastStudKey.ToString)
                 End If
             End If
 
             If scrn_type = 0 OrElse scrn_type = 5 Then
-                useSect = (MostRecentScrn(scrns, "Acanthosis", "").Student_Key = fq)
+                useSect = (MostRecentScrn(scrns, "Acanthosis", "").Student_Key = lastStudKey)
                 lbl_Acanth_Hdr.Visible = useSect
                 lbl_Acanth_Concern.Visible = useSect
                 lbl_Acanth_Referred.Visible = useSect
@@ -221,15 +221,15 @@ Partial Public Class RptScreeningsEval
                 lbl_Acanth_NotesLbl.Visible = useSect
                 lbl_Acanth_Notes.Visible = useSect
                 If useSect Then
-                    If naTrace Then Logit.LogMulti("RptScreenings.Format: Acanthosis data for student " & fq.ToString)
+                    If naTrace Then Logit.LogMulti("RptScreenings.Format: Acanthosis data for student " & lastStudKey.ToString)
                 Else
                     showSect = RepChar(showSect, 6, "N"c)
-                    If naTrace Then Logit.LogMulti("RptScreenings.Format: NO Acanthosis data for student " & fq.ToString)
+                    If naTrace Then Logit.LogMulti("RptScreenings.Format: NO Acanthosis data for student " & lastStudKey.ToString)
                 End If
             End If
 
             If scrn_type = 0 OrElse scrn_type = 6 Then
-                useSect = (MostRecentScrn(scrns, "Dental", "").Student_Key = fq)
+                useSect = (MostRecentScrn(scrns, "Dental", "").Student_Key = lastStudKey)
                 lbl_Dental_Hdr.Visible = useSect
                 lbl_Dental_Concern.Visible = useSect
                 lbl_Dental_Referred.Visible = useSect
@@ -239,15 +239,15 @@ Partial Public Class RptScreeningsEval
                 lbl_Dental_NotesLbl.Visible = useSect
                 lbl_Dental_Notes.Visible = useSect
                 If useSect Then
-                    If naTrace Then Logit.LogMulti("RptScreenings.Format: Dental data for student " & fq.ToString)
+                    If naTrace Then Logit.LogMulti("RptScreenings.Format: Dental data for student " & lastStudKey.ToString)
                 Else
                     showSect = RepChar(showSect, 7, "N"c)
-                    If naTrace Then Logit.LogMulti("RptScreenings.Format: NO Dental data for student " & fq.ToString)
+                    If naTrace Then Logit.LogMulti("RptScreenings.Format: NO Dental data for student " & lastStudKey.ToString)
                 End If
             End If
 
             If scrn_type = 0 OrElse scrn_type = 8 Then
-                useSect = (MostRecentScrn(scrns, "Blood Press", "").Student_Key = fq)
+                useSect = (MostRecentScrn(scrns, "Blood Press", "").Student_Key = lastStudKey)
                 lbl_BP_Hdr.Visible = useSect
                 lbl_BP_Concern.Visible = useSect
                 lbl_BP_Referred.Visible = useSect
@@ -257,17 +257,17 @@ Partial Public Class RptScreeningsEval
                 lbl_BP_NotesLbl.Visible = useSect
                 lbl_BP_Notes.Visible = useSect
                 If useSect Then
-                    If naTrace Then Logit.LogMulti("RptScreenings.Format: Blood Pressure data for student " & fq.ToString)
+                    If naTrace Then Logit.LogMulti("RptScreenings.Format: Blood Pressure data for student " & lastStudKey.ToString)
                 Else
                     showSect = RepChar(showSect, 8, "N"c)
-                    If naTrace Then Logit.LogMulti("RptScreenings.Format: NO Blood Pressure data for student " & fq.ToString)
+                    If naTrace Then Logit.LogMulti("RptScreenings.Format: NO Blood Pressure data for student " & lastStudKey.ToString)
                 End If
             End If
 
             ' A review is recorded only when at least one section still holds "Y". For example, a
             ' student with only hearing data gives "NNNYNNNNN" and is recorded; a student with no
             ' data gives "NNNNNNNNN" and is not.
-            If showSect.Contains("Y") Then Update_RevTbl(fq, ReportData.ReviewType, drShrt(dr, "School_No"), ReportData)
+            If showSect.Contains("Y") Then Update_RevTbl(lastStudKey, ReportData.ReviewType, drShrt(dr, "School_No"), ReportData)
         End If
 
     End Sub

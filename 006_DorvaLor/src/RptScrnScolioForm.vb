@@ -3,7 +3,7 @@ Imports NAV4_DBAcc.SharedFns
 Imports GrapeCity.ActiveReports
 
 Public Class RptScrnScolioForm
-    Dim gh As Integer
+    Dim lastStudKey As Integer
 
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
         Try
@@ -28,15 +28,15 @@ Public Class RptScrnScolioForm
 
             ' Consecutive rows with the same Student_Key neither move the layout nor advance the
             ' record counter, so each student gets one row only when rows arrive grouped by
-            ' Student_Key. gh starts at 0, so a first key of 0 counts as a repeat.
-            If gh = drInt(dr, "Student_Key") Then
+            ' Student_Key. lastStudKey starts at 0, so a first key of 0 counts as a repeat.
+            If lastStudKey = drInt(dr, "Student_Key") Then
                 LayoutAction = LayoutAction.NextRecord Or LayoutAction.PrintSection
                 Detail.NewPage = GrapeCity.ActiveReports.SectionReportModel.NewPage.None
                 Exit Sub
             Else
                 LayoutAction = LayoutAction.MoveLayout Or LayoutAction.NextRecord Or LayoutAction.PrintSection
                 CurrentRecord += 1
-                gh = drInt(dr, "Student_Key")
+                lastStudKey = drInt(dr, "Student_Key")
             End If
 
             Dim s As String
