@@ -10,7 +10,7 @@ Imports NAV4_DBAcc.GenDB
 Imports GrapeCity.ActiveReports.SectionReportModel
 Partial Public Class RptOutputDtl
     Private ConsistLst As CO.Collection(Of String)
-    Private fk As String
+    Private prevVisitKey As String
 
     Public Sub New()
         InitializeComponent()
@@ -71,12 +71,12 @@ Partial Public Class RptOutputDtl
             ' "202403050930Bowel". Matching keys count as one visit, so only the first row of each
             ' key is printed.
             keyStr = evDate.ToString("yyyyMMdd") & tmIn.ToString("0000") & evType
-            If fk = keyStr Then
+            If prevVisitKey = keyStr Then
                 ' NextRecord alone consumes the row without printing it, skipping the older
                 ' revisions of a visit already printed.
                 LayoutAction = GR.LayoutAction.NextRecord
             Else
-                fk = keyStr
+                prevVisitKey = keyStr
                 LayoutAction = GR.LayoutAction.MoveLayout Or GR.LayoutAction.NextRecord Or GR.LayoutAction.PrintSection
                 ' Dates on or before 3 Jan 1900, including the 1 Jan 1900 default, print as
                 ' missing.

@@ -315,13 +315,13 @@ Public Class RptScrnAbn
     End Sub
 
     ''' <summary>
-    ''' mn, du and dm are Static, so they keep their values across Format calls for this report
+    ''' schlYr, lastStudKey and prevMeasure are Static, so they keep their values across Format calls for this report
     ''' instance.
     ''' </summary>
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
         '-- set / report abnormal screenings
-        Static mn, du As Integer
-        Static dm As String
+        Static schlYr, lastStudKey As Integer
+        Static prevMeasure As String
         Dim txt, scrs, fnm, mnm, lnm As String
         Dim scrnType, bptxt, vdet As String
         Dim scrdt As DateTime
@@ -333,25 +333,25 @@ Public Class RptScrnAbn
         Try
             '-- new record
             If dr Is Nothing Then Return
-            If mn = 0 Then
-                mn = DateTime.Today.Year                    '-- most recent school year start 
-                If DateTime.Today.Month < Get_RecentStartDate.Month Then mn -= 1
+            If schlYr = 0 Then
+                schlYr = DateTime.Today.Year                    '-- most recent school year start 
+                If DateTime.Today.Month < Get_RecentStartDate.Month Then schlYr -= 1
                 ' -1 cannot equal a real Student_Key, so the first record is never treated as a
                 ' repeat.
-                du = -1
+                lastStudKey = -1
             End If
 
             bptxt = ""
             scrnType = ""
             ' Option Compare Text makes this "N/A" test case-insensitive, and the same holds for
-            ' the dm comparison below.
+            ' the prevMeasure comparison below.
             If drInt(dr, "Student_Key") = 0 OrElse drStr(dr, "Result").Trim = "N/A" Then
                 shwit = False
             Else
                 stuid = drInt(dr, "Student_Key")
                 ' Only adjacent rows are collapsed. The same student and measure with "+" ignored
                 ' print once, so this depends on rows arriving grouped.
-                If subrptno = 25 AndAlso du = stuid AndAlso dm = drStr(dr, "Screening_Measure").Replace("+", "") Then
+                If subrptno = 25 AndAlso lastStudKey = stuid AndAlso prevMeasure = drStr(dr, "Screening_Measure").Replace("+", "") Then
                     '-- skip to the next one
                     shwit = False
                 Else
@@ -428,8 +428,8 @@ Public Class RptScrnAbn
             End If
             ' Updated even for skipped rows. stuid stays 0 for rows rejected above, so the next
             ' row never matches them.
-            du = stuid                  '-- set for next record
-            dm = drStr(dr, "Screening_Measure").Replace("+", "")
+            lastStudKey = stuid                  '-- set for next record
+            prevMeasure = drStr(dr, "Screening_Measure").Replace("+", "")
             If shwit = False Then
                 ' NextRecord alone consumes the record without printing a line.
                 Me.LayoutAction = AR.LayoutAction.NextRecord

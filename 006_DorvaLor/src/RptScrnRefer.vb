@@ -410,7 +410,7 @@ Public Class RptScrnRefer
         Static last_student As Integer
         Static last_screen_type As String
         Dim Grd, Tst, NmD As String
-        Dim h2, h3 As Integer
+        Dim gradeNo, h3 As Integer
         Dim hgt, wgt As Double
         Dim note As String
         Dim Vdt As Date
@@ -465,13 +465,13 @@ Public Class RptScrnRefer
                 ' branch.
                 CurrentRecord += 1
 
-                h2 = drShrt(dr, "Yr_Started_K")
+                gradeNo = drShrt(dr, "Yr_Started_K")
                 ' Yr_Started_K of 0 means the grade is unknown, so it stays blank.
-                If h2 = 0 Then
+                If gradeNo = 0 Then
                     Grd = "" 'V2.8.3
                 Else
-                    h2 = Calc_Grade(h2)
-                    Grd = Convert_Grade(h2)
+                    gradeNo = Calc_Grade(gradeNo)
+                    Grd = Convert_Grade(gradeNo)
                 End If
                 txt_Grade.Text = Grd
                 Grd = drStr(dr, "Last_Name").Trim
