@@ -54,8 +54,8 @@ Partial Public Class RptOutputDtl
             ConsistLst = New CO.Collection(Of String)
             col_Load_from_INI(NA_Globals.DBType, ConsistLst, "BowelConsist")
 
-        Catch dr As Exception
-            Err_Hndler(dr, ReportData.UserCancelled, "RptOutputDtl:ReportStart")
+        Catch ex As Exception
+            Err_Hndler(ex, ReportData.UserCancelled, "RptOutputDtl:ReportStart")
         End Try
     End Sub
     Private Sub Detail_Format(sender As System.Object, e As System.EventArgs) Handles Detail.Format
@@ -159,8 +159,8 @@ Partial Public Class RptOutputDtl
                 Update_RevTbl(LogID, VisNo, schNo, ReportData)
             End If
 
-        Catch dr As Exception
-            Err_Hndler(dr, ReportData.UserCancelled, "RptOutputDtl:Detail")
+        Catch ex As Exception
+            Err_Hndler(ex, ReportData.UserCancelled, "RptOutputDtl:Detail")
         End Try
     End Sub
 End Class

@@ -114,7 +114,7 @@ Public Class RptSubProcsLstSumry
                 schlStartDate = SharedFns.Get_RecentStartDate()
 
                 ' then build the proc scheds that we're using
-                Dim dr As New Procedures
+                Dim sortedProcs As New Procedures
 
                 ' We need to sort the 'procs'  by the name of the procedure.
                 '  But, when we created the 'data sources' for the designer to use in this rpt,
@@ -132,11 +132,11 @@ Public Class RptSubProcsLstSumry
                 SharedFns.Sort_strs(allProcs, allNdxs)
 
                 For i = 0 To procCnt
-                    dr.Add(rpt_procs.Item(allNdxs(i)))
+                    sortedProcs.Add(rpt_procs.Item(allNdxs(i)))
                 Next
 
                 ' this way only the new object is sent to the report
-                rpt_procs = dr
+                rpt_procs = sortedProcs
 
             End If
 

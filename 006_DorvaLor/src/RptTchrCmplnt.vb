@@ -20,14 +20,14 @@ Public Class RptTchrCmplnt
     End Sub
 
     Private Sub Detail_Format(sender As Object, e As EventArgs) Handles Detail.Format
-        Static hd As Integer
+        Static rowIdx As Integer
 
         Try
-            If colData.Count <= hd Then
+            If colData.Count <= rowIdx Then
                 Me.StopReading = True
                 Exit Sub
             End If
-            Dim tc As clsTchrCmplnt = colData(hd)
+            Dim tc As clsTchrCmplnt = colData(rowIdx)
             ' With more than one school the grade is shown as a raw number prefixed by the school.
             If numSchools > 1 Then
                 txt_Grade.Text = tc.School_No.ToString & "-" & tc.Grade.ToString
@@ -41,9 +41,9 @@ Public Class RptTchrCmplnt
         Catch ex As Exception
             RptStuf.Err_Hndler(ex, Me.ReportData.UserCancelled, "RptTchrCmplnt:CollectData")
         Finally
-            hd += 1
+            rowIdx += 1
             ' Stops reading here so no empty row is formatted after the last entry.
-            If colData.Count <= hd Then
+            If colData.Count <= rowIdx Then
                 Me.StopReading = True
             End If
         End Try
