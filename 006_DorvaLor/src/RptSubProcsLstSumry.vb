@@ -48,7 +48,6 @@ Public Class RptSubProcsLstSumry
             rpt_procs = New Procedures
 
             Dim i As Integer
-            Dim msg As String
 
             ' Tag must be set before the report starts. For types 5 and 6 it is a bare WHERE
             ' condition with no ORDER BY. For type 7 it is the whole query.
@@ -125,8 +124,7 @@ Public Class RptSubProcsLstSumry
                 Dim allNdxs() As Integer = New Integer(procCnt) {}
 
                 For i = 0 To procCnt
-                    msg = SharedFns.Get_Proc_Name(rpt_procs(i).Proc_No)
-                    allProcs(i) = msg
+                    allProcs(i) = SharedFns.Get_Proc_Name(rpt_procs(i).Proc_No)
                 Next
 
                 SharedFns.Sort_strs(allProcs, allNdxs)
