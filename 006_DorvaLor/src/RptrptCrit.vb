@@ -11,7 +11,7 @@ Partial Public Class RptrptCrit
         ' ix keeps its value between Format events, so it counts detail rows for this report
         ' instance; starting at -1 makes the first row index 0.
         Static ix As Integer = -1
-        'Task 42 Additional Criteria
+        'Additional Criteria
         Try
             ix += 1
             ' The index one past the last criterion is an extra row for the assessment date. It is
