@@ -286,7 +286,7 @@ Partial Public Class RptOregonCompl
     '   Collect Data
     '**********************************************************************
     Public Sub CollectData()
-        Dim vv As Integer
+        Dim vacCode As Integer
         Dim i10 As Integer
         Dim i5 As Integer
         Dim exemp As String = ""
@@ -440,16 +440,16 @@ Partial Public Class RptOregonCompl
                         Select Case i1
                             Case 0
                                 ' Slot 0 checks 1019 above grade 6 and 1001 otherwise.
-                                If igrade > 6 Then vv = 1019 Else vv = 1001
-                            Case 1 : vv = i2
-                            Case 2 : vv = 1006
-                            Case 3 : vv = 1007
-                            Case 4 : vv = 1008
-                            Case 5 : vv = 1009
-                            Case 6 : vv = 1005
-                            Case 7 : vv = 1011
-                            Case 8 : vv = 1010
-                            Case 9 : vv = 1003
+                                If igrade > 6 Then vacCode = 1019 Else vacCode = 1001
+                            Case 1 : vacCode = i2
+                            Case 2 : vacCode = 1006
+                            Case 3 : vacCode = 1007
+                            Case 4 : vacCode = 1008
+                            Case 5 : vacCode = 1009
+                            Case 6 : vacCode = 1005
+                            Case 7 : vacCode = 1011
+                            Case 8 : vacCode = 1010
+                            Case 9 : vacCode = 1003
                         End Select
                         '! - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - 
                         If i1 = 0 Then
@@ -469,7 +469,7 @@ Partial Public Class RptOregonCompl
                         End If
 
                         '! 1/7/2022: Changed to use ImmunsBelow20 collection instead of immunObj
-                        vacExemp = ImmVaccine.Get_Exemption(immunObj, CShort(vv), asofDate).ToUpper
+                        vacExemp = ImmVaccine.Get_Exemption(immunObj, CShort(vacCode), asofDate).ToUpper
 
                         ' Below 19, CDC status 10 marks the slot as unchecked, which also keeps
                         ' the student out of the all-valid count.
@@ -477,7 +477,7 @@ Partial Public Class RptOregonCompl
                             imVacReqStatusCDC = 10
                         Else
                             'Check for Hepatitis requirests.
-                            If vv = 1007 OrElse vv = 1008 OrElse vv = 1009 OrElse vv = 1010 Then
+                            If vacCode = 1007 OrElse vacCode = 1008 OrElse vacCode = 1009 OrElse vacCode = 1010 Then
 
                                 ' An immunity, disease or medical exemption on these codes gives
                                 ' CDC status 6 without checking doses.
@@ -488,7 +488,7 @@ Partial Public Class RptOregonCompl
                                     GoTo BypassReqCheck
                                 End If
                             End If
-                            If vv = 1006 Then
+                            If vacCode = 1006 Then
                                 ' Slot 1006 is checked against CDC rules 1007, then 1008, then
                                 ' 1009. Statuses -12 to -28 and -31 or below are treated as 0. A
                                 ' 1008 result other than 0 or 6 replaces the status; otherwise a
@@ -510,12 +510,12 @@ Partial Public Class RptOregonCompl
                                     End If
                                 End If
 
-                            ElseIf vv = 1007 OrElse vv = 1011 OrElse vv = 1010 Then
-                                imVacReqStatusCDC = ImmReqsCDC.Get_Reqs(vv).Check_ImmSeries(ImmunsBelow20, "M", dob, igrade, asofDate)
+                            ElseIf vacCode = 1007 OrElse vacCode = 1011 OrElse vacCode = 1010 Then
+                                imVacReqStatusCDC = ImmReqsCDC.Get_Reqs(vacCode).Check_ImmSeries(ImmunsBelow20, "M", dob, igrade, asofDate)
                                 ' AndAlso binds before OrElse. The -12 to -28 reset applies only
                                 ' to 1007, but the -31-or-below reset applies to 1007, 1011 and
                                 ' 1010.
-                                If vv = 1007 AndAlso
+                                If vacCode = 1007 AndAlso
                                     (imVacReqStatusCDC < -11 AndAlso imVacReqStatusCDC > -29) _
                                     OrElse imVacReqStatusCDC <= -31 Then
                                     imVacReqStatusCDC = 0
@@ -523,17 +523,17 @@ Partial Public Class RptOregonCompl
                             Else
                                 ' The remaining slots are checked against the full record set, not
                                 ' the filtered one.
-                                imVacReqStatusCDC = ImmReqsCDC.Get_Reqs(vv).Check_ImmSeries(immunObj, "M", dob, igrade, asofDate)
+                                imVacReqStatusCDC = ImmReqsCDC.Get_Reqs(vacCode).Check_ImmSeries(immunObj, "M", dob, igrade, asofDate)
                             End If
                         End If
 
 BypassReqCheck:
                         ' The state status is computed for every slot, including those that jumped
                         ' here.
-                        imVacReqStatus = State_ImmReqs.Det_OR_Imm_Category(immunObj, vv, dob, enrolled, igrade, A1, asofDate, exemp)
+                        imVacReqStatus = State_ImmReqs.Det_OR_Imm_Category(immunObj, vacCode, dob, enrolled, igrade, A1, asofDate, exemp)
                         ' For 1006, a state status other than 7 or 8 is replaced by the 1008
                         ' result, and by the 1009 result when 1008 gives 6.
-                        If vv = 1006 AndAlso imVacReqStatus <> 7 AndAlso imVacReqStatus <> 8 Then  'load MMR
+                        If vacCode = 1006 AndAlso imVacReqStatus <> 7 AndAlso imVacReqStatus <> 8 Then  'load MMR
                             'Per CDC a valid MMR2 (8/1) or one age-appropriate Hep A (2/6) after 1st bday is acceptable as being complete.
                             imVacReqStatus = State_ImmReqs.Det_OR_Imm_Category(immunObj, 1008, dob, enrolled, igrade, A1, asofDate, exemp)
                             If imVacReqStatus = 6 Then
@@ -551,7 +551,7 @@ BypassReqCheck:
                             Select Case imVacReqStatus
                                 Case 1 : RptData(i6) += 1
                                 Case 2
-                                    values = immunObj.Get_SubRecs(CShort(vv))
+                                    values = immunObj.Get_SubRecs(CShort(vacCode))
                                     If values.Count > 0 OrElse vacExemp.Length > 0 Then
                                         If values.Count > 0 Then
                                             ' An exemption on the first sub-record wins; the
@@ -618,7 +618,7 @@ BypassReqCheck:
                             RptDataCDC(i5 + i1) += 1
 
                         ElseIf imVacReqStatusCDC = 6 AndAlso imVacReqStatus <> 3 AndAlso
-                            (vv = 1007 OrElse vv = 1006 OrElse vv = 1011 OrElse vv = 1005) Then
+                            (vacCode = 1007 OrElse vacCode = 1006 OrElse vacCode = 1011 OrElse vacCode = 1005) Then
                             'Valid because it is too early to give 2nd Dose.
                             RptDataCDC(i5 + i1) += 1
 

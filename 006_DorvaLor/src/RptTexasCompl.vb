@@ -128,9 +128,9 @@ Public Class RptTexasCompl
         End If
     End Sub
     Private Sub Detail_Format(sender As Object, e As EventArgs) Handles Detail.Format
-        ' Static, so shl keeps counting across Format calls for the life of this instance and is
+        ' Static, so grdsIdx keeps counting across Format calls for the life of this instance and is
         ' never reset. A second run of the same instance starts past the end of grds.
-        Static shl As Integer = 0
+        Static grdsIdx As Integer = 0
 
         Dim k As Integer
 
@@ -141,25 +141,25 @@ Public Class RptTexasCompl
             SubRptTXImm1.Report = Nothing
             ' -9 is out of range here, so reaching it ends the report instead of printing a grade
             ' page for it.
-            If shl >= grds.Count OrElse grds(shl) > 12 OrElse grds(shl) < -3 Then
+            If grdsIdx >= grds.Count OrElse grds(grdsIdx) > 12 OrElse grds(grdsIdx) < -3 Then
                 LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord Or GrapeCity.ActiveReports.LayoutAction.PrintSection
                 Detail.NewPage = NewPage.None
                 StopReading = True
             Else
                 ' Only the first grade shares a page with the group header; each later grade
                 ' starts on a new page.
-                Detail.NewPage = If(shl = 0, NewPage.None, NewPage.Before)
+                Detail.NewPage = If(grdsIdx = 0, NewPage.None, NewPage.Before)
 
-                UpdateGradeInfo(grds(shl))
+                UpdateGradeInfo(grds(grdsIdx))
 
-                k = (grds(shl) + 3) * 63
+                k = (grds(grdsIdx) + 3) * 63
                 rpt1 = New RptTexasComplSub1
 
                 SubRptTXImm1.Report = rpt1
                 ' Start_Rec is the first cell of this grade's 63-cell row, which the subreport
                 ' reads from Rpt_Data.
                 rpt1.Start_Rec = k
-                rpt1.GradeNo = grds(shl)
+                rpt1.GradeNo = grds(grdsIdx)
                 rpt1.Rpt_Data = RptData
 
                 Do_Events()
@@ -168,8 +168,8 @@ Public Class RptTexasCompl
         Catch ex As Exception
             Err_Hndler(ex, Me.ReportData.UserCancelled, "RptTexasCompl:UpdateHeaderInfo")
         Finally
-            shl += 1
-            If shl >= grds.Count Then StopReading = True
+            grdsIdx += 1
+            If grdsIdx >= grds.Count Then StopReading = True
 
         End Try
 
