@@ -5,7 +5,7 @@ Imports NAV4_DBAcc
 Partial Public Class RptPulseOxDtl : Inherits NABaseSQLRpt
     Private Sub RptPulseOxDtl_ReportStart(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.ReportStart
         Dim nam As String = RptStuf.SQL_Stmt_Get(ReportData)
-        Dim qu As String
+        Dim whereStr As String
 
         If nam.Length > 0 Then
             ' A source value of "No_Sub" leaves the statement empty.
@@ -14,10 +14,10 @@ Partial Public Class RptPulseOxDtl : Inherits NABaseSQLRpt
                 Exit Sub
             Else
                 ' The value is a condition on spcl, joined to the visit-type filter by AND.
-                qu = " Where spcl." & nam & " AND"
+                whereStr = " Where spcl." & nam & " AND"
             End If
         Else
-            qu = " Where"
+            whereStr = " Where"
         End If
 
         Dim oSQL As String
@@ -30,7 +30,7 @@ Partial Public Class RptPulseOxDtl : Inherits NABaseSQLRpt
         oSQL &= " AND spcl.Visit_No = log.Visit_No"
         oSQL &= " AND spcl.Revision_No = log.Revision_No"
 
-        oSQL &= qu & " spcl.Visit_Type = 'Pulse Ox'"
+        oSQL &= whereStr & " spcl.Visit_Type = 'Pulse Ox'"
 
         If ReportData.OrderBy.ToLower.Contains("visit_date asc") Then
             ' Revision_No descending puts the latest revision of a visit first, so the duplicate
@@ -53,46 +53,46 @@ Partial Public Class RptPulseOxDtl : Inherits NABaseSQLRpt
 
             ' Certain times there can be multiple lines for each Sub-Report record
             ' Test If this record has the same key as the last one to avoid this 
-            Dim qu As String = GenDB.drDat(drSub, "Visit_Date").ToString("yyyyMMdd") & GenDB.drShrt(drSub, "Time_In").ToString("0000")
+            Dim txt As String = GenDB.drDat(drSub, "Visit_Date").ToString("yyyyMMdd") & GenDB.drShrt(drSub, "Time_In").ToString("0000")
             ' A repeated key skips the fields and Update_RevTbl, so each visit is logged once.
-            If qu = dupKy Then
+            If txt = dupKy Then
                 LayoutAction = GrapeCity.ActiveReports.LayoutAction.NextRecord
                 Exit Sub
             End If
-            dupKy = qu
+            dupKy = txt
 
             LayoutAction = GrapeCity.ActiveReports.LayoutAction.MoveLayout Or GrapeCity.ActiveReports.LayoutAction.NextRecord Or GrapeCity.ActiveReports.LayoutAction.PrintSection
 
             Dim dDate As Date = GenDB.drDat(drSub, "Visit_Date", #1/1/1900#)
-            qu = "(no date)"
+            txt = "(no date)"
             Dim dDay As String = "(no day)"
             ' The default of 1/1/1900 and dates up to 1/3/1900 show as no date.
             If (dDate > #1/3/1900#) Then
-                qu = dDate.ToString("dddd, MMM d, yyyy")
-                Dim Ix As Integer = qu.IndexOf(","c)
-                dDay = qu.Substring(0, Ix)
+                txt = dDate.ToString("dddd, MMM d, yyyy")
+                Dim Ix As Integer = txt.IndexOf(","c)
+                dDay = txt.Substring(0, Ix)
                 ' The +2 skips the comma and the space after the weekday.
-                qu = qu.Substring(Ix + 2)
+                txt = txt.Substring(Ix + 2)
             End If
-            txt_Date.Text = qu
+            txt_Date.Text = txt
             txt_Day.Text = dDay
 
             Dim iLng As Integer = GenDB.drShrt(drSub, "Time_In", 0S)
             txt_Time.Text = SharedFns.FmtTime(iLng)
 
             iLng = GenDB.drInt(drSub, "Measure_1")
-            qu = ""
+            txt = ""
             ' A zero or negative reading prints blank.
-            If (iLng > 0) Then qu = iLng.ToString
-            txt_Pre.Text = qu
+            If (iLng > 0) Then txt = iLng.ToString
+            txt_Pre.Text = txt
 
             iLng = GenDB.drInt(drSub, "Measure_2")
-            qu = ""
-            If (iLng > 0) Then qu = iLng.ToString
+            txt = ""
+            If (iLng > 0) Then txt = iLng.ToString
             dDay = GenDB.drStr(drSub, "MoreData").Trim
             ' MoreData follows a slash, as in "98/RA", or stands alone if Measure_2 is blank.
-            If (dDay.Length > 0) Then qu &= If(qu.Length > 0, "/", "") & dDay
-            txt_Post.Text = qu
+            If (dDay.Length > 0) Then txt &= If(txt.Length > 0, "/", "") & dDay
+            txt_Post.Text = txt
 
             txt_Resp.Text = GenDB.drStr(drSub, "ExtraInfo").Trim
 

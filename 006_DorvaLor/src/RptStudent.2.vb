@@ -23,7 +23,7 @@ Partial Public Class RptStudent
     Private lclTypes As String = ""
     Private hdrName As String = ""
     Private hdrID As String = ""
-    Private gdata As Date
+    Private gDate As Date
     Private gkey As Integer = -1
     Private gndx As Integer = 0
 

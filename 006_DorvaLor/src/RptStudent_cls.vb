@@ -23,7 +23,7 @@ Partial Public Class RptStudent
       ' This is true only on the first Format call, because gndx is incremented in Finally.
       If gndx = 0 Then
         catloc = 2
-        gdata = SharedFns.Get_RecentStartDate
+        gDate = SharedFns.Get_RecentStartDate
       End If
 
       catloc = 3
@@ -91,13 +91,13 @@ Partial Public Class RptStudent
         lbl_Medicaid_No.Text = stbl
 
         catloc = 12
-        gdata = ctlDat(lbl_Enrolled.Text)
+        gDate = ctlDat(lbl_Enrolled.Text)
         ' Dates before 1900 are treated as missing and replaced by 12 blanks, so the field keeps
         ' its width.
-        If gdata < #1/1/1900# Then
+        If gDate < #1/1/1900# Then
           stbl = New String(" "c, 12)
         Else
-          stbl = " " & gdata.ToString("M/dd/yy") & " "
+          stbl = " " & gDate.ToString("M/dd/yy") & " "
         End If
         lbl_Enrolled.Text = stbl
 
@@ -113,11 +113,11 @@ Partial Public Class RptStudent
         lbl_Gender.Text = stbl
 
         catloc = 14
-        gdata = ctlDat(lbl_DOB.Text)
-        If gdata < #1/1/1900# Then
+        gDate = ctlDat(lbl_DOB.Text)
+        If gDate < #1/1/1900# Then
           stbl = New String(" "c, 12)
         Else
-          stbl = " " & gdata.ToString("M/dd/yy")
+          stbl = " " & gDate.ToString("M/dd/yy")
         End If
         lbl_DOB.Text = stbl
 
@@ -251,11 +251,11 @@ Partial Public Class RptStudent
 
 
         If uses_CustomDate Then
-          gdata = ctlDat(lbl_CustomDate.Text)
-          If gdata < #1/1/1900# Then
+          gDate = ctlDat(lbl_CustomDate.Text)
+          If gDate < #1/1/1900# Then
             stbl = New String(" "c, 12)
           Else
-            stbl = " " & gdata.ToString("M/dd/yy")
+            stbl = " " & gDate.ToString("M/dd/yy")
           End If
           lbl_CustomDate.Text = stbl
         Else
@@ -263,11 +263,11 @@ Partial Public Class RptStudent
         End If
 
         If uses_CustomDate2 Then
-          gdata = ctlDat(lbl_CustomDate_2.Text)
-          If gdata < #1/1/1900# Then
+          gDate = ctlDat(lbl_CustomDate_2.Text)
+          If gDate < #1/1/1900# Then
             stbl = New String(" "c, 12)
           Else
-            stbl = " " & gdata.ToString("M/dd/yy")
+            stbl = " " & gDate.ToString("M/dd/yy")
           End If
           lbl_CustomDate_2.Text = stbl
         Else
