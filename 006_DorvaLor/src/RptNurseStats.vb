@@ -11,7 +11,6 @@ Public Class RptNurseStats : Inherits NABaseRpt
 
     Public Sub Get_Data(SQL_stmt As String, indx As Integer, startdat As Date, endDat As Date, mins() As Integer)
 
-        Dim studax As Integer
         Dim dr As SqlClient.SqlDataReader = Nothing
         Dim stTm, endTm As Integer
         Dim el As Integer
@@ -76,7 +75,6 @@ Public Class RptNurseStats : Inherits NABaseRpt
             ' it.
             lstDat = New Date(1980, 1, 1)
             lstEnd = 0
-            studax = 0
             If dr.HasRows Then
                 While dr.Read
                     stTm = GenDB.drShrt(dr, "Time_In")

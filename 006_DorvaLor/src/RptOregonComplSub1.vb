@@ -94,7 +94,6 @@ Partial Public Class RptOregonComplSub1
                 Dim HealRecvd As Integer = 0
                 Dim HealGrace As Integer = 0
                 Dim ToTProv As Integer = 0
-                Dim NoRec As Integer = 0
                 ' Seventeen blocks of 110 (offsets 0 to 1760); entries 100 to 107 of each block
                 ' are summed, so lcl_Data needs at least 1868 elements.
                 For sglLevel = 0 To 1760 Step 110   'acct for gr code in bucket #s

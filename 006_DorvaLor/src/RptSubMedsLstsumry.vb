@@ -208,7 +208,6 @@ Partial Public Class RptSubMedsLstSumry
     End Sub
 
     Private Sub Detail_Format(sender As Object, e As EventArgs) Handles Detail.Format
-        Static ChkList As Integer = 0      'init to first
         Dim idx, i, Presc As Integer
         Dim t_str2, t_Take, t_brght, t_exp, t_rte, t_tag, DoseMed, DoseFrq, DoseItem As String
         Dim Show_Flag As Boolean
