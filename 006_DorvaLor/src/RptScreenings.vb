@@ -245,12 +245,12 @@ Public Class RptScreenings : Inherits NABaseRpt
 
                 ' A Yr_Started_K of 0 means no start year, so the grade is left blank instead of
                 ' being calculated.
-                Dim shtOut As Integer = GenDB.drShrt(dr, "Yr_Started_K")
-                If shtOut = 0 Then
+                Dim gradeNo As Integer = GenDB.drShrt(dr, "Yr_Started_K")
+                If gradeNo = 0 Then
                     OutStr = ""
                 Else
-                    shtOut = SharedFns.Calc_Grade(shtOut)
-                    OutStr = " " & SharedFns.Convert_Grade(shtOut) & " "
+                    gradeNo = SharedFns.Calc_Grade(gradeNo)
+                    OutStr = " " & SharedFns.Convert_Grade(gradeNo) & " "
                 End If
                 lbl_Grade.Text = OutStr
 
