@@ -479,35 +479,35 @@ Partial Module Generic
             ' Only the mother's non-blank fields are checked, so a field she left blank counts as
             ' matching whatever the father has. The test ignores case but not spaces, so trailing
             ' spaces make values differ.
-            If CBool(MContLnk.ContactData.Address1.Trim.Length > 0 AndAlso
-                      String.Compare(MContLnk.ContactData.Address1, FContLnk.ContactData.Address1, True) <> 0) Then
+            If MContLnk.ContactData.Address1.Trim.Length > 0 AndAlso
+                      String.Compare(MContLnk.ContactData.Address1, FContLnk.ContactData.Address1, True) <> 0 Then
                 retVal = False
 
-            ElseIf CBool(MContLnk.ContactData.Address2.Trim.Length > 0 AndAlso
-                      String.Compare(MContLnk.ContactData.Address2, FContLnk.ContactData.Address2, True) <> 0) Then
+            ElseIf MContLnk.ContactData.Address2.Trim.Length > 0 AndAlso
+                      String.Compare(MContLnk.ContactData.Address2, FContLnk.ContactData.Address2, True) <> 0 Then
                 retVal = False
 
-            ElseIf CBool(MContLnk.ContactData.City.Trim.Length > 0 AndAlso
-                      String.Compare(MContLnk.ContactData.City, FContLnk.ContactData.City, True) <> 0) Then
+            ElseIf MContLnk.ContactData.City.Trim.Length > 0 AndAlso
+                      String.Compare(MContLnk.ContactData.City, FContLnk.ContactData.City, True) <> 0 Then
                 retVal = False
 
-            ElseIf CBool(MContLnk.ContactData.State.Trim.Length > 0 AndAlso
-                      String.Compare(MContLnk.ContactData.State, FContLnk.ContactData.State, True) <> 0) Then
+            ElseIf MContLnk.ContactData.State.Trim.Length > 0 AndAlso
+                      String.Compare(MContLnk.ContactData.State, FContLnk.ContactData.State, True) <> 0 Then
                 retVal = False
 
-            ElseIf CBool(MContLnk.ContactData.Zip.Trim.Length > 0 AndAlso
-                      String.Compare(MContLnk.ContactData.Zip, FContLnk.ContactData.Zip, True) <> 0) Then
+            ElseIf MContLnk.ContactData.Zip.Trim.Length > 0 AndAlso
+                      String.Compare(MContLnk.ContactData.Zip, FContLnk.ContactData.Zip, True) <> 0 Then
                 retVal = False
 
-            ElseIf CBool(MContLnk.ContactData.Email.Trim.Length > 0 AndAlso
-                      String.Compare(MContLnk.ContactData.Email, FContLnk.ContactData.Email, True) <> 0) Then
+            ElseIf MContLnk.ContactData.Email.Trim.Length > 0 AndAlso
+                      String.Compare(MContLnk.ContactData.Email, FContLnk.ContactData.Email, True) <> 0 Then
                 retVal = False
 
-            ElseIf CBool(MContLnk.ContactData.Address1.Trim.Length = 0 AndAlso
+            ElseIf MContLnk.ContactData.Address1.Trim.Length = 0 AndAlso
                     MContLnk.ContactData.Address2.Trim.Length = 0 AndAlso
                     MContLnk.ContactData.City.Trim.Length = 0 AndAlso
                     MContLnk.ContactData.Zip.Trim.Length = 0 AndAlso
-                    MContLnk.ContactData.Email.Trim.Length = 0) Then
+                    MContLnk.ContactData.Email.Trim.Length = 0 Then
                 retVal = False
             End If
 

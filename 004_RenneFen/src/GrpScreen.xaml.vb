@@ -165,7 +165,7 @@ Public Class GrpScreen
 
                 Dim rowItm = CType(lv_Students.Items(rowNum), dispSimpleItem)
                 If rowItm.IsChecked Then
-                    Dim stdKey = CInt(rowItm.Key)
+                    Dim stdKey = rowItm.Key
                     Dim strKey As String = stdKey.ToString
                     ' The same Screening object is reused for every student. Only its student key
                     ' changes before each write.

@@ -240,7 +240,7 @@ Private cmdSrchBusy As Boolean
     ' when user clicks or ctrl/clicks checkbox or listview item
     e.Handled = True
     Dim element = CType(sender, ListView)
-    itemPoint = CType(e.GetPosition(element), Point)
+    itemPoint = e.GetPosition(element)
     clickedData = GetElementFromPoint(element, itemPoint)
     If clickedData IsNot Nothing Then
       LvNam = CType(sender, ListView).Name

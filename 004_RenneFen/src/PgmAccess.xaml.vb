@@ -122,7 +122,7 @@ Partial Public Class PgmAccess
                 Dim schls As New List(Of Short)
                 Dim i As Integer
 
-                For i = 0 To CInt(NA_Users.Count() - 1)
+                For i = 0 To NA_Users.Count() - 1
                     If (CurrentUser <> UserType.Administrator) Then
                         If (NA_Users(i).School_No = 999) Then Continue For
                     End If
@@ -148,7 +148,7 @@ Partial Public Class PgmAccess
                 For i = 0 To (rslt.Count - 1)
                     disp_SL_Schools.Add(New dispSimpleItem)
 
-                    Dim x = disp_SL_Schools.Item(CInt(disp_SL_Schools.Count - 1))
+                    Dim x = disp_SL_Schools.Item(disp_SL_Schools.Count - 1)
                     x.Key = ParseInt(GenTools.First_Word(rslt.Item(i)), -1)
 
                     If (999 = x.Key) Then
@@ -572,7 +572,7 @@ DeleteDone:
                                 DB_Access.Run_SQL_Cmd(NA_Globals.DBType, sql)
                                 NA_Users.DB_AddRec(rcd)
 
-                                For k = CInt(NA_Users.Count - 1) To 0 Step -1
+                                For k = NA_Users.Count - 1 To 0 Step -1
                                     If (0 = String.Compare(NA_Users.Item(k).Initials, initChk, StringComparison.InvariantCultureIgnoreCase)) Then
                                         '#remove any other occurrences of the non-system level of the initials
                                         If (0 <> NA_Users.Item(k).School_No) Then NA_Users.RemoveAt(k)
@@ -738,7 +738,7 @@ DeleteDone:
 
             disp_SL_Initials.Add(New dispSimpleItem(curRec.Initials & " - "))
 
-            With disp_SL_Initials.Item(CInt(disp_SL_Initials.Count - 1))
+            With disp_SL_Initials.Item(disp_SL_Initials.Count - 1)
                 .IsSelected = True
                 .IsChecked = True
             End With
