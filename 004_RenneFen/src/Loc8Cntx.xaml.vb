@@ -399,13 +399,13 @@ Private cmdSrchBusy As Boolean
         Do While rdrUnknwn.Read
           idx = CatchNullI(rdrUnknwn, 0)
           If idx > 0 Then
-            Dim dkl As New dispSimpleItem
-            dkl.Key = idx
+            Dim newItem As New dispSimpleItem
+            newItem.Key = idx
             lName = CatchNullC(rdrUnknwn, 1).Trim
             fName = CatchNullC(rdrUnknwn, 2).Trim
             mName = CatchNullC(rdrUnknwn, 3).Trim
-            dkl.Text = Bld_Name(lName, fName, mName, False)
-            disp_SL_Related.Add(dkl)
+            newItem.Text = Bld_Name(lName, fName, mName, False)
+            disp_SL_Related.Add(newItem)
           End If
         Loop
 
@@ -503,14 +503,14 @@ Private cmdSrchBusy As Boolean
 
       If rdrUnknwn.HasRows Then
         Do While rdrUnknwn.Read
-          Dim dkl As New dispSimpleItem
+          Dim newItem As New dispSimpleItem
           sql = Bld_Name(CatchNullC(rdrUnknwn, 2), CatchNullC(rdrUnknwn, 3),
                          CatchNullC(rdrUnknwn, 4))
           sql = sql & " (" & CatchNullC(rdrUnknwn, 1) & ")"
-          dkl.Text = sql
-          dkl.Key = CatchNullI(rdrUnknwn, 0)
-          dkl.IsEnabled = True    ' check box flag
-          disp_SL_Matching.Add(dkl)
+          newItem.Text = sql
+          newItem.Key = CatchNullI(rdrUnknwn, 0)
+          newItem.IsEnabled = True    ' check box flag
+          disp_SL_Matching.Add(newItem)
         Loop
 
       End If
