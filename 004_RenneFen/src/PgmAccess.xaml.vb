@@ -1990,23 +1990,23 @@ DeleteDone:
                             End If
                         Next
 
-                        Dim sekSchool As Boolean = False
+                        Dim schoolFound As Boolean = False
                         Dim itmInfo As dispSimpleItem
                         For i = 0 To (disp_SL_Schools.Count - 1)
                             itmInfo = disp_SL_Schools.Item(i)
                             itmInfo.IsChecked = allSchools.Contains(" " & itmInfo.Key.ToString & " ")
 
                             If (itmInfo.IsChecked) Then
-                                If Not sekSchool Then
+                                If Not schoolFound Then
                                     dSchl = disp_SL_Schools.Item(i)
                                     newKeyIndex = itmInfo.Key
-                                    sekSchool = True
+                                    schoolFound = True
                                 End If
 
                             End If
                         Next
 
-                        If (Not sekSchool) Then
+                        If (Not schoolFound) Then
                             If (1 > Lcl_School.School_No) OrElse (Lcl_School.School_No > 999) Then
                                 Return
                             Else
