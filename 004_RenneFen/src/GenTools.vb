@@ -321,7 +321,7 @@ Module GenTools
         Dim srclns() As String
         Dim ln As Integer
 
-        Dim i, currectndx As Integer
+        Dim i, firstNdx As Integer
         Dim rslt As Long
         Dim stmt As String
         Dim txtln As String
@@ -350,10 +350,10 @@ Module GenTools
             fails = 0
             successes = 0
 
-            currectndx = srclns.GetLowerBound(0)
-            txtln = srclns(currectndx).Trim
+            firstNdx = srclns.GetLowerBound(0)
+            txtln = srclns(firstNdx).Trim
             If txtln.StartsWith("*") Then
-                currectndx += 1
+                firstNdx += 1
                 ' Appending a space before Substring keeps a bare "*" or a short line from
                 ' throwing.
                 txtln = (txtln & " ").Substring(1).Trim
@@ -377,7 +377,7 @@ Module GenTools
             ' A failed batch does not end the run by itself. rvalue is reset to 0 after each
             ' batch, so rollback happens only once fails exceeds lim. If no GO line ever completes
             ' a batch, rvalue stays -1 and the run rolls back.
-            For i = currectndx To ln - 1
+            For i = firstNdx To ln - 1
                 txtln = srclns(i).Trim
                 If txtln.Length = 0 Then Continue For
                 ' Separator lines match GO case-insensitively and must hold nothing else. Blank
