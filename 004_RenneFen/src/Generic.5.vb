@@ -202,7 +202,7 @@ Partial Module Generic
 
     ''' <remarks>toKey = -1 will do all fromKeys that are greater than it.</remarks>
     Public Function MedsListTblUpdate(fromKey As Integer, toKey As Integer) As Boolean
-        Dim qy As String, intfld As Integer
+        Dim qy As String, rc As Integer
         Dim i As Integer
         Dim chng_succ As Boolean = True
         ' Applies the same key change to Visit_Meds and then Medications. A failure on Medications
@@ -223,9 +223,9 @@ Partial Module Generic
                 qy &= " Where Med_Key = " & fromKey.ToString
             End If
             Try
-                DB_Access.Run_SQL_Cmd(NA_Globals.DBType, qy, intfld)
-                ' A non-zero intfld is treated as failure and stops before the second table.
-                If intfld <> 0 Then chng_succ = False : Exit For
+                DB_Access.Run_SQL_Cmd(NA_Globals.DBType, qy, rc)
+                ' A non-zero rc is treated as failure and stops before the second table.
+                If rc <> 0 Then chng_succ = False : Exit For
             Catch ex As Exception
                 chng_succ = False : Exit For
             End Try
