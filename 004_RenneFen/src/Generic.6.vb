@@ -300,7 +300,7 @@ Partial Module Generic
 
         Dim strt, prvNm, name, fnd As String
         Dim sNo As Integer
-        Dim dt, prvDt, twDt As Date
+        Dim dt, prvDt, cutoffDt As Date
         Dim alrm As String
 
         Dim medNm As String
@@ -325,7 +325,7 @@ Partial Module Generic
 
             '***** VISIT LOG
 
-            twDt = DateTime.Today.AddDays(-29)
+            cutoffDt = DateTime.Today.AddDays(-29)
             strt = "Select v.Student_Key, v.Visit_Date, v.Visit_No, s.Last_Name,"
             strt &= " s.First_Name, s.Middle_Initial, v.ShortDescrip"
             strt &= " From Visit_Log as v (Nolock) Left Join Students as s (Nolock)"
@@ -342,7 +342,7 @@ Partial Module Generic
             If studKey > 0 Then strt &= " And v.Student_Key = " & studKey.ToString
 
             ' Only visits dated after today minus 29 days are kept.
-            strt &= " And v.Visit_Date > " & GenDB.Prep_Fld(twDt)
+            strt &= " And v.Visit_Date > " & GenDB.Prep_Fld(cutoffDt)
             strt &= " Order By s.Last_Name, s.First_Name, s.Middle_Initial,"
             strt &= " v.Student_Key, v.Visit_Date"
             stdr = DB_Access.Run_SQL_Select(NA_Globals.DBType, strt)
@@ -430,7 +430,7 @@ Partial Module Generic
                 ' Only screenings after the recent start date are considered.
                 strt &= " And scr.Screening_Date > " & fnd
                 ' A screening must be at least 7 days old before it raises a reminder.
-                twDt = DateTime.Today.AddDays(-7)
+                cutoffDt = DateTime.Today.AddDays(-7)
                 strt &= " And " & allSchls.SQLStmt_Schools("std")
                 strt &= " Order By std.Last_Name, std.First_Name, std.Middle_Initial,"
                 ' Newest first within student, type and measure, so the first row of each group is
@@ -488,7 +488,7 @@ Partial Module Generic
 
                                 '** Ignore if in future.
                                 '*** 04/07/11 Ignore if it hasn't really started this year
-                                If dt <= twDt Then
+                                If dt <= cutoffDt Then
 
                                     '** Ignore it if referral made, etc.
                                     '*** 02/20/10 Unless referral is still open (and not completed)
