@@ -601,17 +601,17 @@ Module GenTools
     ''' <returns>Index to first mismatched character between the two, or length of shorter text</returns>
     ''' <remarks></remarks>
     Public Function MismatchLocation(orig As String, chgd As String) As Integer
-        Dim lp1 As Integer = -1
+        Dim mismatchAt As Integer = -1
         Dim lngChgd As Integer = chgd.Length
 
         ' For example, "abc" against "abx" gives 2. "abc" against "ab" gives 2, and "ab" against
         ' "abc" gives 2, the length of orig. Equal strings give orig.Length.
         For i = 0 To orig.Length - 1
-            If i >= lngChgd Then lp1 = i : Exit For
-            If String.Compare(orig.Substring(i, 1), chgd.Substring(i, 1), StringComparison.InvariantCulture) <> 0 Then lp1 = i : Exit For
+            If i >= lngChgd Then mismatchAt = i : Exit For
+            If String.Compare(orig.Substring(i, 1), chgd.Substring(i, 1), StringComparison.InvariantCulture) <> 0 Then mismatchAt = i : Exit For
         Next
-        If lp1 = -1 Then lp1 = orig.Length
-        Return lp1
+        If mismatchAt = -1 Then mismatchAt = orig.Length
+        Return mismatchAt
     End Function
 
     ''' <summary>
