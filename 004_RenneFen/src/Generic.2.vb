@@ -716,7 +716,7 @@ Partial Module Generic
             sqlStmt = "Select Key_Value From Lists (Nolock) Where"
             ' DBType 1 uses the current school's list, and any other type uses the school 999
             ' list. Blank values are skipped and the result is sorted.
-            If NA_Globals.DBType = 1 Then
+            If NA_Globals.DBType = DBTypes.MSAccess Then
                 sqlStmt &= " School_No = " & DB_Access.School_No.ToString
             Else
                 sqlStmt &= " School_No = 999"

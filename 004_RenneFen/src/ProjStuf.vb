@@ -303,7 +303,7 @@ Module ProjStuf
         allSchls.Fetch()
         numSchools = CShort(allSchls.Count)
 
-        If NA_Globals.DBType = 1 Then
+        If NA_Globals.DBType = DBTypes.MSAccess Then
             CurrentUser = UserType.StandAlone
         ElseIf allSchls.IsAdmin Then
             CurrentUser = UserType.Administrator

@@ -276,7 +276,7 @@ Partial Public Class Admin
                     '------------------------------------------------------------------------------
                     ' RESTORE DATABASE
                     '------------------------------------------------------------------------------
-                    If NA_Globals.DBType = 1 OrElse NA_Globals.IsAdministrator Then
+                    If NA_Globals.DBType = DBTypes.MSAccess OrElse NA_Globals.IsAdministrator Then
                         Me.lbl_DB_Loc.Visibility = System.Windows.Visibility.Visible
                         Me.lbl_DB_Loc.Content = "Restore data from this location\file"
                         ' The starting folder is tried in turn. First Backup under the data path,
