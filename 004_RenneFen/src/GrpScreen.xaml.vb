@@ -119,8 +119,7 @@ Public Class GrpScreen
     End Sub
 
     Private Sub GrpScreen_Loaded(sender As Object, e As RoutedEventArgs) Handles MyBase.Loaded
-        Dim scrnText As String = dispText.Replace("###", disp_SL_Students.Count.ToString)
-        txt_ScrnData.Text = scrnText
+        txt_ScrnData.Text = dispText.Replace("###", disp_SL_Students.Count.ToString)
 
         cmd_Reset_Click(cmd_Reset, New RoutedEventArgs())
     End Sub
@@ -165,8 +164,7 @@ Public Class GrpScreen
 
                 Dim rowItm = CType(lv_Students.Items(rowNum), dispSimpleItem)
                 If rowItm.IsChecked Then
-                    Dim stdKey = rowItm.Key
-                    Dim strKey As String = stdKey.ToString
+                    Dim strKey As String = rowItm.Key.ToString
                     ' The same Screening object is reused for every student. Only its student key
                     ' changes before each write.
                     scrn.Student_Key = rowItm.Key
@@ -261,8 +259,6 @@ Public Class GrpScreen
     End Sub
 
     Private Sub cmd_Reset_Click(sender As Object, e As RoutedEventArgs) Handles cmd_Reset.Click
-        Dim scrnText As String
-
         ' An empty list doubles as the first-load test. With no students supplied, every click
         ' rebinds.
         If lv_Students.Items.Count = 0 Then  '--- initial data load  -------
@@ -271,8 +267,7 @@ Public Class GrpScreen
             cmd_Reset.Content = "De-_Select All"
             ' The "##,###" format gives "1,234" for 1234 but an empty string for 0, so a zero
             ' count leaves the placeholder blank.
-            scrnText = dispText.Replace("###", disp_SL_Students.Count.ToString("##,###"))
-            txt_ScrnData.Text = scrnText
+            txt_ScrnData.Text = dispText.Replace("###", disp_SL_Students.Count.ToString("##,###"))
 
         ElseIf cmd_Reset.Content.ToString = "De-_Select All" Then
             cmd_Reset.Content = "_Select All"
@@ -281,8 +276,7 @@ Public Class GrpScreen
             Next
             lv_Students.Items.Refresh()
             ' "0" is written directly because the "##,###" format would print nothing for zero.
-            scrnText = dispText.Replace("###", "0")
-            txt_ScrnData.Text = scrnText
+            txt_ScrnData.Text = dispText.Replace("###", "0")
 
         Else
             cmd_Reset.Content = "De-_Select All"
@@ -290,8 +284,7 @@ Public Class GrpScreen
                 disp_SL_Students(idx).IsChecked = True
             Next
             lv_Students.Items.Refresh()
-            scrnText = dispText.Replace("###", disp_SL_Students.Count.ToString("##,###"))
-            txt_ScrnData.Text = scrnText
+            txt_ScrnData.Text = dispText.Replace("###", disp_SL_Students.Count.ToString("##,###"))
 
         End If
 
@@ -339,8 +332,7 @@ Public Class GrpScreen
     End Sub
     Private Sub lv_Students_SelectionChanged()
         Dim numStuds As Integer = CountStuds()
-        Dim scrnText As String = dispText.Replace("###", numStuds.ToString("##,###"))
-        txt_ScrnData.Text = scrnText
+        txt_ScrnData.Text = dispText.Replace("###", numStuds.ToString("##,###"))
     End Sub
 
     Private Sub chk_DeleteOnly_Checked(sender As Object, e As RoutedEventArgs) Handles chk_DeleteOnly.Checked
