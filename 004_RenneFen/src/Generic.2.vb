@@ -250,20 +250,17 @@ Partial Module Generic
     End Sub
 
     Public Function Find_Open_StudentForm(studKey As Integer) As StudentInfo
-        Dim sfrm As StudentInfo
         For indx As Integer = 0 To Application.Current.Windows.Count() - 1
             If Application.Current.Windows(indx).GetType().Name = "StudentInfo" Then
                 ' Matches the first StudentInfo window whose Remote_Cmd equals the key as text.
                 If DirectCast(Application.Current.Windows(indx), StudentInfo).Remote_Cmd = studKey.ToString Then
                     If uiTrace Then Logit.LogMulti("Generic:Find_Open_StudentForm-Student Info Form found")
-                    sfrm = DirectCast(Application.Current.Windows(indx), StudentInfo)
-                    Return sfrm
+                    Return DirectCast(Application.Current.Windows(indx), StudentInfo)
                 End If
             End If
         Next
         'Not found, create a hidden one to work with
-        sfrm = New StudentInfo
-        Return sfrm
+        Return New StudentInfo
     End Function
 
     Public Function Fmt_SSN(ssn_txt As String) As String
