@@ -929,7 +929,7 @@ Public Class ImmNotc
         ' inProcess blocks reentry, since dg_SetCellFocus below changes the current cell again.
         ' Calls that arrive before the hasMinTimeElapsed interval has passed are also ignored.
         Static inProcess As Boolean
-        Dim ro As DataGrid
+        Dim dGrid As DataGrid
         Dim col As Int32
 
         If inProcess = True Then Exit Sub
@@ -937,9 +937,9 @@ Public Class ImmNotc
         Try
             inProcess = True
             If CType(sender, DataGrid).CurrentColumn Is Nothing Then Exit Sub
-            ro = CType(sender, DataGrid)
-            If ro.CurrentColumn Is Nothing Then Exit Sub
-            If ro.IsReadOnly Then Exit Sub
+            dGrid = CType(sender, DataGrid)
+            If dGrid.CurrentColumn Is Nothing Then Exit Sub
+            If dGrid.IsReadOnly Then Exit Sub
 
             Dim tmpDta As New dispImm
             If dg_NotcRecs_LocationGet(sender, tmpDta, col) Then
@@ -964,7 +964,7 @@ Public Class ImmNotc
             curRow = disp_Notcs.Get_Index(tmpDta.Text)
             dg_SetCellFocus(Me.dg_NotcRecs, curRow, col)
 
-            ro = Nothing
+            dGrid = Nothing
 
         Catch ex As Exception
             Put2LogFile("ImmNotc.datagrid_CurrentCellChanged: Error - " & ex.Message)
