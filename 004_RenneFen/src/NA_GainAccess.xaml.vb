@@ -172,7 +172,7 @@ Partial Public Class NA_GainAccess
 
         SafeNativeMethods.Do_Events()
 
-        If CurrentUser = 0 OrElse (curSchNo = 999 AndAlso CurrentUser <> UserType.StandAlone) Then
+        If CurrentUser = UserType.NotDefined OrElse (curSchNo = 999 AndAlso CurrentUser <> UserType.StandAlone) Then
             SurplusRow.Visibility = System.Windows.Visibility.Collapsed
         Else
             SurplusRow.Visibility = System.Windows.Visibility.Visible

@@ -40,7 +40,7 @@ Public Class RptCriteria
         ' down by one. A field's Index can therefore differ between installations with one school
         ' and with several. The same test guards the school-number items for screenings, visits
         ' and teachers, and each guarded item shifts the indexes that follow it in the same way.
-        If ProjStuf.allSchls.Count > 1 OrElse ProjStuf.CurrentUser = 0 OrElse ProjStuf.CurrentUser = ProjStuf.UserType.StandAlone Then
+        If ProjStuf.allSchls.Count > 1 OrElse ProjStuf.CurrentUser = ProjStuf.UserType.NotDefined OrElse ProjStuf.CurrentUser = ProjStuf.UserType.StandAlone Then
             si = New DorvaLor.sqlItem(startIndex + MyBase.Count)
             si.Type = DorvaLor.sqlItem.sqlItemType.SQL : si.Level = 1 : si.DataType = DorvaLor.sqlItem.sqlItemDataType.timeBit : si.DataLength = 1
             si.DisplayText = "School number" : si.TableName = "Students" : si.ColumnName = "School_No"
@@ -429,7 +429,7 @@ Public Class RptCriteria
         Me.Add(si)
         ' The test is the same as the one for the student school number. When it fails, every
         ' later Index moves down by one.
-        If ProjStuf.allSchls.Count > 1 OrElse ProjStuf.CurrentUser = 0 OrElse ProjStuf.CurrentUser = ProjStuf.UserType.StandAlone Then
+        If ProjStuf.allSchls.Count > 1 OrElse ProjStuf.CurrentUser = ProjStuf.UserType.NotDefined OrElse ProjStuf.CurrentUser = ProjStuf.UserType.StandAlone Then
             si = New DorvaLor.sqlItem(startIndex + MyBase.Count)
             si.Type = DorvaLor.sqlItem.sqlItemType.SQL : si.Level = 1 : si.DataType = DorvaLor.sqlItem.sqlItemDataType.timeBit : si.DataLength = 1
             si.DisplayText = "Screening recorded at school #" : si.TableName = "Screenings" : si.ColumnName = "School_No"
@@ -585,7 +585,7 @@ Public Class RptCriteria
         Me.Add(si)
         ' The test is the same as the one for the student school number. When it fails, the visit
         ' notice and the items after it move down by one.
-        If ProjStuf.allSchls.Count > 1 OrElse ProjStuf.CurrentUser = 0 OrElse ProjStuf.CurrentUser = ProjStuf.UserType.StandAlone Then
+        If ProjStuf.allSchls.Count > 1 OrElse ProjStuf.CurrentUser = ProjStuf.UserType.NotDefined OrElse ProjStuf.CurrentUser = ProjStuf.UserType.StandAlone Then
             si = New DorvaLor.sqlItem(startIndex + MyBase.Count)
             si.Type = DorvaLor.sqlItem.sqlItemType.SQL : si.Level = 1 : si.DataType = DorvaLor.sqlItem.sqlItemDataType.timeBit : si.DataLength = 1
             si.DisplayText = "Visit recorded at school #" : si.TableName = "Visit_Log" : si.ColumnName = "School_No"
@@ -871,7 +871,7 @@ Public Class RptCriteria
         Me.Add(si)
         ' The test is the same as the one for the student school number. When it fails, the
         ' building item and every later item move down by one.
-        If ProjStuf.allSchls.Count > 1 OrElse ProjStuf.CurrentUser = 0 OrElse ProjStuf.CurrentUser = ProjStuf.UserType.StandAlone Then
+        If ProjStuf.allSchls.Count > 1 OrElse ProjStuf.CurrentUser = ProjStuf.UserType.NotDefined OrElse ProjStuf.CurrentUser = ProjStuf.UserType.StandAlone Then
             si = New DorvaLor.sqlItem(startIndex + MyBase.Count)
             si.Type = DorvaLor.sqlItem.sqlItemType.SQL : si.Level = 1 : si.DataType = DorvaLor.sqlItem.sqlItemDataType.timeBit : si.DataLength = 1
             si.DisplayText = "School number" : si.TableName = "Teachers" : si.ColumnName = "School_No"

@@ -577,7 +577,7 @@ Private Sub cmd_TemplateDelete_Click(sender As Object, e As RoutedEventArgs) Han
 		End If
 
 		' Templates from another school can be deleted only when CurrentUser is 0 or StandAlone.
-		If SchlNo <> SchlNo2 AndAlso CurrentUser <> 0 AndAlso
+		If SchlNo <> SchlNo2 AndAlso CurrentUser <> UserType.NotDefined AndAlso
 								CurrentUser <> UserType.StandAlone Then
 			txt = "You are not allowed to delete this template."
 			ShowMsg(txt, "Permission to Delete Denied")
