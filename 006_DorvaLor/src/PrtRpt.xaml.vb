@@ -99,8 +99,8 @@ Public Class PrtRpt
                 Dim retVal As String = ""
                 retVal = DB_Access.Get_from_Lists(NA_Globals.DBType, "E-Mail", "Srvr_IP", "")
                 ' When the Lists lookup is empty, the school's own Lists row is queried directly.
-                ' This happens only for SqlClient databases (DBType 1) and not for school 999.
-                If retVal.Trim.Length = 0 AndAlso Lcl_School.School_No <> 999 AndAlso NA_Globals.DBType = 1 Then
+                ' This happens only for the local database (DBType 1) and not for school 999.
+                If retVal.Trim.Length = 0 AndAlso Lcl_School.School_No <> 999 AndAlso NA_Globals.DBType = DBTypes.MSAccess Then
                     Dim dtr As System.Data.SqlClient.SqlDataReader = Nothing
                     retVal = "SELECT Key_Value FROM Lists (Nolock) Where"
                     retVal &= " School_No = " & CStr(RptStuf.Lcl_School.School_No)
