@@ -73,7 +73,7 @@ Partial Public Class Admin
             ' Report choices change only for users with Reports access. Reports-only mode checks
             ' the highest level per report category. Other users are checked by tab access, and
             ' letters are always allowed.
-            If UserAccess.GetAccess("tADM_Reports") > 0 Then
+            If UserAccess.GetAccess("tADM_Reports") > NA3_Util.UserAccess_Type.NONE Then
                 If rptsOnly Then
                     If uiTrace Then Logit.LogMulti("Admin.InitForm-Setting access of reporting only")
                     opt_RptFor_0.IsEnabled = UserAccess.GetHighestLevel("rStd") > 0
@@ -89,14 +89,14 @@ Partial Public Class Admin
 
                 Else
                     If uiTrace Then Logit.LogMulti("Admin.InitForm-Setting access for general user")
-                    opt_RptFor_0.IsEnabled = UserAccess.GetAccess("tSI_General") > 0
-                    opt_RptFor_1.IsEnabled = UserAccess.GetAccess("tCV_Record") > 0
+                    opt_RptFor_0.IsEnabled = UserAccess.GetAccess("tSI_General") > NA3_Util.UserAccess_Type.NONE
+                    opt_RptFor_1.IsEnabled = UserAccess.GetAccess("tCV_Record") > NA3_Util.UserAccess_Type.NONE
 
-                    opt_RptFor_2.IsEnabled = UserAccess.GetAccess("tADM_School") > 0
+                    opt_RptFor_2.IsEnabled = UserAccess.GetAccess("tADM_School") > NA3_Util.UserAccess_Type.NONE
                     opt_RptFor_3.IsEnabled = True
 
-                    opt_RptFor_4.IsEnabled = UserAccess.GetAccess("tSI_Immunizations") > 0
-                    opt_RptFor_5.IsEnabled = UserAccess.GetAccess("tSI_Screenings") > 0
+                    opt_RptFor_4.IsEnabled = UserAccess.GetAccess("tSI_Immunizations") > NA3_Util.UserAccess_Type.NONE
+                    opt_RptFor_5.IsEnabled = UserAccess.GetAccess("tSI_Screenings") > NA3_Util.UserAccess_Type.NONE
                 End If
             End If
 
@@ -242,7 +242,7 @@ Partial Public Class Admin
             If CurrentUser = UserType.NetworkNoBU OrElse CurrentUser = UserType.StandAlone Then
                 ' The no-edit note is shown only at access level exactly 2. Otherwise it is
                 ' collapsed.
-                If UserAccess.GetAccess("tADM_Immunizations") = 2 Then
+                If UserAccess.GetAccess("tADM_Immunizations") = NA3_Util.UserAccess_Type.WRITE Then
                     lbl_ImmsNoEdit.Background = ColorAttenuate(brush_Acceptable)
                 Else
                     lbl_ImmsNoEdit.Visibility = Visibility.Collapsed

@@ -511,8 +511,8 @@ Partial Public Class StudentInfo
         lv_Visits.ItemsSource = disp_Visits
         ' Rows are enabled only with tCV_Record access. The detail button is hidden when the list
         ' is empty or tCV access is below 1.
-        disp_Visits.AllEnabled(lv_Visits) = (UserAccess.GetAccess("tCV_Record") > 0)
-        If lst.Count = 0 OrElse UserAccess.GetAccess("tCV") < 1 Then
+        disp_Visits.AllEnabled(lv_Visits) = (UserAccess.GetAccess("tCV_Record") > NA3_Util.UserAccess_Type.NONE)
+        If lst.Count = 0 OrElse UserAccess.GetAccess("tCV") < NA3_Util.UserAccess_Type.READ Then
             cmd_Visit_Detail.Visibility = Visibility.Collapsed
         Else
             cmd_Visit_Detail.Visibility = Visibility.Visible

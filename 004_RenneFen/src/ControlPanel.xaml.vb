@@ -128,10 +128,10 @@ Partial Public Class ControlPanel
             lb_ItemHeight = DisplayInfo.ActualHeight * 1.1
 
             ' Check User permission here
-            If UserAccess.GetAccess("tCV") = 0 Then cmd_ClinicVisit.IsEnabled = False
-            If UserAccess.GetAccess("tCV_DaysMeds") = 0 Then cmd_DaysSched.IsEnabled = False
-            If UserAccess.GetAccess("tSI") = 0 Then cmd_StudentRec.IsEnabled = False
-            If UserAccess.GetAccess("tADM") = 0 Then cmd_Admin.IsEnabled = False
+            If UserAccess.GetAccess("tCV") = NA3_Util.UserAccess_Type.NONE Then cmd_ClinicVisit.IsEnabled = False
+            If UserAccess.GetAccess("tCV_DaysMeds") = NA3_Util.UserAccess_Type.NONE Then cmd_DaysSched.IsEnabled = False
+            If UserAccess.GetAccess("tSI") = NA3_Util.UserAccess_Type.NONE Then cmd_StudentRec.IsEnabled = False
+            If UserAccess.GetAccess("tADM") = NA3_Util.UserAccess_Type.NONE Then cmd_Admin.IsEnabled = False
 
             ' The picture and its colour map load in their own Try. A failure there is logged and
             ' the To-Do clock and the reopening of crash records still run afterwards.

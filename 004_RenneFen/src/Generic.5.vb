@@ -506,7 +506,7 @@ Partial Module Generic
             ' value beyond the count falls through to the person lookup.
             If dispno < 0 AndAlso Math.Abs(dispno) <= disp_VisitRecs.Count Then
                 'Display an existing visit record
-                If UserAccess.GetAccess("tCV") = 0 Then
+                If UserAccess.GetAccess("tCV") = NA3_Util.UserAccess_Type.NONE Then
                     msg = "You do not have permission to view Visit records."
                     Call ShowMsg(msg, "Access Denied")
                     Exit Sub

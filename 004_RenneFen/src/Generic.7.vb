@@ -100,40 +100,40 @@ Partial Module Generic
                 If uiTrace Then Logit.LogMulti("Generic:SetTabLevelAccess(Admin)-Exiting due to no tab pages")
                 Return False
             End If
-            If UserAccess.GetAccess("tADM_School") = 0 Then
+            If UserAccess.GetAccess("tADM_School") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_Admin.Items.Remove(frm.tab_Admin_SchoolInfo)
             Else : setFocus = True
             End If
-            If UserAccess.GetAccess("tADM_Staff") = 0 Then
+            If UserAccess.GetAccess("tADM_Staff") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_Admin.Items.Remove(frm.tab_Admin_Staff)
             Else : setFocus = True
             End If
-            If UserAccess.GetAccess("tADM_System") = 0 Then
+            If UserAccess.GetAccess("tADM_System") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_Admin.Items.Remove(frm.tab_Admin_SystemMaint)
             Else : setFocus = True
             End If
 
-            If UserAccess.GetAccess("tADM_Immunizations") = 0 Then
+            If UserAccess.GetAccess("tADM_Immunizations") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_Admin.Items.Remove(frm.tab_Admin_Immunz)
             Else : setFocus = True
             End If
-            If UserAccess.GetAccess("tADM_Lists") = 0 Then
+            If UserAccess.GetAccess("tADM_Lists") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_Admin.Items.Remove(frm.tab_Admin_Lists)
             Else : setFocus = True
             End If
-            If UserAccess.GetAccess("tADM_Reports") = 0 Then
+            If UserAccess.GetAccess("tADM_Reports") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_Admin.Items.Remove(frm.tab_Admin_Reports)
             Else : setFocus = True
             End If
-            If UserAccess.GetAccess("tADM_Selections") = 0 Then
+            If UserAccess.GetAccess("tADM_Selections") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_Admin.Items.Remove(frm.tab_Admin_Selections)
             Else : setFocus = True
             End If
-            If UserAccess.GetAccess("tADM_GroupChanges") = 0 Then
+            If UserAccess.GetAccess("tADM_GroupChanges") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_Admin.Items.Remove(frm.tab_Admin_GrpChanges)
             Else : setFocus = True
             End If
-            If UserAccess.GetAccess("tADM_Colors") = 0 Then
+            If UserAccess.GetAccess("tADM_Colors") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_Admin.Items.Remove(frm.tab_Admin_Colors)
             Else : setFocus = True
             End If
@@ -153,58 +153,58 @@ Partial Module Generic
         Dim setFocus As Boolean = False
         Try
             If uiTrace Then Logit.LogMulti("Generic.SetTabLevelAccess(StudentInfo): Entering with Access Level = '" & UserAccess.AccessLevel & "'.")
-            If UserAccess.GetAccess("tSI_General") = 0 Then
+            If UserAccess.GetAccess("tSI_General") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_SI.Items.Remove(frm.tab_SI_General)
                 If uiTrace Then Logit.LogMulti("Generic.SetTabLevelAccess(StudentInfo): Removing tab 'General'.")
             Else : setFocus = True
             End If
-            If UserAccess.GetAccess("tSI_Contacts") = 0 Then
+            If UserAccess.GetAccess("tSI_Contacts") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_SI.Items.Remove(frm.tab_SI_Contacts)
                 If uiTrace Then Logit.LogMulti("Generic.SetTabLevelAccess(StudentInfo): Removing tab 'Contacts'.")
             Else : setFocus = True
             End If
-            If UserAccess.GetAccess("tSI_Visits") = 0 Then
+            If UserAccess.GetAccess("tSI_Visits") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_SI.Items.Remove(frm.tab_SI_Visits)
                 If uiTrace Then Logit.LogMulti("Generic.SetTabLevelAccess(StudentInfo): Removing tab 'Visits'.")
             Else : setFocus = True
             End If
-            If UserAccess.GetAccess("tSI_Medications") = 0 Then
+            If UserAccess.GetAccess("tSI_Medications") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_SI.Items.Remove(frm.tab_SI_Medications)
                 If uiTrace Then Logit.LogMulti("Generic.SetTabLevelAccess(StudentInfo): Removing tab 'Medications'.")
             Else : setFocus = True
             End If
-            If UserAccess.GetAccess("tSI_Alerts") = 0 Then
+            If UserAccess.GetAccess("tSI_Alerts") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_SI.Items.Remove(frm.tab_SI_Alerts2)
                 If uiTrace Then Logit.LogMulti("Generic.SetTabLevelAccess(StudentInfo): Removing tab 'Alerts'.")
             Else : setFocus = True
             End If
-            If UserAccess.GetAccess("tSI_Immunizations") = 0 Then
+            If UserAccess.GetAccess("tSI_Immunizations") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_SI.Items.Remove(frm.tab_SI_Immunizations)
                 If uiTrace Then Logit.LogMulti("Generic.SetTabLevelAccess(StudentInfo): Removing tab 'Immunizations'.")
             Else : setFocus = True
             End If
-            If UserAccess.GetAccess("tSI_Screenings") = 0 Then
+            If UserAccess.GetAccess("tSI_Screenings") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_SI.Items.Remove(frm.tab_SI_Screenings)
                 If uiTrace Then Logit.LogMulti("Generic.SetTabLevelAccess(StudentInfo): Removing tab 'Screenings'.")
             Else : setFocus = True
             End If
-            If UserAccess.GetAccess("tSI_Procedures") = 0 Then
+            If UserAccess.GetAccess("tSI_Procedures") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_SI.Items.Remove(frm.tab_SI_Procedures)
                 If uiTrace Then Logit.LogMulti("Generic.SetTabLevelAccess(StudentInfo): Removing tab 'Procedures'.")
             Else : setFocus = True
             End If
             ' The Comments tab is never removed. Its access level only decides whether it counts
             ' as a visible tab for the return value.
-            If UserAccess.GetAccess("tSI_Comments") <> 0 Then
+            If UserAccess.GetAccess("tSI_Comments") <> NA3_Util.UserAccess_Type.NONE Then
                 setFocus = True
             End If
-            If UserAccess.GetAccess("tSI_IHPs") = 0 Then
+            If UserAccess.GetAccess("tSI_IHPs") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_SI.Items.Remove(frm.tab_SI_IHPs)
                 If uiTrace Then Logit.LogMulti("Generic.SetTabLevelAccess(StudentInfo): Removing tab 'IHPs'.")
             Else : setFocus = True
             End If
 
-            If UserAccess.GetAccess("tSI_Documents") = 0 Then
+            If UserAccess.GetAccess("tSI_Documents") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_SI.Items.Remove(frm.tab_SI_Documents)
                 If uiTrace Then Logit.LogMulti("Generic.SetTabLevelAccess(StudentInfo): Removing tab 'Documents'.")
             Else : setFocus = True
@@ -224,16 +224,16 @@ Partial Module Generic
         Try
             ' The button is enabled only at level 2, while the Record tab stays at any nonzero
             ' level. At level 1 the tab shows but the button is disabled.
-            frm.cmd_VisitInfo.IsEnabled = UserAccess.GetAccess("tCV_Record") = 2
-            If UserAccess.GetAccess("tCV_Today") = 0 Then
+            frm.cmd_VisitInfo.IsEnabled = UserAccess.GetAccess("tCV_Record") = NA3_Util.UserAccess_Type.WRITE
+            If UserAccess.GetAccess("tCV_Today") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_Visits.Items.Remove(frm.tab_Visits_Todays)
             Else : setFocus = True
             End If
-            If UserAccess.GetAccess("tCV_LookUp") = 0 Then
+            If UserAccess.GetAccess("tCV_LookUp") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_Visits.Items.Remove(frm.tab_Visits_LookUp)
             Else : setFocus = True
             End If
-            If UserAccess.GetAccess("tCV_Record") = 0 Then
+            If UserAccess.GetAccess("tCV_Record") = NA3_Util.UserAccess_Type.NONE Then
                 frm.tab_Visits.Items.Remove(frm.tab_Visits_Record)
             Else : setFocus = True
             End If

@@ -508,7 +508,7 @@ DeleteDone:
 
                                         ap.AccessLevel = .Access_Level
 
-                                        If ap.GetAccess("tADM_System") <> 2 Then
+                                        If ap.GetAccess("tADM_System") <> NA3_Util.UserAccess_Type.WRITE Then
                                             If mainPgmAccessWarnng Then
                                                 mainPgmAccessWarnng = False
                                                 SoundBeep()

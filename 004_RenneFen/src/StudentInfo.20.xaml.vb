@@ -360,7 +360,7 @@ Partial Public Class StudentInfo
 
 		' Access value 2 is needed to edit a tab; the visits tab and visit records only need a
 		' value above 0 to be usable.
-		editok = UserAccess.GetAccess("tSI_General") = 2
+		editok = UserAccess.GetAccess("tSI_General") = NA3_Util.UserAccess_Type.WRITE
 		txt_Name_0.IsReadOnly = noedit OrElse maxlvl > 1 OrElse Not editok
 		txt_Name_1.IsReadOnly = noedit OrElse maxlvl > 1 OrElse Not editok
 		txt_Name_2.IsReadOnly = noedit OrElse maxlvl > 1 OrElse Not editok
@@ -410,7 +410,7 @@ Partial Public Class StudentInfo
         '
 		' tab_SI_Contacts
 		'
-		editok = UserAccess.GetAccess("tSI_Contacts") = 2
+		editok = UserAccess.GetAccess("tSI_Contacts") = NA3_Util.UserAccess_Type.WRITE
 		' Contacts are always read-only for administrators, even with edit rights.
 		chk_LivesHere.IsEnabled = If(noedit OrElse isadmin, False, editok)
 		chk_SameAddr.IsEnabled = If(noedit OrElse isadmin, False, editok)
@@ -441,25 +441,25 @@ Partial Public Class StudentInfo
         '
 		' tab_SI_Visits
 		'
-		editok = UserAccess.GetAccess("tSI_Visits") > 0
+		editok = UserAccess.GetAccess("tSI_Visits") > NA3_Util.UserAccess_Type.NONE
 		cbo_IHPNames.cbo_IsReadOnly(Not editok)
 
-		If UserAccess.GetAccess("tCV") < 1 Then
+		If UserAccess.GetAccess("tCV") < NA3_Util.UserAccess_Type.READ Then
 			cmd_Visit_Detail.Visibility = Windows.Visibility.Hidden
 		Else
 			cmd_Visit_Detail.Visibility = Windows.Visibility.Visible
 		End If
 		' Administrators never see Create, and it also needs full record access.
-		If isadmin OrElse isArchived OrElse UserAccess.GetAccess("tCV_Record") < 2 Then
+		If isadmin OrElse isArchived OrElse UserAccess.GetAccess("tCV_Record") < NA3_Util.UserAccess_Type.WRITE Then
 			cmd_CreateVisit.Visibility = Windows.Visibility.Hidden
 		Else
 			cmd_CreateVisit.Visibility = Windows.Visibility.Visible
 		End If
-		disp_Visits.AllEnabled(lv_Visits) = (UserAccess.GetAccess("tCV_Record") > 0)
+		disp_Visits.AllEnabled(lv_Visits) = (UserAccess.GetAccess("tCV_Record") > NA3_Util.UserAccess_Type.NONE)
         '
 		' tab_SI_Medications
 		'
-		editok = UserAccess.GetAccess("tSI_Medications") = 2 AndAlso Not isArchived
+		editok = UserAccess.GetAccess("tSI_Medications") = NA3_Util.UserAccess_Type.WRITE AndAlso Not isArchived
 		nomeds = cur_stud.Student_Key < 1
 		nomeds = (nomeds OrElse uedit) AndAlso Not isadmin
 		Set_Access_Meds(nomeds)
@@ -467,14 +467,14 @@ Partial Public Class StudentInfo
         '
 		' tab_SI_Alerts2
 		'
-		editok = UserAccess.GetAccess("tSI_Alerts") = 2 And Not isArchived
+		editok = UserAccess.GetAccess("tSI_Alerts") = NA3_Util.UserAccess_Type.WRITE And Not isArchived
 		Set_Access_AA2s(editok)
-		lv_AA2sList.IsEnabled = UserAccess.GetAccess("tSI_Alerts") > 0 AndAlso cur_stud.Student_Key > 0
+		lv_AA2sList.IsEnabled = UserAccess.GetAccess("tSI_Alerts") > NA3_Util.UserAccess_Type.NONE AndAlso cur_stud.Student_Key > 0
 		Call SafeNativeMethods.Do_Events()
         '
 		' tab_SI_Immunizations
 		'
-		editok = UserAccess.GetAccess("tSI_Immunizations") = 2 AndAlso cur_stud.Student_Key > 0
+		editok = UserAccess.GetAccess("tSI_Immunizations") = NA3_Util.UserAccess_Type.WRITE AndAlso cur_stud.Student_Key > 0
 		dg_Imms.IsReadOnly = Not editok
 		If am AndAlso editok Then
 			cmd_ImmunNotice.Visibility = Windows.Visibility.Visible
@@ -501,7 +501,7 @@ Partial Public Class StudentInfo
         '
 		' tab_SI_Procedures
 		'
-		editok = UserAccess.GetAccess("tSI_Procedures") = 2 AndAlso Not isArchived
+		editok = UserAccess.GetAccess("tSI_Procedures") = NA3_Util.UserAccess_Type.WRITE AndAlso Not isArchived
 		Set_Access_Procs(editok)
 		lv_ProcsList.IsEnabled = cur_stud.Student_Key > 0
 	End Sub

@@ -174,7 +174,7 @@ Partial Public Class StudentInfo
 
             Me.tab_SI_Documents.Content = uc_d
 
-            uc_d.NoChanges = (UserAccess.GetAccess("tSI_Documents") < 2)
+            uc_d.NoChanges = (UserAccess.GetAccess("tSI_Documents") < NA3_Util.UserAccess_Type.WRITE)
 
         Else
 

@@ -414,7 +414,7 @@ Partial Public Class StudentInfo
     Private Function OK2ChangeAA2s() As Boolean
         ' Editing needs access level exactly 2 on "tSI_Alerts", a school other than 999, and a
         ' selected student.
-        If ProjStuf.UserAccess.GetAccess("tSI_Alerts") <> 2 OrElse
+        If ProjStuf.UserAccess.GetAccess("tSI_Alerts") <> NA3_Util.UserAccess_Type.WRITE OrElse
         cur_stud.School_No = 999 OrElse Not StudentSelected() Then
             Return False
         Else

@@ -344,7 +344,7 @@ Partial Public Class StudentInfo
         '------------------------------------------------------------
         'Purpose: Stops changes to System.99.9 record
         'Note(s): Will need to change when it comes time
-        OK2ChangeProcs = UserAccess.GetAccess("tSI_Procedures") = 2 AndAlso cur_stud.School_No <> 999 AndAlso Not NA_Globals.IsAdministrator AndAlso StudentSelected()
+        OK2ChangeProcs = UserAccess.GetAccess("tSI_Procedures") = NA3_Util.UserAccess_Type.WRITE AndAlso cur_stud.School_No <> 999 AndAlso Not NA_Globals.IsAdministrator AndAlso StudentSelected()
 
     End Function
 

@@ -28,7 +28,7 @@ Partial Public Class StudentInfo
         Try
             setting_ScrnType = True
             ' Only an access level above 1 counts as permission to change screenings.
-            Dim HasAccess As Boolean = (UserAccess.GetAccess("tSI_Screenings") > 1)
+            Dim HasAccess As Boolean = (UserAccess.GetAccess("tSI_Screenings") > NA3_Util.UserAccess_Type.READ)
             ' With no student selected, add and delete stay hidden whatever the access level.
             Dim newAccess As Boolean = If(StudentSelected() = False, False, HasAccess)
 

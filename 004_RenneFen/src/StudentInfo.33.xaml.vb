@@ -72,12 +72,12 @@ Partial Public Class StudentInfo
                 End If
 
                 'use the editpermission to set the visibility
-                If lv_Visits.Items.Count = 0 OrElse UserAccess.GetAccess("tCV") < 1 Then
+                If lv_Visits.Items.Count = 0 OrElse UserAccess.GetAccess("tCV") < NA3_Util.UserAccess_Type.READ Then
                     cmd_Visit_Detail.Visibility = Visibility.Collapsed
                 Else : cmd_Visit_Detail.Visibility = Visibility.Visible
                 End If
                 'print is turned on by read permission
-                cmd_Print.IsEnabled = cmd_Print.IsEnabled AndAlso UserAccess.GetAccess("tCV_Record") > 0
+                cmd_Print.IsEnabled = cmd_Print.IsEnabled AndAlso UserAccess.GetAccess("tCV_Record") > NA3_Util.UserAccess_Type.NONE
             Catch ex As Exception
                 'catch any errors here
                 If uiTrace Then Logit.LogMulti("StudentInfo.Fill_Tab_Visits: Error filling fields on the StudentInfo.VISITS tab - " & ex.Message)

@@ -299,7 +299,7 @@ Partial Public Class StudentInfo
 		Dim ReadOnly_ As Boolean
 		' Only access level 2 allows edits. Without it is_open is forced False, so the caller's
 		' argument can only narrow access.
-		Dim userCanEdit As Boolean = (UserAccess.GetAccess("tSI_Screenings") = 2)
+		Dim userCanEdit As Boolean = (UserAccess.GetAccess("tSI_Screenings") = NA3_Util.UserAccess_Type.WRITE)
 		Dim noStudentSelected As Boolean = (Not StudentSelected()) OrElse (cur_stud.Student_Key < 1)
 		is_open = is_open AndAlso userCanEdit
 

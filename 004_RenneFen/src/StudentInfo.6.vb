@@ -480,7 +480,7 @@ Partial Public Class StudentInfo
     lv_IHPsList.ItemsSource = disp_IHPs
     ' When NicNoc is off, rows are listed but none is selected and the detail grid is emptied.
     If disp_IHPs.Count > 0 AndAlso NA_Globals.UseNicNoc Then
-      If UserAccess.GetAccess("tSI_IHPs") > 0 AndAlso StudentSelected() Then
+      If UserAccess.GetAccess("tSI_IHPs") > NA3_Util.UserAccess_Type.NONE AndAlso StudentSelected() Then
         cmd_IHPDisplay.Visibility = Visibility.Visible
       Else
         cmd_IHPDisplay.Visibility = Visibility.Collapsed
@@ -680,7 +680,7 @@ Partial Public Class StudentInfo
 
   Private Function OK2ChangeIHPs() As Boolean
     ' Editing needs access level exactly 2. Administrators and School_No 999 are always refused.
-    If UserAccess.GetAccess("tSI_IHPs") <> 2 Then Return False
+    If UserAccess.GetAccess("tSI_IHPs") <> NA3_Util.UserAccess_Type.WRITE Then Return False
     If cur_stud.School_No = 999 Then Return False
     If NA_Globals.IsAdministrator Then Return False
     If Not NA_Globals.UseNicNoc Then Return False

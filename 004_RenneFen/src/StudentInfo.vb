@@ -201,7 +201,7 @@ Partial Public Class StudentInfo
                 Try
                     Show()
                     SafeNativeMethods.Do_Events()
-                    If ProjStuf.UserAccess.GetAccess("tCV") > 0 Then
+                    If ProjStuf.UserAccess.GetAccess("tCV") > NA3_Util.UserAccess_Type.NONE Then
                         cmd_Visit_Detail.Visibility = System.Windows.Visibility.Visible
                     Else
                         cmd_Visit_Detail.Visibility = System.Windows.Visibility.Collapsed

@@ -373,13 +373,13 @@ Public Class ToDo_Clock
 
         ' Tabs without access are hidden rather than removed, which is why the restore below
         ' checks visibility.
-        If UserAccess.GetAccess("tCV") = 0 Then
+        If UserAccess.GetAccess("tCV") = NA3_Util.UserAccess_Type.NONE Then
             tab_ToDo_Visits.Visibility = Visibility.Collapsed
         End If
-        If UserAccess.GetAccess("tSI_Medications") = 0 Then
+        If UserAccess.GetAccess("tSI_Medications") = NA3_Util.UserAccess_Type.NONE Then
             tab_ToDo_Meds.Visibility = Visibility.Collapsed
         End If
-        If UserAccess.GetAccess("tSI_Screenings") = 0 Then
+        If UserAccess.GetAccess("tSI_Screenings") = NA3_Util.UserAccess_Type.NONE Then
             tab_ToDo_Screenings.Visibility = Visibility.Collapsed
         End If
         Select Case My.Settings.ToDo_Clock_LastTab

@@ -31,7 +31,7 @@ Partial Public Class VisitDtl
 		isNewVrec = True
 		is_editable = False
 		' An access level below 2 opens the record view-only.
-		is_ViewOnly = UserAccess.GetAccess("tCV_Record") < 2
+		is_ViewOnly = UserAccess.GetAccess("tCV_Record") < NA3_Util.UserAccess_Type.WRITE
 		progctrl = True
 		PrivChanged = False
 		OK2Proceed = False

@@ -1978,7 +1978,7 @@ Partial Public Class Visits
                 lv_Visits_0.ItemsSource = disp_Visits_0
                 ' Rows stay enabled, and so checkable, only for users with tCV_Record access above
                 ' 0. This runs after the ItemsSource is set.
-                disp_Visits_0.AllEnabled(lv_Visits_0) = ProjStuf.UserAccess.GetAccess("tCV_Record") > 0
+                disp_Visits_0.AllEnabled(lv_Visits_0) = ProjStuf.UserAccess.GetAccess("tCV_Record") > NA3_Util.UserAccess_Type.NONE
             Else
                 lbl_VisitTots_1b.Content = Str1
                 If Str2.Length > 0 Then
@@ -1988,7 +1988,7 @@ Partial Public Class Visits
                     lbl_VisitTots_1a.Visibility = Visibility.Hidden
                 End If
                 lv_Visits_1.ItemsSource = disp_Visits_1
-                disp_Visits_1.AllEnabled(lv_Visits_1) = ProjStuf.UserAccess.GetAccess("tCV_Record") > 0
+                disp_Visits_1.AllEnabled(lv_Visits_1) = ProjStuf.UserAccess.GetAccess("tCV_Record") > NA3_Util.UserAccess_Type.NONE
             End If
         Catch ex As Exception
             If uiTrace Then Logit.LogMulti("Visits.Fill_lv: Error: " & ex.Message)

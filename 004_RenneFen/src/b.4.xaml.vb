@@ -57,7 +57,7 @@ Partial Public Class Admin
                 ' AndAlso binds tighter than OrElse, so this reads as (CurrentUser = NotDefined) OrElse
                 ' ((UserLevel <= 1 OrElse StandAlone) AndAlso access = 2). A NotDefined user may always edit,
                 ' and everyone else also needs "tADM_Lists" access level 2.
-                sub_prod = (CurrentUser = UserType.NotDefined) OrElse ((NA_Globals.UserLevel <= 1) OrElse (CurrentUser = UserType.StandAlone)) AndAlso (UserAccess.GetAccess("tADM_Lists") = 2)
+                sub_prod = (CurrentUser = UserType.NotDefined) OrElse ((NA_Globals.UserLevel <= 1) OrElse (CurrentUser = UserType.StandAlone)) AndAlso (UserAccess.GetAccess("tADM_Lists") = NA3_Util.UserAccess_Type.WRITE)
                 txt_Edit.Tag = "Text"
                 If sub_prod Then
                     ' List key 3 is the Medications list, whose rows map to MedItem records.
@@ -186,7 +186,7 @@ Partial Public Class Admin
                     DisplayInfo.Text = .Description
                 End With
                 '------------------------------------------------------------
-                sub_prod = (CurrentUser = UserType.NotDefined) OrElse ((NA_Globals.UserLevel <= 1) OrElse (CurrentUser = UserType.StandAlone)) AndAlso (UserAccess.GetAccess("tADM_Lists") = 2)
+                sub_prod = (CurrentUser = UserType.NotDefined) OrElse ((NA_Globals.UserLevel <= 1) OrElse (CurrentUser = UserType.StandAlone)) AndAlso (UserAccess.GetAccess("tADM_Lists") = NA3_Util.UserAccess_Type.WRITE)
                 ' The sub_prod just above groups the same as the one at the top of this
                 ' handler: (CurrentUser = NotDefined) OrElse ((UserLevel <= 1 OrElse StandAlone) AndAlso
                 ' access = 2). Everyone but a NotDefined user needs access level 2.
@@ -292,7 +292,7 @@ Partial Public Class Admin
         lst_List.Items.Clear()
         lbl_MedDesc.Visibility = System.Windows.Visibility.Hidden : txt_MedDesc.Visibility = System.Windows.Visibility.Hidden
         cbo_MedType.Visibility = System.Windows.Visibility.Hidden
-        sub_prod = (UserAccess.GetAccess("tADM_Lists") = 2)
+        sub_prod = (UserAccess.GetAccess("tADM_Lists") = NA3_Util.UserAccess_Type.WRITE)
 
         ' Administrators may always view; others need access level 2 and UserLevel 1 or lower.
         Dim view_ok As Boolean = NA_Globals.IsAdministrator OrElse (sub_prod AndAlso (Not NA_Globals.UserLevel > 1))

@@ -119,7 +119,7 @@ Public Class uc_Docs
             If DocTypeisVisit Then
                canEdit_SystemDocs = Not lclNoChanges
             Else
-               canEdit_SystemDocs = (UserAccess.GetAccess("tSI_Documents") = 2) AndAlso
+               canEdit_SystemDocs = (UserAccess.GetAccess("tSI_Documents") = NA3_Util.UserAccess_Type.WRITE) AndAlso
                   Not lclNoChanges
             End If
             '
