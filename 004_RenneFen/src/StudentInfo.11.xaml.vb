@@ -202,14 +202,14 @@ Partial Public Class StudentInfo
         Dim new_mtyp As String = ""
         Dim cur_scrn As Screening = Me.Get_CurrentScreening()
 
-        ' hd blocks re-entry: unchecking the other box below raises its Unchecked event, which
+        ' eyeMoveBusy blocks re-entry: unchecking the other box below raises its Unchecked event, which
         ' would otherwise come back here with isChkd False and clear TestRes2.
-        If Me.hd Then Exit Sub
+        If Me.eyeMoveBusy Then Exit Sub
         Try
-            ' This is a separate flag from he, so the Fail box checked below still reaches
-            ' chk_ScrnRes_Pass_Changed while hd is set. An Exit Sub inside this Try still runs
-            ' Finally, so hd is always reset.
-            Me.hd = True
+            ' This is a separate flag from passFailBusy, so the Fail box checked below still reaches
+            ' chk_ScrnRes_Pass_Changed while eyeMoveBusy is set. An Exit Sub inside this Try still runs
+            ' Finally, so eyeMoveBusy is always reset.
+            Me.eyeMoveBusy = True
             If isChkd Then
                 '' test type - 0 or 1, corresponding to check type, fail or pass.
                 '' we go here if the control is checked
@@ -262,7 +262,7 @@ Partial Public Class StudentInfo
         Catch ex As Exception
             If uiTrace Then Logit.LogMulti("StudentInfo.chk_EyeMove_Changed: Error - " & ex.Message)
         Finally
-            Me.hd = False
+            Me.eyeMoveBusy = False
         End Try
     End Sub
 
@@ -508,20 +508,20 @@ Partial Public Class StudentInfo
     End Sub
 
 
-    '' used to make sure that the pass/fail radio buttons aren't handled unless the value changes.
-    Private hd As Boolean
-    '' as above, but used for heart.
-    Private he As Boolean
+    '' used to make sure that the eye movement boxes aren't handled unless the value changes.
+    Private eyeMoveBusy As Boolean
+    '' as above, but used for the pass/fail boxes.
+    Private passFailBusy As Boolean
 
     Private Sub chk_ScrnRes_Pass_Changed(isChkd As Boolean, index As Integer)
         Dim scrn_res As String
         Dim cur_scrn As Screening = Me.Get_CurrentScreening()
 
-        ' he blocks re-entry from the Pass and Fail boxes that this method checks and unchecks
-        ' itself. An Exit Sub inside the Try still resets he in Finally.
-        If Me.he Then Exit Sub
+        ' passFailBusy blocks re-entry from the Pass and Fail boxes that this method checks and unchecks
+        ' itself. An Exit Sub inside the Try still resets passFailBusy in Finally.
+        If Me.passFailBusy Then Exit Sub
         Try
-            Me.he = True
+            Me.passFailBusy = True
             If isChkd Then
                 '' test type - 0 or 1, corresponding to check type, fail or pass.
                 '' we go here if the control is checked
@@ -537,7 +537,7 @@ Partial Public Class StudentInfo
                         scrn_res = $"This screening is marked as a Referral.{CRLF}Did you mean to check off 'Pass'?"
                         If MessageBox.Show(scrn_res, "Verify Referral", MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.Yes) = MessageBoxResult.No Then
                             ' Unchecking Pass re-enters through its Unchecked handler and is
-                            ' dropped by he, so Result and the Fail box keep their previous state.
+                            ' dropped by passFailBusy, so Result and the Fail box keep their previous state.
                             Me.chk_ScrnRes_Pass.IsChecked = False 'grrr, we were unchecked only to be rechecked.
 
                             Exit Sub
@@ -566,7 +566,7 @@ Partial Public Class StudentInfo
 
                 Me.chk_ScrnRes_Pass.IsChecked = False
                 Me.chk_ScrnRes_Fail.IsChecked = False
-                ' With he set, the swaps above can't get here. This branch handles a box being
+                ' With passFailBusy set, the swaps above can't get here. This branch handles a box being
                 ' unchecked so that neither is left. It blanks the type-specific fields before the
                 ' equality test, so they are cleared even if Result ends unchanged.
                 scrn_res = "N/A"
@@ -610,7 +610,7 @@ Partial Public Class StudentInfo
         Catch ex As Exception
             If uiTrace Then Logit.LogMulti("StudentInfo.chk_ScrnRes_Pass_Changed: Error - " & ex.Message)
         Finally
-            he = False
+            passFailBusy = False
         End Try
     End Sub
 
