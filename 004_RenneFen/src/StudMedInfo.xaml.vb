@@ -15,7 +15,7 @@ Partial Public Class StudentInfo
     ''' <summary>
     ''' This is the re-entry guard for the alert date handler.
     ''' </summary>
-    Dim fc As Boolean
+    Dim aa2DateBusy As Boolean
 
 
 
@@ -484,19 +484,19 @@ Partial Public Class StudentInfo
         Dim jndx As Integer
         Dim al As AlertGeneral
 
-        ' fc blocks re-entry while this handler runs, because ShowMsg and Focus below can move
+        ' aa2DateBusy blocks re-entry while this handler runs, because ShowMsg and Focus below can move
         ' keyboard focus and raise this event again. prog_ctrl skips the handler while it is
         ' set.
-        If fc Or StartUp_Shutdown Or prog_ctrl Then Exit Sub
+        If aa2DateBusy Or StartUp_Shutdown Or prog_ctrl Then Exit Sub
 
         Dim control_ref As System.Windows.Controls.TextBox = Nothing
         Dim indx As Integer = ResolveControlIndex(sender, control_ref)
         If indx = -1 OrElse control_ref.IsReadOnly = True Then Exit Sub
 
         Try
-            ' fc is set inside the Try so the Finally always clears it, on every early Exit
+            ' aa2DateBusy is set inside the Try so the Finally always clears it, on every early Exit
             ' Sub and on any exception.
-            fc = True
+            aa2DateBusy = True
 
 
             jndx = GetCurrentAlert2Index()
@@ -581,7 +581,7 @@ Partial Public Class StudentInfo
             Exit Sub
         Catch ex As Exception
         Finally
-            fc = False
+            aa2DateBusy = False
         End Try
     End Sub
 
