@@ -230,12 +230,12 @@ Public Class RptImmunz
             End If
         Next
         im = New Immunizations
-        Dim fw As Integer = 0
+        Dim colWidth As Integer = 0
         For i = 0 To maxB
             dat = inData(i)
-            fw = Math.Max(fw, Math.Max(Math.Max(dat.Last_Name.Length, dat.First_Name.Length), dat.Middle_Initial.Length))
-            fw = Math.Max(fw, Math.Max(Math.Max(dat.TLast_Name.Length, dat.TFirst_Name.Length), dat.TMiddle_Initial.Length))
-            fw = Math.Max(fw, dat.Student_ID.Length)
+            colWidth = Math.Max(colWidth, Math.Max(Math.Max(dat.Last_Name.Length, dat.First_Name.Length), dat.Middle_Initial.Length))
+            colWidth = Math.Max(colWidth, Math.Max(Math.Max(dat.TLast_Name.Length, dat.TFirst_Name.Length), dat.TMiddle_Initial.Length))
+            colWidth = Math.Max(colWidth, dat.Student_ID.Length)
         Next
 
         For i = 0 To maxB
@@ -261,11 +261,11 @@ Public Class RptImmunz
                         ' "0987".
                         strt &= dat.Yr_Started_K.ToString("0000")
                     Case "LAST_NAME"
-                        strt &= dat.Last_Name.PadRight(fw) & dat.First_Name.PadRight(fw) & dat.Middle_Initial.PadRight(fw)
+                        strt &= dat.Last_Name.PadRight(colWidth) & dat.First_Name.PadRight(colWidth) & dat.Middle_Initial.PadRight(colWidth)
                     Case "STUDENT_ID"
-                        strt &= dat.Student_ID.PadRight(fw)
+                        strt &= dat.Student_ID.PadRight(colWidth)
                     Case "TLAST_NAME"
-                        strt &= dat.TLast_Name.PadRight(fw) & dat.TFirst_Name.PadRight(fw) & dat.TMiddle_Initial.PadRight(fw)
+                        strt &= dat.TLast_Name.PadRight(colWidth) & dat.TFirst_Name.PadRight(colWidth) & dat.TMiddle_Initial.PadRight(colWidth)
                     Case "CATEGORY"
                         ' Category 9 gets the key "1.1", so it sorts after category 1 and before
                         ' category 2 instead of last.

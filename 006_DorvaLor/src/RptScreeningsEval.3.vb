@@ -15,7 +15,7 @@ Partial Public Class RptScreeningsEval
         ' records that pass the Nothing check.
         Static fmtCnt As Integer = 0  ' KEEP Static declarations at beginning 
         Dim reg As String, fs As String, mi As String, gnd As String, dt As String, ag As String
-        Dim gc As Integer, pct As Double, it As Integer, ix As Integer
+        Dim gradeNo As Integer, pct As Double, it As Integer, ix As Integer
         Dim is_Abn As Integer, age_months As Integer, age_years As Integer
         Dim lft As Single
         Dim dofb As Date
@@ -58,13 +58,13 @@ Partial Public Class RptScreeningsEval
             lbl_StudName.Text = " " & fs & " "
 
             '-------Student's Grade-------------
-            gc = GenDB.drShrt(dr, "Yr_Started_K")
+            gradeNo = GenDB.drShrt(dr, "Yr_Started_K")
             ' A zero start year means no grade is known, and the label stays blank.
-            If gc = 0 Then
+            If gradeNo = 0 Then
                 fs = ""
             Else
-                gc = Calc_Grade(gc)
-                fs = " " & Convert_Grade(gc) & " "
+                gradeNo = Calc_Grade(gradeNo)
+                fs = " " & Convert_Grade(gradeNo) & " "
             End If
             lbl_Grade.Text = fs
 
