@@ -620,7 +620,7 @@ Public Class Screening
     End Function
 
     Public Function Is_Abnormal(ByRef gndr As String, ByRef age As Integer) As Integer
-        Dim isSevere As Integer
+        Dim severity As Integer
         Dim Units As String = ""
         Dim VRange As String = ""
         Dim LimitCode As String = ""
@@ -628,12 +628,12 @@ Public Class Screening
         Dim strVals() As String
         Dim htWt As HtsWts
 
-        isSevere = 0
+        severity = 0
         ' Option Compare Text makes these Case labels match regardless of case.
         Select Case Screening_Type
             Case "Vision"
                 If String.Compare(lclScreening_Measure, "Color", StringComparison.InvariantCultureIgnoreCase) = 0 Then
-                    isSevere = 0
+                    severity = 0
                 Else
                     ' The limits are looked up once per instance and only looked up again while
                     ' they are still 0.
@@ -641,25 +641,25 @@ Public Class Screening
                         visionLim = Get_AbnVisionLimit()
                     End If
                     ' Vision treats age as years, taking dob as today minus age years.
-                    isSevere = Passed_Vision(Date.Today.AddYears(-age), visionLim)
+                    severity = Passed_Vision(Date.Today.AddYears(-age), visionLim)
                 End If
             Case "Spinal"
                 If Screening_Value.Trim.Length = 0 Then
-                    isSevere = 0
+                    severity = 0
                 ElseIf String.Compare(Screening_Value, "N/A", True) = 0 Then
-                    isSevere = 0
+                    severity = 0
                 ElseIf Not IsNumeric(Screening_Value) Then
-                    isSevere = 3
+                    severity = 3
                 Else
                     ' CInt rounds before banding. "4.6" becomes 5, giving 1, and "7.5" becomes 8,
                     ' giving 2. A non-numeric value other than "N/A" gives 3.
                     Select Case CInt(Screening_Value)
                         Case Is > 7
-                            isSevere = 2
+                            severity = 2
                         Case Is > 4
-                            isSevere = 1
+                            severity = 1
                         Case Else
-                            isSevere = 0
+                            severity = 0
                     End Select
                 End If
             Case "Ht/Wt"
@@ -696,17 +696,17 @@ Public Class Screening
                 If (100 - WeightLim) <= pctL OrElse WeightLim >= pctL Then
                     If pctL <> 0 Then
                         If pctL < 50 Then
-                            isSevere = 2
+                            severity = 2
                         Else
-                            isSevere = 1
+                            severity = 1
                         End If
                     End If
                 End If
                 If pctL = 0 Then
                     If VRange = "100%" Then
-                        isSevere = 2
+                        severity = 2
                     ElseIf VRange = "0%" Then
-                        isSevere = 1
+                        severity = 1
                     End If
                 End If
                 htWt.InterpolateStats(gndr, CShort(age \ 12), age Mod 12, "H", ParseDbl("0" + strVals(0)), Units, VRange, LimitCode)
@@ -716,17 +716,17 @@ Public Class Screening
                 If (100 - HeightLim) <= pctL OrElse HeightLim >= pctL Then
                     If pctL <> 0 Then
                         If pctL < 50 Then
-                            isSevere += 6
+                            severity += 6
                         Else
-                            isSevere += 3
+                            severity += 3
                         End If
                     End If
                 End If
                 If pctL = 0 Then
                     If VRange = "100%" Then
-                        isSevere += 6
+                        severity += 6
                     ElseIf VRange = "0%" Then
-                        isSevere += 3
+                        severity += 3
                     End If
                 End If
             Case "Hearing"
@@ -738,26 +738,26 @@ Public Class Screening
                         HearingLim = 1
                     End If
                 End If
-                isSevere = CInt(IIf(Did_Pass_Hearing(HearingLim), 0, 1))
+                severity = CInt(IIf(Did_Pass_Hearing(HearingLim), 0, 1))
             Case "Acanthosis"
                 If Screening_Value.Trim.Length > 0 Then
                     ' Any non-empty value that does not start with "0" counts as abnormal. An
                     ' empty value stays 0.
                     If Screening_Value.StartsWith("0") Then
-                        isSevere = 0
+                        severity = 0
                     Else
-                        isSevere = 1
+                        severity = 1
                     End If
                 End If
             Case "Dental", "Head Lice"
                 ' A value counts as normal when it is a substring of "PASS|OK". "PASS", "OK" and
                 ' an empty value all give 0.
                 If Not "PASS|OK".Contains(Screening_Value.Trim.ToUpper) Then
-                    isSevere = 1
+                    severity = 1
                 End If
             Case "Drug"
                 If Not (Screening_Value.Trim.ToUpper.StartsWith("NEG") OrElse "PASS|OK".Contains(Screening_Value.Trim.ToUpper)) Then
-                    isSevere = 1
+                    severity = 1
                 End If
             Case "Blood Press"
                 Dim ht As Double = 0
@@ -775,15 +775,15 @@ Public Class Screening
                         StartDB.BP_Assess = New BloodPressures
                     End If
                     BP_Parse(Screening_Value, sys, dst)
-                    isSevere = StartDB.BP_Assess.Assessment_No(StartDB.BP_Assess.Assessment_Percentiles(gndr, CShort(age), ht, ParseInt("0" + sys, 0), ParseInt("0" + dst, 0)), "B")
+                    severity = StartDB.BP_Assess.Assessment_No(StartDB.BP_Assess.Assessment_Percentiles(gndr, CShort(age), ht, ParseInt("0" + sys, 0), ParseInt("0" + dst, 0)), "B")
                 End If
             Case Else   'Unknown
                 If Not "PASS|OK".Contains(Screening_Value.Trim.ToUpper) Then
-                    isSevere = 1
+                    severity = 1
                 End If
         End Select
 
-        Return isSevere
+        Return severity
     End Function
 
     Public Function Passed_Vision(dob As Date) As Integer
