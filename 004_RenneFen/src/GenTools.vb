@@ -626,7 +626,7 @@ Module GenTools
         Dim lower As Integer = lst.GetLowerBound(0)
         Dim upper As Integer = lst.GetUpperBound(0)
         Dim stmt As String
-        Dim ndx As String
+        Dim keyName As String
         Dim lng As Integer
         Dim wd As Integer
 
@@ -663,8 +663,8 @@ Module GenTools
                 ' Nothing entries are skipped, but they still use up their index number, so gaps
                 ' can appear in the keys.
                 If stmt IsNot Nothing Then
-                    ndx = "ListItem_" & i.ToString.PadLeft(wd, "0"c)
-                    DB_Access.Put_to_Lists(dbtyp, section_name, ndx, stmt, True)
+                    keyName = "ListItem_" & i.ToString.PadLeft(wd, "0"c)
+                    DB_Access.Put_to_Lists(dbtyp, section_name, keyName, stmt, True)
                 End If
             Next
             DB_Access.Transaction("Commit")

@@ -349,8 +349,8 @@ Partial Class StudentInfo
       Next
 
       If filldispDG Then
-         Dim can_AA2Notes As New NAV4_DBAcc.AlertNote
-         With can_AA2Notes
+         Dim newNote As New NAV4_DBAcc.AlertNote
+         With newNote
             .Student_Key = curAlert.Student_Key
             .NurseInitials = NA_Globals.NursesInitials
             .DateOfEntry = Date.Today
@@ -359,9 +359,9 @@ Partial Class StudentInfo
             .Seq_No = curAlert.Notes.GetHighestSeq_No + 1
             .School_No = cur_stud.School_No
          End With
-         curAlert.Notes.Add(can_AA2Notes)
+         curAlert.Notes.Add(newNote)
 
-         disp_AA2_Descrip.Add(New dispAA2Note(can_AA2Notes))
+         disp_AA2_Descrip.Add(New dispAA2Note(newNote))
          updateAA2Notes(disp_AA2_Descrip(disp_AA2_Descrip.Count() - 1), 1)
          dg_AA2_Descrip.ScrollIntoView(disp_AA2_Descrip(disp_AA2_Descrip.Count() - 1))
          If Get_AlertType() > 1 Then

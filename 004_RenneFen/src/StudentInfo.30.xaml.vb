@@ -437,13 +437,13 @@ Partial Class StudentInfo
 
         ' Holds the last student key loaded. The tab is refilled only when a different student is
         ' shown, and -1 forces the first fill.
-        Static wasNull As Integer = -1
+        Static lastStudKey As Integer = -1
 
         Dim maxImmCols As Integer
 
-        If wasNull <> cur_stud.Student_Key Then
+        If lastStudKey <> cur_stud.Student_Key Then
 
-            wasNull = cur_stud.Student_Key
+            lastStudKey = cur_stud.Student_Key
             ' An empty TB combo marks the first fill for this window. Column removal and list
             ' setup must run only once.
             If cbo_TBInduration.Items.Count = 0 Then

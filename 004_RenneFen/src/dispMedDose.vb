@@ -365,18 +365,18 @@ Public Class dispMedDose : Implements IdispRec, INotifyPropertyChanged
 
     Public Function FindSourceIndex(meds As MedGenerals) As Integer
         'If drag_drop then match the med_key before testing generals' med_no
-        Dim hasDoses As Integer = -1
+        Dim parentIdx As Integer = -1
         For x As Integer = 0 To meds.Count - 1
             If meds(x).Med_Key = Med_Key Then
                 If meds(x).Med_No = Med_No Then
                     Return x
                 ElseIf FindSourceIndex(meds(x).Doses) > -1 Then
-                    hasDoses = x
+                    parentIdx = x
                 End If
             End If
         Next
 
-        Return hasDoses
+        Return parentIdx
     End Function
 
     Public Function FindSourceIndex(medDoses As MedDoses) As Integer
