@@ -50,7 +50,7 @@ Public Class AlertNotes
             Return False
         Else
             Dim i As Integer  'Explictly Use Int32 for For Loop Counter
-            For i = 0I To CInt(MyBase.Count - 1S)
+            For i = 0I To MyBase.Count - 1S
                 If Not MyBase.Item(i).Confidential Then
                     Return False
                 End If
@@ -98,7 +98,7 @@ Public Class AlertNotes
             sb.Append(" And Alert_No = " & GenDB.Prep_Fld(MyBase.Item(0).Alert_No))
             sb.Append(" And Not (")
 
-            For i = 0I To CInt(MyBase.Count - 1S)
+            For i = 0I To MyBase.Count - 1S
                 If i > 0 Then
                     sb.Append(" OR ")
                 End If
@@ -132,7 +132,7 @@ Public Class AlertNotes
 
         Dim i As Int32  'Explictly Use Int32 for For Loop Counter
 
-        For i = 0I To CInt(MyBase.Count - 1S)
+        For i = 0I To MyBase.Count - 1S
             With MyBase.Item(i)
                 If ky = .Student_Key AndAlso alrtNo = .Alert_No AndAlso seqNo = .Seq_No Then
                     Return i
@@ -150,7 +150,7 @@ Public Class AlertNotes
 
         Dim i As Int32  'Explictly Use Int32 for For Loop Counter
 
-        For i = 0I To CInt(MyBase.Count - 1S)
+        For i = 0I To MyBase.Count - 1S
             With MyBase.Item(i)
                 If alrtNo = .Alert_No AndAlso seqNo = .Seq_No Then
                     Return i
@@ -209,7 +209,7 @@ Public Class AlertNotes
 
         Dim sh As Short = 0
         Dim i As Int32  ' introduce an Int32 for For Loop Counter
-        For i = 0I To CInt(MyBase.Count - 1S)
+        For i = 0I To MyBase.Count - 1S
             With MyBase.Item(i)
                 If sh < .Seq_No Then
                     sh = .Seq_No

@@ -449,7 +449,7 @@ Public Class HtsWts
         ' value of 40, a next value of 52 and 6 months, the result is 40 + 0.5 * 12 = 46. At 18
         ' and over the current year is used as is.
         If mos <> 0 AndAlso yrs < 18 Then
-            pctNext = Get_Pct(gndr, CShort(yrs + 1S), typ, meas)
+            pctNext = Get_Pct(gndr, yrs + 1S, typ, meas)
             intpPct = CInt(pctNow + (mos / 12.0) * (pctNext - pctNow))
         Else
             intpPct = pctNow
@@ -478,7 +478,7 @@ Public Class HtsWts
         If mos <> 0 AndAlso yrs < 18 Then
             ' A "?%" from a year with no rows skips the blend and leaves the current-year strings.
             If IsNumeric(outLargePct.Replace("%", "")) Then
-                Get_Stats(gndr, CShort(yrs + 1S), typ, meas, yrLrgPct, yrSmlPct, yrAvg)
+                Get_Stats(gndr, yrs + 1S, typ, meas, yrLrgPct, yrSmlPct, yrAvg)
                 ratio = mos / 12.0R
                 If IsNumeric(outLargePct.Replace("%", "")) AndAlso IsNumeric(yrLrgPct.Replace("%", "")) Then
                     ' CInt rounds halves to even. With 60% now, 50% next and 3 months: 60 - 2.5 =

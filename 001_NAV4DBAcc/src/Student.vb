@@ -303,7 +303,7 @@ Public Class Student
                     End If
                 End If
 
-                Yr_Started_K = CShort(syr - Value)
+                Yr_Started_K = syr - Value
             Else
                 Yr_Started_K = 0
             End If
