@@ -148,7 +148,7 @@ Public Class StudLst
             ' Only database types 1 and 2 are read. Others throw, and the error handler decides
             ' whether to rethrow.
             Select Case NA_Globals.DBType
-                Case 1, 2
+                Case DBTypes.MSAccess, DBTypes.SQLServer
                     If dr.HasRows Then
                         Do While dr.Read
                             Dim item As New StudItem

@@ -1163,9 +1163,9 @@ Public Module GenDB
       Try
          If datum Then
             Select Case dbtyp
-               Case 1
+               Case DBTypes.MSAccess
                   Return "1"
-               Case 2
+               Case DBTypes.SQLServer
                   Return "1"
                Case Else            ' Unknown
                   Return "1"
@@ -1256,9 +1256,9 @@ Public Module GenDB
          If withTime Then
             fmtTxt = String.Format("{0:yyyy\/MM\/dd HH:mm:ss}", datum)
             Select Case dbtyp
-               Case 1
+               Case DBTypes.MSAccess
                   Return "'" + fmtTxt + "'"
-               Case 2
+               Case DBTypes.SQLServer
                   Return "'" + fmtTxt + "'"
                Case Else
                   Return "'" + fmtTxt + "'"
@@ -1266,9 +1266,9 @@ Public Module GenDB
          Else
             fmtTxt = String.Format("{0:yyyy\/MM\/dd}", datum)
             Select Case dbtyp
-               Case 1
+               Case DBTypes.MSAccess
                   Return "'" + fmtTxt + "'"
-               Case 2
+               Case DBTypes.SQLServer
                   Return "'" + fmtTxt + "'"
                Case Else
                   Return "'" + fmtTxt + "'"

@@ -335,7 +335,7 @@ Public Class IHP_NicNocs
             ' Only database types 1 and 2 are read. Any other type is reported through the error
             ' handler, and 0 is returned unless the handler asks for a rethrow.
             Select Case dbtyp
-                Case 1, 2
+                Case DBTypes.MSAccess, DBTypes.SQLServer
 
                     Using dr As SqlClient.SqlDataReader = DB_Access.Run_SQL_Select(dbtyp, sql)
                         Dim dd, i, a As Integer
