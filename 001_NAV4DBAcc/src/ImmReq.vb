@@ -405,8 +405,7 @@ Public Class ImmReq
                                 ' date becomes at least today. This uses the system date, not
                                 ' AssessDate.
                                 If dueDate < System.DateTime.Today Then dueDate = System.DateTime.Today
-                                Dim tmpstr = get_Age_Descrip(Dose_to_yr, Dose_to_mo, pos)
-                                reasonFailed = "Dose " & (i + 1).ToString & " is not valid since it must be before " & tmpstr & "."
+                                reasonFailed = "Dose " & (i + 1).ToString & " is not valid since it must be before " & get_Age_Descrip(Dose_to_yr, Dose_to_mo, pos) & "."
                                 retval = -11
                             End If
                         End If
@@ -755,8 +754,7 @@ Public Class ImmReq
                                 ' maximum-age date.
                                 If booster_col(i) > tmpdate AndAlso AssessDate > tmpdate Then
                                     If dueDate < System.DateTime.Today Then dueDate = System.DateTime.Today
-                                    Dim tmpstr = get_Age_Descrip(Dose_to_yr, Dose_to_mo, pos)
-                                    reasonFailed = "Booster dose is not valid since it must be before " & tmpstr & "."
+                                    reasonFailed = "Booster dose is not valid since it must be before " & get_Age_Descrip(Dose_to_yr, Dose_to_mo, pos) & "."
                                     retval = -11
                                 Else
                                     retval = 0

@@ -104,8 +104,7 @@ Module StartDB
             ' The settings file could not be read or written. The file named in the inner
             ' exception is deleted and the settings are reloaded, so later reads get the default
             ' values. The window keeps its current size and position for this call.
-            Dim fnm As String = (CType(exConfig.InnerException, ConfigurationErrorsException)).Filename
-            File.Delete(fnm)
+            File.Delete((CType(exConfig.InnerException, ConfigurationErrorsException)).Filename)
             My.Settings.Reload()
         Catch ex As Exception
             ' HandleError decides whether the exception goes on to the caller. Throw keeps the
@@ -158,8 +157,7 @@ Module StartDB
             My.Settings.Save()
         Catch exConfig As ConfigurationException
             ' Same recovery as in SetWindow. The values set above are not saved on this call.
-            Dim fnm As String = (CType(exConfig.InnerException, ConfigurationErrorsException)).Filename
-            File.Delete(fnm)
+            File.Delete((CType(exConfig.InnerException, ConfigurationErrorsException)).Filename)
             My.Settings.Reload()
         Catch ex As Exception
             rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.Disp_AND_Log, 235307, "Error saving form size/location: " & wndName & ".",
