@@ -338,7 +338,7 @@ Public Class IHP_NicNocs
                 Case DBTypes.MSAccess, DBTypes.SQLServer
 
                     Using dr As SqlClient.SqlDataReader = DB_Access.Run_SQL_Select(dbtyp, sql)
-                        Dim dd, i, a As Integer
+                        Dim outcNo, i, a As Integer
                         Dim nItem As IHP_NicNoc
 
                         If dr.HasRows Then
@@ -358,7 +358,7 @@ Public Class IHP_NicNocs
                                 ' entirely and never become entries.
                                 If nItem.Diagnosis_No < 1 Then Continue While
 
-                                dd = CatchNullI(dr, 4)
+                                outcNo = CatchNullI(dr, 4)
                                 ' A change in student, IHP, sequence or diagnosis starts a new
                                 ' entry. The outcome, indicator and intervention holders are reset
                                 ' so that later rows cannot attach to the previous entry.
@@ -371,23 +371,23 @@ Public Class IHP_NicNocs
                                     ' The fresh outcome is attached before its number is known.
                                     ' Its Outcome_No stays -1 until the line that sets it, so the
                                     ' check below does not add it a second time.
-                                    If dd > 0 Then nItem.Outcomes.Add(outc)
+                                    If outcNo > 0 Then nItem.Outcomes.Add(outc)
                                     rec = nItem
                                     Add(rec)
                                 End If
 
-                                If dd >= 1 Then
+                                If outcNo >= 1 Then
                                     ' A new outcome is opened only when the row's outcome number
                                     ' differs from the current one, and never for the first
                                     ' outcome of an entry, whose number is still -1.
-                                    If outc.Outcome_No <> -1 AndAlso outc.Outcome_No <> dd Then
+                                    If outc.Outcome_No <> -1 AndAlso outc.Outcome_No <> outcNo Then
                                         'this is a new outcome record
                                         outc = New Outcome
                                         indt = New Indicator
                                         intv = New Intervention
                                         rec.Outcomes.Add(outc)
                                     End If
-                                    outc.Outcome_No = dd
+                                    outc.Outcome_No = outcNo
                                     rec.iiFlag = CatchNullS(dr, 5)
                                     i = CatchNullI(dr, 6)
                                     If i >= 1 Then
