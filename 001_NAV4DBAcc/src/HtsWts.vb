@@ -295,20 +295,20 @@ Public Class HtsWts
         Dim tmp As Integer
         Dim strt As Double
         Dim incr As Double
-        Dim prtyle As Integer
+        Dim pctile As Integer
 
 
-        Get_Pct = prtyle
+        Get_Pct = pctile
         Try
             tmp = Get_Measures(gndr, Age, typ)
             If tmp < 1 Then Return (0)
             Dim after As Boolean = False
             Dim befor As New HtWt
-            Dim bset As New HtWt
+            Dim upperRow As New HtWt
             after = False
             For tmp = 0 To Count() - 1
                 If Me.Item(tmp).Value >= meas AndAlso after = False Then
-                    bset = Me.Item(tmp)
+                    upperRow = Me.Item(tmp)
                     after = True
                 ElseIf after = False Then
                     befor = Me.Item(tmp)
@@ -320,22 +320,22 @@ Public Class HtsWts
                 befor.Percentile = 0
                 befor.Value = 1.0
             End If
-            'if nothing was set in bset then make it something
+            'if nothing was set in upperRow then make it something
             If after = False Then
-                bset.Percentile = 100
-                bset.Value = befor.Value
+                upperRow.Percentile = 100
+                upperRow.Value = befor.Value
             End If
 
             ' Abs keeps the fraction positive when meas is under the floor value.
-            strt = DividedBy(Abs(meas - befor.Value), bset.Value - befor.Value)
+            strt = DividedBy(Abs(meas - befor.Value), upperRow.Value - befor.Value)
             ' The clamp keeps the result strictly inside the bracket. Between 25 and 50 it gives
             ' 25.25 to 49.75, so an exact hit on the 50th row yields 49.75.
             If strt < 0.01 Then strt = 0.01
             If strt > 0.99 Then strt = 0.99
 
-            incr = bset.Percentile - befor.Percentile   'whole number
+            incr = upperRow.Percentile - befor.Percentile   'whole number
             strt = strt * incr + befor.Percentile
-            prtyle = CInt(RoundNum(strt, 1.0R))
+            pctile = CInt(RoundNum(strt, 1.0R))
 
 
         Catch ex As Exception
@@ -348,7 +348,7 @@ Public Class HtsWts
             If rethrow Then Throw
         End Try
 
-        Return (prtyle)
+        Return (pctile)
     End Function
     ''' <summary>
     ''' Same interpolation as Get_Pct. out1 is the share above the result, out2 is the result
@@ -375,7 +375,7 @@ Public Class HtsWts
 
             Dim after As Boolean = False
             Dim befor As New HtWt
-            Dim bset As New HtWt
+            Dim upperRow As New HtWt
             Dim avge As New HtWt
 
             Dim got50 As Boolean = False 'Med%is50
@@ -390,7 +390,7 @@ Public Class HtsWts
                     If gotOut Then Exit For
                 End If
                 If Me.Item(tmp).Value >= meas AndAlso gotOut = False Then
-                    bset = Me.Item(tmp)  'but stop at first one>val, as earlier pctiles have obviously smaller values
+                    upperRow = Me.Item(tmp)  'but stop at first one>val, as earlier pctiles have obviously smaller values
                     gotOut = True
                     If got50 Then Exit For
                 Else
@@ -405,17 +405,17 @@ Public Class HtsWts
                 befor.Percentile = 0
                 befor.Value = 1.0
             End If
-            'if nothing was set in bset then make it something
+            'if nothing was set in upperRow then make it something
             If gotOut = False Then
-                bset.Percentile = 100
-                bset.Value = befor.Value
+                upperRow.Percentile = 100
+                upperRow.Value = befor.Value
             End If
 
-            strt = DividedBy(Abs(meas - befor.Value), bset.Value - befor.Value)
+            strt = DividedBy(Abs(meas - befor.Value), upperRow.Value - befor.Value)
             If strt < 0.01 Then strt = 0.01
             If strt > 0.99 Then strt = 0.99
 
-            incr = bset.Percentile - befor.Percentile   'whole number
+            incr = upperRow.Percentile - befor.Percentile   'whole number
             Percentile = strt * incr + befor.Percentile
             Percentile = RoundNum(Percentile, 1.0R)
 
