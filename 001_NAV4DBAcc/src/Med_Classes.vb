@@ -400,37 +400,37 @@ Public Class MedDose
         ' A Static local in an instance method is kept per object. The recent-start cutoff is
         ' worked out on the first call and reused for the life of this dose.
         Static EndingNearDate As Date = SharedFns.Get_RecentStartDate()
-        Dim dt As Integer = 0
+        Dim sts As Integer = 0
 
         ' 2 means current: started by today, with no end date or an end of today or later. An end
         ' date before 1/3/1900 counts as none, since unset dates hold 1/1/1900.
         If StartDate <= Date.Today AndAlso (EndDate < #1/3/1900# OrElse EndDate >= Date.Today) Then
-            dt = 2
+            sts = 2
         ElseIf EndDate < #1/3/1900# OrElse EndDate >= EndingNearDate Then
             ' This covers doses with no end date that haven't started yet, and doses that ended on
             ' or after the recent-start cutoff. Anything older is 0.
-            dt = 1
+            sts = 1
         Else
-            dt = 0
+            sts = 0
         End If
 
-        Return dt
+        Return sts
     End Function
 
     Public Function Status(asOfDate As Date) As Integer
-        Dim dt As Integer = 0
+        Dim sts As Integer = 0
 
         ' With a given date, 2 uses asOfDate in place of today. 1 needs a start on or after the
         ' cutoff for the year after asOfDate, and either no end date or an end before that cutoff.
         If StartDate <= asOfDate AndAlso (EndDate < #1/3/1900# OrElse EndDate >= asOfDate) Then
-            dt = 2
+            sts = 2
         ElseIf StartDate >= SharedFns.Get_RecentStartDate(asOfDate.AddYears(1)) AndAlso (EndDate < #1/3/1900# OrElse EndDate < SharedFns.Get_RecentStartDate(asOfDate.AddYears(1))) Then
-            dt = 1
+            sts = 1
         Else
-            dt = 0
+            sts = 0
         End If
 
-        Return dt
+        Return sts
     End Function
 End Class
 

@@ -879,7 +879,7 @@ Public Class Screening
     ''' Snellen form, so "-40+" becomes "20/40+". "20/40" is not numeric and is left as it is.
     ''' </summary>
     Public Sub VisionAssureValid(ByRef scrnVal As String)
-        Dim star As Boolean
+        Dim hadPlus As Boolean
 
         ' make sure visual notation is valid format
         scrnVal = scrnVal.Trim()
@@ -887,15 +887,15 @@ Public Class Screening
             Exit Sub
         End If
 
-        star = False
+        hadPlus = False
         If scrnVal.Contains("+") Then
-            star = True
+            hadPlus = True
             scrnVal = scrnVal.Replace("+", "")
         End If
         If IsNumeric(scrnVal) Then
             scrnVal = "20/" + Math.Abs(ParseInt(scrnVal)).ToString
         End If
-        If star Then
+        If hadPlus Then
             scrnVal = scrnVal + "+"
         End If
 
