@@ -393,17 +393,17 @@ Partial Public Class Screenings
       SharedFns.Sort_strs(keys, idxs)  'make a sorted index
 
       'Now construct a sorted collection of our items
-      Dim osb As New Screenings
+      Dim sortedScrns As New Screenings
 
       s = 0
       For i = 0 To Me.Count - 1
          scrn = Me.Item(idxs(i))
-         osb.Add(scrn)
+         sortedScrns.Add(scrn)
          scrn = Nothing
       Next
       ' Items are gathered in sorted order first, then the collection is refilled from them.
       Me.Clear()
-      Me.AddRange(osb)
+      Me.AddRange(sortedScrns)
       If reverse Then
          Me.Reverse()      'we need the reverse order on this list
       End If

@@ -46,17 +46,17 @@ Public Class Students
     End Property
 
     Public Overrides Function AssureKeyIsSet(ByRef rec As Student) As Integer
-        Dim h As Integer = 0
+        Dim newKey As Integer = 0
         ' Returns the new key only when one was assigned, otherwise 0. School_No is filled when
         ' missing, and Last_Changed is restamped on every call.
         If rec.Student_Key <= 0 Then
-            h = Get_Next_Key()
-            rec.Student_Key = h
+            newKey = Get_Next_Key()
+            rec.Student_Key = newKey
         End If
         If rec.School_No < 1 Then rec.School_No = StartDB.School_Number
         If rec.Soundex.Length = 0 Then rec.Soundex = SharedFns.Get_Soundex(rec.Last_Name)
         rec.Last_Changed = Now
-        Return h
+        Return newKey
     End Function
     Public Overrides Function AssureKeyIsSet(ByRef rec As Student, ByVal nextKy As Integer) As Integer
         Dim e As Integer = 0
