@@ -375,7 +375,7 @@ Public Class AlertGenerals
 
         Dim cmd As Short
         Dim sqlStr As String
-        Dim recsdeld As Integer = 0
+        Dim rc As Integer = 0
 
         Try
             'Use this dbtyp or the configured one?
@@ -390,7 +390,7 @@ Public Class AlertGenerals
             If AlrtNo > 0 Then
                 sqlStr = sqlStr & " AND Alert_No = " & AlrtNo.ToString
             End If
-            DB_Access.Run_SQL_Cmd(cmd, sqlStr, recsdeld)
+            DB_Access.Run_SQL_Cmd(cmd, sqlStr, rc)
 
         Catch ex As Exception
             ' The error handler decides whether the exception is rethrown or swallowed.

@@ -191,7 +191,7 @@ Partial Public Class Procedures
     Overloads Sub DB_Delete(dbtyp As Short, student_ky As Integer, Proc_No As Short,
                             Seq_No As Integer)
 
-        Dim RecsAffctd As Integer = 0
+        Dim rc As Integer = 0
         Dim db As Short
 
         Try
@@ -213,7 +213,7 @@ Partial Public Class Procedures
             End If
 
             '* no need to delete Orders - handled on entity
-            StartDB.DB_Access.Run_SQL_Cmd(db, delSql, RecsAffctd)
+            StartDB.DB_Access.Run_SQL_Cmd(db, delSql, rc)
 
         Catch ex As Exception
             rethrow = StartDB.DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.TellUser, 235147,

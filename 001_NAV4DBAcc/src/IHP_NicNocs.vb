@@ -81,7 +81,7 @@ Public Class IHP_NicNocs
 
     Public Sub DB_AddRec(ByRef nn As IHP_NicNoc, dbtyp As Short)
         Dim sql, txt As String
-        Dim rows As Integer = 0
+        Dim rc As Integer = 0
 
         Try
             ' Records failing RecordIsValid are dropped without any error.
@@ -100,14 +100,14 @@ Public Class IHP_NicNocs
                     txt = sql & txt & ")"
                     Try
                         Dim a As Long = 0
-                        DB_Access.Run_SQL_Cmd(NA_Globals.DBType, txt, rows, a, 0)
+                        DB_Access.Run_SQL_Cmd(NA_Globals.DBType, txt, rc, a, 0)
                         If DB_Access.ConnectionDropped Then
                         End If
 
                     Catch ex As Exception
                         ' A duplicate-key failure clears the error and moves on to the next part,
                         ' so parts already in the table do not stop the rest.
-                        If Is_DupKey_Err(rows) Then
+                        If Is_DupKey_Err(rc) Then
                             DB_Access.Error_Hndlr.Clear()
                             Continue For
                         End If
@@ -140,12 +140,12 @@ Public Class IHP_NicNocs
     ''' <param name="dbtyp">Code for which database is to be used.</param>
     Public Sub DB_Delete(dbtyp As Short)
         Dim sql As String
-        Dim rows As Integer = 0
+        Dim rc As Integer = 0
         Dim a As Long = 0
 
         Try
             sql = BuildDeleteStatement()
-            DB_Access.Run_SQL_Cmd(dbtyp, sql, rows, a, 2)
+            DB_Access.Run_SQL_Cmd(dbtyp, sql, rc, a, 2)
         Catch ex As Exception
             rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.DisplayAndThrow, 235159, _
                             "Error deleting records from database.", ex, _
@@ -182,7 +182,7 @@ Public Class IHP_NicNocs
     ''' <param name="dbtyp">Code for which database is to be used.</param>
     Public Sub DB_Delete(student_ky As Integer, ihp_no As Short, seq_no As Integer, dbtyp As Short)
         Dim sql As String
-        Dim rows As Integer = 0
+        Dim rc As Integer = 0
         Dim a As Long = 0
         'Delete from table must delete ALL records for key, ihp, seq of a plan prior to inserting the
         'updated records for the plan.
@@ -198,7 +198,7 @@ Public Class IHP_NicNocs
         End If
 
         Try
-            DB_Access.Run_SQL_Cmd(dbtyp, sql, rows, a, 2)
+            DB_Access.Run_SQL_Cmd(dbtyp, sql, rc, a, 2)
         Catch ex As Exception
             rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.DisplayAndThrow, 235159, _
                             "Error deleting records(1) from database.", ex, _
@@ -214,7 +214,7 @@ Public Class IHP_NicNocs
     Public Sub DB_Update(dbtyp As Short, Ky As Integer)
         Dim in_trans As Boolean
         Dim sql As String = ""
-        Dim rows As Integer = 0
+        Dim rc As Integer = 0
         Dim upd_db As Short = dbtyp
         Dim a As Long = 0
 
@@ -243,7 +243,7 @@ Public Class IHP_NicNocs
                 ' rolls back the delete. When the connection is kept open, the caller owns the
                 ' transaction and must commit or roll back.
                 If Not in_trans Then DB_Access.Transaction("Begin")
-                DB_Access.Run_SQL_Cmd(upd_db, sql, rows, a, 0)
+                DB_Access.Run_SQL_Cmd(upd_db, sql, rc, a, 0)
                 SafeNativeMethods.Do_Events()
                 ' dbtyp is passed on unchanged rather than upd_db, and DB_AddRec inserts only when
                 ' it is -1.

@@ -269,7 +269,7 @@ Public Class MedGenerals : Inherits GenericDBTable(Of MedGeneral)
     End Sub
     Public Overloads Sub DB_Delete(dbtyp As Short, student_ky As Integer, Med_Key As Integer, Med_No As Integer)
         Dim sql As String
-        Dim recsaff As Integer = 0
+        Dim rc As Integer = 0
         Dim db As Short
         Try
             If dbtyp = -1 Then
@@ -288,7 +288,7 @@ Public Class MedGenerals : Inherits GenericDBTable(Of MedGeneral)
                 End If
             End If
 
-            DB_Access.Run_SQL_Cmd(db, sql, recsaff)
+            DB_Access.Run_SQL_Cmd(db, sql, rc)
         Catch ex As Exception
             rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.act_LogPerm,
                                                     235153, "Error deleting records from database.",
@@ -298,18 +298,18 @@ Public Class MedGenerals : Inherits GenericDBTable(Of MedGeneral)
     End Sub
     Public Overrides Sub DB_Update_SubTables(dbtyp As Short, ByRef rec As MedGeneral)
         Dim stdtKy As Integer = rec.Student_Key
-        Dim recsaff As Integer
+        Dim rc As Integer
 
         If rec.Modified("Dose") Then
             If rec.Doses.Count = 0 Then
-                recsaff = 0
+                rc = 0
                 Dim newdeletesql As String = rec.Doses.BuildDeleteStatement(rec.Student_Key)
                 ' The child delete statement carries -999 where the Med_Key belongs; it is swapped
                 ' for this record's key and narrowed to its Med_No.
                 newdeletesql = newdeletesql.Replace("-999", Prep_Fld(rec.Med_Key)) & " And Med_No = " & Prep_Fld(rec.Med_No)
                 ' -1 means the default database type.
                 If dbtyp = -1 Then dbtyp = NA_Globals.DBType
-                DB_Access.Run_SQL_Cmd(dbtyp, newdeletesql, recsaff)
+                DB_Access.Run_SQL_Cmd(dbtyp, newdeletesql, rc)
 
             Else
                 rec.Doses.DB_Update(dbtyp, stdtKy)
@@ -319,13 +319,13 @@ Public Class MedGenerals : Inherits GenericDBTable(Of MedGeneral)
         If rec.Modified("Track") Then
             If rec.Tracking.Count = 0 Then
                 ' delete the table
-                recsaff = 0
+                rc = 0
                 Dim newdeletesql As String = rec.Tracking.BuildDeleteStatement(rec.Student_Key)
                 ' Same -999 swap as for doses, but tracking rows are not narrowed by Med_No, so
                 ' every tracking row for this Med_Key is matched.
                 newdeletesql = newdeletesql.Replace("-999", Prep_Fld(rec.Med_Key))
                 If dbtyp = -1 Then dbtyp = NA_Globals.DBType
-                DB_Access.Run_SQL_Cmd(dbtyp, newdeletesql, recsaff)
+                DB_Access.Run_SQL_Cmd(dbtyp, newdeletesql, rc)
 
             Else
                 rec.Tracking.DB_Update(dbtyp, stdtKy)

@@ -188,10 +188,10 @@ Public Class MedTracks
     ''' </summary>
     Public Sub DB_Delete(ByVal dbtyp As Short, ByVal student_ky As Integer, ByVal Med_Key As Integer, ByVal Med_No As Integer)
         Dim sql As String
-        Dim rows_affctd As Integer
+        Dim rc As Integer
         Dim db_Typ As Short
 
-        rows_affctd = 0
+        rc = 0
         Try
             If dbtyp = -1 Then
                 db_Typ = NA_Globals.DBType
@@ -206,7 +206,7 @@ Public Class MedTracks
                     sql &= " AND Med_No = " & Med_No.ToString
                 End If
             End If
-            Call DB_Access.Run_SQL_Cmd(db_Typ, sql, rows_affctd)
+            Call DB_Access.Run_SQL_Cmd(db_Typ, sql, rc)
         Catch ex As Exception
             ' Errors are logged. The exception reaches the caller only when the handler asks for a
             ' rethrow.

@@ -154,7 +154,7 @@ Partial Public Class Screenings
                            ByVal styp As String,
                            ByVal scr_dat As DateTime)
       Dim sql As String
-      Dim rows As Integer = 0
+      Dim rc As Integer = 0
       Try
 
          sql = "DELETE FROM " & lclTableName
@@ -173,7 +173,7 @@ Partial Public Class Screenings
             scr_dat = #1/1/1900#
          End If
 
-         StartDB.DB_Access.Run_SQL_Cmd(dbtyp, sql, rows)
+         StartDB.DB_Access.Run_SQL_Cmd(dbtyp, sql, rc)
 
       Catch ex As Exception
          sql = "Error when attempting to delete " & lclObjType & "(s) in database." &

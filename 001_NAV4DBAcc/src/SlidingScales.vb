@@ -123,7 +123,7 @@ Partial Public Class SlidingScales
         'Delete all records from database based on linkedKy
         Dim TypeOfDB As Short     'This will hold either MS_Access or SQL_Server db type based on dbtyp
         Dim Sqlstmt As String
-        Dim rowsAffctd As Integer = 0
+        Dim rc As Integer = 0
 
         Try
             ' A dbtyp of -1 means use the database type from the globals.
@@ -140,7 +140,7 @@ Partial Public Class SlidingScales
             If (Seq_No > 0) Then
                 Sqlstmt = (Sqlstmt & (" AND Seq_No = " & Seq_No.ToString))
             End If
-            StartDB.DB_Access.Run_SQL_Cmd(TypeOfDB, Sqlstmt, rowsAffctd)
+            StartDB.DB_Access.Run_SQL_Cmd(TypeOfDB, Sqlstmt, rc)
 
         Catch ex As Exception
             ' The handler logs the error and decides whether it propagates; when rethrow comes

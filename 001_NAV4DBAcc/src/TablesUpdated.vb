@@ -215,7 +215,7 @@ Public Class TablesUpdated
         'If TblNam is blank, all rows for Student_ky are deleted.
         Dim SQLcmd As String
         Dim DBtypeToUse As Short
-        Dim recsAffected As Integer = 0
+        Dim rc As Integer = 0
 
         Try
             ' A dbtyp of -1 selects the global DBType.
@@ -232,7 +232,7 @@ Public Class TablesUpdated
             If TblNam.Trim.Length > 0 Then
                 SQLcmd += " AND TableName = " & Prep_Fld(TblNam)
             End If
-            StartDB.DB_Access.Run_SQL_Cmd(DBtypeToUse, SQLcmd, recsAffected)
+            StartDB.DB_Access.Run_SQL_Cmd(DBtypeToUse, SQLcmd, rc)
         Catch ex As Exception
             ' When HandleError returns False the exception is swallowed, and the caller gets
             ' no sign that the delete failed.

@@ -193,9 +193,9 @@ Partial Public Class Visit_ImpAsses
     ''' its own here.
     ''' </summary>
     Public Overloads Sub DB_Delete(ByVal dbtyp As Short, ByVal student_ky As Integer, ByVal num As Short, ByVal rev_no As Short)
-        Dim rows As Integer
+        Dim rc As Integer
         Dim sQry As String
-        rows = 0
+        rc = 0
 
         Try
             ' -1 selects the application's current database type.
@@ -207,7 +207,7 @@ Partial Public Class Visit_ImpAsses
                 sQry = sQry & (" AND Visit_No = " & num.ToString)
                 If rev_no > 0 Then sQry = sQry & (" AND Revision_No = " & rev_no.ToString)
             End If
-            Call DB_Access.Run_SQL_Cmd(dbtyp, sQry, rows)
+            Call DB_Access.Run_SQL_Cmd(dbtyp, sQry, rc)
         Catch ex As Exception
             ' HandleError decides whether the exception propagates. When it returns False the
             ' failure is only reported, and the caller gets no sign of it.

@@ -102,7 +102,7 @@ Imports System.Text
 	Public Shadows Sub DB_Delete(ByVal dbtyp As Short, ByVal student_ky As Integer, ByVal num As Short, ByVal rev_no As Short, ByVal vtyp As String)
 		' This version will delete the current item (not the whole group)
 		Dim Cmd As String
-		Dim rows As Integer = 0
+		Dim rc As Integer = 0
 
 		Try
 			If dbtyp = -1 Then dbtyp = NA_Globals.DBType
@@ -119,7 +119,7 @@ Imports System.Text
 				End If
 			End If
 
-			DB_Access.Run_SQL_Cmd(dbtyp, Cmd, rows)
+			DB_Access.Run_SQL_Cmd(dbtyp, Cmd, rc)
 		Catch ex As Exception
 			' When HandleError does not ask for a rethrow, the failure is swallowed and the
 			' caller cannot tell that nothing was deleted.
