@@ -348,7 +348,7 @@ Public NotInheritable Class FormLetters
 
     Public Sub Update(ByRef schlNo As Short, ByVal nam As String, ByVal txt As String,
                       ByVal flTyp As String, ByVal dbtyp As Short, ByVal InsertOnly As Boolean)
-        Dim crLvl As Integer = 0
+        Dim rc As Integer = 0
         Dim Letter As Integer = 0
         Dim strLetter As String
         Dim SqlLetter As String
@@ -405,7 +405,7 @@ Public NotInheritable Class FormLetters
                     SqlLetter &= ", " & GenDB.Prep_Fld(Letter + 1)
                 End If
                 SqlLetter &= ")"
-                StartDB.DB_Access.Run_SQL_Cmd(dbtyp, SqlLetter, crLvl)
+                StartDB.DB_Access.Run_SQL_Cmd(dbtyp, SqlLetter, rc)
 
                 Letter += 1
             Loop

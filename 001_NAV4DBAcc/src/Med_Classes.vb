@@ -551,7 +551,7 @@ Public Class MedDoses
     Public Shadows Sub DB_Delete(dbtyp As Short, student_ky As Integer, Med_Key As Integer, Med_No As Integer)
         Dim ChkStr As String
         Dim dbtyped As Short
-        Dim Ky As Integer = 0
+        Dim rc As Integer = 0
         Try
             If dbtyp = -1 Then
                 dbtyped = NA_Globals.DBType
@@ -568,7 +568,7 @@ Public Class MedDoses
                     ChkStr &= " AND Med_No = " & Med_No.ToString
                 End If
             End If
-            DB_Access.Run_SQL_Cmd(dbtyped, ChkStr, Ky)
+            DB_Access.Run_SQL_Cmd(dbtyped, ChkStr, rc)
         Catch ex As Exception
             rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.DB_Delete,
                                                         235154, "Error deleting records from database.", ex,
@@ -587,7 +587,7 @@ Public Class MedDoses
         ' of being updated.
         If rec.SlideScale.Modified Then
             If rec.SlideScale.Count = 0 Then
-                Dim kount As Integer = 0
+                Dim rc As Integer = 0
                 Dim rowsAffctd As Long = 0
                 Dim delStr As String
 
@@ -604,7 +604,7 @@ Public Class MedDoses
                 If dbtyp = -1 Then
                     dbtyp = NA_Globals.DBType
                 End If
-                Call DB_Access.Run_SQL_Cmd(dbtyp, delStr, kount, rowsAffctd, 0)
+                Call DB_Access.Run_SQL_Cmd(dbtyp, delStr, rc, rowsAffctd, 0)
             Else
                 rec.SlideScale.DB_Update(dbtyp, StuKy)
             End If

@@ -152,7 +152,7 @@ Public Class Visit_Procs
         '  create SQL Delete command 
         '  create SQL Command object
 
-        Dim i As Integer = 0
+        Dim rc As Integer = 0
         Dim nm As String
         Try
             ' A dbtyp of -1 means use the global NA_Globals.DBType.
@@ -173,7 +173,7 @@ Public Class Visit_Procs
                     End If
                 End If
             End If
-            DB_Access.Run_SQL_Cmd(dbtyp, nm, i)
+            DB_Access.Run_SQL_Cmd(dbtyp, nm, rc)
         Catch ex As Exception
             ' When the handler says not to rethrow, the failure is swallowed and the caller
             ' gets no signal.

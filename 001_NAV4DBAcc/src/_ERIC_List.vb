@@ -755,7 +755,7 @@ Public Class Visit_Meds
     Public Overloads Sub DB_Delete(dbTyp As Int16, student_ky As Int32, num As Int16, rev_no As Int16,
                                    medky As Int16, medno As Int32)
         Dim sql As String
-        Dim cnt As Int32 = 0
+        Dim rc As Int32 = 0
         Try
             ' dbTyp -1 means use NA_Globals.DBType.
             If dbTyp = -1 Then dbTyp = NA_Globals.DBType
@@ -775,7 +775,7 @@ Public Class Visit_Meds
                     End If
                 End If
             End If
-            DB_Access.Run_SQL_Cmd(dbTyp, sql, cnt)
+            DB_Access.Run_SQL_Cmd(dbTyp, sql, rc)
         Catch ex As Exception
             rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.ShowMsgRethrow, 235122,
                                                 "Error deleting records from database.", ex,
