@@ -239,7 +239,7 @@ Public Class dispSimpleList
         For i = 0 To Items.Count - 1
             If Items(i).IsChecked Then
                 If j < i Then
-                    Dim si = CType(Items(i), dispSimpleItem)
+                    Dim si = Items(i)
                     Items.RemoveAt(i)
                     Items.Insert(j, si)
                 End If
@@ -380,7 +380,7 @@ LstReversed:
         For i = 0 To Items.Count - 1
             If Items(i).IsSelected Then
                 If j < i Then
-                    Dim si = CType(Items(i), dispSimpleItem)
+                    Dim si = Items(i)
                     Items.RemoveAt(i)
                     Items.Insert(j, si)
                 End If
