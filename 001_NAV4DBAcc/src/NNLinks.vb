@@ -47,7 +47,6 @@ Public Class NNLinks
     ''' </summary>
     Public Sub New()
 
-        Dim i As Integer
         Dim Le As Integer
         Dim Ll As Integer
         Dim J As Integer

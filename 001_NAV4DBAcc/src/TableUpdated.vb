@@ -149,12 +149,6 @@ Public Class TableUpdated
         Get
             Dim lbl, DSep As String
 
-            Dim FoundKeyAt As Integer
-            Dim ConnDown As Short = 0
-            Dim RaiseRte As Integer, Msg As String = ""
-
-            Dim msg3 As String, RecsRead As Integer = 0
-            Dim msg1 As String, errNum As Integer
             Dim StrBldr As New StringBuilder
             If delim = "," Then
                 DSep = delim & " "

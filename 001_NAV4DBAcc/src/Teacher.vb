@@ -218,12 +218,6 @@ Public Class Teacher
         Get
             Dim DSep As String
 
-            Dim FoundKeyAt As Integer
-            Dim ConnDown As Short = 0
-            Dim RaiseRte As Integer, Msg As String = ""
-
-            Dim msg3 As String, RecsRead As Integer = 0
-            Dim msg1 As String, errNum As Integer
             Dim StrBldr As New StringBuilder
             If delim = "," Then
                 DSep = delim & " "
