@@ -7,16 +7,16 @@ Public Class Application
         Try
             ' Carriage return plus line feed, used to break the error text into separate lines.
             Dim crlf As String = Convert.ToChar(13) + Convert.ToChar(10)
-            Dim errWindow As String = "A Nurse's Aide Float Message error has occurred: " + crlf
-            errWindow += e.Exception.Message + crlf + crlf
-            errWindow += e.Exception.StackTrace
+            Dim errMsg As String = "A Nurse's Aide Float Message error has occurred: " + crlf
+            errMsg += e.Exception.Message + crlf + crlf
+            errMsg += e.Exception.StackTrace
 
             ' This one message is only written to the console, so the user sees no error box for
             ' it.
             If e.Exception.Message.StartsWith("The Undo operation encountered a context that is different from what was applied in the corresponding Set operation") Then
                 Console.WriteLine("Application.DispatcherUnhandledException: " + e.Exception.Message)
             Else
-                System.Windows.MessageBox.Show(errWindow, "Nurse's Aide Program Error", MessageBoxButton.OK, MessageBoxImage.Error, MessageBoxResult.OK)
+                System.Windows.MessageBox.Show(errMsg, "Nurse's Aide Program Error", MessageBoxButton.OK, MessageBoxImage.Error, MessageBoxResult.OK)
             End If
 
             ' Marking the exception handled keeps the application running.
