@@ -316,17 +316,17 @@ Partial Public Class MsgWindow
         Dim flg As String
         Dim Arg As String
 
-        For rc As Integer = 0 To cmd.Count - 1
+        For argIdx As Integer = 0 To cmd.Count - 1
             ' If current command line command starts with a "/" identifier and
             ' is a flag argument (ie a title, color or position),  read the command line argument, and then increment item by 1.
             ' These are parameters that are expected after a switch.  Switches start with "/"
-            If cmd.Item(rc).StartsWith("/") AndAlso rc < cmd.Count - 1 Then
+            If cmd.Item(argIdx).StartsWith("/") AndAlso argIdx < cmd.Count - 1 Then
                 ' The appended "*" stops a bare "/" from failing in Substring. "*" matches no
                 ' case, so the value after it is skipped.
-                flg = (cmd.Item(rc) + "*").Substring(1, 1).ToUpper
-                Arg = cmd.Item(rc + 1).Trim
+                flg = (cmd.Item(argIdx) + "*").Substring(1, 1).ToUpper
+                Arg = cmd.Item(argIdx + 1).Trim
                 ' Skips past the value so it is not read as a switch.
-                rc = rc + 1
+                argIdx = argIdx + 1
                 Select Case flg
                     Case Is = "C" ' backgroundColor
                         ' Empty or all-space values leave the default in place.
