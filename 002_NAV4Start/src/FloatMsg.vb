@@ -89,25 +89,25 @@ Public Class FloatMsg
         ' The program is looked up in the application's base directory.
         Dim execName As String = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "NA_AsyncMsg.exe")
         If IO.File.Exists(execName) Then
-            Dim qrys As String = ""
+            Dim args As String = ""
 
             ' /C for color
-            If lclBackcolor.Trim.Length > 0 Then qrys &= " /C " & lclBackcolor
+            If lclBackcolor.Trim.Length > 0 Then args &= " /C " & lclBackcolor
             ' /D for Display time (seconds)
-            If lclDisplayTime > 0 Then qrys &= " /D " & lclDisplayTime.ToString
+            If lclDisplayTime > 0 Then args &= " /D " & lclDisplayTime.ToString
             ' /H for Heading (Title)
-            If lclTitle.Trim.Length > 0 Then qrys &= " /H " & """" & lclTitle.Replace("""", "\""") & """"
+            If lclTitle.Trim.Length > 0 Then args &= " /H " & """" & lclTitle.Replace("""", "\""") & """"
             ' /L for left side distance from edge
-            If lclLeft >= 0 Then qrys &= " /L " & lclLeft.ToString
+            If lclLeft >= 0 Then args &= " /L " & lclLeft.ToString
             ' /S to play sound or not
-            qrys &= " /S " & If(lclPlaySound, "T", "F")
+            args &= " /S " & If(lclPlaySound, "T", "F")
             ' /T Top side distance from edge
-            If lclTop >= 0 Then qrys &= " /T " & lclTop.ToString
+            If lclTop >= 0 Then args &= " /T " & lclTop.ToString
             ' /X to display msg 
-            If lclDisplayText.Trim.Length > 0 Then qrys &= " /X " & """" & lclDisplayText.Replace("""", "\""") & """"
+            If lclDisplayText.Trim.Length > 0 Then args &= " /X " & """" & lclDisplayText.Replace("""", "\""") & """"
 
             ' Show returns without waiting for the message program to finish.
-            Using proc As Process = Process.Start(execName, qrys)
+            Using proc As Process = Process.Start(execName, args)
             End Using
         Else
             If lclPlaySound Then

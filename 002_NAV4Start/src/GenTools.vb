@@ -84,8 +84,8 @@ Module GenTools
    Public Function Get_Form_Index(ByVal frm_id As String, ByVal prop As Integer) As Integer
       Dim rtn As Integer = -1
       Dim name As String
-      Dim i2 As Integer = frm_id.Length
-      If i2 > 0 Then
+      Dim idLen As Integer = frm_id.Length
+      If idLen > 0 Then
          For i As Integer = 0 To Application.Current.Windows.Count - 1
             Select Case prop
                Case 0
@@ -95,7 +95,7 @@ Module GenTools
                Case Else
                   name = Application.Current.Windows.Item(i).GetType.Name
             End Select
-            If name.Length > i2 AndAlso prop = 1 Then name = name.Substring(0, i2)
+            If name.Length > idLen AndAlso prop = 1 Then name = name.Substring(0, idLen)
             If name = frm_id Then
                rtn = i
                Exit For

@@ -40,7 +40,7 @@ Public Class StartUp
         '   4000 and above shows the progress form.
         '=========================================================
 
-        Dim fullfile As String = ""
+        Dim fpath As String = ""
         Dim filenm As String = ""
 
         Dim ipv As Integer = e.ProgressPercentage
@@ -67,7 +67,7 @@ Public Class StartUp
             Case Is < 3000
 
                 If idx >= 0 AndAlso idx < fils2Trans.Count Then
-                    SharedFns.Split_PthFn(fils2Trans(idx), fullfile, filenm)
+                    SharedFns.Split_PthFn(fils2Trans(idx), fpath, filenm)
                     progFrm.file1_Text = "Downloading: " + filenm
                 End If
 
