@@ -815,9 +815,7 @@ Public Class StartUp
 
         Dim NA_key As Microsoft.Win32.RegistryKey
         Dim tmp As String = ""
-        Dim rdate As String
 
-        rdate = Date.Now.ToString("yyyy/MM/dd hh:mm:ss")
         Try
 
             NA_key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("NursesAideXP\\System\\", True)

@@ -191,7 +191,6 @@ Module UpdFromNet
          '-----------------------------------------------------
          Dim fn As String
          Dim fn_d As String
-         Dim ri As Integer = 0
          Dim ftm1, ftm2 As Date
          Dim flen1, flen2 As Long
          '-----------------------------------------------------
@@ -221,7 +220,6 @@ Module UpdFromNet
                      Else
                         ftm2 = New Date(1980, 1, 1)
                         flen2 = 0
-                        ri += 1
                      End If
                   Else
                      fn_d = ""
