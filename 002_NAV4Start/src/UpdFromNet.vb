@@ -195,8 +195,7 @@ Module UpdFromNet
          Dim flen1, flen2 As Long
          '-----------------------------------------------------
          Dim destExists As Boolean
-         Dim aryFns As String() = Directory.GetFiles(srcPath, "*.*", SearchOption.TopDirectoryOnly)
-         For Each fn_s As String In aryFns 'read from Net
+         For Each fn_s As String In Directory.GetFiles(srcPath, "*.*", SearchOption.TopDirectoryOnly) 'read from Net
             fn = My.Computer.FileSystem.GetName(fn_s)
             If fn <> "Update_NAV4.exe" Then
                '-------------------------------------------------------------------------------------------------
