@@ -435,7 +435,7 @@ Partial Public Class Admin
 		Return
 	End Sub
 	' Re-entry guards of resetSchools and WriteGrades2Table.
-	Private lrstrct_schl As Boolean, gsw_omschls As Boolean
+	Private resetSchoolsBusy As Boolean, writeGradesBusy As Boolean
 
 	Private Function resetSchools() As Boolean
 		Dim dblReset As Boolean = False
@@ -447,10 +447,10 @@ Partial Public Class Admin
 		If prog_ctrl = True Then Return True
 
 		' Do something ONLY if a change occurs in the selected list of schools.
-		If lrstrct_schl Then Return True
+		If resetSchoolsBusy Then Return True
 
 		Try
-			lrstrct_schl = True
+			resetSchoolsBusy = True
 			' First add up the users choices
 			' Make a copy of the current list of schools.
 			Dim lstSchlsCur(allSchls.Count - 1) As Integer
@@ -504,7 +504,7 @@ Partial Public Class Admin
 					End If
 				Next
 				' Same view type and the same set of schools means nothing changed. The jump
-				' leaves the Try, so Finally still clears lrstrct_schl.
+				' leaves the Try, so Finally still clears resetSchoolsBusy.
 				If canReset Then GoTo EndProc
 			End If
 
@@ -521,7 +521,7 @@ Partial Public Class Admin
 				"Error selecting the students to be viewed.", ex, "No remedy is available.", "Admin:resetSchools")
 			If rethrow Then Throw
 		Finally
-			lrstrct_schl = False
+			resetSchoolsBusy = False
 		End Try
 
 EndProc:
@@ -537,11 +537,11 @@ EndProc:
 		Dim SaveSchNo As Int16 = DB_Access.School_No
 		Dim iType As Int16
 		' prog_ctrl is set while Fill_SchoolInfo loads checkboxes, so loading does not write back.
-		' gsw_omschls blocks re-entry during a write.
+		' writeGradesBusy blocks re-entry during a write.
 		If prog_ctrl = True Then Exit Sub
-		If gsw_omschls = True Then Exit Sub
+		If writeGradesBusy = True Then Exit Sub
 
-		gsw_omschls = True
+		writeGradesBusy = True
 		Try
 			' Make sure the correct grades are placed to the correct table.
 			If 999 = tLcl_School.School_No Then	'ALL_STUDENTS
@@ -575,7 +575,7 @@ EndProc:
 			If rethrow Then Throw
 		Finally
 			DB_Access.School_No = SaveSchNo
-			gsw_omschls = False
+			writeGradesBusy = False
 		End Try
 
 		Return

@@ -544,7 +544,7 @@ Partial Public Class Admin
 
     Private Sub cmd_Move_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.RoutedEventArgs) Handles cmd_ListDelete.Click, cmd_ListSort.Click, cmd_ListMoveUp.Click, cmd_ListMoveDown.Click
 
-        Static li As Boolean
+        Static moveBusy As Boolean
         Dim ndx As Integer
         Dim Iarry() As Integer
         Dim IList() As Integer
@@ -559,10 +559,10 @@ Partial Public Class Admin
 
         ' A static flag blocks reentry while one list action is still running. The Finally block
         ' always clears it.
-        If li = True Then Exit Sub
+        If moveBusy = True Then Exit Sub
 
         Try
-            li = True
+            moveBusy = True
             tstr = CType(eventSender, Button).Name
             ' The action is chosen by the button name suffix: 0 is delete, 1 is down, 2 is up and
             ' 3 is sort. An unknown name exits with no change.
@@ -592,7 +592,7 @@ Partial Public Class Admin
                     If MedCode AndAlso ndx > 0 AndAlso ndx < lst_List.Items.Count Then
                         ikey = Get_lst_ItemKey(lst_List, ndx)
                         ' A medication still referenced by any student record cannot be removed.
-                        ' Exit Sub still resets li and prog_ctrl in the Finally block.
+                        ' Exit Sub still resets moveBusy and prog_ctrl in the Finally block.
                         ikey = lclMedsLst.Record_Count("mg.Med_Key = " & ikey.ToString)
                         If ikey > 0 Then
                             tstr = "You may not delete that medication, since it is" & CRLF
@@ -754,7 +754,7 @@ Partial Public Class Admin
 
         Finally
             prog_ctrl = my_prog_ctrl
-            li = False
+            moveBusy = False
         End Try
 
     End Sub

@@ -19,7 +19,7 @@ Public Class EndOfYear
   ''' <summary>
   ''' Set while Closing runs, so a nested Closing returns at once.
   ''' </summary>
-  Private bk As Boolean
+  Private closingBusy As Boolean
 
   Public Sub New()
     MyBase.New()
@@ -40,14 +40,14 @@ Public Class EndOfYear
 
 #Region "Form Controls"
   Private Sub EndOfYear_Closing(sender As Object, e As CancelEventArgs) Handles MyClass.Closing
-    If bk Then Return
+    If closingBusy Then Return
     Try
-      bk = True
+      closingBusy = True
       Call SetWindowValues("EndOfYear", lastHt, lastWid, lastTop, lastLeft)
     Catch ex As Exception
       If uiTrace Then Logit.LogMulti("EndOfYear.FormClosing: Error - " & ex.Message)
     Finally
-      bk = False
+      closingBusy = False
     End Try
   End Sub
 
