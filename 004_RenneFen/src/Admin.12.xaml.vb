@@ -421,10 +421,10 @@ Partial Public Class Admin
             ' in front of. With Option Compare Text the ">" test ignores case, which gives an
             ' alphabetical list without a separate sort.
             slArray.Add("zzz")
-            For Each scfVersion As FontFamily In System.Windows.Media.Fonts.SystemFontFamilies
+            For Each fontFam As FontFamily In System.Windows.Media.Fonts.SystemFontFamilies
                 For i = 0 To slArray.Count - 1
-                    If slArray.Item(i) > scfVersion.Source Then
-                        slArray.Insert(i, scfVersion.Source)
+                    If slArray.Item(i) > fontFam.Source Then
+                        slArray.Insert(i, fontFam.Source)
                         Exit For
                     End If
                 Next

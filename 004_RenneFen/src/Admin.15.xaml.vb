@@ -184,8 +184,8 @@ Partial Public Class Admin
                 ' NameAddr is replaced only when the text parses as a date.
                 msg = txt_ImmAssessTo.Text.Trim() : If IsDate(msg) Then rptBoxInfo.NameAddr = msg
                 If rptBoxInfo.ReportName = "ImmMCV4Notc" Then
-                    Dim fits As New FormLetters, tmp As String : Dim tmp16 As Short = -1
-                    tmp = fits.Fetch(tmp16, "Meningococcal for College", "Imm Notice", NA_Globals.DBType)
+                    Dim fmLtrs As New FormLetters, tmp As String : Dim tmp16 As Short = -1
+                    tmp = fmLtrs.Fetch(tmp16, "Meningococcal for College", "Imm Notice", NA_Globals.DBType)
                     rptBoxInfo.BodyText = tmp
                 End If
                 errloc = 15
@@ -295,11 +295,11 @@ Partial Public Class Admin
         Dim schl As String = GetLeadingNos(hdr) : hdr = (hdr & " ").Substring(schl.Length).Trim()
         If hdr.StartsWith("-") Then hdr = (hdr & " ").Substring(1).Trim()
         If hdr.Length = 0 Then Return False
-        Dim fits As New FormLetters, tmp3 As String
+        Dim fmLtrs As New FormLetters, tmp3 As String
         ' No school prefix, or one longer than 3 digits, falls back to 999, the shared school
         ' number also queried in Get_SavedSelCrit.
         If schl.Length = 0 OrElse schl.Length > 3 Then schl = "999"
-        tmp3 = fits.Fetch(CShort(ParseInt(schl, 999)), hdr, "SQL-Sel", NA_Globals.DBType).Trim()
+        tmp3 = fmLtrs.Fetch(CShort(ParseInt(schl, 999)), hdr, "SQL-Sel", NA_Globals.DBType).Trim()
         If tmp3.Length = 0 Then Return False
 
         rpt_SelFlds.Clear() : disp_FldsList.Clear() : rpt_SelFlds.Text = tmp3

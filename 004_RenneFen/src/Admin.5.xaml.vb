@@ -127,16 +127,16 @@ Partial Public Class Admin
         Dim ndx As Integer
         Dim data_found As Boolean = False
         Dim tstr As String = ""
-        Dim clpr As Boolean
+        Dim studListChkd As Boolean
         Dim SelItems As New List(Of Integer)
-        Dim di1 As Integer
-        Dim di2 As Integer
+        Dim studKey As Integer
+        Dim studIdx As Integer
 
         Try
             Me.Cursor = Cursors.Wait
 
             ' Clear CheckBox flag is requested.
-            clpr = chk_StudList.IsChecked.Value
+            studListChkd = chk_StudList.IsChecked.Value
             ' The student-list option is cleared while the report number and SQL clauses are
             ' built. It is put back before retrieval.
             chk_StudList.IsChecked = False
@@ -174,7 +174,7 @@ Partial Public Class Admin
                 cls1 = Build_SQL_Clauses(cnt)
             End If
 
-            chk_StudList.IsChecked = clpr
+            chk_StudList.IsChecked = studListChkd
 
             cnt = cls1.RetrieveData(0)
 
@@ -232,12 +232,12 @@ Partial Public Class Admin
             If cnt > 0 Then
                 If cls1.Recordset.HasRows Then
                     Do While cls1.Recordset.Read
-                        di1 = drInt(cls1.Recordset, "Student_Key")
+                        studKey = drInt(cls1.Recordset, "Student_Key")
                         ' Only the first row seen for each Student_Key is listed. Later rows for
                         ' the same student are skipped.
-                        If SelItems.Contains(di1) = True Then Continue Do
+                        If SelItems.Contains(studKey) = True Then Continue Do
 
-                        SelItems.Add(di1)
+                        SelItems.Add(studKey)
 
                         tstr = Bld_Name( _
                                         drStr(cls1.Recordset, "Last_Name"), _
@@ -249,13 +249,13 @@ Partial Public Class Admin
                         If tstr.Trim.Length > 0 Then
                             If tstr.Contains("nnf!") Then
                                 ' Find student's name.
-                                di2 = studlst_All.Find_Index(di1)
-                                If di2 > -1 Then
-                                    tstr = studlst_All(di2).Student_Name
+                                studIdx = studlst_All.Find_Index(studKey)
+                                If studIdx > -1 Then
+                                    tstr = studlst_All(studIdx).Student_Name
                                 Else
                                     ' data not in full list, so make one record load.
                                     Stdnts.Clear()  ' ensure only one record retrieved.
-                                    If Stdnts.Load_col("Student_Key = " & di1.ToString(), False) = 0 Then
+                                    If Stdnts.Load_col("Student_Key = " & studKey.ToString(), False) = 0 Then
                                         tstr = ""
                                     Else
                                         tstr = Stdnts(0).FullName(False)
@@ -263,7 +263,7 @@ Partial Public Class Admin
                                 End If
                             End If
 
-                            Add_lst_Item(lst_Students, tstr, di1)
+                            Add_lst_Item(lst_Students, tstr, studKey)
                             ndx += 1
                         End If
                     Loop

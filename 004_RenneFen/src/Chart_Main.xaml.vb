@@ -485,7 +485,7 @@ Partial Public Class StudentInfo
 
         disp_Visits.Clear()
 
-        Dim rmv As Integer = 0, Sched As Integer = 0, Daily_Proc As Integer = 0, reg As Integer = 0
+        Dim missedCnt As Integer = 0, Sched As Integer = 0, Daily_Proc As Integer = 0, reg As Integer = 0
 
         For Each v In lst
             d = New dispVisit(v)
@@ -496,7 +496,7 @@ Partial Public Class StudentInfo
             ' given.
             If typ.StartsWith("Scheduled Med missed") OrElse typ.StartsWith("Scheduled Proc missed") _
             OrElse typ.StartsWith("Missed Med:") OrElse typ.StartsWith("Missed Proc:") Then
-                rmv += 1
+                missedCnt += 1
             ElseIf typ.Contains("Recorded on Scheduled Med") OrElse typ.Contains("Recorded on Scheduled Proc") _
             OrElse typ.Contains("Procedure(") OrElse typ.Contains("Med given") OrElse typ.Contains("Proc given") OrElse typ.Contains("Procedure given") _
             OrElse typ.Contains("Daily med") OrElse typ.Contains("Daily proc") OrElse typ.Contains("Daily procedure") _
@@ -528,7 +528,7 @@ Partial Public Class StudentInfo
             typ = "Total visits: " & ct.ToString("##,##0")
             typ &= ("     Regular visits: " & reg.ToString("##,##0"))
             typ &= ("     Day's Meds/Procs: " & Daily_Proc.ToString("##,##0"))
-            typ &= ("     Day's Meds/Procs Missed: " & rmv.ToString("##,##0"))
+            typ &= ("     Day's Meds/Procs Missed: " & missedCnt.ToString("##,##0"))
         End If
         lbl_VisitTots.Content = typ
     End Sub

@@ -28,7 +28,7 @@ Partial Public Class StudentInfo
          , txt_HtWt_20.PreviewLostKeyboardFocus, txt_HtWt_21.PreviewLostKeyboardFocus
 
       Dim extinfo As String = "", pt1 As String = ""
-      Dim pt2 As String = "", vne As String = "", msg As String = ""
+      Dim pt2 As String = "", prefix As String = "", msg As String = ""
       Dim xi As Integer, xj As Integer
 
 
@@ -83,7 +83,7 @@ Partial Public Class StudentInfo
             ' boxes are blank, there is nothing to store.
             If scrn.Screening_Value.Trim.Length = 0 AndAlso pt1.Length = 0 AndAlso pt2.Length = 0 Then Return
             If scrn.Screening_Value = pt1 & ":" & pt2 Then Return
-            vne = ""
+            prefix = ""
 
          ElseIf indx < 20 Then
             If Not Chk_Real_Range(txt_HtWt_10, 20, 96, True) Then
@@ -99,15 +99,15 @@ Partial Public Class StudentInfo
             pt1 = BTZ(txt_HtWt_10.Text.Trim)
             pt2 = BTZ(txt_HtWt_11.Text.Trim)
 
-            ' ExtraInfo is "prefix|height:weight". For example, "abc|60:120" gives vne = "abc" and
+            ' ExtraInfo is "prefix|height:weight". For example, "abc|60:120" gives prefix = "abc" and
             ' extinfo = "60:120". With no "|", the whole text is treated as the prefix.
             extinfo = scrn.ExtraInfo.Trim
             xi = extinfo.IndexOf("|"c)
             If xi = -1 Then
-               vne = extinfo
+               prefix = extinfo
                extinfo = ""
             Else
-               vne = extinfo.Substring(0, xi)
+               prefix = extinfo.Substring(0, xi)
                extinfo = (extinfo & " ").Substring(xi + 1).Trim
             End If
             ' An empty pair is compared as ":", which is what two blank boxes produce, so blank
@@ -131,10 +131,10 @@ Partial Public Class StudentInfo
             extinfo = scrn.ExtraInfo
             xi = extinfo.IndexOf("|"c)
             If xi = -1 Then
-               vne = extinfo
+               prefix = extinfo
                extinfo = ""
             Else
-               vne = extinfo.Substring(0, xi)
+               prefix = extinfo.Substring(0, xi)
                extinfo = (extinfo & " ").Substring(xi + 1).Trim
             End If
             If extinfo = "" Then extinfo = ":"
@@ -214,10 +214,10 @@ Partial Public Class StudentInfo
             Update_HtWt(ParseDbl(pt1), ParseDbl(pt2), scrn.Screening_Date)
             Update_ScreeningHistoryGrid()
          Else
-            vne = vne & "|" & extinfo
+            prefix = prefix & "|" & extinfo
             ' The prefix before "|" is preserved, and only the pair after it is replaced.
-            If scrn.ExtraInfo = vne Then Return
-            scrn.ExtraInfo = vne
+            If scrn.ExtraInfo = prefix Then Return
+            scrn.ExtraInfo = prefix
 
             If indx < 20 Then
                ' Measures starting with "Visual" or "Prior" are kept. Anything else becomes
@@ -264,10 +264,10 @@ Partial Public Class StudentInfo
             xi = cur_stud.Screenz.GetClosestScreening(scrn.Screening_Date, 0, "Acanthosis")
             If xi > -1 Then
                Dim scrnx As Screening = cur_stud.Screenz(xi)
-               vne = scrnx.ExtraInfo
-               xj = vne.IndexOf("|"c)
-               If xj <> -1 Then vne = vne.Substring(0, xj)
-               scrnx.ExtraInfo = vne & "|" & extinfo
+               prefix = scrnx.ExtraInfo
+               xj = prefix.IndexOf("|"c)
+               If xj <> -1 Then prefix = prefix.Substring(0, xj)
+               scrnx.ExtraInfo = prefix & "|" & extinfo
 
                Update_ScreeningNotes(cur_stud.Screenz(xi), "Ht/Wt")
             End If
@@ -275,10 +275,10 @@ Partial Public Class StudentInfo
             xi = cur_stud.Screenz.GetClosestScreening(scrn.Screening_Date, 0, "Blood Press", "Manual")
             If xi > -1 Then
                Dim scrnx As Screening = cur_stud.Screenz(xi)
-               vne = scrnx.ExtraInfo
-               xj = vne.IndexOf("|"c)
-               If xj <> -1 Then vne = vne.Substring(0, xj)
-               scrnx.ExtraInfo = vne & "|" & extinfo
+               prefix = scrnx.ExtraInfo
+               xj = prefix.IndexOf("|"c)
+               If xj <> -1 Then prefix = prefix.Substring(0, xj)
+               scrnx.ExtraInfo = prefix & "|" & extinfo
 
                If 1 < Update_BP_Stats(cur_stud.Screenz(xi), False) Then
                   If scrnx.Result <> "Fail" Then
@@ -295,10 +295,10 @@ Partial Public Class StudentInfo
             xi = cur_stud.Screenz.GetClosestScreening(scrn.Screening_Date, 0, "Blood Press", "Manual+")
             If xi > -1 Then
                Dim scrnx As Screening = cur_stud.Screenz(xi)
-               vne = scrnx.ExtraInfo
-               xj = vne.IndexOf("|"c)
-               If xj <> -1 Then vne = vne.Substring(0, xj)
-               scrnx.ExtraInfo = vne & "|" & extinfo
+               prefix = scrnx.ExtraInfo
+               xj = prefix.IndexOf("|"c)
+               If xj <> -1 Then prefix = prefix.Substring(0, xj)
+               scrnx.ExtraInfo = prefix & "|" & extinfo
 
                If 1 < Update_BP_Stats(cur_stud.Screenz(xi), False) Then
                   If scrnx.Result <> "Fail" Then
@@ -337,10 +337,10 @@ Partial Public Class StudentInfo
             xi = cur_stud.Screenz.GetClosestScreening(scrn.Screening_Date, 0, "Blood Press", "Manual")
             If xi > -1 Then
                Dim scrnx As Screening = cur_stud.Screenz(xi)
-               vne = scrnx.ExtraInfo
-               xj = vne.IndexOf("|"c)
-               If xj <> -1 Then vne = vne.Substring(0, xj)
-               scrnx.ExtraInfo = vne & "|" & extinfo
+               prefix = scrnx.ExtraInfo
+               xj = prefix.IndexOf("|"c)
+               If xj <> -1 Then prefix = prefix.Substring(0, xj)
+               scrnx.ExtraInfo = prefix & "|" & extinfo
 
                If 1 < Update_BP_Stats(cur_stud.Screenz(xi), False) Then
                   If scrnx.Result <> "Fail" Then
@@ -357,10 +357,10 @@ Partial Public Class StudentInfo
             xi = cur_stud.Screenz.GetClosestScreening(scrn.Screening_Date, 0, "Blood Press", "Manual+")
             If xi > -1 Then
                Dim scrnx As Screening = cur_stud.Screenz(xi)
-               vne = scrnx.ExtraInfo
-               xj = vne.IndexOf("|"c)
-               If xj <> -1 Then vne = vne.Substring(0, xj)
-               scrnx.ExtraInfo = vne & "|" & extinfo
+               prefix = scrnx.ExtraInfo
+               xj = prefix.IndexOf("|"c)
+               If xj <> -1 Then prefix = prefix.Substring(0, xj)
+               scrnx.ExtraInfo = prefix & "|" & extinfo
 
                If 1 < Update_BP_Stats(cur_stud.Screenz(xi), False) Then
                   If scrnx.Result <> "Fail" Then
@@ -395,10 +395,10 @@ Partial Public Class StudentInfo
             xi = cur_stud.Screenz.GetClosestScreening(scrn.Screening_Date, 0, "Acanthosis")
             If xi > -1 Then
                Dim scrnx As Screening = cur_stud.Screenz(xi)
-               vne = scrnx.ExtraInfo
-               xj = vne.IndexOf("|"c)
-               If xj <> -1 Then vne = vne.Substring(0, xj)
-               scrnx.ExtraInfo = vne & "|" & extinfo
+               prefix = scrnx.ExtraInfo
+               xj = prefix.IndexOf("|"c)
+               If xj <> -1 Then prefix = prefix.Substring(0, xj)
+               scrnx.ExtraInfo = prefix & "|" & extinfo
 
                Update_ScreeningNotes(cur_stud.Screenz(xi), "Blood Pressure")
             End If
@@ -409,10 +409,10 @@ Partial Public Class StudentInfo
                xi = cur_stud.Screenz.GetClosestScreening(scrn.Screening_Date, 0, "Blood Press", "Manual")
                If xi > -1 Then
                   Dim scrnx As Screening = cur_stud.Screenz(xi)
-                  vne = scrnx.ExtraInfo
-                  xj = vne.IndexOf("|"c)
-                  If xj <> -1 Then vne = vne.Substring(0, xj)
-                  scrnx.ExtraInfo = vne & "|" & extinfo
+                  prefix = scrnx.ExtraInfo
+                  xj = prefix.IndexOf("|"c)
+                  If xj <> -1 Then prefix = prefix.Substring(0, xj)
+                  scrnx.ExtraInfo = prefix & "|" & extinfo
 
                   If 1 < Update_BP_Stats(cur_stud.Screenz(xi), False) Then
                      If scrnx.Result <> "Fail" Then
@@ -429,10 +429,10 @@ Partial Public Class StudentInfo
                xi = cur_stud.Screenz.GetClosestScreening(scrn.Screening_Date, 0, "Blood Press", "Manual+")
                If xi > -1 Then
                   Dim scrnx As Screening = cur_stud.Screenz(xi)
-                  vne = scrnx.ExtraInfo
-                  xj = vne.IndexOf("|"c)
-                  If xj <> -1 Then vne = vne.Substring(0, xj)
-                  scrnx.ExtraInfo = vne & "|" & extinfo
+                  prefix = scrnx.ExtraInfo
+                  xj = prefix.IndexOf("|"c)
+                  If xj <> -1 Then prefix = prefix.Substring(0, xj)
+                  scrnx.ExtraInfo = prefix & "|" & extinfo
 
                   If 1 < Update_BP_Stats(cur_stud.Screenz(xi), False) Then
                      If scrnx.Result <> "Fail" Then

@@ -97,7 +97,7 @@ Friend Class clsPgmAccs
     Public Property AccessLevel() As String
         Get
             Dim lineStr As String
-            Dim idx, pos, way1 As Integer
+            Dim idx, pos, pagePartLen As Integer
             Dim all1 As Boolean = True
             lineStr = "App_"
             lineStr += GetAccess("tApp").ToString
@@ -136,7 +136,7 @@ Friend Class clsPgmAccs
             lineStr += GetAccess("tPDA").ToString
 
             ' Marks the end of the page part so the string can be cut back to it.
-            way1 = lineStr.Length
+            pagePartLen = lineStr.Length
             ' Report entries follow. Any report key at level 0 means not all are allowed, and each
             ' allowed "rXxx_name" adds " name", e.g. "... PDA_0 Roster Attendance". Group keys
             ' without "_" are never listed.
@@ -159,9 +159,9 @@ Friend Class clsPgmAccs
             ' If every report key is allowed, or none is present, no names are written. If some
             ' are denied but none allowed, " [none]" is written.
             If all1 Then
-                lineStr = lineStr.Substring(0, way1)
+                lineStr = lineStr.Substring(0, pagePartLen)
             Else
-                If way1 = lineStr.Length Then lineStr += " [none]"
+                If pagePartLen = lineStr.Length Then lineStr += " [none]"
             End If
             Return lineStr
         End Get

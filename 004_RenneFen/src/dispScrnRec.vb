@@ -246,10 +246,10 @@ Public Class dispScrnRec
     End Property
 
     Public Sub SetColDisplay(ByVal inpScreening_Value As String)
-        Dim lHD As String = ""
+        Dim lSmallPct As String = ""
 
         ' These value are used in the "interpolateStats" call for both Hgt/Wt calc for BMI bgColor
-        Dim lROY As String = ""
+        Dim lAvg As String = ""
         Dim ltmpStr As String = ""
 
         Dim Vision_Near As String = ""
@@ -464,12 +464,12 @@ Public Class dispScrnRec
                 ' ageYrs is 0 only for an unknown birth date, and then both Ht/Wt colors stay at
                 ' the window color.
                 If ageYrs <> 0 Then
-                    InterpolateStats(gndr, CType(ageYrs, Int16), ageMos, "W", Wt, ltmpStr, lHD, lROY)
+                    InterpolateStats(gndr, CType(ageYrs, Int16), ageMos, "W", Wt, ltmpStr, lSmallPct, lAvg)
                     ' Column1's color must be read from ltmpStr here, before the BMI call below
-                    ' overwrites it; Column2's color comes from lHD of that BMI call.
+                    ' overwrites it; Column2's color comes from lSmallPct of that BMI call.
                     lclColumn1_Clr = Set_HtWt_Clr(ltmpStr)
-                    InterpolateStats(gndr, CType(ageYrs, Int16), ageMos, "B", BMI, ltmpStr, lHD, lROY)
-                    lclColumn2_Clr = Set_BMI_Clr(lHD)
+                    InterpolateStats(gndr, CType(ageYrs, Int16), ageMos, "B", BMI, ltmpStr, lSmallPct, lAvg)
+                    lclColumn2_Clr = Set_BMI_Clr(lSmallPct)
                 End If
             ElseIf lclScreening_Type = "Acanthosis" Then
                 If String.Compare(Me.Screening_Measure.Replace("+", ""), "Prior Treatment", True) = 0 Then
