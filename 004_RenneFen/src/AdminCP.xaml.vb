@@ -28,10 +28,10 @@ Partial Public Class AdminCP
   Private Sub AdminCP_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
     ' This is a static re-entry guard. A Close that arrives while this handler is still running
     ' returns at once instead of saving settings and shutting down a second time.
-    Static NotHere As Boolean = False
-    If (NotHere) Then Exit Sub
+    Static inHere As Boolean = False
+    If (inHere) Then Exit Sub
     Try
-      NotHere = True
+      inHere = True
       ' Focus moves before StartUp_Shutdown is raised again. A date or ID box being left still
       ' runs its focus-loss checks with the old value.
       txt_Student_ID.Focus()
@@ -49,7 +49,7 @@ Partial Public Class AdminCP
     Catch ex As Exception
       If (uiTrace) Then Logit.LogMulti("AdminCP_FormClosed: Error - " & ex.Message)
     Finally
-      NotHere = False
+      inHere = False
     End Try
   End Sub
 
@@ -238,12 +238,12 @@ Partial Public Class AdminCP
   End Property
 
   Private Sub cmd_Admin_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles cmd_Admin.Click
-    Dim NotThere As Integer
+    Dim wdwIdx As Integer
     ' A negative index means no window of that type is open. Otherwise the existing one is brought
     ' forward, so only one stays open.
-    NotThere = Get_Form_Index("Admin")
-    If (NotThere >= 0) Then
-      Form2Front(CType(My.Application.Windows(NotThere), Admin))
+    wdwIdx = Get_Form_Index("Admin")
+    If (wdwIdx >= 0) Then
+      Form2Front(CType(My.Application.Windows(wdwIdx), Admin))
     Else
       Dim Admin As New Admin
       Admin.Show()
@@ -255,10 +255,10 @@ Partial Public Class AdminCP
   End Sub
 
   Private Sub cmd_DaysMPs_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles cmd_DaysMPs.Click
-    Dim NotThere As Integer
-    NotThere = Get_Form_Index("DaysMedsProcs")
-    If (NotThere >= 0) Then
-      Form2Front(CType(My.Application.Windows(NotThere), DaysMedsProcs))
+    Dim wdwIdx As Integer
+    wdwIdx = Get_Form_Index("DaysMedsProcs")
+    If (wdwIdx >= 0) Then
+      Form2Front(CType(My.Application.Windows(wdwIdx), DaysMedsProcs))
     Else
       Dim DaysMPs As New DaysMedsProcs
       DaysMPs.Show()
@@ -279,13 +279,13 @@ Partial Public Class AdminCP
   End Sub
 
   Private Sub cmd_Visits_Click(sender As Object, e As System.Windows.RoutedEventArgs) Handles cmd_Visits.Click
-    Dim NotThere As Integer
+    Dim wdwIdx As Integer
     ' Visits opens only when a retrieved list exists within the limit. Admin and Days/Meds/Procs
     ' skip this check.
     If (OK2Proceed()) Then
-      NotThere = Get_Form_Index("Visits")
-      If (NotThere >= 0) Then
-        Form2Front(CType(My.Application.Windows(NotThere), Visits))
+      wdwIdx = Get_Form_Index("Visits")
+      If (wdwIdx >= 0) Then
+        Form2Front(CType(My.Application.Windows(wdwIdx), Visits))
       Else
         Dim New_Visit As New Visits
         New_Visit.Show()
@@ -346,7 +346,7 @@ Partial Public Class AdminCP
 
   Private Sub txt_RptDate_PreviewLostKeyboardFocus(sender As Object, e As System.Windows.Input.KeyboardFocusChangedEventArgs) Handles txt_RptDate_0.PreviewLostKeyboardFocus, txt_RptDate_1.PreviewLostKeyboardFocus, txt_RptDate_2.PreviewLostKeyboardFocus, txt_RptDate_3.PreviewLostKeyboardFocus
     Dim eventSender As Object = sender
-    Static NotHere As Boolean = False
+    Static inHere As Boolean = False
     Dim Msg As String
     Dim SearchDate As String
     Dim IDOrder As String
@@ -356,12 +356,12 @@ Partial Public Class AdminCP
     Dim TxtBox As TextBox = Nothing
     ' The message box and Focus calls below can fire this event again. The static guard stops the
     ' nested call.
-    If (NotHere OrElse StartUp_Shutdown) Then Exit Sub
+    If (inHere OrElse StartUp_Shutdown) Then Exit Sub
 
     Indx = ResolveControlIndex(eventSender, TxtBox)
     If Indx = -1 Then Exit Sub
     Try
-      NotHere = True
+      inHere = True
       SearchDate = TxtBox.Text
       ' Clearing a date returns here, so the count label is not refreshed until another filter
       ' changes.
@@ -423,7 +423,7 @@ Partial Public Class AdminCP
     Catch ex As Exception
       'Possibly no error msg needed; just exit sub
     Finally
-      NotHere = False
+      inHere = False
     End Try
   End Sub
 
@@ -437,11 +437,11 @@ Partial Public Class AdminCP
     ' is never retrieved twice in a row.
     Static PrevID As String = ""
     Dim NewID As String
-    Static NotHere As Boolean = False
+    Static inHere As Boolean = False
     NewID = ""
-    If (NotHere) Then Exit Sub
+    If (inHere) Then Exit Sub
     Try
-      NotHere = True
+      inHere = True
       NewID = txt_Student_ID.Text.Trim
       If StartUp_Shutdown = False Then
         If PrevID <> NewID Then
@@ -468,7 +468,7 @@ Partial Public Class AdminCP
       If (uiTrace) Then Put2LogFile("AdminCP.txt_Student_ID_PreviewLostKeyboardFocus: Error=" & ex.Message)
     Finally
       PrevID = NewID
-      NotHere = False
+      inHere = False
     End Try
   End Sub
 

@@ -383,7 +383,7 @@ Partial Public Class Admin
         Dim tbx As TextBox
         Dim msg As String
         Dim typ As String
-        Dim isV As Integer
+        Dim retStat As Integer
         Dim origTxt As String
         Dim strt As Integer
         Dim lngth As Integer
@@ -405,29 +405,29 @@ Partial Public Class Admin
             If typ = "TEXT" Then
                 ' Semicolons are refused in text criteria before general key checking.
                 If e.Text = ";" Then
-                    isV = -1
+                    retStat = -1
                     SoundBeep()
                 Else
-                    isV = Chk_KeyPress(e, "Text", msg)
+                    retStat = Chk_KeyPress(e, "Text", msg)
                 End If
 
             ElseIf typ = "NUMBER" Then
-                isV = Chk_KeyPress(e, "Real", msg)
+                retStat = Chk_KeyPress(e, "Real", msg)
 
             ElseIf typ = "DATE" Then
-                isV = Chk_KeyPress(e, "Date", msg)
+                retStat = Chk_KeyPress(e, "Date", msg)
 
             ElseIf typ = "TIME" Then
-                isV = Chk_KeyPress(e, "Time", msg)
+                retStat = Chk_KeyPress(e, "Time", msg)
 
             Else
-                isV = -1
+                retStat = -1
             End If
 
             ' Chk_KeyPress results as used here: -1 rejects the key, 0 replaces the text with msg
             ' and keeps editing, 1 validates msg and moves to the next field.
-            If isV <> -1 Then
-                If isV = 0 Then
+            If retStat <> -1 Then
+                If retStat = 0 Then
                     tbx.Text = msg
                     ' Moves the caret past the newly entered text. The new position is the old
                     ' start plus the change in length plus the replaced selection; for example,
@@ -436,7 +436,7 @@ Partial Public Class Admin
                     strt += msg.Length - origTxt.Length + lngth
                     If strt < 0 Then strt = 0
                     CType(e.OriginalSource, TextBox).SelectionStart = strt
-                ElseIf isV = 1 Then
+                ElseIf retStat = 1 Then
                     If Validate_SelectionText(msg, tbx.Tag.ToString, ndx, -1) Then
                         tbx.Text = msg
                         tbx.MoveFocus(New TraversalRequest(FocusNavigationDirection.Next))

@@ -138,9 +138,9 @@ Public Class EndOfYear
 
   Private Sub cmd_Doit_Click(sender As Object, e As RoutedEventArgs) Handles cmd_Doit.Click
     Dim idx As Integer, rslt As Integer
-    ' IsDone counts the checked tasks; when it stays 0 the prompt after the loop is shown
+    ' doneCnt counts the checked tasks; when it stays 0 the prompt after the loop is shown
     ' instead of any work.
-    Dim GradeTrans As Short, IsDone As Integer = 0
+    Dim GradeTrans As Short, doneCnt As Integer = 0
     Dim MsgText As String
     Dim AryList As String
     Dim strSQL As String, whereSchool As String
@@ -156,7 +156,7 @@ Public Class EndOfYear
         Select Case idx
           Case 0 ' Archive students
             If chk_Task_0.IsChecked Then
-              IsDone += 1
+              doneCnt += 1
               lbl_Outcome_0.Content = "Processing"
               GradeTrans = Convert_Grade(cbo_Grade.Text)
               ' Grade codes from -3 through 12 are accepted; any other result of Convert_Grade
@@ -199,7 +199,7 @@ Public Class EndOfYear
             End If
           Case 1 ' Reset the teacher keys
             If chk_Task_1.IsChecked Then
-              IsDone += 1
+              doneCnt += 1
               lbl_Outcome_1.Content = "Processing"
               strSQL = "Update Students Set Teacher_Key = -1"
               ' An empty school filter leaves out the Where clause, so every row in Students is
@@ -231,7 +231,7 @@ Public Class EndOfYear
             End If
           Case 2 ' Student Custom Date
             If chk_Task_2.IsChecked Then
-              IsDone += 1
+              doneCnt += 1
               lbl_Outcome_2.Content = "Processing"
               strSQL = "Update Students Set Custom_Date = "
               strSQL &= Prep_Fld(dtpErr)
@@ -260,7 +260,7 @@ Public Class EndOfYear
             End If
           Case 3 ' Student Custom Date2
             If chk_Task_3.IsChecked Then
-              IsDone += 1
+              doneCnt += 1
               lbl_Outcome_3.Content = "Processing"
               strSQL = "Update Students Set Custom_Date2 = "
               strSQL &= Prep_Fld(dtpErr)
@@ -289,7 +289,7 @@ Public Class EndOfYear
             End If
           Case 4 ' Archive Medication information
             If chk_Task_4.IsChecked Then
-              IsDone += 1
+              doneCnt += 1
               lbl_Outcome_4.Content = "Processing"
               strSQL = "Update MedDoses"
               ' whereSchool is reused here to hold yesterday's date in SQL form, so open items
@@ -342,7 +342,7 @@ Public Class EndOfYear
             End If
           Case 5 ' Backup Database
             If chk_Task_5.IsChecked Then
-              IsDone += 1
+              doneCnt += 1
               lbl_Outcome_5.Content = "Processing"
               rslt = 0
               ' An existing backup file is deleted first; a non-zero result from Kill_Rpt skips
@@ -368,7 +368,7 @@ Public Class EndOfYear
             End If
           Case 6 ' Setup next School year
             If chk_Task_6.IsChecked Then
-              IsDone += 1
+              doneCnt += 1
               lbl_Outcome_6.Content = "Processing"
               strSQL = txt_StartDate.Text
               If strSQL.Length > 0 Then
@@ -406,7 +406,7 @@ Public Class EndOfYear
       Next idx
       ' The check runs after the loop, so every label already reads Skipped; the Return still
       ' passes through Finally, which restores the cursor.
-      If IsDone = 0 Then
+      If doneCnt = 0 Then
         MsgText = "Please place a check mark next to all the tasks you want to perform."
         Call ShowMsg(MsgText, "No Tasks Selected")
         Return
