@@ -35,11 +35,11 @@ Partial Public Class Admin
         ' lcl2 is the type passed when reading the source and net2 the type used for the
         ' destination. lcl2net = True reads with type 1 and writes with type 2; False swaps them.
         If lcl2net Then
-            lcl2 = 1
-            net2 = 2
+            lcl2 = DBTypes.MSAccess
+            net2 = DBTypes.SQLServer
         Else
-            lcl2 = 2
-            net2 = 1
+            lcl2 = DBTypes.SQLServer
+            net2 = DBTypes.MSAccess
         End If
         Try
             ' The wait cursor stays for the whole copy; the Finally block puts the arrow back.
