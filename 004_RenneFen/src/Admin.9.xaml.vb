@@ -108,8 +108,7 @@ Partial Public Class Admin
             Try
                 inEditChange = True
                 If cbo_Edit.SelectedIndex = -1 Then Exit Sub
-                Dim tmp As String = Get_cbo_SelectedText(cbo_Edit).Trim
-                txt_Edit.Text = tmp
+                txt_Edit.Text = Get_cbo_SelectedText(cbo_Edit).Trim
                 ' A programmatic selection copies the text but skips validation.
                 If prog_ctrl = True Then Exit Sub
                 Call txt_Edit_Proc()

@@ -611,8 +611,7 @@ Partial Public Class AdminCP
       Teach_Key = New_Teacher.Teacher_Key
       Add_lst_Item(lst_Teachers, list, Teach_Key)
       New_Teacher = Nothing
-      Dim New_Rec As Teacher = tmp_TeacherLst.Get_Teacher_Rec(Teach_Key)
-      Teacherlst_All.Add(New_Rec)
+      Teacherlst_All.Add(tmp_TeacherLst.Get_Teacher_Rec(Teach_Key))
     Next
     If (uiTrace) Then Logit.LogMulti("AdminCP.Build_TeacherList: # items loaded = " & Teacherlst_All.Count.ToString)
   End Sub

@@ -342,9 +342,8 @@ Partial Public Class StudentInfo
         Dim prefix = " .Student_Key = ", Datecrit1 As String, Datecrit2 As String
         Dim Datecrit As String, fromDate As Date
         Dim v As String, SelectText As String
-        Dim t = cur_stud.Student_Key
 
-        SelectText = prefix & t.ToString
+        SelectText = prefix & cur_stud.Student_Key.ToString
 
         If opt_Time_0.IsChecked = True Then    'Today
             Datecrit = " AND .Visit_Date = " & GenDB.Prep_Fld(Date.Today)
