@@ -110,9 +110,9 @@ Friend Class clsIniLists
                     If Local = "SERVER" Then
                         db = CInt(caseNo)
                     ElseIf Local = "LOCAL" Then
-                        db = 1
+                        db = DBTypes.MSAccess
                     ElseIf String.Concat(Local, " ").StartsWith("L") Then
-                        db = 1
+                        db = DBTypes.MSAccess
                     Else
                         db = caseNo
                     End If
