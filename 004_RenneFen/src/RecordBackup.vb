@@ -140,7 +140,7 @@ Public Class RecordBackup
 
 	Private Function BkUp(ByRef studRec As Student) As Boolean
 		Dim e As Boolean = False
-		Dim buTxt As String, ndx As Integer, x As Integer
+		Dim buTxt As String, x As Integer
 
 		Try
 			If ok2SaveSI Then
@@ -216,9 +216,8 @@ Public Class RecordBackup
 						  ByRef vstProc As Visit_Procs,
 						  ByRef vstSpcl As Visit_Spcls,
 						  ByRef impAssess As Visit_ImpAsses) As Boolean
-		Dim e As Boolean
 
-		Dim buTxt As String, ndx As Integer, x As Integer
+		Dim buTxt As String, x As Integer
 		Dim ok As Boolean = False
 
 		' An empty change string returns False without writing anything. Otherwise the
@@ -866,10 +865,8 @@ Public Class RecordBackup
 	End Function
 
 	Private Function GetFileName(ByVal studKey As Integer, ByVal typ As String, othKey As String) As String
-		Dim e As String
 		Dim fn As String = "RcdBU_XXX-ZZZ_YYY.txt"
 
-		Dim found As Boolean = False
 
 		'First, see if file was already determined
 		Dim ndx As Integer
@@ -944,7 +941,7 @@ Public Class RecordBackup
 	End Function
 
 	Private Function WriteBUFile(ByVal fn As String, ByVal txt As String) As Boolean
-		Dim e As Boolean, ok As Boolean = False
+		Dim ok As Boolean = False
 
 		Try
 			' Empty text is never written, and the call returns False.
