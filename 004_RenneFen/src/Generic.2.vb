@@ -114,10 +114,10 @@ Partial Module Generic
 
     Public Sub dg_Refresh(ByRef dgGrid As DataGrid_SpedUp)
         'Need to guard multi-threaded access to this routine
-        Static notThr_InUse As Boolean = False
-        If Not notThr_InUse Then
+        Static refreshBusy As Boolean = False
+        If Not refreshBusy Then
             Try
-                notThr_InUse = True
+                refreshBusy = True
                 ' Commit before cancel, so the pending edit is kept and the grid leaves edit mode;
                 ' Items.Refresh throws if an edit or add-new transaction is still open.
                 dgGrid.CommitEdit()  ' Must commit whatever occured in here
@@ -126,7 +126,7 @@ Partial Module Generic
             Catch ex As Exception
                 Share_Rpts.Put2LogFile("Generic.dg_Refresh: Error - " & ex.Message)
             Finally
-                notThr_InUse = False
+                refreshBusy = False
             End Try
         End If
     End Sub

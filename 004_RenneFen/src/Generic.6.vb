@@ -366,11 +366,11 @@ Partial Module Generic
 
                         '*** 09/25/22 Add visit number to be used for a memo
                         sNo = GenDB.CatchNullS(stdr, 2)
-                        Dim vstNo = GenDB.CatchNullI(stdr, 0)
+                        Dim vstStudKey = GenDB.CatchNullI(stdr, 0)
 
                         '*** 12/04/20 Improve on-going visit specificity
                         '** Use a key string to see if we've already created it.
-                        strt = vstNo.ToString & "|" & sNo.ToString
+                        strt = vstStudKey.ToString & "|" & sNo.ToString
 
                         '** Now, see if we've already created the same date entry.
                         If Not ("?" & fnd).Contains("?" & strt & "?") Then
@@ -384,7 +384,7 @@ Partial Module Generic
 
                             alrm = name & ": " & alrm
 
-                            '** 12/04/20 Added vstNo for adding memo
+                            '** 12/04/20 Added vstStudKey for adding memo
                             strt = "V" & strt & "|" & alrm
                             ' The first field is column 0 (student key) and the second is column 2
                             ' (visit number). A "*" after them flags visits older than 26 days.

@@ -169,11 +169,11 @@ Partial Module Generic
         ' ToUpper is needed because Contains and Replace match case exactly, whatever Option
         ' Compare says. Any "A" in the text counts as AM, even without "M".
         Dim cnvrtVal = inpTim.Replace(" ", "").ToUpper
-        Dim isAm As Integer
+        Dim amPm As Integer
         If cnvrtVal.Contains("A") Then
-            isAm = 1
+            amPm = 1
         ElseIf cnvrtVal.Contains("P") Then
-            isAm = 2
+            amPm = 2
         End If
 
         Dim rtrnVal As Integer
@@ -187,7 +187,7 @@ Partial Module Generic
             rtrnVal = CInt(cnvrtVal)
         Else
             cnvrtVal = cnvrtVal.Replace(":", "")
-            If isAm > 0 Then
+            If amPm > 0 Then
                 cnvrtVal = cnvrtVal.Replace("A", "")
                 cnvrtVal = cnvrtVal.Replace("P", "")
                 cnvrtVal = cnvrtVal.Replace("M", "")
@@ -204,24 +204,24 @@ Partial Module Generic
         ' Values over 600 are already hhmm. "12:30a" gives 30, "12:00a" gives 2400, and "2:15p"
         ' gives 1415.
         If rtrnVal > 600 Then
-            If isAm = 1 AndAlso rtrnVal >= 1200 AndAlso rtrnVal <= 1259 Then
+            If amPm = 1 AndAlso rtrnVal >= 1200 AndAlso rtrnVal <= 1259 Then
                 If rtrnVal = 1200 Then
                     rtrnVal = 2400
                 Else
                     rtrnVal = rtrnVal Mod 1200
                 End If
-            ElseIf isAm = 2 AndAlso rtrnVal <= 1159 Then
+            ElseIf amPm = 2 AndAlso rtrnVal <= 1159 Then
                 rtrnVal += 1200
             End If
         ElseIf rtrnVal > 24 Then
-            If isAm <> 1 Then
+            If amPm <> 1 Then
                 rtrnVal += 1200
             End If
         Else
             rtrnVal *= 100
-            If isAm = 2 Then
+            If amPm = 2 Then
                 rtrnVal = rtrnVal Mod 1200 + 1200
-            ElseIf isAm = 1 Then
+            ElseIf amPm = 1 Then
                 rtrnVal = rtrnVal Mod 1200
             ElseIf rtrnVal > 0 AndAlso rtrnVal < 600 Then
                 rtrnVal += 1200
