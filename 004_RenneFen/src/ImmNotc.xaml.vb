@@ -1025,9 +1025,9 @@ Public Class ImmNotc
             If dgrCell Is Nothing Then Exit Sub
             If dgrCell.IsReadOnly = True Then Exit Sub
             If curRow >= 0 Then
-                Dim txtCol As DataGridCheckBoxColumn = TryCast(dgrCell.Column, DataGridCheckBoxColumn)
-                If txtCol Is Nothing Then Exit Sub
-                If txtCol.DisplayIndex = 0 Then
+                Dim chkCol As DataGridCheckBoxColumn = TryCast(dgrCell.Column, DataGridCheckBoxColumn)
+                If chkCol Is Nothing Then Exit Sub
+                If chkCol.DisplayIndex = 0 Then
                     Dim tmpImm As New dispImm
                     tmpImm = disp_Notcs.Item(curRow)
                     If tmpImm.IsChecked = isChked Then Exit Sub
@@ -1194,9 +1194,9 @@ Public Class ImmNotc
             Dim dgrCell As DataGridCell = TryCast(sender, DataGridCell)
 
             If Not dgrCell Is Nothing AndAlso dgrCell.IsReadOnly = False Then
-                Dim txtCol As DataGridCheckBoxColumn = TryCast(dgrCell.Column, DataGridCheckBoxColumn)
+                Dim chkCol As DataGridCheckBoxColumn = TryCast(dgrCell.Column, DataGridCheckBoxColumn)
 
-                If Not txtCol Is Nothing AndAlso txtCol.DisplayIndex = 0 Then
+                If Not chkCol Is Nothing AndAlso chkCol.DisplayIndex = 0 Then
                     Dim tmpDta As dispImm = disp_Notcs.Item(curRow)
                     tmpDta.IsChecked = Not tmpDta.IsChecked
                     e.Handled = True

@@ -429,7 +429,7 @@ Private cmdSrchBusy As Boolean
 
   Public Sub Search_and_Fill()
     Dim sql, fName, lName As String
-    Dim uInt As Integer
+    Dim nameLen As Integer
     Dim srchOn As Boolean
     Dim rdrUnknwn As SqlClient.SqlDataReader = Nothing
 
@@ -450,8 +450,8 @@ Private cmdSrchBusy As Boolean
         If lName.Length > 0 AndAlso lName <> "-" Then      ' last name must be at least one character
           sql = sql & " WHERE Left(cont.Last_Name,"
           'lName.Length should be converted to a text value
-          uInt = lName.Length
-          sql = sql & uInt.ToString & ") = '" & Double_Quotes(lName) & "'"
+          nameLen = lName.Length
+          sql = sql & nameLen.ToString & ") = '" & Double_Quotes(lName) & "'"
           srchOn = True
         Else
           lName = ""
@@ -464,8 +464,8 @@ Private cmdSrchBusy As Boolean
             srchOn = True
           End If
           sql = sql & "Left(cont.First_Name,"
-          uInt = fName.Length
-          sql = sql & uInt.ToString & ") = '" & Double_Quotes(fName) & "'"
+          nameLen = fName.Length
+          sql = sql & nameLen.ToString & ") = '" & Double_Quotes(fName) & "'"
         End If
       End If
 

@@ -224,7 +224,7 @@ Partial Public Class Admin
 
     Private Sub opt_Databases_Checked(sender As System.Object, e As System.Windows.RoutedEventArgs) Handles opt_Databases_0.Checked, opt_Databases_1.Checked, opt_Databases_2.Checked, opt_Databases_3.Checked, opt_Databases_4.Checked
         Dim fn As String = ""
-        Dim DirName As String = ""
+        Dim dbFileName As String = ""
         Dim rb As System.Windows.Controls.RadioButton = Nothing
         Dim Index = ResolveControlIndex(sender, rb)
 
@@ -285,7 +285,7 @@ Partial Public Class Admin
                         If Not IO.Directory.Exists(fn) Then
                             ' Split_PthFn writes the folder of CurDB into fn, replacing the Backup
                             ' path just tested.
-                            SharedFns.Split_PthFn(NA_Globals.CurDB, fn, DirName)
+                            SharedFns.Split_PthFn(NA_Globals.CurDB, fn, dbFileName)
                             If Not IO.Directory.Exists(fn) Then fn = uiAppPath_data
                         End If
                         Me.lst_DB_Loc.Clear()
