@@ -173,10 +173,9 @@ Public Class GrpScreen
                     ' belongs, and every occurrence is replaced. For example, key 1234 turns
                     ' "...Key = 999999" into "...Key = 1234". Without the marker the same
                     ' statement runs once per checked student.
-                    Dim ps As String = sqlStmt.Replace("999999", strKey)
                     ' The statement runs in both modes, but only in delete-only mode is the
                     ' affected-row total reported. In add mode the count shown is idx.
-                    DB_Access.Run_SQL_Cmd(DBTyp, ps, RtnCode, NoRecs)
+                    DB_Access.Run_SQL_Cmd(DBTyp, sqlStmt.Replace("999999", strKey), RtnCode, NoRecs)
                     TotRecs += NoRecs
 
                     If chk_DeleteOnly.IsChecked = False Then  '--- adding screenings -

@@ -414,8 +414,7 @@ Partial Class StudentInfo
     End Sub
     Private Sub txt_VisitDates_PreviewTextInput(sender As Object, e As System.Windows.Input.TextCompositionEventArgs) Handles txt_VisitDates_0.PreviewTextInput, txt_VisitDates_1.PreviewTextInput
         ' Processing continues only when KeypressValidate_Date returns -1.
-        Dim max_keys As Integer = KeypressValidate_Date(sender, e)
-        If max_keys <> -1 Then Exit Sub
+        If KeypressValidate_Date(sender, e) <> -1 Then Exit Sub
 
         '~~ At this point the value in the control is correct with regards to keypress entries and form.
         If StartUp_Shutdown Then Exit Sub
