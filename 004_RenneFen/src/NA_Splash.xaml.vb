@@ -44,7 +44,6 @@ Public Class NA_Splash
                 progCmdLine = Command.Trim()
             End If
 
-            Dim progStartTime As String = Date.Now.ToString("yyyy/MM/dd_HH:mm:ss")
             ' Any command line that contains either flag turns tracing on, whether it came from
             ' the shell, the jump list or the Yes answer above.
             uiTrace = progCmdLine.ToUpper.Contains(cCmdLineFlgLOG) Or progCmdLine.ToUpper.Contains(cCmdLineFlgTRACE)

@@ -34,8 +34,6 @@ Public Class NicNocProg
     ''' </summary>
     Private prog_ctrl As Boolean = True
 
-    Private sortDiag As Integer = 0
-
     ''' <summary>
     ''' A level may be Y only while every level above it is Y; Loaded and chk_Collapse_Changed both
     ''' keep that rule.
