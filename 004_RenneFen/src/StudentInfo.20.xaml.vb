@@ -8,7 +8,7 @@ Imports System.Windows.Input
 Partial Public Class StudentInfo
 	Inherits Window
 
-	Private ig As Boolean
+	Private fillTabBusy As Boolean
 
 	Private Sub Exp_ProcMore_Collapsed(sender As Object, e As System.Windows.RoutedEventArgs) Handles Exp_ProcMore.Collapsed
 		Exp_ProcMore.Header = "Show procedure details"
@@ -147,9 +147,9 @@ Partial Public Class StudentInfo
 		curs = prog_ctrl
 		' Re-entrancy guard: a Fill_Tab call arriving while another is still filling, for example
 		' through Do_Events, is ignored rather than queued.
-		If Not ig Then
+		If Not fillTabBusy Then
 			Try
-				ig = True
+				fillTabBusy = True
 				inProc.ProgStart()
 				' Suppresses the screening notice popup while the tab fills; the Finally block
 				' restores the caller's value, so nested or failed fills leave it as it was.
@@ -180,7 +180,7 @@ Partial Public Class StudentInfo
 				Me.Cursor = Cursors.Arrow
 				inProc.ProgStop()
 				prog_ctrl = curs
-				ig = False
+				fillTabBusy = False
 			End Try
 		End If
 	End Sub

@@ -550,7 +550,7 @@ Partial Public Class StudentInfo
 		'         it is -1, it indicates that we want to show a default screening
 		'         for the currently selected child.
 
-		If jj Then Exit Sub
+		If setScrnBusy Then Exit Sub
 
 		Dim was_changing As Boolean = prog_ctrl
 		' ndx records how far the routine got and is reported in the error message. Its values
@@ -558,7 +558,7 @@ Partial Public Class StudentInfo
 		Dim ndx As Integer = 0
 		Dim scrn As Screening
 		Try
-			jj = True
+			setScrnBusy = True
 			prog_ctrl = True
 			Dim scrnDt_str As String
 			Dim scrnDt As Date = Date.Today
@@ -741,7 +741,7 @@ Partial Public Class StudentInfo
 		Finally
 
 			prog_ctrl = was_changing
-			jj = False
+			setScrnBusy = False
 		End Try
 
 	End Sub

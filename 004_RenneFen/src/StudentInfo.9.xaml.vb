@@ -23,12 +23,12 @@ Partial Public Class StudentInfo
         ' react to it.
         e.Handled = True
         ' Skips the handler during startup or shutdown, while code sets the selection (prog_ctrl),
-        ' or while this handler is already running (gg). This exit comes before the Try, so the
+        ' or while this handler is already running (eapSelBusy). This exit comes before the Try, so the
         ' flags are left as they are.
-        If StartUp_Shutdown OrElse prog_ctrl OrElse gg Then Exit Sub
+        If StartUp_Shutdown OrElse prog_ctrl OrElse eapSelBusy Then Exit Sub
 
         Try
-            gg = True
+            eapSelBusy = True
 
             'Disable form changes to prevent Student_Form_Changed from firing during load.
             tab_SI_IHPs.BeginInit()
@@ -152,7 +152,7 @@ Partial Public Class StudentInfo
             ' Only reached when prog_ctrl was False on entry, so this clears it if anything called
             ' during the handler set it.
             prog_ctrl = False
-            gg = False
+            eapSelBusy = False
         End Try
     End Sub
 
@@ -167,12 +167,12 @@ Partial Public Class StudentInfo
         ' react to it.
         e.Handled = True
         ' Skips the handler during startup or shutdown, while code sets the selection (prog_ctrl),
-        ' or while this handler is already running (gh). This exit comes before the Try, so the
+        ' or while this handler is already running (ihpSelBusy). This exit comes before the Try, so the
         ' flags are left as they are.
-        If StartUp_Shutdown OrElse prog_ctrl OrElse gh Then Exit Sub
+        If StartUp_Shutdown OrElse prog_ctrl OrElse ihpSelBusy Then Exit Sub
 
         Try
-            gh = True
+            ihpSelBusy = True
 
             'Disable form changes to prevent Student_Form_Changed from firing during load.
             tab_SI_IHPs.BeginInit()
@@ -317,7 +317,7 @@ Partial Public Class StudentInfo
             ' Pairs with BeginInit on every exit path, including the early Exit Subs.
             tab_SI_IHPs.EndInit()
             prog_ctrl = False
-            gh = False
+            ihpSelBusy = False
         End Try
     End Sub
 

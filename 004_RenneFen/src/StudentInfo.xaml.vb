@@ -120,7 +120,7 @@ Partial Public Class StudentInfo
     Dim edit_busy As Boolean
     Dim setting_ScrnType As Boolean
     Dim reload_screen As Boolean
-    Dim jj As Boolean, gg As Boolean, gh As Boolean
+    Dim setScrnBusy As Boolean, eapSelBusy As Boolean, ihpSelBusy As Boolean
     Dim b_chkCustomYN As Boolean, b_chkCornealReflex As Boolean
     Dim _InUse_Graph As Boolean, _InUse_GrpScr As Boolean, _InUse_ScrnNotice As Boolean
     Dim _InUse_Visit As Boolean, _InUse_VisitDetail As Boolean, _InUse_AddIHP As Boolean
