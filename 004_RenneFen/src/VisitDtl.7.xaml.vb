@@ -36,11 +36,11 @@ Partial Public Class VisitDtl
             Handles txt_ProcStart.PreviewLostKeyboardFocus,
                     txt_ProcEnd.PreviewLostKeyboardFocus
 
-        ' pw blocks re-entry: the message boxes and txt.Focus below move focus and would raise
-        ' this event again. A Return inside the Try still runs the Finally, which clears pw.
-        If pw Then Return
+        ' procTimesBusy blocks re-entry: the message boxes and txt.Focus below move focus and would raise
+        ' this event again. A Return inside the Try still runs the Finally, which clears procTimesBusy.
+        If procTimesBusy Then Return
         Try
-            pw = True
+            procTimesBusy = True
             ' Procedure times are only taken while the meds tab is showing. Focus lost elsewhere
             ' is ignored.
             If Not tab_VisDtl.SelectedItem.Equals(tab_VisDtl_Meds) Then Return
@@ -155,7 +155,7 @@ Partial Public Class VisitDtl
         Catch ex As Exception
             Put2LogFile("VisitDtl.txt_ProcTimes_PreviewLostKeyboardFocus: Error - " & ex.Message)
         Finally
-            pw = False
+            procTimesBusy = False
         End Try
     End Sub
 #End Region
@@ -509,14 +509,14 @@ Partial Public Class VisitDtl
                                                ByVal e As System.Windows.Controls.SelectionChangedEventArgs) _
             Handles cbo_VisitType.SelectionChanged
         e.Handled = True
-        ' Non-editable visits can still change type when vstr_typ is 3. qa blocks re-entry while
+        ' Non-editable visits can still change type when vstr_typ is 3. visitTypeBusy blocks re-entry while
         ' the daily copy refreshes the controls.
         If progctrl Then Exit Sub
         If vstr_typ <> 3 AndAlso Not is_editable Then Exit Sub
 
         If cbo_VisitType.SelectedIndex < 0 Then Exit Sub
-        If qa Then Exit Sub
-        qa = True
+        If visitTypeBusy Then Exit Sub
+        visitTypeBusy = True
 
         Try
             Dim cboTxt As String = Get_cbo_SelectedText(cbo_VisitType)
@@ -632,7 +632,7 @@ Partial Public Class VisitDtl
                 Throw
             End If
         Finally
-            qa = False
+            visitTypeBusy = False
 
         End Try
     End Sub
@@ -646,10 +646,10 @@ Partial Public Class VisitDtl
                                                    ByVal e As System.Windows.Controls.SelectionChangedEventArgs) _
             Handles cbo_NurseInitials.SelectionChanged
         e.Handled = True
-        ' py blocks re-entry. The Exit Sub for an unchanged value still runs the Finally that
+        ' nurseInitsBusy blocks re-entry. The Exit Sub for an unchanged value still runs the Finally that
         ' clears it.
-        If py Then Exit Sub
-        py = True
+        If nurseInitsBusy Then Exit Sub
+        nurseInitsBusy = True
 
         Try
             Dim nurse As String = Get_cbo_SelectedText(cbo_NurseInitials).Trim
@@ -671,7 +671,7 @@ Partial Public Class VisitDtl
                 Throw
             End If
         Finally
-            py = False
+            nurseInitsBusy = False
         End Try
 
     End Sub
@@ -686,10 +686,10 @@ Partial Public Class VisitDtl
             Handles cbo_ReleaseTo.SelectionChanged
 
         e.Handled = True
-        ' pz blocks re-entry. The Exit Sub for an unchanged value still runs the Finally that
+        ' releaseToBusy blocks re-entry. The Exit Sub for an unchanged value still runs the Finally that
         ' clears it.
-        If pz Then Exit Sub
-        pz = True
+        If releaseToBusy Then Exit Sub
+        releaseToBusy = True
 
         Try
             Dim sender_loc As String = Get_cbo_SelectedText(cbo_ReleaseTo).Trim
@@ -710,7 +710,7 @@ Partial Public Class VisitDtl
                 Throw
             End If
         Finally
-            pz = False
+            releaseToBusy = False
         End Try
 
     End Sub
@@ -724,10 +724,10 @@ Partial Public Class VisitDtl
                                                ByVal e As System.Windows.Controls.SelectionChangedEventArgs) _
             Handles cbo_Contacted.SelectionChanged
         e.Handled = True
-        ' px blocks re-entry. The Exit Sub for an unchanged value still runs the Finally that
+        ' contactedBusy blocks re-entry. The Exit Sub for an unchanged value still runs the Finally that
         ' clears it.
-        If px Then Exit Sub
-        px = True
+        If contactedBusy Then Exit Sub
+        contactedBusy = True
 
         Try
             Dim cur_txt As String = Get_cbo_SelectedText(cbo_Contacted).Trim
@@ -748,7 +748,7 @@ Partial Public Class VisitDtl
                 Throw
             End If
         Finally
-            px = False
+            contactedBusy = False
         End Try
     End Sub
 

@@ -53,14 +53,14 @@ Partial Public Class VisitDtl
     End Sub
 
     ''' <summary>
-    ''' qb keeps this handler from running again while it is still working. Set_Buttons or
+    ''' bowelAmtBusy keeps this handler from running again while it is still working. Set_Buttons or
     ''' Add_Spcl_If_Needed can change the selection and raise this event again. The flag is cleared
     ''' in Finally, so an early Exit Sub inside the Try still resets it.
     ''' </summary>
     Private Sub cbo_BowelAmt_SelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs) Handles cbo_BowelAmt.SelectionChanged
         e.Handled = True
-        If qb Then Exit Sub
-        qb = True
+        If bowelAmtBusy Then Exit Sub
+        bowelAmtBusy = True
 
         Try
             If cbo_BowelAmt.IsReadOnly Then Exit Sub
@@ -75,13 +75,13 @@ Partial Public Class VisitDtl
         Catch ex As Exception
             DorvaLor.Put2LogFile("VisitDtl.cbo_BowelAmt_SelectionChanged: Error - " & ex.Message)
         Finally
-            qb = False
+            bowelAmtBusy = False
         End Try
     End Sub
     Private Sub cbo_BowelColor_SelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs) Handles cbo_BowelColor.SelectionChanged
         e.Handled = True
-        If qc Then Exit Sub
-        qc = True
+        If bowelColorBusy Then Exit Sub
+        bowelColorBusy = True
 
         Try
             If cbo_BowelColor.IsReadOnly Then Exit Sub
@@ -96,13 +96,13 @@ Partial Public Class VisitDtl
         Catch ex As Exception
             DorvaLor.Put2LogFile("VisitDtl.cbo_BowelColor_SelectionChanged: Error - " & ex.Message)
         Finally
-            qc = False
+            bowelColorBusy = False
         End Try
     End Sub
     Private Sub cbo_BowelConsist_SelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs) Handles cbo_BowelConsist.SelectionChanged
         e.Handled = True
-        If qd Then Exit Sub
-        qd = True
+        If bowelConsistBusy Then Exit Sub
+        bowelConsistBusy = True
 
         Try
             If cbo_BowelConsist.IsReadOnly Then Exit Sub
@@ -123,13 +123,13 @@ Partial Public Class VisitDtl
         Catch ex As Exception
             DorvaLor.Put2LogFile("VisitDtl.cbo_BowelConsist_SelectionChanged: Error - " & ex.Message)
         Finally
-            qd = False
+            bowelConsistBusy = False
         End Try
     End Sub
     Private Sub cbo_BowelOther_SelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs) Handles cbo_BowelOther.SelectionChanged
         e.Handled = True
-        If qe Then Exit Sub
-        qe = True
+        If bowelOtherBusy Then Exit Sub
+        bowelOtherBusy = True
 
         Try
             If cbo_BowelOther.IsReadOnly Then Exit Sub
@@ -144,7 +144,7 @@ Partial Public Class VisitDtl
         Catch ex As Exception
             DorvaLor.Put2LogFile("VisitDtl.cbo_BowelOther_SelectionChanged: Error - " & ex.Message)
         Finally
-            qe = False
+            bowelOtherBusy = False
         End Try
     End Sub
     Private Sub cbo_Ketones_GotFocus(eventSender As Object, eventArgs As RoutedEventArgs) Handles cbo_Ketones.GotFocus
@@ -152,8 +152,8 @@ Partial Public Class VisitDtl
     End Sub
     Private Sub cbo_Ketones_SelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs) Handles cbo_Ketones.SelectionChanged
         e.Handled = True
-        If qf Then Exit Sub
-        qf = True
+        If ketonesBusy Then Exit Sub
+        ketonesBusy = True
 
         Try
             If cbo_Ketones.IsReadOnly Then Exit Sub
@@ -169,12 +169,12 @@ Partial Public Class VisitDtl
             Call Add_Spcl_If_Needed(spcl)
         Catch ex As Exception
             ' The Ketones error is shown to the user and may be rethrown. The Finally block still
-            ' clears qf either way.
+            ' clears ketonesBusy either way.
             rethrow = ErrHdlr.HandleError(Error_Handler.ErrActions.UsrMsg_N_Log, 235526, "Error specifying Ketones field.",
                                           ex, "No remedy is available.", "VisitDtl:cbo_Ketones_SelectionChanged")
             If rethrow = True Then Throw
         Finally
-            qf = False
+            ketonesBusy = False
         End Try
     End Sub
     Private Sub cbo_PainLevel_GotFocus(eventSender As Object, eventArgs As RoutedEventArgs) Handles cbo_PainLevel_0.GotFocus, cbo_PainLevel_1.GotFocus
@@ -217,8 +217,8 @@ Partial Public Class VisitDtl
     End Sub
     Private Sub cbo_Temp_HowTaken_SelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs) Handles cbo_Temp_HowTaken_0.SelectionChanged, cbo_Temp_HowTaken_1.SelectionChanged
         e.Handled = True
-        ' qg is only set inside the Try, so the early exits above it leave nothing to reset.
-        If qg Then Exit Sub
+        ' tempHowTakenBusy is only set inside the Try, so the early exits above it leave nothing to reset.
+        If tempHowTakenBusy Then Exit Sub
 
         Dim ctl As ComboBox = Nothing
         Dim ndx As Integer = ResolveControlIndex(sender, ctl)
@@ -227,7 +227,7 @@ Partial Public Class VisitDtl
         If ctl.IsReadOnly Then Exit Sub
 
         Try
-            qg = True
+            tempHowTakenBusy = True
             Dim FldStr As String = ctl.Get_cbo_SelectedText.Trim
 
             Dim newFld As String
@@ -255,13 +255,13 @@ Partial Public Class VisitDtl
         Catch ex As Exception
             DorvaLor.Put2LogFile("VisitDtl.cbo_Temp_HowTaken_SelectionChanged: Error - " & ex.Message)
         Finally
-            qg = False
+            tempHowTakenBusy = False
         End Try
     End Sub
     Private Sub cbo_UrineClarity_SelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs) Handles cbo_UrineClarity.SelectionChanged
         e.Handled = True
-        If qh Then Exit Sub
-        qh = True
+        If urineClarityBusy Then Exit Sub
+        urineClarityBusy = True
 
         Try
             If cbo_UrineClarity.IsReadOnly Then Exit Sub
@@ -276,13 +276,13 @@ Partial Public Class VisitDtl
         Catch ex As Exception
             DorvaLor.Put2LogFile("VisitDtl.cbo_UrineClarity_SelectionChanged: Error - " & ex.Message)
         Finally
-            qh = False
+            urineClarityBusy = False
         End Try
     End Sub
     Private Sub cbo_UrineColor_SelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs) Handles cbo_UrineColor.SelectionChanged
         e.Handled = True
-        If qi Then Exit Sub
-        qi = True
+        If urineColorBusy Then Exit Sub
+        urineColorBusy = True
 
         Try
             If cbo_UrineColor.IsReadOnly Then Exit Sub
@@ -297,7 +297,7 @@ Partial Public Class VisitDtl
         Catch ex As Exception
             DorvaLor.Put2LogFile("VisitDtl.cbo_UrineColor_SelectionChanged: Error - " & ex.Message)
         Finally
-            qi = False
+            urineColorBusy = False
         End Try
     End Sub
 

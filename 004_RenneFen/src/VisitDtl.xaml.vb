@@ -194,7 +194,7 @@ Partial Public Class VisitDtl
     End Enum
     '
     '   Set while the handler that owns it runs, so that the changes it makes don't run it again.
-    Private pw, px, py, pz, qa, qb, qc, qd, qe, qf, qg, qh, qi As Boolean
+    Private procTimesBusy, contactedBusy, nurseInitsBusy, releaseToBusy, visitTypeBusy, bowelAmtBusy, bowelColorBusy, bowelConsistBusy, bowelOtherBusy, ketonesBusy, tempHowTakenBusy, urineClarityBusy, urineColorBusy As Boolean
     Private proc_med_check_chg, is_busy, is_printing As Boolean
     '
     '   Force Update Notices to be done anytime that you change ANY data for the
