@@ -281,9 +281,9 @@ Partial Public Class StudentInfo
                 End If
                 ' These flags are read before saving because Modified("All") is cleared after a
                 ' successful save, and the notices to other windows still need them.
-                Dim med As Boolean = StudRecModified("Medz")
-                Dim proc As Boolean = StudRecModified("Procs")
-                Dim univ_fld As Boolean = StudRecModified("Student")
+                Dim medsChgd As Boolean = StudRecModified("Medz")
+                Dim procsChgd As Boolean = StudRecModified("Procs")
+                Dim studChgd As Boolean = StudRecModified("Student")
                 With stdnt
                     If .Modified("Contax") Then
                         jc = New List(Of String)
@@ -443,7 +443,7 @@ Partial Public Class StudentInfo
 
                     ' The name lists change only when student-level fields were modified: a
                     ' student not yet listed is added, and a renamed one is moved.
-                    If univ_fld Then
+                    If studChgd Then
                         k = studlst_All.Find_Index(stdnt_key)
                         If k = -1 Then
                             ' must add a name to the list
@@ -541,8 +541,8 @@ Partial Public Class StudentInfo
                     End If
                     ' Open ControlPanel and DaysMedsProcs windows are told to reload this
                     ' student's meds and procedures; windows that are not open are skipped.
-                    If med OrElse proc Then
-                        If med Then
+                    If medsChgd OrElse procsChgd Then
+                        If medsChgd Then
                             i = CntrlHelpers.Get_Form_Index("ControlPanel")
                             If i <> -1 Then
                                 DirectCast(My.Application.Windows(i), ControlPanel)("Meds") = stdnt_key.ToString
