@@ -549,16 +549,16 @@ Partial Public Class VisitDtl
             End If
             Dim dIHP As dispIHPDtl
             '
-            Dim loc As Boolean ' <- staging location to find if an IHP seq/value already written to ihpvals...
+            Dim ihpNoSeen As Boolean ' <- True once this IHP_No is already in ihpvals...
             Dim loc1, loc2, ky As Integer
             For loc2 = 0 To IHPz.Count - 1 ' (loc2 is the staging location for the IHP record)...
-                loc = False
+                ihpNoSeen = False
                 ' ihpvals is a flat list of triples (IHPz index, IHP_No, Seq_No), one triple per
                 ' IHP_No. It keeps the highest Seq_No seen. Count - 3 keeps an empty or short list
                 ' from being read past its end.
                 For loc1 = 0 To ihpvals.Count - 3 Step 3
                     If IHPz(loc2).IHP_No = ihpvals(loc1 + 1) Then
-                        loc = True
+                        ihpNoSeen = True
                         ' Now, see if seq is less than most recent recorded seq for this ihpno...
                         If ihpvals(loc1 + 2) < IHPz(loc2).Seq_No Then
                             ihpvals(loc1) = loc2 ' <- replacement of "old" (least recent) seqno w/most recent one
@@ -567,7 +567,7 @@ Partial Public Class VisitDtl
                         End If
                     End If
                 Next loc1
-                If Not loc Then
+                If Not ihpNoSeen Then
                     ihpvals.Add(loc2)
                     ihpvals.Add(IHPz(loc2).IHP_No)
                     ihpvals.Add(IHPz(loc2).Seq_No)
