@@ -502,7 +502,7 @@ Partial Public Class StudentInfo
     End Sub
 
     Private Sub Opt_Spinal_Checked(sender As Object, e As RoutedEventArgs) Handles Opt_Spinal_0.Checked, Opt_Spinal_1.Checked
-        Dim lblo As String = ""
+        Dim scrnMeasure As String = ""
         Dim idx As Integer
 
         If StartUp_Shutdown Then Exit Sub
@@ -513,20 +513,20 @@ Partial Public Class StudentInfo
         If idx = -1 Then Exit Sub
         ' Index 0 is Prior Treatment, and every other index is taken as Scoliometer.
         If idx = 0 Then
-            lblo = "Prior Treatment"
+            scrnMeasure = "Prior Treatment"
         Else
-            lblo = "Scoliometer"
+            scrnMeasure = "Scoliometer"
         End If
         With Get_CurrentScreening()
             If .Screening_Type <> "Spinal" Then
                 e.Handled = True
                 Exit Sub
             End If
-            If .Screening_Measure <> lblo Then
-                .Screening_Measure = lblo
+            If .Screening_Measure <> scrnMeasure Then
+                .Screening_Measure = scrnMeasure
                 ' Prior Treatment always sets Result to "Fail"; switching to Scoliometer leaves
                 ' Result as it was.
-                If lblo = "Prior Treatment" Then
+                If scrnMeasure = "Prior Treatment" Then
                     .Result = "Fail"
                 End If
                 Add_Scrn_If_New()

@@ -126,7 +126,7 @@ Partial Public Class StudentInfo
             Return
 
           Else
-            Dim sTxt As String, imf As Integer = 0
+            Dim sTxt As String, mismatchAt As Integer = 0
 
             ' Only columns 0 to 4 are edited here; other columns keep the grid's own behaviour.
             If iRow <= 4 Then
@@ -134,29 +134,29 @@ Partial Public Class StudentInfo
 
               Select Case iRow
               Case 0
-                imf = GenTools.MismatchLocation(mTrk.Brought_Date, sTxt)
+                mismatchAt = GenTools.MismatchLocation(mTrk.Brought_Date, sTxt)
                 mTrk.Brought_Date = sTxt
 
               Case 1
-                imf = GenTools.MismatchLocation(mTrk.Expiration_Date, sTxt)
+                mismatchAt = GenTools.MismatchLocation(mTrk.Expiration_Date, sTxt)
                 mTrk.Expiration_Date = sTxt
 
               Case 2
-                imf = GenTools.MismatchLocation(mTrk.AmtReceived, sTxt)
+                mismatchAt = GenTools.MismatchLocation(mTrk.AmtReceived, sTxt)
                 mTrk.AmtReceived = sTxt
 
               Case 3
-                imf = GenTools.MismatchLocation(mTrk.AmtRemaining, sTxt)
+                mismatchAt = GenTools.MismatchLocation(mTrk.AmtRemaining, sTxt)
                 mTrk.AmtRemaining = sTxt
 
               Case 4
-                imf = GenTools.MismatchLocation(mTrk.AmtWithdrawn, sTxt)
+                mismatchAt = GenTools.MismatchLocation(mTrk.AmtWithdrawn, sTxt)
                 mTrk.AmtWithdrawn = sTxt
               End Select
 
               ' The text is replaced in the display item, so the cell and caret are placed again
               ' afterwards.
-              CntrlHelpers.dg_SetCursorPosn(Me.dg_MedTrack, Me.disp_MedTracks.IndexOf(mTrk), iRow, imf)
+              CntrlHelpers.dg_SetCursorPosn(Me.dg_MedTrack, Me.disp_MedTracks.IndexOf(mTrk), iRow, mismatchAt)
               Me.StudRecModified("Medz") = True
               e.Handled = True
               Return

@@ -204,13 +204,13 @@ Partial Public Class StudentInfo
     End Function
 
     ''' <summary>
-    ''' Static ij holds the key of the student being saved; 0 (its first value) or -99 means no save
+    ''' Static savingKey holds the key of the student being saved; 0 (its first value) or -99 means no save
     ''' is running. A second call for the same student returns True and a call for another student
     ''' returns False, without touching the record. A Return inside the Try skips the reset after
-    ''' the Try, so each early exit there resets ij itself.
+    ''' the Try, so each early exit there resets savingKey itself.
     ''' </summary>
     Private Function Update_Student_Rec(ByRef stdnt As Student, ByRef keepRecOpen As Boolean) As Boolean
-        Static ij As Int32
+        Static savingKey As Int32
         Dim ret_bool As Boolean
         Dim i As Int32
         Dim k As Int32
@@ -218,7 +218,7 @@ Partial Public Class StudentInfo
         Dim stdnt_key As Int32
         Dim stdnt_nm As String
         Dim si_itm As StudItem
-        Dim jc As Collections.Generic.List(Of String)
+        Dim seenTypes As Collections.Generic.List(Of String)
 
         keepRecOpen = False
 
@@ -234,20 +234,20 @@ Partial Public Class StudentInfo
 
             stdnt_key = stdnt.Student_Key
 
-            If ij = stdnt_key Then
+            If savingKey = stdnt_key Then
                 If uiTrace Then Logit.LogMulti("StudentInfo.Update_Student_Rec: Exiting, prior process request for this student.")
                 Return True ' already done
             End If
 
-            If ij = -99 OrElse ij = 0 Then
-                ij = stdnt_key
+            If savingKey = -99 OrElse savingKey = 0 Then
+                savingKey = stdnt_key
             Else
                 If uiTrace Then Logit.LogMulti("StudentInfo.Update_Student_Rec: Exiting, prior process request for another student.")
                 Return False
             End If
 
             If stdnt.FullName.Length = 0 Then
-                ij = -99
+                savingKey = -99
                 ' A negative key with no name is a blank new record and is accepted; an existing
                 ' record without a name is refused.
                 If stdnt_key < 0 Then
@@ -267,14 +267,14 @@ Partial Public Class StudentInfo
                 ' instead of moving to the next one.
                 If Not ChkMed(True) Then
                     SafeNativeMethods.Do_Events()
-                    ij = -99
+                    savingKey = -99
                     If uiTrace Then Logit.LogMulti("StudentInfo.Update_Student_Rec: Exiting due to invalid Med.")
                     keepRecOpen = True
                     Return False ' we have to revert to prior menu item and do it again
                 End If
                 If Not ChkProc(True) Then
                     SafeNativeMethods.Do_Events()
-                    ij = -99
+                    savingKey = -99
                     If uiTrace Then Logit.LogMulti("StudentInfo.Update_Student_Rec: Exiting due to invalid Proc.")
                     keepRecOpen = True
                     Return False ' we have to revert to prior menu item and do it again
@@ -286,16 +286,16 @@ Partial Public Class StudentInfo
                 Dim studChgd As Boolean = StudRecModified("Student")
                 With stdnt
                     If .Modified("Contax") Then
-                        jc = New List(Of String)
+                        seenTypes = New List(Of String)
                         ' Walking backwards keeps RemoveAt from shifting entries not yet visited.
                         ' Contacts with no ContactData, or with a type already seen, are dropped,
                         ' so the highest-indexed contact of each type is kept.
                         For i = .Contax.Count - 1 To 0 Step -1
                             With CType(.Contax(i), ContLink)
-                                If .ContactData Is Nothing OrElse jc.Contains(.Contact_Type.ToUpper) Then
+                                If .ContactData Is Nothing OrElse seenTypes.Contains(.Contact_Type.ToUpper) Then
                                     stdnt.Contax.RemoveAt(i)
                                 Else
-                                    jc.Add(.Contact_Type.ToUpper)
+                                    seenTypes.Add(.Contact_Type.ToUpper)
                                     If .Contact_Key <> .ContactData.Contact_Key Then
                                         .Contact_Key = .ContactData.Contact_Key
                                     End If
@@ -347,7 +347,7 @@ Partial Public Class StudentInfo
                     TblsUpdated.Clear()
                     If 0 < TblsUpdated.Get_Records(stdnt.Student_Key, "AlertGeneral", stdnt.Alertz2.FetchTime) Then
                         ShowConflict(TblsUpdated, stdnt, "StudentInfo.Update_Student_Rec")
-                        ij = -99
+                        savingKey = -99
                         keepRecOpen = True
                         stdnt.Modified("ALERTZ") = False
                         Return False
@@ -359,7 +359,7 @@ Partial Public Class StudentInfo
                         TblsUpdated.Clear()
                         If 0 < TblsUpdated.Get_Records(stdnt.Student_Key, "Immunizations", .Immunz.FetchTime) Then
                             ShowConflict(TblsUpdated, stdnt, "StudentInfo.Update_Student_Rec")
-                            ij = -99
+                            savingKey = -99
                             keepRecOpen = True
                             stdnt.Modified("IMMUNZ") = False
                             Return False
@@ -376,7 +376,7 @@ Partial Public Class StudentInfo
                         TblsUpdated.Clear()
                         If 0 < TblsUpdated.Get_Records(stdnt.Student_Key, "Screenings", .Screenz.FetchTime) Then
                             ShowConflict(TblsUpdated, stdnt, "StudentInfo.Update_Student_Rec")
-                            ij = -99
+                            savingKey = -99
                             keepRecOpen = True
                             stdnt.Modified("SCREENZ") = False
                             Return False
@@ -570,7 +570,7 @@ Partial Public Class StudentInfo
         Finally
             inProc.ProgStop()
         End Try
-        ij = -99
+        savingKey = -99
         If uiTrace Then Logit.LogMulti("StudentInfo.Update_Student_Rec: Exiting with return code of " & ret_bool.ToString)
         Return ret_bool
     End Function

@@ -41,7 +41,7 @@ Partial Public Class VisitDtl
         Dim key As Double
         Dim strShow As String
 
-        Dim intDemo As Integer
+        Dim wrkInt As Integer
         Dim intX As Integer
         Dim intY As Integer
         Dim num As Integer
@@ -429,9 +429,9 @@ Partial Public Class VisitDtl
             painScl = New Collection(Of String)
             painScl = Get_Pain_Scale()
             cbo_PainLevel_0.Add_cbo_Item("")
-            For intDemo = 0 To painScl.Count - 1
-                cbo_PainLevel_0.Add_cbo_Item(painScl(intDemo))
-            Next intDemo
+            For wrkInt = 0 To painScl.Count - 1
+                cbo_PainLevel_0.Add_cbo_Item(painScl(wrkInt))
+            Next wrkInt
             cbo_PainLevel_0.Clone_Combobox(cbo_PainLevel_1)
 
             num = CntrlHelpers.cbo_Load_from_INI(INILists.GetSource("Visit_Types"), cbo_VisitType, "Visit_Types", False)
@@ -470,7 +470,7 @@ Partial Public Class VisitDtl
             cbo_ProcAssisted.Add_cbo_Item("No")
 
             num = 0
-            intDemo = 0
+            wrkInt = 0
             ' Starting rule: editable if this is an admin task and not view-only, or if the user
             ' is not an administrator and the school is not 999. Loaded visits narrow this below.
             is_editable = (Not is_ViewOnly AndAlso vstr_typ = 2) OrElse
@@ -495,9 +495,9 @@ Partial Public Class VisitDtl
                                    Date.Today.ToString("M/dd/yy") = cur_visit.Last_Changed.ToString("M/dd/yy")
                     num = visit_lst.Count()
                     visit_revno = cur_visit.Revision_No
-                    intDemo = meds_lst.Count()
-                    If intDemo > 0 Then
-                        For intX = 0 To intDemo - 1
+                    wrkInt = meds_lst.Count()
+                    If wrkInt > 0 Then
+                        For intX = 0 To wrkInt - 1
                             With meds_lst(intX)
                                 ' visit_revno holds the loaded visit's revision, so meds of that
                                 ' revision and the one before it are kept.
@@ -708,7 +708,7 @@ Partial Public Class VisitDtl
             '================
 
             '' Set up a dummy initial med
-            If intDemo = 0 AndAlso vstr_typ = 0 Then
+            If wrkInt = 0 AndAlso vstr_typ = 0 Then
                 If uiTrace Then Logit.LogMulti("VisitDtl.VisitDtl_Load: Set up a dummy initial med")
                 With dm
                     .Student_Key = vstr_key
@@ -737,7 +737,7 @@ Partial Public Class VisitDtl
             '' Join transaction data to Meds list, so HistoricMed name can appear in Meds pane in all instances
             For num = 0 To meds_lst.Count() - 1
                 blnNewMedz = False
-                For intDemo = 0 To cur_stud.Medz.Count - 1
+                For wrkInt = 0 To cur_stud.Medz.Count - 1
                     If GetMedzIndex(meds_lst(num).Med_Key, meds_lst(num).Med_No) > -1 Then
                         blnNewMedz = True
                         Exit For
@@ -798,9 +798,9 @@ Partial Public Class VisitDtl
                 ' Procedures are matched on both Proc_No and Seq_No. Unmatched ones get a
                 ' placeholder with Student_Key -1 so their name can be shown.
                 blnNewMedz = False
-                For intDemo = 0 To cur_stud.Procs.Count - 1
-                    If procs_lst(num).Proc_No = cur_stud.Procs(intDemo).Proc_No AndAlso
-                       procs_lst(num).Seq_No = cur_stud.Procs(intDemo).Seq_No Then
+                For wrkInt = 0 To cur_stud.Procs.Count - 1
+                    If procs_lst(num).Proc_No = cur_stud.Procs(wrkInt).Proc_No AndAlso
+                       procs_lst(num).Seq_No = cur_stud.Procs(wrkInt).Seq_No Then
                         blnNewMedz = True
                         Exit For
                     End If
@@ -901,13 +901,13 @@ Partial Public Class VisitDtl
                             ' The text after the first dash is read as the revision. A positive
                             ' value is shown as " [rev. n]", and a missing dash counts as revision
                             ' 0.
-                            intDemo = .Immunizations.IndexOf("-")
-                            If intDemo = -1 Then
-                                intDemo = 0
+                            wrkInt = .Immunizations.IndexOf("-")
+                            If wrkInt = -1 Then
+                                wrkInt = 0
                             Else
-                                intDemo = ParseInt((.Immunizations & " ").Substring(intDemo + 1), 0)
+                                wrkInt = ParseInt((.Immunizations & " ").Substring(wrkInt + 1), 0)
                             End If
-                            If intDemo > 0 Then strDefault &= " [rev. " & intDemo.ToString & "]"
+                            If wrkInt > 0 Then strDefault &= " [rev. " & wrkInt.ToString & "]"
                         End With
                         cbo_FormLettersSent.Add_cbo_Item(strDefault)
                     Next
