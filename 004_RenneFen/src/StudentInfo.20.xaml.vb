@@ -141,10 +141,10 @@ Partial Public Class StudentInfo
 	''' Show data for the current student on the displayed tab.
 	''' </summary>
 	Private Sub Fill_Tab(ByRef tabpg As TabItem)
-		Dim curs As Boolean
+		Dim saveProgCtrl As Boolean
 		Dim ex As Exception
 
-		curs = prog_ctrl
+		saveProgCtrl = prog_ctrl
 		' Re-entrancy guard: a Fill_Tab call arriving while another is still filling, for example
 		' through Do_Events, is ignored rather than queued.
 		If Not fillTabBusy Then
@@ -179,7 +179,7 @@ Partial Public Class StudentInfo
 			Finally
 				Me.Cursor = Cursors.Arrow
 				inProc.ProgStop()
-				prog_ctrl = curs
+				prog_ctrl = saveProgCtrl
 				fillTabBusy = False
 			End Try
 		End If

@@ -16,7 +16,7 @@ Partial Public Class StudentInfo
 
         Dim cur_rowIndex As Integer
         Dim cur_colIndex As Integer
-        Dim do_cur As Boolean = prog_ctrl
+        Dim saveProgCtrl As Boolean = prog_ctrl
 
         Try
             prog_ctrl = True
@@ -30,7 +30,7 @@ Partial Public Class StudentInfo
         Catch ex As Exception
             If ProjStuf.uiTrace Then Logit.LogMulti("StudentInfo.Fill_AA2sDtl: Error(0) - " & ex.Message)
         Finally
-            prog_ctrl = do_cur
+            prog_ctrl = saveProgCtrl
         End Try
 
         '  The pupose of the following segment is to load the appropriate AA2 detail record into disp_AA2_Descrip
@@ -120,7 +120,7 @@ Partial Public Class StudentInfo
         Catch ex As Exception
             If ProjStuf.uiTrace Then Logit.LogMulti("StudentInfo.Fill_AA2sDtl: Error - " & ex.Message)
         Finally
-            prog_ctrl = do_cur
+            prog_ctrl = saveProgCtrl
         End Try
 
         '***************************************************************
@@ -588,8 +588,8 @@ Partial Public Class StudentInfo
 
 
     Private Sub ShowSomeAA2s()
-        Dim do_cur As Boolean
-        do_cur = prog_ctrl
+        Dim saveProgCtrl As Boolean
+        saveProgCtrl = prog_ctrl
         Try
             prog_ctrl = False
             If cur_stud.Alertz2.Count = 0 Then Exit Sub
@@ -603,7 +603,7 @@ Partial Public Class StudentInfo
         Catch ex As Exception
             If ProjStuf.uiTrace Then Logit.LogMulti("StudentInfo.ShowSomeAA2s: Error - " & ex.Message)
         Finally
-            prog_ctrl = do_cur
+            prog_ctrl = saveProgCtrl
         End Try
     End Sub
     Private Sub updateAA2Notes()

@@ -356,7 +356,7 @@ Partial Public Class StudentInfo
 
         RetVal = "" : Amt = ""
 
-        Dim status As Boolean = prog_ctrl
+        Dim saveProgCtrl As Boolean = prog_ctrl
         Try
             With txt_MedNum
                 If Generic.isStrength_NA(txt, RetVal) Then
@@ -460,7 +460,7 @@ Partial Public Class StudentInfo
                             "No remedy is available.", "StudentInfo:Put_Strength")
             If rethrow Then Throw
         Finally
-            prog_ctrl = status
+            prog_ctrl = saveProgCtrl
         End Try
 
     End Sub
@@ -590,7 +590,7 @@ Partial Public Class StudentInfo
 
     End Sub
     Private Sub ShowSomeMeds()
-        Dim status = prog_ctrl
+        Dim saveProgCtrl = prog_ctrl
         Try
             ' prog_ctrl is cleared for these filter changes and restored in Finally.
             prog_ctrl = False
@@ -612,7 +612,7 @@ Partial Public Class StudentInfo
         Catch ex As Exception
             If uiTrace Then Logit.LogMulti("StudentInfo.ShowSomeMeds: Error - " & ex.Message)
         Finally
-            prog_ctrl = status
+            prog_ctrl = saveProgCtrl
         End Try
 
     End Sub

@@ -25,13 +25,13 @@ Partial Public Class VisitDtl
                                        ByVal e As System.Windows.RoutedEventArgs) _
                                            Handles lv_Medication.GotFocus
 
-        Dim doevents As Boolean
+        Dim saveProgCtrl As Boolean
 
         ' avoid processing CheckChanged events in "program mode"
         If progctrl Then Exit Sub
 
         Try
-            doevents = prog_ctrl
+            saveProgCtrl = prog_ctrl
 
             DisplayInfo.Text =
                 "The list of medications available for this student; changed in the" &
@@ -53,7 +53,7 @@ Partial Public Class VisitDtl
             ' for now, do nothing
 
         Finally
-            prog_ctrl = doevents
+            prog_ctrl = saveProgCtrl
 
         End Try
 
