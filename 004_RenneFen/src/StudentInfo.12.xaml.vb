@@ -373,7 +373,7 @@ Partial Public Class StudentInfo
         Dim bttn As RadioButton = Nothing
         Try
             ' These variables are used if there is already a vision screening on the current date (which should be unusual).
-            Dim idx As Integer, Qacnt As Integer
+            Dim idx As Integer, scrnCnt As Integer
             Dim alertmsg As String, dstnc As String
             Dim idex As Integer = Share_Rpts.ResolveControlIndex(sender, bttn)
             ' Exits inside the Try still pass through Finally, so midstream is always reset.
@@ -413,10 +413,10 @@ Partial Public Class StudentInfo
                 If .Screening_Measure = dstnc Then Exit Sub        ' If they didn't change, we don't have to do anything.
                 ' Counts screenings of this type and distance already on the screening's date,
                 ' where 0 means none.
-                Qacnt = NumScreensOnDay(cur_stud.Screenz, .Screening_Type, dstnc, .Screening_Date)
-                If Qacnt > 0 Then
+                scrnCnt = NumScreensOnDay(cur_stud.Screenz, .Screening_Type, dstnc, .Screening_Date)
+                If scrnCnt > 0 Then
                     alertmsg = "There already is a Vision screening of this type on that date." & CRLF
-                    alertmsg &= "If you want to create a " & numberth(Qacnt + 1).ToLower & " screening for this date, press 'Yes'." & CRLF
+                    alertmsg &= "If you want to create a " & numberth(scrnCnt + 1).ToLower & " screening for this date, press 'Yes'." & CRLF
                     alertmsg &= "If you do not want to create another record on this date, press 'No'." & CRLF
                     alertmsg &= "If you want to select an existing screening on this date and modify it, press 'Cancel'."
                     If MessageBox.Show(alertmsg, "Screening already entered", MessageBoxButton.YesNoCancel, MessageBoxImage.Question,
@@ -433,10 +433,10 @@ Partial Public Class StudentInfo
                         End If
                         Exit Sub
                     Else
-                        ' Each earlier screening of this kind adds one "+". With Qacnt = 2, "Far"
+                        ' Each earlier screening of this kind adds one "+". With scrnCnt = 2, "Far"
                         ' is stored as "Far++".
                         dstnc = dstnc.Replace("+", "")
-                        For idx = 1 To Qacnt
+                        For idx = 1 To scrnCnt
                             dstnc &= "+"
                         Next
                     End If

@@ -394,7 +394,7 @@ Partial Public Class StudentInfo
 		Dim ftr As Integer
 		Dim rec As MedGeneral
 		Dim cod As String
-		Dim cust As Integer
+		Dim medStatus As Integer
 		Dim hld As Boolean
 
 		hld = prog_ctrl
@@ -442,7 +442,7 @@ Partial Public Class StudentInfo
 					cod = ""
 				End If
 
-				cust = .status
+				medStatus = .status
 				' Filter 0 hides status 0 meds and status 1 meds unless a dose starts after today;
 				' filter 1 hides only status 0; any other filter shows all. Unsaved meds (Med_Key
 				' -1) always show as "[New]".
@@ -450,11 +450,11 @@ Partial Public Class StudentInfo
 					Case 0
 						If .Med_Key = -1 Then
 							cod = "[New]"
-						ElseIf cust = 0 Then
+						ElseIf medStatus = 0 Then
 							cod = ""
 						ElseIf cod.Length = 0 Then
 							cod = "{Med not found}"
-						ElseIf cust = 1 Then
+						ElseIf medStatus = 1 Then
 							Dim timeCheck As Boolean = True
 							For n = 0 To .Doses.Count - 1
 								If .Doses(n).StartDate > Today Then
@@ -467,7 +467,7 @@ Partial Public Class StudentInfo
 					Case 1
 						If .Med_Key = -1 Then
 							cod = "[New]"
-						ElseIf cust = 0 Then
+						ElseIf medStatus = 0 Then
 							cod = ""
 						ElseIf cod.Length = 0 Then
 							cod = "{Med not found}"

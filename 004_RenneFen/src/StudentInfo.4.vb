@@ -377,9 +377,9 @@ Partial Class StudentInfo
                 End If
                 Update_ScreeningHistoryGrid()
 
-                Dim som As Collections.ObjectModel.Collection(Of String) = Generic.Get_Screenings_List
-                If som.Contains("Dental") Then Me.lv_ObsrvListDental.ItemsSource = ProjStuf.disp_SL_Dental
-                If som.Contains("Head Lice") Then Me.lv_ObsrvListHL.ItemsSource = ProjStuf.disp_SL_HeadLice
+                Dim scrnTypes As Collections.ObjectModel.Collection(Of String) = Generic.Get_Screenings_List
+                If scrnTypes.Contains("Dental") Then Me.lv_ObsrvListDental.ItemsSource = ProjStuf.disp_SL_Dental
+                If scrnTypes.Contains("Head Lice") Then Me.lv_ObsrvListHL.ItemsSource = ProjStuf.disp_SL_HeadLice
 
                 ' Boxes 1 and 2 are cloned from box 0, so box 0 must be loaded first.
                 ed = CntrlHelpers.cbo_Load_from_INI(INILists.GetSource("Vision_Acuity"), Me.cbo_Vision_0, "Vision_Acuity", True)
@@ -426,63 +426,63 @@ Partial Class StudentInfo
                 For j As Integer = 0 To 8
                     Select Case j
                         Case 0
-                            If Not som.Contains("Vision") Then
+                            If Not scrnTypes.Contains("Vision") Then
                                 Me.tab_Scr.Items.Remove(Me.Tab_Scr_Vision)
                             ElseIf tabItemNotSet Then
                                 Me.tab_Scr.SelectedItem = Me.Tab_Scr_Vision
                                 tabItemNotSet = False
                             End If
                         Case 1
-                            If Not som.Contains("Hearing") Then
+                            If Not scrnTypes.Contains("Hearing") Then
                                 Me.tab_Scr.Items.Remove(Me.Tab_Scr_Hearing)
                             ElseIf tabItemNotSet Then
                                 Me.tab_Scr.SelectedItem = Me.Tab_Scr_Hearing
                                 tabItemNotSet = False
                             End If
                         Case 2
-                            If Not som.Contains("Spinal") Then
+                            If Not scrnTypes.Contains("Spinal") Then
                                 Me.tab_Scr.Items.Remove(Me.Tab_Scr_Spinal)
                             ElseIf tabItemNotSet Then
                                 Me.tab_Scr.SelectedItem = Me.Tab_Scr_Spinal
                                 tabItemNotSet = False
                             End If
                         Case 3
-                            If Not som.Contains("Ht/Wt") Then
+                            If Not scrnTypes.Contains("Ht/Wt") Then
                                 Me.tab_Scr.Items.Remove(Me.Tab_Scr_HtWt)
                             ElseIf tabItemNotSet Then
                                 Me.tab_Scr.SelectedItem = Me.Tab_Scr_HtWt
                                 tabItemNotSet = False
                             End If
                         Case 4
-                            If Not som.Contains("Acanthosis") Then
+                            If Not scrnTypes.Contains("Acanthosis") Then
                                 Me.tab_Scr.Items.Remove(Me.Tab_Scr_Acanthosis)
                             ElseIf tabItemNotSet Then
                                 Me.tab_Scr.SelectedItem = Me.Tab_Scr_Acanthosis
                                 tabItemNotSet = False
                             End If
                         Case 5
-                            If Not som.Contains("Dental") Then
+                            If Not scrnTypes.Contains("Dental") Then
                                 Me.tab_Scr.Items.Remove(Me.Tab_Scr_Dental)
                             ElseIf tabItemNotSet Then
                                 Me.tab_Scr.SelectedItem = Me.Tab_Scr_Dental
                                 tabItemNotSet = False
                             End If
                         Case 6
-                            If Not som.Contains("Head Lice") Then
+                            If Not scrnTypes.Contains("Head Lice") Then
                                 Me.tab_Scr.Items.Remove(Me.Tab_Scr_HeadLice)
                             ElseIf tabItemNotSet Then
                                 Me.tab_Scr.SelectedItem = Me.Tab_Scr_HeadLice
                                 tabItemNotSet = False
                             End If
                         Case 7
-                            If Not som.Contains("Blood Press") Then
+                            If Not scrnTypes.Contains("Blood Press") Then
                                 Me.tab_Scr.Items.Remove(Me.Tab_Scr_BP)
                             ElseIf tabItemNotSet Then
                                 Me.tab_Scr.SelectedItem = Me.Tab_Scr_BP
                                 tabItemNotSet = False
                             End If
                         Case 8
-                            If Not som.Contains("Drug") Then
+                            If Not scrnTypes.Contains("Drug") Then
                                 Me.tab_Scr.Items.Remove(Me.Tab_Scr_drug)
                             ElseIf tabItemNotSet Then
                                 Me.tab_Scr.SelectedItem = Me.Tab_Scr_drug

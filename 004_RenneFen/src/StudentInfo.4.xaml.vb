@@ -388,7 +388,7 @@ Partial Public Class StudentInfo
 #Region "Screening Tab Routines"
 
     Private Sub cmd_AddScrn_Click(sender As Object, e As RoutedEventArgs) Handles cmd_AddScrn.Click
-        Dim i As Integer, bbCnt As Integer, vuCnt As Integer
+        Dim i As Integer, scrnCnt As Integer, vuCnt As Integer
         Dim bbMsg As String
 
         Try
@@ -400,13 +400,13 @@ Partial Public Class StudentInfo
             Remove_UnknownScreener()
 
             Dim newRec As NAV4_DBAcc.Screening = GetDfltScreening(scrnTypeNum, Today)
-            bbCnt = Generic.NumScreensOnDay(cur_stud.Screenz, newRec.Screening_Type, newRec.Screening_Measure, newRec.Screening_Date)
+            scrnCnt = Generic.NumScreensOnDay(cur_stud.Screenz, newRec.Screening_Type, newRec.Screening_Measure, newRec.Screening_Date)
 
             ' For vision, Near and Far count separately. If today already has this distance but
             ' not the other, the new record switches to the other distance instead of becoming a
             ' repeat. Example: Near is done today and Far is not, so the record becomes Far and
             ' Opt_Distance_1 is checked.
-            If bbCnt > 0 AndAlso newRec.Screening_Type = "Vision" Then
+            If scrnCnt > 0 AndAlso newRec.Screening_Type = "Vision" Then
                 ' The comparison ignores case, and any measure other than "Near" is treated as
                 ' Far.
                 If (String.Compare("Near", newRec.Screening_Measure, StringComparison.InvariantCultureIgnoreCase) = 0) Then
@@ -418,7 +418,7 @@ Partial Public Class StudentInfo
                 vuCnt = Generic.NumScreensOnDay(cur_stud.Screenz, "Vision", bbMsg, newRec.Screening_Date)
 
                 If vuCnt = 0 Then
-                    bbCnt = 0
+                    scrnCnt = 0
                     ' prog_ctrl is raised around the radio button change so that it is handled as
                     ' a program action.
                     Dim svCtrl As Boolean = prog_ctrl
@@ -434,9 +434,9 @@ Partial Public Class StudentInfo
             End If
 
 
-            If bbCnt > 0 Then
+            If scrnCnt > 0 Then
                 bbMsg = "There already is a screening of that type on that date." & ProjStuf.CRLF
-                bbMsg &= "If you want to create a " & NAV4_DBAcc.SharedFns.numberth(bbCnt + 1).ToLower() & " screening for this date," & ProjStuf.CRLF
+                bbMsg &= "If you want to create a " & NAV4_DBAcc.SharedFns.numberth(scrnCnt + 1).ToLower() & " screening for this date," & ProjStuf.CRLF
                 bbMsg &= "or if you want to change the date of the screening, press 'Yes'." & ProjStuf.CRLF
                 bbMsg &= "If you do not want to create another record on this date, press 'No'." & ProjStuf.CRLF
                 bbMsg &= "If you want to select an existing screening on this date and modify it, press 'Cancel'."
@@ -449,7 +449,7 @@ Partial Public Class StudentInfo
                 ' User wants to change screening date to a different day, or create another entry for the same day
                 ' but are adjusting the count because of existing screenings with the same name.
                 newRec.Screening_Measure = newRec.Screening_Measure.Replace("+", "")
-                For i = 1 To bbCnt
+                For i = 1 To scrnCnt
                     newRec.Screening_Measure &= "+"
                 Next i
             End If

@@ -302,48 +302,48 @@ Partial Public Class ToDo_Edit
 
         Try
             'set up rpt title and initial heading
-            Dim cR As String = _
+            Dim rtfBody As String = _
                  "{\rtf1\ansi\ansicpg1252\deff0\deflang1033\deflangfe1033{\fonttbl{\f0\fmodern\fprq1\fcharset0 Arial;}" & _
                   "{\f1\fswiss\fprq2\fcharset0 Arial;}}" & CRLF
-            cR &= "{\*\generator Msftedit 5.41.21.2508;}\viewkind4\uc1\pard\nowidctlpar\f0\fs24\par "
-            cR &= "***** To-Do Item ***** \par\par "
+            rtfBody &= "{\*\generator Msftedit 5.41.21.2508;}\viewkind4\uc1\pard\nowidctlpar\f0\fs24\par "
+            rtfBody &= "***** To-Do Item ***** \par\par "
 
             Dim rptTD As DorvaLor.GenericReport
 
             'walk the To-Do record and place all components of it into the rtf body text
             With curTD
-                cR &= " \b School: \b " & .School_No.ToString & "      \b Initials: \b " & RtfText(.Initials) & " \par\par "
-                cR &= " \b Type: \b " & RtfText(.Type) & " \par\par "
-                cR &= " \b Description: \b " & RtfText(.ShortDescription) & " \par\par "
+                rtfBody &= " \b School: \b " & .School_No.ToString & "      \b Initials: \b " & RtfText(.Initials) & " \par\par "
+                rtfBody &= " \b Type: \b " & RtfText(.Type) & " \par\par "
+                rtfBody &= " \b Description: \b " & RtfText(.ShortDescription) & " \par\par "
                 ' Dates before 1/3/1900 and times outside 1 to 2400 are the empty values and print
                 ' as blanks. Times are hhmm, for example 1330.
                 If .Start_Date < #1/3/1900# Then
-                    cR &= " \b Start Date: \b "
+                    rtfBody &= " \b Start Date: \b "
                 Else
-                    cR &= " \b Start Date\b : " & .Start_Date.ToString("M/d/yy")
+                    rtfBody &= " \b Start Date\b : " & .Start_Date.ToString("M/d/yy")
                 End If
                 If .Start_Time < 1 OrElse .Start_Time > 2400 Then
-                    cR &= "      \b Start Time: \b \par\par "
+                    rtfBody &= "      \b Start Time: \b \par\par "
                 Else
-                    cR &= "      \b Start Time: \b " & FmtTime(CInt(.Start_Time)) & " \par\par "
+                    rtfBody &= "      \b Start Time: \b " & FmtTime(CInt(.Start_Time)) & " \par\par "
                 End If
                 If .Notify_Date < #1/3/1900# Then
-                    cR &= " \b Notify Date: \b "
+                    rtfBody &= " \b Notify Date: \b "
                 Else
-                    cR &= " \b Notify Date: \b " & .Notify_Date.ToString("M/d/yy")
+                    rtfBody &= " \b Notify Date: \b " & .Notify_Date.ToString("M/d/yy")
                 End If
                 If .Notify_Time < 1 OrElse .Notify_Time > 2400 Then
-                    cR &= "      \b Notify Time: \b \par\par "
+                    rtfBody &= "      \b Notify Time: \b \par\par "
                 Else
-                    cR &= "      \b Notify Time: \b " & FmtTime(CInt(.Notify_Time)) & " \par\par "
+                    rtfBody &= "      \b Notify Time: \b " & FmtTime(CInt(.Notify_Time)) & " \par\par "
                 End If
-                cR &= " \b Recurs: \b " & RtfText(.Recurs) & " \par\par "
-                cR &= " \b Status: \b " & RtfText(.Status) & " (as of " & .Status_Date.ToString("M/d/yy @ HH:mm:ss") & ") \par\par "
-                cR &= " \b Details: \b " & RtfText(.LongDescription)
+                rtfBody &= " \b Recurs: \b " & RtfText(.Recurs) & " \par\par "
+                rtfBody &= " \b Status: \b " & RtfText(.Status) & " (as of " & .Status_Date.ToString("M/d/yy @ HH:mm:ss") & ") \par\par "
+                rtfBody &= " \b Details: \b " & RtfText(.LongDescription)
             End With
             rptTD = clsRptList.Get_RptByName("JustText")
             rptTD.Title = "To-Do"
-            rptTD.BodyText = cR
+            rptTD.BodyText = rtfBody
 
             'call new report instance for all data up to specified control types
             Open_IRpts.Add(rptTD)

@@ -71,7 +71,7 @@ Partial Public Class VisitDtl
 			Try
 				Dim i As Integer
 				Dim s As String
-				Dim sa As String
+				Dim privWhy As String
 				Dim dte As Date
 				Dim lst_Todo As To_Dos
 				Dim cur_Todo As To_Do
@@ -143,7 +143,7 @@ Partial Public Class VisitDtl
 					If log_review AndAlso Not e.Cancel Then
 						If uiTrace Then Logit.LogMulti("VisitDtl:VisitDtl_FormClosing-Posting review record")
 						s = Get_Combined_Text(disp_SL_PrivWho, txt_PrivDoc_0)
-						sa = Get_Combined_Text(disp_SL_PrivWhy, txt_PrivDoc_1)
+						privWhy = Get_Combined_Text(disp_SL_PrivWhy, txt_PrivDoc_1)
 						' A trailing "*" on the who-text marks a review where the privacy info was
 						' not changed in this session.
 						If Not PrivChanged Then s &= "*"
@@ -153,7 +153,7 @@ Partial Public Class VisitDtl
 												DatTim:=Now,
 												Action:="Close",
 												Inits:=NA_Globals.NursesInitials,
-												ForWhm:=s, Reson:=sa, SchlNo:=cur_stud.School_No)
+												ForWhm:=s, Reson:=privWhy, SchlNo:=cur_stud.School_No)
 						Catch exque As Exception
 							rethrow = errhdlr.HandleError(NAV4_DBAcc.Error_Handler.ErrActions.Pseudo_MsgBox,
 									  errNum:=235376,
