@@ -62,7 +62,7 @@ Partial Public Class VisitDtl
             ' student, or -1 if none is open; the index is only valid while the window collection
             ' is unchanged.
             If My.Application.Windows(wi).GetType.ToString.EndsWith(".ImpairAssess") Then
-                If CBool(studID = CType(My.Application.Windows(wi), ImpairAssess).Student_ID) Then
+                If studID = CType(My.Application.Windows(wi), ImpairAssess).Student_ID Then
                     Return wi
                 End If
             End If
@@ -507,7 +507,7 @@ Partial Public Class VisitDtl
         sql &= " And m.Dose_No = " & mDosNo.ToString
         Dim cnt As String = DB_Access.ScalarResult(NA_Globals.DBType, sql)
 
-        Return CBool(ParseInt(cnt, 0) > 0)
+        Return ParseInt(cnt, 0) > 0
     End Function
 #End Region
 #Region "Chk_MedTimes"
