@@ -64,8 +64,7 @@ Public Class StudPict
         ' means there is no photo.
         If (0 < PictFile.Length) Then
             ' UriKind.Absolute needs a full path. A relative path throws.
-            Dim temp As BitmapImage = New BitmapImage(New Uri(PictFile, UriKind.Absolute))
-            img_Pict.Source = temp
+            img_Pict.Source = New BitmapImage(New Uri(PictFile, UriKind.Absolute))
         Else
             ' Set the Image
             img_Pict.Source = Nothing

@@ -86,8 +86,7 @@ Partial Public Class StudentInfo
                 ihpUpdt = True
             Case 1  '--------- stop validation
                 tmp = itm.ToDate.Trim
-                Dim tmpBool As Boolean = Share_Rpts.Date_Chk(tmp, 3, "M/dd/yyyy")
-                If tmpBool Then
+                If Share_Rpts.Date_Chk(tmp, 3, "M/dd/yyyy") Then
                     ' 1/1/1900 is the no-stop-date value: the cell shows blank while 1/1/1900 is
                     ' saved.
                     If tmp = "1/01/1900" Then

@@ -684,8 +684,7 @@ Partial Class StudentInfo
                     .Seq_No = immCod
                     .ShortDescription = " "
                     .LongDescription = nots
-                    Dim arr As Byte() = GenDB.StringToByteArray(" ")
-                    .BlobData = arr
+                    .BlobData = GenDB.StringToByteArray(" ")
                     VaccineNotes.DB_AddRec(VaccineNotes(0), -1)
                     ImmNotes.Add(New TxtNum(nots, immCod))
                     Dim di = disp_Imms.Get_Item(immCod)

@@ -539,8 +539,7 @@ Partial Public Class VisitDtl
         End If
         ' External documents make the Documents tab bold only for student visits.
         If vstr_typ = 0 Then
-            Dim extDocs As Integer = extDocsFor(cur_stud.Student_Key)
-            If extDocs = 0 Then
+            If extDocsFor(cur_stud.Student_Key) = 0 Then
                 tab_VisDtl_Documents.FontWeight = Windows.FontWeights.Normal
             Else
                 tab_VisDtl_Documents.FontWeight = Windows.FontWeights.Bold

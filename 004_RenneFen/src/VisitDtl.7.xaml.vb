@@ -519,8 +519,7 @@ Partial Public Class VisitDtl
         visitTypeBusy = True
 
         Try
-            Dim cboTxt As String = Get_cbo_SelectedText(cbo_VisitType)
-            Dim cur_Data As String = cboTxt.Trim
+            Dim cur_Data As String = Get_cbo_SelectedText(cbo_VisitType).Trim
             Dim prev_rev_found As Int32
             Dim sql_find As String = ""
             Dim prev_log_lst As Visit_Logs

@@ -322,8 +322,7 @@ Partial Public Class VisitDtl
             If who.Length = 0 Then Exit Sub
         End If
 
-        Dim newtext As String = New FormLetters().Fetch(schlNo, who, "Visit Notice", NA_Globals.DBType)
-        Generic.RTF_Control_Fill(newtext, rtb_Msg)
+        Generic.RTF_Control_Fill(New FormLetters().Fetch(schlNo, who, "Visit Notice", NA_Globals.DBType), rtb_Msg)
     End Sub
     Private Sub cbo_FormLettersSent_SelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Controls.SelectionChangedEventArgs) Handles cbo_FormLettersSent.SelectionChanged
         ' cb_item is an item in the "sent" combobox.
