@@ -390,7 +390,7 @@ Partial Class VisitDtl
    Private Sub scrl_Scrns(ByVal vstrKey As Integer)
       Const RoutineName As String = "VisitDtl.scrl_Scrns"
       Dim scrCnt, stX As Integer
-      Dim uhp_str, scr_typ As String
+      Dim wrkStr, scr_typ As String
       Dim scr_lst As Screenings
       Dim rcd As dispAuxRec
       Dim curScr As Screening
@@ -399,11 +399,11 @@ Partial Class VisitDtl
 
       scr_lst = New Screenings
       ' Only incomplete screenings since Get_RecentStartDate are listed, newest first.
-      uhp_str = "Student_Key = " & vstrKey.ToString & " And Completed = " & Prep_Fld(False)
-      uhp_str &= " And Screening_Date >= " & Prep_Fld(Get_RecentStartDate)
-      uhp_str &= " Order By Screening_Date desc"
+      wrkStr = "Student_Key = " & vstrKey.ToString & " And Completed = " & Prep_Fld(False)
+      wrkStr &= " And Screening_Date >= " & Prep_Fld(Get_RecentStartDate)
+      wrkStr &= " Order By Screening_Date desc"
       ' scrCnt is the last index, so no rows gives -1 and the loop does not run.
-      scrCnt = scr_lst.Load_col(uhp_str) - 1
+      scrCnt = scr_lst.Load_col(wrkStr) - 1
 
       If scrCnt > 20 Then scrCnt = 20         'Limiting the number displayed on screen to 20  (2017/7/22)
 
@@ -414,21 +414,21 @@ Partial Class VisitDtl
          rcd.Column1 = curScr.Screening_Type
 
          If curScr.Referred Then
-            uhp_str = "Open " & curScr.Screening_Type & " screening referral from " & curScr.Screening_Date.ToString("M/d/yy")
+            wrkStr = "Open " & curScr.Screening_Type & " screening referral from " & curScr.Screening_Date.ToString("M/d/yy")
          Else
-            uhp_str = "Incomplete " & curScr.Screening_Type & " screening from " & curScr.Screening_Date.ToString("M/d/yy")
+            wrkStr = "Incomplete " & curScr.Screening_Type & " screening from " & curScr.Screening_Date.ToString("M/d/yy")
          End If
-         If curScr.Notes.Trim.Length > 0 Then uhp_str &= " [" & curScr.Notes.Trim & "]"
+         If curScr.Notes.Trim.Length > 0 Then wrkStr &= " [" & curScr.Notes.Trim & "]"
 
-         rcd.Column2 = uhp_str
+         rcd.Column2 = wrkStr
          Call disp_AuxInfo.Add(rcd)
       Next
 #Region "Check for missing screenings"
       Try
          ' Unlike the list above, this counts any screening in the recent window, completed or
          ' not.
-         uhp_str = "Select Distinct Screening_Type from Screenings Where Student_Key = " & vstr_key.ToString
-         uhp_str &= " And Screening_Date >= " & Prep_Fld(Get_RecentStartDate)
+         wrkStr = "Select Distinct Screening_Type from Screenings Where Student_Key = " & vstr_key.ToString
+         wrkStr &= " And Screening_Date >= " & Prep_Fld(Get_RecentStartDate)
 
          pts_scr = New List(Of String)    '  "Vision", "Hearing", "Spinal", "Ht/Wt", "Acanthosis"
          pts_scr.Add("Vision")
@@ -439,7 +439,7 @@ Partial Class VisitDtl
          pts_scr.Add("Ht/Wt")
          If (Lcl_School.State <> "TX") OrElse (cur_stud.Grade >= 1) Then pts_scr.Add("Acanthosis")
 
-         iRead = DB_Access.Run_SQL_Select(NA_Globals.DBType, uhp_str)
+         iRead = DB_Access.Run_SQL_Select(NA_Globals.DBType, wrkStr)
          If iRead.HasRows Then
             While iRead.Read()
                scr_typ = drStr(iRead, "Screening_Type", "")
@@ -448,18 +448,18 @@ Partial Class VisitDtl
                If pts_scr.Contains(scr_typ) Then pts_scr.Remove(scr_typ)
             End While
          End If
-         uhp_str = ""
+         wrkStr = ""
          For stX = 0 To pts_scr.Count - 1
             If pts_scr(stX).Trim.Length > 0 Then
-               If uhp_str.Length > 0 Then uhp_str &= ", "
-               uhp_str &= pts_scr(stX).Trim
+               If wrkStr.Length > 0 Then wrkStr &= ", "
+               wrkStr &= pts_scr(stX).Trim
             End If
          Next
-         If uhp_str.Length > 0 Then
+         If wrkStr.Length > 0 Then
             rcd = New dispAuxRec
             rcd.Column0 = Date.Today.ToString("MM/dd/yy")
             rcd.Column1 = "No data"
-            rcd.Column2 = "No screenings: " & uhp_str
+            rcd.Column2 = "No screenings: " & wrkStr
             Call disp_AuxInfo.Add(rcd)
          End If
       Catch ue As Exception

@@ -49,32 +49,32 @@ Partial Public Class VisitDtl
             If txt.IsReadOnly Then Return
             Dim newTime As Integer
             Dim cProc As Visit_Proc
-            Dim tm_typ As String
+            Dim wrkStr As String
             Dim bf_pfx As Integer = 0
             Dim af_pfx As Integer = 0
             cProc = Get_CurrentProc(True)
 
-            tm_typ = txt.Text.Trim
+            wrkStr = txt.Text.Trim
             ' An empty box clears the time to 0. A box that fails Date_Chk keeps focus and changes
             ' nothing.
-            If tm_typ.Length = 0 Then
+            If wrkStr.Length = 0 Then
                 newTime = 0
 
-            ElseIf Date_Chk(tm_typ, 2) Then
-                newTime = FmtTime(tm_typ)
+            ElseIf Date_Chk(wrkStr, 2) Then
+                newTime = FmtTime(wrkStr)
 
             Else
                 ' *in case invalid time is entered
-                tm_typ = "Please enter a valid time in the input area."
-                ShowMsg(tm_typ, "Invalid Time Entered")
+                wrkStr = "Please enter a valid time in the input area."
+                ShowMsg(wrkStr, "Invalid Time Entered")
                 txt.Focus()
                 Return
             End If
 
             ' *ProcDiscont used to see if the procedure is still valid
             If lbl_ProcDiscont.Visibility = Visibility.Visible Then
-                tm_typ = "The selected procedure has reached its end date, so a time will not be accepted."
-                ShowMsg(tm_typ, "Procedure Discontinued")
+                wrkStr = "The selected procedure has reached its end date, so a time will not be accepted."
+                ShowMsg(wrkStr, "Procedure Discontinued")
                 Exit Try
             End If
 
@@ -107,16 +107,16 @@ Partial Public Class VisitDtl
                 ' The visit times above may already have changed when the procedure time itself is
                 ' unchanged. In that case the "Proc" flag is not set.
                 If cProc.Proc_Start = newTime Then Exit Try
-                tm_typ = txt_ProcEnd.Text
-                If tm_typ.Length > 0 Then
-                    af_pfx = NAV4_DBAcc.SharedFns.FmtTime(tm_typ)
+                wrkStr = txt_ProcEnd.Text
+                If wrkStr.Length > 0 Then
+                    af_pfx = NAV4_DBAcc.SharedFns.FmtTime(wrkStr)
                     ' This is only a warning; the out-of-order time is still stored.
                     If newTime > af_pfx Then
-                        tm_typ = "This 'Start Time' is after the 'End Time'." & _
+                        wrkStr = "This 'Start Time' is after the 'End Time'." & _
                                                       CRLF & CRLF
-                        tm_typ += " Please correct this before exiting this record."
+                        wrkStr += " Please correct this before exiting this record."
 
-                        ShowMsg(tm_typ, "Inconsistent Data")
+                        ShowMsg(wrkStr, "Inconsistent Data")
                     End If
                 End If
 
@@ -124,15 +124,15 @@ Partial Public Class VisitDtl
 
             Else
                 If cProc.Proc_End = newTime Then Exit Try
-                tm_typ = txt_ProcStart.Text
-                If tm_typ.Length > 0 Then
-                    bf_pfx = NAV4_DBAcc.SharedFns.FmtTime(tm_typ)
+                wrkStr = txt_ProcStart.Text
+                If wrkStr.Length > 0 Then
+                    bf_pfx = NAV4_DBAcc.SharedFns.FmtTime(wrkStr)
                     If newTime < bf_pfx Then
-                        tm_typ = "This 'End Time' is before the 'Start Time'." & _
+                        wrkStr = "This 'End Time' is before the 'Start Time'." & _
                                                       CRLF & CRLF
-                        tm_typ += " Please correct this before exiting this record."
+                        wrkStr += " Please correct this before exiting this record."
 
-                        ShowMsg(tm_typ, "Inconsistent Data")
+                        ShowMsg(wrkStr, "Inconsistent Data")
                     End If
                 End If
 
