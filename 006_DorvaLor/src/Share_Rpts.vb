@@ -7,16 +7,16 @@ Imports NAV4_DBAcc
 Partial Public Module Share_Rpts
     Public Function AddSubDir(ByVal origPath As String, ByVal subDirName As String) As String
         Dim pFolder As String = origPath
-        Dim lfilnam As String, dummy As String
-        lfilnam = ""
-        dummy = ""
+        Dim pth As String, fn As String
+        pth = ""
+        fn = ""
         ' A blank subDirName returns the path unchanged. Otherwise subDirName is inserted between
         ' the two parts returned by Split_PthFn, with exactly one backslash after the first part.
         If subDirName.Trim.Length = 0 Then Return pFolder
 
-        Call SharedFns.Split_PthFn(origPath, lfilnam, dummy)
-        If Not lfilnam.EndsWith("\") Then lfilnam &= "\"
-        pFolder = lfilnam & subDirName & "\" & dummy
+        Call SharedFns.Split_PthFn(origPath, pth, fn)
+        If Not pth.EndsWith("\") Then pth &= "\"
+        pFolder = pth & subDirName & "\" & fn
 
         AddSubDir = pFolder
     End Function
@@ -649,19 +649,19 @@ Partial Public Module Share_Rpts
     End Function
 
     Public Function fmt_TN_Lst(ByRef tnl As List(Of TxtNum), ByVal showNums As Boolean) As String
-        Dim strb As String = "", mx As Integer, mn As Integer
+        Dim strb As String = "", lowNo As Integer, highNo As Integer
         If tnl.Count = 0 Then Return strb
 
-        ' mx ends up holding the smallest Number and mn the largest, so the loop below walks the
+        ' lowNo ends up holding the smallest Number and highNo the largest, so the loop below walks the
         ' numbers in ascending order.
         For i As Integer = 0 To tnl.Count - 1
             If i = 0 Then
-                mx = tnl.Item(i).Number : mn = mx
+                lowNo = tnl.Item(i).Number : highNo = lowNo
             Else
-                If mx > tnl.Item(i).Number Then
-                    mx = tnl.Item(i).Number
-                ElseIf mn < tnl.Item(i).Number Then
-                    mn = tnl.Item(i).Number
+                If lowNo > tnl.Item(i).Number Then
+                    lowNo = tnl.Item(i).Number
+                ElseIf highNo < tnl.Item(i).Number Then
+                    highNo = tnl.Item(i).Number
                 End If
             End If
         Next i
@@ -670,7 +670,7 @@ Partial Public Module Share_Rpts
         ' Only the first entry for each number is printed, and an entry whose text matches the
         ' previously printed text, ignoring case, is skipped. The loop cost grows with the numeric
         ' range, not just the count.
-        For i As Integer = mx To mn
+        For i As Integer = lowNo To highNo
             For Each tn As TxtNum In tnl
                 If i = tn.Number Then
                     If String.Compare(inner, tn.Text, StringComparison.InvariantCultureIgnoreCase) = 0 Then Exit For 'weed out duplicates
