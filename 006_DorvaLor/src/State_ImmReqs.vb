@@ -50,8 +50,8 @@ Public Module State_ImmReqs
             ' Rules that depend only on age, grade or date come first. Any answer other than
             ' Not_Calculated is returned at once, so exemptions are never looked at for those
             ' cases.
-            Dim ages As Integer = OR_IsRequiredIn(imm_cod, age, grd, As_of_Date, full_explanation)
-            If ages <> NAV4_DBAcc.ImmVaccine.Category.Not_Calculated Then Return ages
+            Dim catg As Integer = OR_IsRequiredIn(imm_cod, age, grd, As_of_Date, full_explanation)
+            If catg <> NAV4_DBAcc.ImmVaccine.Category.Not_Calculated Then Return catg
 
             Select Case imm_cod
                 Case 1001, 1019
@@ -73,15 +73,15 @@ Public Module State_ImmReqs
                     status = OR_Category_Measles(Imms, CShort(1007), dob, grd, age, As_of_Date, full_explanation)
                     If status > NAV4_DBAcc.ImmVaccine.Category.Incomplete AndAlso status < NAV4_DBAcc.ImmVaccine.Category.Not_Reqd Then
                         Dim mumpFEx As String = ""
-                        ages = OR_Category_Mumps(Imms, CShort(1008), dob, grd, age, As_of_Date, mumpFEx)
-                        If ages > NAV4_DBAcc.ImmVaccine.Category.Incomplete AndAlso ages < NAV4_DBAcc.ImmVaccine.Category.Not_Reqd Then
-                            ages = OR_Category_Mumps(Imms, CShort(1009), dob, grd, age, As_of_Date, mumpFEx)
-                            If ages <= NAV4_DBAcc.ImmVaccine.Category.Incomplete OrElse ages >= NAV4_DBAcc.ImmVaccine.Category.Not_Reqd Then
-                                status = ages
+                        catg = OR_Category_Mumps(Imms, CShort(1008), dob, grd, age, As_of_Date, mumpFEx)
+                        If catg > NAV4_DBAcc.ImmVaccine.Category.Incomplete AndAlso catg < NAV4_DBAcc.ImmVaccine.Category.Not_Reqd Then
+                            catg = OR_Category_Mumps(Imms, CShort(1009), dob, grd, age, As_of_Date, mumpFEx)
+                            If catg <= NAV4_DBAcc.ImmVaccine.Category.Incomplete OrElse catg >= NAV4_DBAcc.ImmVaccine.Category.Not_Reqd Then
+                                status = catg
                                 full_explanation = mumpFEx
                             End If
                         Else
-                            status = ages
+                            status = catg
                             full_explanation = mumpFEx
                         End If
                     End If
@@ -845,12 +845,12 @@ Public Module State_ImmReqs
 
             Dim dtes As Collection(Of Date) = ImmReqs.Get_Reqs(imm_cod).Get_Dates(Imms, CShort(18), As_of_Date, dob)
             Dim year_after_birth As Date = dob.AddYears(1)
-            Dim dose_limit As Integer = dtes.Count
+            Dim doseCnt As Integer = dtes.Count
 
-            Select Case dose_limit
+            Select Case doseCnt
                 Case >= 3
                     ret_code = NAV4_DBAcc.ImmVaccine.Category.Complete
-                    full_explanation = "Complete (" & dose_limit.ToString & " doses)"
+                    full_explanation = "Complete (" & doseCnt.ToString & " doses)"
 
                 Case 2
                     ' The 24-day gap is the 28 days in the comment below, less the four-day
@@ -861,7 +861,7 @@ Public Module State_ImmReqs
                         If dtes.Item(0).AddDays(24) <= dtes.Item(1) Then
                             ' 2nd at least 28 dys after 1st
                             ret_code = NAV4_DBAcc.ImmVaccine.Category.Complete
-                            full_explanation = "Complete (" & dose_limit.ToString & " doses)"
+                            full_explanation = "Complete (" & doseCnt.ToString & " doses)"
                         ElseIf grd < 0 Then
                             ret_code = NAV4_DBAcc.ImmVaccine.Category.Up_To_Date
                             full_explanation = "Up-to-date (before K)"
@@ -956,12 +956,12 @@ Public Module State_ImmReqs
                     End If
                 Next
             End If
-            Dim dose_limit As Integer = dtes.Count
+            Dim doseCnt As Integer = dtes.Count
 
-            Select Case dose_limit
+            Select Case doseCnt
                 Case >= 2
                     ret_code = NAV4_DBAcc.ImmVaccine.Category.Complete
-                    full_explanation = "Complete (" & dose_limit.ToString & " doses)"
+                    full_explanation = "Complete (" & doseCnt.ToString & " doses)"
                 Case 1
                     ' A single remaining dose completes mumps only if it falls on or after the
                     ' cut-off.
