@@ -567,27 +567,27 @@ Partial Public Module Share_Rpts
         Return Get_Screener_Name(scrn, cur_Schl, False)
     End Function
     Public Function Get_Screener_Name(ByRef scrn As Screening, cur_Schl As Short, allowBlank As Boolean) As String
-        Dim ans, trx As String
+        Dim ans, inits As String
 
-        trx = scrn.Administered_By.Trim
+        inits = scrn.Administered_By.Trim
         Dim sSch As Short = scrn.School_No
         ' A school number outside 1 to 999 is replaced by the current school.
         If sSch < 1 OrElse sSch > 999 Then sSch = cur_Schl
         ' A blank screener falls back to the local school's nurse initials. This happens only when
         ' the screening has no school or matches the current school, and the current school is the
         ' local one.
-        If trx.Length = 0 Then
+        If inits.Length = 0 Then
             If scrn.School_No < 1 OrElse cur_Schl = scrn.School_No Then
                 If cur_Schl = Lcl_School.School_No Then
-                    trx = Lcl_School.Nurse_Initials
+                    inits = Lcl_School.Nurse_Initials
                     sSch = Lcl_School.School_No
                 End If
             End If
         End If
-        ans = All_Users.Find_Rec_Anywhere(sSch, trx).User_Name
+        ans = All_Users.Find_Rec_Anywhere(sSch, inits).User_Name
         ' If no user name is found, the initials are returned unless allowBlank is True.
         If ans.Length = 0 AndAlso Not allowBlank Then
-            ans = trx
+            ans = inits
         End If
         Return ans
 

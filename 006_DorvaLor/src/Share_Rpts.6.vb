@@ -539,13 +539,13 @@ Partial Public Module Share_Rpts
         '=========================================================================================================================
 
         Dim rslt, dt1Str, dt2Str, NewTxt, result1, result2 As String
-        Dim ptr, bdyPtr1, bdyPtr2, imd As Integer
+        Dim ptr, bdyPtr1, bdyPtr2, noticeNo As Integer
         Dim nt As String
 
         Dim StudScrn As Screening = Nothing
         Dim lstNots As ImmuNots
         Dim studNotice As ImmuNotc = Nothing
-        Dim indx, lstTpe As Integer
+        Dim indx, entryIdx As Integer
         Dim parsedScrn As String = "", scrnIndx As Integer
 
         result1 = ""
@@ -557,12 +557,12 @@ Partial Public Module Share_Rpts
         If scrnData.Length > 0 Then
             ' scrnData must be a whole-number notice number. 0 picks the latest screening notice,
             ' marked by a leading "*" in its Immunizations text.
-            imd = CInt(scrnData)
+            noticeNo = CInt(scrnData)
             lstNots = New ImmuNots
             studNotice = New ImmuNotc
             lstNots.Get_Notices(StudRec.Student_Key)
 
-            If imd = 0 AndAlso lstNots.Count > 0 Then
+            If noticeNo = 0 AndAlso lstNots.Count > 0 Then
                 'Default to last added defect notice.
                 For indx = lstNots.Count - 1 To 0 Step -1
                     ' Keeps the "*" notice with the highest Notice_No, wherever it sits in the
@@ -573,7 +573,7 @@ Partial Public Module Share_Rpts
             Else
                 'Find the request notice
                 For indx = 0 To lstNots.Count - 1
-                    If lstNots(indx).Notice_No = imd Then
+                    If lstNots(indx).Notice_No = noticeNo Then
                         studNotice = lstNots(indx)
                         Exit For
                     End If
@@ -702,15 +702,15 @@ Partial Public Module Share_Rpts
                 nt = nt.Substring(1)
                 Dim scrns() As String = nt.Split(";"c)
 
-                For lstTpe = 0 To scrns.GetUpperBound(0)
-                    nt = scrns(lstTpe)    '"VISUAL_DR_REFERRALS|currDate"
+                For entryIdx = 0 To scrns.GetUpperBound(0)
+                    nt = scrns(entryIdx)    '"VISUAL_DR_REFERRALS|currDate"
                     bdyPtr1 = nt.IndexOf("|"c)
                     ' An entry without "|" is skipped.
                     If bdyPtr1 > -1 Then dt2Str = nt.Substring(bdyPtr1 + 1).Trim Else Continue For
 
                     ' Only the last entry may be a placeholder; a non-date there adds the
                     ' over-limit note instead of screening data.
-                    If lstTpe = scrns.GetUpperBound(0) AndAlso Not IsDate(dt2Str) Then
+                    If entryIdx = scrns.GetUpperBound(0) AndAlso Not IsDate(dt2Str) Then
                         'This is a placeholder notice
                         result2 &= CRLF & CRLF & "NOTE: Number of screening notices exceeds limit; not all screening notices have been included!"
                         Continue For
@@ -760,7 +760,7 @@ Partial Public Module Share_Rpts
                         ' A block already present in the output is not added again.
                         If Not result2.Contains(nt) Then result2 &= nt
                     Loop
-                Next lstTpe
+                Next entryIdx
 
                 ' Line breaks always become RTF paragraphs here, even when the template does not
                 ' start with {\rtf.

@@ -44,7 +44,7 @@ Public Class clsIAcanthosisAntes
     End Sub
 
     Public Overrides Function GetSQLStatement(ByVal typ As Integer) As String
-        Dim ss As String, ky As String, ND As String, D1 As String
+        Dim ss As String, ky As String, whereStr As String, unionStr As String
 
         ss = ""
 
@@ -73,9 +73,9 @@ Public Class clsIAcanthosisAntes
 
                 ' Grouping by every selected column, with Max(Screening_Date), gives one row per
                 ' student carrying the latest acanthosis screening date.
-                ND = sqlClause_Where
-                If ND.Length = 0 Then ND = "Where " Else ND = ND & " And "
-                ss = ss & ND
+                whereStr = sqlClause_Where
+                If whereStr.Length = 0 Then whereStr = "Where " Else whereStr = whereStr & " And "
+                ss = ss & whereStr
 
                 'Build Antes (without the year started in the where statement)
                 ss = ss & "(" & ST & ".Screening_Type = 'Acanthosis'"
@@ -86,20 +86,20 @@ Public Class clsIAcanthosisAntes
                 ' The second branch must keep the first branch's column count and order: ten
                 ' columns, with Yr_Started_K eighth to match its place in Select_String. Distinct
                 ' reduces it to one otherwise-null row per Yr_Started_K value above 1980.
-                D1 = RptStuf.CRLF & "UNION" & RptStuf.CRLF
+                unionStr = RptStuf.CRLF & "UNION" & RptStuf.CRLF
 
                 'add in the 2nd table. I use the Health History again for the fields.
-                D1 = D1 & "Select Distinct Null, Null as Last_Name, Null as First_Name, Null as Middle_Initial, " & _
+                unionStr = unionStr & "Select Distinct Null, Null as Last_Name, Null as First_Name, Null as Middle_Initial, " & _
                             "Null, Null, Null, " & MT & ".Yr_Started_K," & _
                             " Null, Null as Screening_Date"
-                D1 = D1 & " " & sqlClause_From & " "
+                unionStr = unionStr & " " & sqlClause_From & " "
 
-                D1 = D1 & ND
+                unionStr = unionStr & whereStr
 
                 'and add in the last batch of Students and year started
-                D1 = D1 & MT & ".Yr_Started_K > 1980"
+                unionStr = unionStr & MT & ".Yr_Started_K > 1980"
 
-                ss = ss & D1
+                ss = ss & unionStr
 
                 ky = sqlClause_OrderBy
                 If ky.Length = 0 Then
