@@ -323,7 +323,6 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 
 	Private Function Get_ListCodes(ByVal tblName As String, ByVal colName As String, ByVal vals As String) As String
 		Dim mdat As String = ""
-		Dim mfltr As Integer
 
 		Select Case tblName.ToUpper
 		Case "IHPS"
@@ -352,7 +351,7 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 			If colName.ToUpper = "IMMUNIZ_CODE" Then
 				If Immunz_All Is Nothing OrElse Immunz_All.Count = 0 Then
 					Immunz_All = New St_Immunz
-					mfltr = Immunz_All.Load_col("", NA_Globals.DBType)
+					Immunz_All.Load_col("", NA_Globals.DBType)
 				End If
 				For Each mval As String In vals.Replace("]", "").Split("[")
 					If mval.Length > 0 Then
@@ -372,7 +371,7 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 			If colName.ToUpper = "MED_KEY" Then
 				If MedsLst_All Is Nothing OrElse MedsLst_All.Count = 0 Then
 					MedsLst_All = New MedsList
-					mfltr = MedsLst_All.Load_col("", NA_Globals.DBType)
+					MedsLst_All.Load_col("", NA_Globals.DBType)
 				End If
 				For Each mval As String In vals.Replace("]", "").Split("[")
 					If mval.Length > 0 Then
@@ -455,11 +454,11 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 					Teacherlst_All = New Teachers
 					Dim mschls As String = allSchls.ListofActiveSchools
 					If mschls.Length > 0 Then
-						mfltr = Teacherlst_All.Load_col("School_No IN(" & mschls & ")", False, NA_Globals.DBType)
+						Teacherlst_All.Load_col("School_No IN(" & mschls & ")", False, NA_Globals.DBType)
 					ElseIf Lcl_School.School_No > 0 AndAlso Lcl_School.School_No < 999 Then
-						mfltr = Teacherlst_All.Load_col("School_No = " & Lcl_School.School_No.ToString, False, NA_Globals.DBType)
+						Teacherlst_All.Load_col("School_No = " & Lcl_School.School_No.ToString, False, NA_Globals.DBType)
 					Else
-						mfltr = Teacherlst_All.Load_col("", False, NA_Globals.DBType)
+						Teacherlst_All.Load_col("", False, NA_Globals.DBType)
 					End If
 				End If
 				For Each mval As String In vals.Replace("]", "").Split("[")
@@ -494,11 +493,11 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 					Teacherlst_All = New Teachers
 					Dim mschls As String = allSchls.ListofActiveSchools
 					If mschls.Length > 0 Then
-						mfltr = Teacherlst_All.Load_col("School_No IN(" & mschls & ")", False, NA_Globals.DBType)
+						Teacherlst_All.Load_col("School_No IN(" & mschls & ")", False, NA_Globals.DBType)
 					ElseIf Lcl_School.School_No > 0 AndAlso Lcl_School.School_No < 999 Then
-						mfltr = Teacherlst_All.Load_col("School_No = " & Lcl_School.School_No.ToString, False, NA_Globals.DBType)
+						Teacherlst_All.Load_col("School_No = " & Lcl_School.School_No.ToString, False, NA_Globals.DBType)
 					Else
-						mfltr = Teacherlst_All.Load_col("", False, NA_Globals.DBType)
+						Teacherlst_All.Load_col("", False, NA_Globals.DBType)
 					End If
 				End If
 				For Each mval As String In vals.Replace("]", "").Split("[")
