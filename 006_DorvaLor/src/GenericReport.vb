@@ -879,9 +879,7 @@ Imports NAV4_DBAcc.SharedFns
                         If IsDBNull(recSet.Item(0)) Then
                             prvRslt = 0
                         Else
-                            Dim rcntTxt As String = recSet.Item(0).ToString
-
-                            prvRslt = ParseInt(rcntTxt, 0)
+                            prvRslt = ParseInt(recSet.Item(0).ToString, 0)
                         End If
                     End If
                 Else

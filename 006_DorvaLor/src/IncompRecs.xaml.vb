@@ -178,8 +178,7 @@ Public Class IncompRecs
             txt_Assess_Date.Text = Date.Today.ToString("M/d/yy")
         End If
         If txt_StartDate.Text.Trim.Length = 0 Then
-            Dim recentDt As Date = Get_RecentStartDate()
-            txt_StartDate.Text = recentDt.ToString("M/d/yy")
+            txt_StartDate.Text = Get_RecentStartDate().ToString("M/d/yy")
         End If
 
         lbl_NoImms.Visibility = SetVisibility("I")
@@ -337,8 +336,7 @@ Public Class IncompRecs
     End Sub
 
     Private Sub txt_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.DependencyPropertyChangedEventArgs) Handles txt_Assess_Date.IsMouseCaptureWithinChanged, txt_StartDate.IsMouseCaptureWithinChanged, txt_StopDate.IsMouseCaptureWithinChanged
-        Dim txt As TextBox = CType(sender, TextBox)
-        MouseClickInTextbox(txt)
+        MouseClickInTextbox(CType(sender, TextBox))
     End Sub
 
     Private Sub txt_Assess_Date_GotFocus(sender As Object, e As RoutedEventArgs) Handles txt_Assess_Date.GotFocus

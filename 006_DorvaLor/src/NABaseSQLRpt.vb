@@ -130,8 +130,7 @@ Public Class NABaseSQLRpt
             drSub = RptStuf.DB_Access.Run_SQL_Select(RptStuf.NA_Globals.DBType, SQLstmt)
 
             ' then load the SQL fields collection
-            Dim z As Integer = drSub.FieldCount - 1
-            For sPos = 0 To z
+            For sPos = 0 To drSub.FieldCount - 1
                 ' FetchData finds each field by these same column names, so the two lists must
                 ' match.
                 Me.Fields.Add(drSub.GetName(sPos))
@@ -154,8 +153,7 @@ Public Class NABaseSQLRpt
                 eArgs.EOF = True
             Else
                 Dim i As Integer
-                Dim z As Integer = drSub.FieldCount - 1
-                For i = 0 To z
+                For i = 0 To drSub.FieldCount - 1
                     ' Every value is stored as text, and a DBNull becomes an empty string.
                     Fields(drSub.GetName(i)).Value = drSub(i).ToString
                 Next

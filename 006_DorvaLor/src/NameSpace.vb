@@ -56,8 +56,7 @@ Public Class clsIIncompCnts
                 End If
                 ' The order clause goes to DistinctWithSort because SQL Server rejects ORDER BY
                 ' columns that are missing from a Select Distinct list.
-                Dim Select_Stmt As String = "Select Distinct " & Share_Rpts.DistinctWithSort(Me.Select_String, oBy)
-                Retrn = "" & Select_Stmt & " " & Me.sqlClause_From & " " & RptStuf.SQL_Stmt_Get(Me) & oBy
+                Retrn = "Select Distinct " & Share_Rpts.DistinctWithSort(Me.Select_String, oBy) & " " & Me.sqlClause_From & " " & RptStuf.SQL_Stmt_Get(Me) & oBy
         End Select
 
         Return Retrn

@@ -1145,8 +1145,7 @@ Public Class PrtRpt
     Private Sub Opt_Exts_Checked(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Opt_Exts_7.Checked, Opt_Exts_5.Checked, Opt_Exts_4.Checked, Opt_Exts_3.Checked, Opt_Exts_2.Checked, Opt_Exts_0.Checked, Opt_Exts_1.Checked
         If Not StartUp_ShutDown Then
             Dim cntrl As RadioButton = CType(eventSender, RadioButton)
-            Dim typ As String = cntrl.Name.Substring(cntrl.Name.Length - 1)
-            Dim rptNo As Integer = CInt(typ)
+            Dim rptNo As Integer = CInt(cntrl.Name.Substring(cntrl.Name.Length - 1))
 
             If cntrl.IsChecked Then
                 Dim ext As String

@@ -663,8 +663,7 @@ Partial Public Module Share_Rpts
          If NA_Globals.IsAdministrator Then
             sqlx &= " Where School_No = 999"
          Else
-            Dim cntStr = NA_Globals.ConnectionStringMain
-            Dim ID As String = Get_ParmVal(cntStr, "User ID", ";")
+            Dim ID As String = Get_ParmVal(NA_Globals.ConnectionStringMain, "User ID", ";")
             ' The SQL user ID comes from the connection string, or the Windows user name when it
             ' is blank.
             If ID.Trim.Length = 0 Then ID = Environment.UserName

@@ -64,8 +64,7 @@ Partial Public Class clsSQL_Tables
         ' Empty input gives an empty result. Otherwise the first entry is taken as the main table
         ' and stays in the list.
         If tblList.Count = 0 Then Return New Collection(Of String)
-        Dim strMainTbl As String = tblList(0)
-        Return Get_Tables_Needed(strMainTbl, tblList)
+        Return Get_Tables_Needed(tblList(0), tblList)
 
     End Function
 
