@@ -1438,7 +1438,7 @@ Public Module State_ImmReqs
                                 ' A negative dose number marks a dose of a grouped code, not the
                                 ' code being judged. Later checks use the sign to tell the two
                                 ' apart and Math.Abs to get the number back.
-                                doses.Add(CShort(-.Treatment_No))
+                                doses.Add(-.Treatment_No)
                             End If
                             dates.Add(.Immunized_On)
 
