@@ -1130,23 +1130,23 @@ Public Module State_ImmReqs
         ' full_explanation is overwritten only for 1 to 9. Any other result keeps the text left by
         ' the last vaccine checked.
         Select Case caseNum
-            Case 1
+            Case NAV4_DBAcc.ImmVaccine.Category.Temp_Ex
                 full_explanation = "Temp Med Ex"
-            Case 2
+            Case NAV4_DBAcc.ImmVaccine.Category.Non_Med
                 full_explanation = "Non Med Ex"
-            Case 3
+            Case NAV4_DBAcc.ImmVaccine.Category.Insufficient
                 full_explanation = "Insufficient"
-            Case 4
+            Case NAV4_DBAcc.ImmVaccine.Category.Incomplete
                 full_explanation = "Incomplete"
-            Case 5
+            Case NAV4_DBAcc.ImmVaccine.Category.Up_To_Date
                 full_explanation = "Up-to-date"
-            Case 6
+            Case NAV4_DBAcc.ImmVaccine.Category.Complete
                 full_explanation = "Complete"
-            Case 7
+            Case NAV4_DBAcc.ImmVaccine.Category.No_Record
                 full_explanation = "No record"
-            Case 8
+            Case NAV4_DBAcc.ImmVaccine.Category.Not_Reqd
                 full_explanation = "Not required"
-            Case 9
+            Case NAV4_DBAcc.ImmVaccine.Category.Perm_Med
                 full_explanation = "Perm Med Ex"
         End Select
 
