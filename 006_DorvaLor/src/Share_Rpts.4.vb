@@ -25,7 +25,7 @@ Partial Public Module Share_Rpts
         ' Also reused to receive the two parts of a blood pressure reading from BP_Parse.
         Dim pcent As String = "", z_value As String = "" ' Used to load the percentile and Z-value from the "INTERPOLATED" Table
 
-        Dim Z_Score As Decimal
+        Dim pctile As Decimal
         Dim arr_ht_wt() As String
         Dim ht_wt As HtsWts
 
@@ -68,17 +68,17 @@ Partial Public Module Share_Rpts
                                        ParseDbl("0" & arr_ht_wt(1)), pcent, z_value, "")
                 ' A percentile that cannot be read becomes 0, which sends control to the z_value
                 ' text checks below.
-                Z_Score = CDec(ParseDbl(pcent.Replace("%", ""), 0)) ' Extract NUMERIC value
+                pctile = CDec(ParseDbl(pcent.Replace("%", ""), 0)) ' Extract NUMERIC value
                 ' With y = 25, a weight at or below the 25th or at or above the 75th percentile is
                 ' flagged: 2 below the 50th, otherwise 1.
-                If (100 - y <= Z_Score OrElse Z_Score <= y) AndAlso Z_Score <> 0 Then
+                If (100 - y <= pctile OrElse pctile <= y) AndAlso pctile <> 0 Then
                     ' Borderline or Abnormal
-                    If Z_Score < 50 Then
+                    If pctile < 50 Then
                         code_value = 2
                     Else
                         code_value = 1
                     End If
-                ElseIf Z_Score = 0 Then
+                ElseIf pctile = 0 Then
                     ' If Zero then look to see modifying text
                     If z_value = "100%" Then ' If above 95%ile then 2
                         code_value = 2
@@ -90,17 +90,17 @@ Partial Public Module Share_Rpts
                 ' Check the Height
                 ht_wt.InterpolateStats(gndr, CShort(age \ 12), age Mod 12, "H",
                            ParseDbl("0" & arr_ht_wt(0)), pcent, z_value, "")
-                Z_Score = CDec(ParseDbl(pcent.Replace("%", ""), 0)) ' Extract NUMERIC value
-                If (100 - x <= Z_Score OrElse Z_Score <= x) AndAlso Z_Score <> 0 Then
+                pctile = CDec(ParseDbl(pcent.Replace("%", ""), 0)) ' Extract NUMERIC value
+                If (100 - x <= pctile OrElse pctile <= x) AndAlso pctile <> 0 Then
                     ' Borderline or Abnormal
-                    If Z_Score < 50 Then
+                    If pctile < 50 Then
                         ' Height uses 3 and 6 so the sum with the weight code stays unique, e.g.
                         ' low weight (2) + high height (3) = 5.
                         code_value = code_value + 6
                     Else
                         code_value = code_value + 3
                     End If
-                ElseIf Z_Score = 0 Then
+                ElseIf pctile = 0 Then
                     ' If Zero then look to see modifying text
                     If z_value = "100%" Then ' If above 95%ile then 6
                         code_value = code_value + 6

@@ -621,7 +621,7 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 	End Function  'NumericListText
 
 	Private Function Groups() As List(Of Integer)
-		Dim mgrp As Integer = -1, mstr, mindx As String
+		Dim mgrp As Integer = -1, mstr, mgrpKey As String
 
 		Groups = New List(Of Integer)
 		If Count() = 0 Then Exit Function
@@ -633,15 +633,15 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 		mstr = "Init"
 		For mndx As Integer = 0 To Count() - 1
 			With Me.Item(mndx)
-				mindx = .TableName & ":" & .ColumnName
+				mgrpKey = .TableName & ":" & .ColumnName
 				Select Case .DataType
 				Case sqlItem.sqlItemDataType.StringList, sqlItem.sqlItemDataType.StringList1, sqlItem.sqlItemDataType.NumericList
-					mindx &= ":" & mndx.ToString
+					mgrpKey &= ":" & mndx.ToString
 				End Select
 
-				If mndx > 0 AndAlso mstr = mindx Then
+				If mndx > 0 AndAlso mstr = mgrpKey Then
 				Else
-					mgrp += 1 : mstr = mindx
+					mgrp += 1 : mstr = mgrpKey
 				End If
 				Groups.Add(mgrp)
 			End With
