@@ -918,14 +918,14 @@ Public Class PrtRpt
                 Case "lv_Emails"
                     ' Clicking an address copies it, without its prefix, into the entry box. The
                     ' Keep/Remove button then follows whether the address is a stored one.
-                    Dim ta As String = CType(e.OriginalSource, CheckBox).Content.ToString.Trim
-                    If ta.StartsWith("[Stored]") Then
+                    Dim addrTxt As String = CType(e.OriginalSource, CheckBox).Content.ToString.Trim
+                    If addrTxt.StartsWith("[Stored]") Then
                         cmd_KeepRemv.Content = "Remove this e-mail address from stored list"
                     Else
                         cmd_KeepRemv.Content = "Keep this e-mail address for future use"
                     End If
-                    ta = RemoveLeaderText(ta)
-                    txt_AddAddress.Text = ta
+                    addrTxt = RemoveLeaderText(addrTxt)
+                    txt_AddAddress.Text = addrTxt
                     lv_Sort(lv_Emails, "Just_re-Sort")
             End Select
         End If

@@ -36,14 +36,14 @@ Partial Public Module Share_Rpts
                Get_SlidingScaleTbl = "Insulin doses are automatically calculated by pump."
             Else
                Dim rangArray = sclz.Item(0).Range_Amts.Split("~"c)
-               Dim arvl As String
+               Dim rangeTxt As String
                For rx = 0 To rangArray.Length - 1
-                  arvl = rangArray(rx)
+                  rangeTxt = rangArray(rx)
                   ' Each "~"-separated range becomes its own line, so "70-150" is shown as "70 -
                   ' 150" and ">" as " >> ".
-                  arvl = arvl.Replace("-", " - ").Replace(">", " >> ")
+                  rangeTxt = rangeTxt.Replace("-", " - ").Replace(">", " >> ")
                   If Get_SlidingScaleTbl.Length > 0 Then Get_SlidingScaleTbl &= CRLF
-                  Get_SlidingScaleTbl &= arvl
+                  Get_SlidingScaleTbl &= rangeTxt
                Next
                If .BG_Target > 0 Then
                   If Get_SlidingScaleTbl.Length > 0 Then Get_SlidingScaleTbl &= CRLF

@@ -35,11 +35,11 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 
 		With sqlItm
 			If .Translate Then
-				Dim mdata, msql As String, imped As Boolean = False
+				Dim mdata, msql As String, hasImpAssess As Boolean = False
 				mdata = .DataSelected
 
 				If .TableName.ToUpper = "VISIT_SPECIAL" AndAlso mdata.Contains("[Impairment Assessment]") Then
-					imped = True
+					hasImpAssess = True
 					mdata = mdata.Replace("[Impairment Assessment]", "")
 				End If
 
@@ -64,7 +64,7 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 						colName = "(" & colName & " Is Not Null And " & colName & " > 0)"
 					End If
 				End If
-				If imped = True Then
+				If hasImpAssess = True Then
 					msql = Table_Abbr("Visit_ImpAssess") & ".Student_Key > 0"
 					If mdata.Length = 0 Then
 						colName = msql
