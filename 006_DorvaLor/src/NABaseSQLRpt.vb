@@ -116,11 +116,10 @@ Public Class NABaseSQLRpt
                 strCnt = SQLstmt
             End If
             strCnt = "Select count(*) From (" + strCnt + ") as tmp"
-            Dim nowis As String = "0"
             Dim cntRslt As String = RptStuf.DB_Access.ScalarResult(RptStuf.NA_Globals.DBType, strCnt)
             ' The leading "0" means an empty count result still gives the text "0" instead of an
             ' empty string.
-            strCnt = nowis + cntRslt.Trim
+            strCnt = "0" + cntRslt.Trim
 
             Dim tmpCnt As Integer = SharedFns.ParseInt(strCnt)
             ' A count of zero or less leaves drSub as Nothing, so the report gets no fields and no

@@ -1466,7 +1466,6 @@ Public Class PrtRpt
         Try
             Dim toAddrs() As String
             Dim indx As Integer
-            Dim SmptPort As Integer
 
             Dim MyEmail As New EmailOut(True)
             With MyEmail
@@ -1520,8 +1519,7 @@ Public Class PrtRpt
                     .MailServer = smptServ
                     .MailServer_ID = smptID
                     .MailServer_Password = smptPswd
-                    SmptPort = ParseInt(defPort)
-                    .SMTP_Port = SmptPort
+                    .SMTP_Port = ParseInt(defPort)
                     .EnableSSL = False
                 End If
             End With

@@ -691,7 +691,6 @@ Partial Public Module Share_Rpts
       Static tblHtWts As HtsWts = Nothing
       Dim nxt As Integer
       Dim mosFrct As Double
-      Dim calcFlt As Double
       If tblHtWts Is Nothing Then
          tblHtWts = New HtsWts
       Else
@@ -723,8 +722,7 @@ Partial Public Module Share_Rpts
                outSmallPct = (100 - nxt).ToString & "%"
             End If
             If IsNumeric(outAvg) AndAlso IsNumeric(tmpAvg) Then
-               calcFlt = ParseDbl(outAvg) + (mosFrct * (ParseDbl(tmpAvg) - ParseDbl(outAvg)))
-               outAvg = RoundNum(calcFlt, 0.25).ToString
+               outAvg = RoundNum(ParseDbl(outAvg) + (mosFrct * (ParseDbl(tmpAvg) - ParseDbl(outAvg))), 0.25).ToString
             End If
          End If
       End If

@@ -11,11 +11,8 @@ Public Class sqlItems : Inherits List(Of sqlItem)
 			Return lclName
 		End Get
 		Set(ByVal NewVal As String)
-			Dim mlen As Integer
-
 			NewVal = NewVal.Trim
-			mlen = NewVal.Length
-			If mlen > 32 Then
+			If NewVal.Length > 32 Then
 				NewVal = NewVal.Substring(0, 32)
 			End If
 			lclName = NewVal
