@@ -11,7 +11,7 @@ Public Class ViewRpt
     Dim lastLeft As Integer = 0
 	Dim lastHt As Integer = 0
 	Dim lastWid As Integer = 0
-    Dim rpt3 As New NABaseRpt
+    Dim rpt As New NABaseRpt
 
     Public Sub New()
         InitializeComponent()
@@ -25,7 +25,7 @@ Public Class ViewRpt
 
 	Private Sub ViewRpt_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         SetRptLocation()
-        arViewer.LoadDocument(rpt3.Document)
+        arViewer.LoadDocument(rpt.Document)
     End Sub
 
 	''' <summary>
@@ -33,10 +33,10 @@ Public Class ViewRpt
 	''' </summary>
 	Public Property AR_Report() As NABaseRpt
 		Get
-			Return rpt3
+			Return rpt
 		End Get
 		Set(ByVal Value As NABaseRpt)
-			rpt3 = Value
+			rpt = Value
 		End Set
     End Property
 
