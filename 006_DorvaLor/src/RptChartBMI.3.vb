@@ -21,15 +21,15 @@ Partial Public Class RptChartBMI
     ''' </summary>
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
 
-        Dim idx, i2 As Integer
-        Dim t0 As String
-        Dim t1 As Date
-        Dim t2 As String
+        Dim idx, ageMos As Integer
+        Dim nameTxt As String
+        Dim dob As Date
+        Dim imgPath As String
         Dim boy As Boolean
-        Dim t3, t4, t5 As String
-        Dim vm, t6, t7 As String
-        Dim lm, tp, tm As Double
-        Dim lp, tq As Single
+        Dim dateTxt, wtTxt, htTxt As String
+        Dim bmiTxt, notesTxt, ageTxt As String
+        Dim ht, wt, bmi As Double
+        Dim ptX, ptY As Single
 
         Try
             ' Once every key has been used, tell the report engine to stop producing detail
@@ -43,30 +43,30 @@ Partial Public Class RptChartBMI
                 Detail.Visible = True
                 ' Fills the section only when the key matches exactly one student.
                 If 1 = tStudnts.Load_col("Student_Key = " & stdList(stdIdx).ToString, False) Then
-                    t0 = tStudnts(0).FullName(False)                'Get Students name and format
-                    t1 = tStudnts(0).Date_of_Birth
+                    nameTxt = tStudnts(0).FullName(False)                'Get Students name and format
+                    dob = tStudnts(0).Date_of_Birth
                     ' DOB is shown with a two-digit year, such as 3/7/09.
-                    t0 &= "   DOB: " & t1.ToString("M/d/yy")
-                    txt_Name.Text = t0
+                    nameTxt &= "   DOB: " & dob.ToString("M/d/yy")
+                    txt_Name.Text = nameTxt
 
                     ' Option Compare Text makes this test case-insensitive, so "m" also selects
                     ' the boys' chart. Any other value, including blank, selects the girls' chart.
                     If tStudnts(0).Gender = "M" Then
                         boy = True
-                        t2 = chartPath & "BoysBMI.jpg"
+                        imgPath = chartPath & "BoysBMI.jpg"
                     Else
                         boy = False
-                        t2 = chartPath & "GirlsBMI.jpg"
+                        imgPath = chartPath & "GirlsBMI.jpg"
                     End If
                     ' Reads the image file only when the chart changes from the previous student.
                     ' A run of same-gender students loads it once.
-                    If t2 <> chartFile Then     'Image does not need to be set on sequential reports
+                    If imgPath <> chartFile Then     'Image does not need to be set on sequential reports
                         ' Image.FromFile throws when the file is missing. That exception is caught
                         ' below, and the section for this student is not finished.
                         Dim oldImg As System.Drawing.Image = Img_Chart.Image
-                        Img_Chart.Image = System.Drawing.Image.FromFile(t2)
+                        Img_Chart.Image = System.Drawing.Image.FromFile(imgPath)
                         If oldImg IsNot Nothing Then oldImg.Dispose()
-                        chartFile = t2
+                        chartFile = imgPath
                     End If
                     ' Every row and point is blanked first. Otherwise a student with fewer
                     ' screenings would show the previous student's leftover rows and dots.
@@ -183,208 +183,208 @@ Partial Public Class RptChartBMI
 
                             ' Dates before 1/3/1900 count as no date and print blank.
                             If .Screening_Date < #1/3/1900# Then
-                                t3 = ""
+                                dateTxt = ""
                             Else
-                                t3 = .Screening_Date.ToString("M/dd/yy")
+                                dateTxt = .Screening_Date.ToString("M/dd/yy")
                             End If
 
-                            ' Fills lm with height and tp with weight. The BMI formula below
+                            ' Fills ht with height and wt with weight. The BMI formula below
                             ' treats them as inches and pounds.
-                            .HtWtParse(lm, tp)         ' Height and weight of this screening
-                            ' t5 holds height and t4 holds weight. They are placed into the Ht and
+                            .HtWtParse(ht, wt)         ' Height and weight of this screening
+                            ' htTxt holds height and wtTxt holds weight. They are placed into the Ht and
                             ' Wt boxes to match.
-                            t5 = lm.ToString
-                            t4 = tp.ToString
+                            htTxt = ht.ToString
+                            wtTxt = wt.ToString
                             ' The result is treated as whole months, because it is split into
                             ' years and months with \ 12 and Mod 12.
-                            i2 = SharedFns.Calc_Age(t1, .Screening_Date)
-                            ' Ages above 240 months print blank. Only the text is affected: i2
+                            ageMos = SharedFns.Calc_Age(dob, .Screening_Date)
+                            ' Ages above 240 months print blank. Only the text is affected: ageMos
                             ' keeps its full value, so the X position below still uses it.
-                            If i2 > 240 Then
-                                t7 = ""
+                            If ageMos > 240 Then
+                                ageTxt = ""
                             Else
                                 ' Ages from 217 to 240 months print as 18 years plus the leftover
                                 ' months. For example, 230 becomes 216 + 2 and prints "18y 2m".
                                 ' The clamped value also feeds the X position.
-                                If i2 > 216 Then i2 = 216 + (i2 Mod 12)
-                                t7 = (i2 \ 12).ToString & "y " & (i2 Mod 12).ToString("0") & "m"
+                                If ageMos > 216 Then ageMos = 216 + (ageMos Mod 12)
+                                ageTxt = (ageMos \ 12).ToString & "y " & (ageMos Mod 12).ToString("0") & "m"
                             End If
-                            t6 = .Notes
+                            notesTxt = .Notes
                         End With
 
                         ' Heights of 1 or less would make the division meaningless or divide by
                         ' zero, so BMI is set to 0 and prints as "0.0".
-                        If lm > 1.0 Then             'math requires we have a height
+                        If ht > 1.0 Then             'math requires we have a height
                             ' Converts pounds to kilograms and inches to metres before dividing.
                             ' For example, 100 lb at 60 in gives 45.36 kg / 1.524 m squared =
                             ' 19.53, printed as "19.5".
-                            tm = tp / 2.2046 / (lm / 39.37) ^ 2
+                            bmi = wt / 2.2046 / (ht / 39.37) ^ 2
                         Else
-                            tm = 0.0
+                            bmi = 0.0
                         End If
-                        vm = tm.ToString("##0.0")
+                        bmiTxt = bmi.ToString("##0.0")
                         ' X position is age in years / 3.05 + 0.01 - 1/24. For example, 120 months
                         ' gives 10 / 3.05 + 0.01 - 0.0417 = 3.247. These constants match the chart
                         ' image's layout, so moving or rescaling Img_Chart means recomputing them.
-                        lp = CSng((((i2 / 12.0F) / 3.05) + (1 / 100)) - (1 / 24))       ' X %
+                        ptX = CSng((((ageMos / 12.0F) / 3.05) + (1 / 100)) - (1 / 24))       ' X %
                         If boy Then
                             ' Y position is (36 - BMI) / 3.26 + 0.49 - 1/24, so a higher BMI plots
                             ' higher on the page. For example, BMI 20 gives 16 / 3.26 + 0.49 -
                             ' 0.0417 = 5.356. A BMI of 0 from a missing height lands below the
                             ' chart's lower values.
-                            tq = CSng(((36 - tm) / 3.26) + (49 / 100) - (1 / 24))   ' Y %
+                            ptY = CSng(((36 - bmi) / 3.26) + (49 / 100) - (1 / 24))   ' Y %
                         Else
-                            tq = CSng(((36 - tm) / 3.26) + (49 / 100) - (1 / 24))   ' Y %
+                            ptY = CSng(((36 - bmi) / 3.26) + (49 / 100) - (1 / 24))   ' Y %
                         End If
 
                         ' Position in Scrns decides the row. Rows 0 to 13 get text and a point, 14
                         ' gets only a point, and later screenings are skipped.
                         Select Case idx
                             Case 0
-                                Me.txt_Date0.Text = t3
-                                Me.txt_Age0.Text = t7
-                                Me.txt_Wt0.Text = t4
-                                Me.txt_Ht0.Text = t5
-                                Me.txt_BMI0.Text = vm
-                                Me.txt_Comments0.Text = t6
-                                Me.PT_0.Top = (tq)
-                                Me.PT_0.Left = (lp)
+                                Me.txt_Date0.Text = dateTxt
+                                Me.txt_Age0.Text = ageTxt
+                                Me.txt_Wt0.Text = wtTxt
+                                Me.txt_Ht0.Text = htTxt
+                                Me.txt_BMI0.Text = bmiTxt
+                                Me.txt_Comments0.Text = notesTxt
+                                Me.PT_0.Top = (ptY)
+                                Me.PT_0.Left = (ptX)
                                 Me.PT_0.Visible = True
                             Case 1
-                                Me.txt_Date1.Text = t3
-                                Me.txt_Age1.Text = t7
-                                Me.txt_Wt1.Text = t4
-                                Me.txt_Ht1.Text = t5
-                                Me.txt_BMI1.Text = vm
-                                Me.txt_Comments1.Text = t6
-                                Me.PT_1.Top = (tq)
-                                Me.PT_1.Left = (lp)
+                                Me.txt_Date1.Text = dateTxt
+                                Me.txt_Age1.Text = ageTxt
+                                Me.txt_Wt1.Text = wtTxt
+                                Me.txt_Ht1.Text = htTxt
+                                Me.txt_BMI1.Text = bmiTxt
+                                Me.txt_Comments1.Text = notesTxt
+                                Me.PT_1.Top = (ptY)
+                                Me.PT_1.Left = (ptX)
                                 Me.PT_1.Visible = True
                             Case 2
-                                Me.txt_Date2.Text = t3
-                                Me.txt_Age2.Text = t7
-                                Me.txt_Wt2.Text = t4
-                                Me.txt_Ht2.Text = t5
-                                Me.txt_BMI2.Text = vm
-                                Me.txt_Comments2.Text = t6
-                                Me.PT_2.Top = (tq)
-                                Me.PT_2.Left = (lp)
+                                Me.txt_Date2.Text = dateTxt
+                                Me.txt_Age2.Text = ageTxt
+                                Me.txt_Wt2.Text = wtTxt
+                                Me.txt_Ht2.Text = htTxt
+                                Me.txt_BMI2.Text = bmiTxt
+                                Me.txt_Comments2.Text = notesTxt
+                                Me.PT_2.Top = (ptY)
+                                Me.PT_2.Left = (ptX)
                                 Me.PT_2.Visible = True
                             Case 3
-                                Me.txt_Date3.Text = t3
-                                Me.txt_Age3.Text = t7
-                                Me.txt_Wt3.Text = t4
-                                Me.txt_Ht3.Text = t5
-                                Me.txt_BMI3.Text = vm
-                                Me.txt_Comments3.Text = t6
-                                Me.PT_3.Top = (tq)
-                                Me.PT_3.Left = (lp)
+                                Me.txt_Date3.Text = dateTxt
+                                Me.txt_Age3.Text = ageTxt
+                                Me.txt_Wt3.Text = wtTxt
+                                Me.txt_Ht3.Text = htTxt
+                                Me.txt_BMI3.Text = bmiTxt
+                                Me.txt_Comments3.Text = notesTxt
+                                Me.PT_3.Top = (ptY)
+                                Me.PT_3.Left = (ptX)
                                 Me.PT_3.Visible = True
                             Case 4
-                                Me.txt_Date4.Text = t3
-                                Me.txt_Age4.Text = t7
-                                Me.txt_Wt4.Text = t4
-                                Me.txt_Ht4.Text = t5
-                                Me.txt_BMI4.Text = vm
-                                Me.txt_Comments4.Text = t6
-                                Me.PT_4.Top = (tq)
-                                Me.PT_4.Left = (lp)
+                                Me.txt_Date4.Text = dateTxt
+                                Me.txt_Age4.Text = ageTxt
+                                Me.txt_Wt4.Text = wtTxt
+                                Me.txt_Ht4.Text = htTxt
+                                Me.txt_BMI4.Text = bmiTxt
+                                Me.txt_Comments4.Text = notesTxt
+                                Me.PT_4.Top = (ptY)
+                                Me.PT_4.Left = (ptX)
                                 Me.PT_4.Visible = True
                             Case 5
-                                Me.txt_Date5.Text = t3
-                                Me.txt_Age5.Text = t7
-                                Me.txt_Wt5.Text = t4
-                                Me.txt_Ht5.Text = t5
-                                Me.txt_BMI5.Text = vm
-                                Me.txt_Comments5.Text = t6
-                                Me.PT_5.Top = (tq)
-                                Me.PT_5.Left = (lp)
+                                Me.txt_Date5.Text = dateTxt
+                                Me.txt_Age5.Text = ageTxt
+                                Me.txt_Wt5.Text = wtTxt
+                                Me.txt_Ht5.Text = htTxt
+                                Me.txt_BMI5.Text = bmiTxt
+                                Me.txt_Comments5.Text = notesTxt
+                                Me.PT_5.Top = (ptY)
+                                Me.PT_5.Left = (ptX)
                                 Me.PT_5.Visible = True
                             Case 6
-                                Me.txt_Date6.Text = t3
-                                Me.txt_Age6.Text = t7
-                                Me.txt_Wt6.Text = t4
-                                Me.txt_Ht6.Text = t5
-                                Me.txt_BMI6.Text = vm
-                                Me.txt_Comments6.Text = t6
-                                Me.PT_6.Top = (tq)
-                                Me.PT_6.Left = (lp)
+                                Me.txt_Date6.Text = dateTxt
+                                Me.txt_Age6.Text = ageTxt
+                                Me.txt_Wt6.Text = wtTxt
+                                Me.txt_Ht6.Text = htTxt
+                                Me.txt_BMI6.Text = bmiTxt
+                                Me.txt_Comments6.Text = notesTxt
+                                Me.PT_6.Top = (ptY)
+                                Me.PT_6.Left = (ptX)
                                 Me.PT_6.Visible = True
                             Case 7
-                                Me.txt_Date7.Text = t3
-                                Me.txt_Age7.Text = t7
-                                Me.txt_Wt7.Text = t4
-                                Me.txt_Ht7.Text = t5
-                                Me.txt_BMI7.Text = vm
-                                Me.txt_Comments7.Text = t6
-                                Me.PT_7.Top = (tq)
-                                Me.PT_7.Left = (lp)
+                                Me.txt_Date7.Text = dateTxt
+                                Me.txt_Age7.Text = ageTxt
+                                Me.txt_Wt7.Text = wtTxt
+                                Me.txt_Ht7.Text = htTxt
+                                Me.txt_BMI7.Text = bmiTxt
+                                Me.txt_Comments7.Text = notesTxt
+                                Me.PT_7.Top = (ptY)
+                                Me.PT_7.Left = (ptX)
                                 Me.PT_7.Visible = True
                             Case 8
-                                Me.txt_Date8.Text = t3
-                                Me.txt_Age8.Text = t7
-                                Me.txt_Wt8.Text = t4
-                                Me.txt_Ht8.Text = t5
-                                Me.txt_BMI8.Text = vm
-                                Me.txt_Comments8.Text = t6
-                                Me.PT_8.Top = (tq)
-                                Me.PT_8.Left = (lp)
+                                Me.txt_Date8.Text = dateTxt
+                                Me.txt_Age8.Text = ageTxt
+                                Me.txt_Wt8.Text = wtTxt
+                                Me.txt_Ht8.Text = htTxt
+                                Me.txt_BMI8.Text = bmiTxt
+                                Me.txt_Comments8.Text = notesTxt
+                                Me.PT_8.Top = (ptY)
+                                Me.PT_8.Left = (ptX)
                                 Me.PT_8.Visible = True
                             Case 9
-                                Me.txt_Date9.Text = t3
-                                Me.txt_Age9.Text = t7
-                                Me.txt_Wt9.Text = t4
-                                Me.txt_Ht9.Text = t5
-                                Me.txt_BMI9.Text = vm
-                                Me.txt_Comments9.Text = t6
-                                Me.PT_9.Top = (tq)
-                                Me.PT_9.Left = (lp)
+                                Me.txt_Date9.Text = dateTxt
+                                Me.txt_Age9.Text = ageTxt
+                                Me.txt_Wt9.Text = wtTxt
+                                Me.txt_Ht9.Text = htTxt
+                                Me.txt_BMI9.Text = bmiTxt
+                                Me.txt_Comments9.Text = notesTxt
+                                Me.PT_9.Top = (ptY)
+                                Me.PT_9.Left = (ptX)
                                 Me.PT_9.Visible = True
                             Case 10
-                                Me.txt_Date10.Text = t3
-                                Me.txt_Age10.Text = t7
-                                Me.txt_Wt10.Text = t4
-                                Me.txt_Ht10.Text = t5
-                                Me.txt_BMI10.Text = vm
-                                Me.txt_Comments10.Text = t6
-                                Me.PT_10.Top = (tq)
-                                Me.PT_10.Left = (lp)
+                                Me.txt_Date10.Text = dateTxt
+                                Me.txt_Age10.Text = ageTxt
+                                Me.txt_Wt10.Text = wtTxt
+                                Me.txt_Ht10.Text = htTxt
+                                Me.txt_BMI10.Text = bmiTxt
+                                Me.txt_Comments10.Text = notesTxt
+                                Me.PT_10.Top = (ptY)
+                                Me.PT_10.Left = (ptX)
                                 Me.PT_10.Visible = True
                             Case 11
-                                Me.txt_Date11.Text = t3
-                                Me.txt_Age11.Text = t7
-                                Me.txt_Wt11.Text = t4
-                                Me.txt_Ht11.Text = t5
-                                Me.txt_BMI11.Text = vm
-                                Me.txt_Comments11.Text = t6
-                                Me.PT_11.Top = (tq)
-                                Me.PT_11.Left = (lp)
+                                Me.txt_Date11.Text = dateTxt
+                                Me.txt_Age11.Text = ageTxt
+                                Me.txt_Wt11.Text = wtTxt
+                                Me.txt_Ht11.Text = htTxt
+                                Me.txt_BMI11.Text = bmiTxt
+                                Me.txt_Comments11.Text = notesTxt
+                                Me.PT_11.Top = (ptY)
+                                Me.PT_11.Left = (ptX)
                                 Me.PT_11.Visible = True
                             Case 12
-                                Me.txt_Date12.Text = t3
-                                Me.txt_Age12.Text = t7
-                                Me.txt_Wt12.Text = t4
-                                Me.txt_Ht12.Text = t5
-                                Me.txt_BMI12.Text = vm
-                                Me.txt_Comments12.Text = t6
-                                Me.PT_12.Top = (tq)
-                                Me.PT_12.Left = (lp)
+                                Me.txt_Date12.Text = dateTxt
+                                Me.txt_Age12.Text = ageTxt
+                                Me.txt_Wt12.Text = wtTxt
+                                Me.txt_Ht12.Text = htTxt
+                                Me.txt_BMI12.Text = bmiTxt
+                                Me.txt_Comments12.Text = notesTxt
+                                Me.PT_12.Top = (ptY)
+                                Me.PT_12.Left = (ptX)
                                 Me.PT_12.Visible = True
                             Case 13
-                                Me.txt_Date13.Text = t3
-                                Me.txt_Age13.Text = t7
-                                Me.txt_Wt13.Text = t4
-                                Me.txt_Ht13.Text = t5
-                                Me.txt_BMI13.Text = vm
-                                Me.txt_Comments13.Text = t6
-                                Me.PT_13.Top = (tq)
-                                Me.PT_13.Left = (lp)
+                                Me.txt_Date13.Text = dateTxt
+                                Me.txt_Age13.Text = ageTxt
+                                Me.txt_Wt13.Text = wtTxt
+                                Me.txt_Ht13.Text = htTxt
+                                Me.txt_BMI13.Text = bmiTxt
+                                Me.txt_Comments13.Text = notesTxt
+                                Me.PT_13.Top = (ptY)
+                                Me.PT_13.Left = (ptX)
                                 Me.PT_13.Visible = True
                             ' Fifteenth screening: plotted only, since there is no row to print it
                             ' in.
                             Case 14
-                                Me.PT_14.Top = (tq)
-                                Me.PT_14.Left = (lp)
+                                Me.PT_14.Top = (ptY)
+                                Me.PT_14.Left = (ptX)
                                 Me.PT_14.Visible = True
                             ' Screenings beyond the fifteenth are still read but neither printed
                             ' nor plotted.
