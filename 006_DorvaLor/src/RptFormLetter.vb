@@ -14,99 +14,99 @@ Partial Public Class RptFormLetter
     Private Sub RptFormLetter_ReportStart(sender As Object, e As EventArgs) Handles Me.ReportStart
         ShowRecordCount = False
 
-        Dim tc As String = ReportData.BodyText
-        Dim lc As Integer = tc.IndexOf("<", 0, StringComparison.InvariantCultureIgnoreCase)
+        Dim bodyTxt As String = ReportData.BodyText
+        Dim tagPos As Integer = bodyTxt.IndexOf("<", 0, StringComparison.InvariantCultureIgnoreCase)
         ' A single placeholder is enough to load the student list, so the scan stops at the first
         ' match.
-        Do While lc >= 0
-            If tc.Substring(lc).StartsWith("<TodaysDate", StringComparison.InvariantCultureIgnoreCase) OrElse
-                tc.Substring(lc).StartsWith("<FullName", StringComparison.InvariantCultureIgnoreCase) _
-                OrElse tc.Substring(lc).StartsWith("<DOB", StringComparison.InvariantCultureIgnoreCase) _
-                OrElse tc.Substring(lc).StartsWith("<StudentAddress", StringComparison.InvariantCultureIgnoreCase) _
-                OrElse tc.Substring(lc).StartsWith("<Student_ID>", StringComparison.InvariantCultureIgnoreCase) _
-                OrElse tc.Substring(lc).StartsWith("<ParentPhones", StringComparison.InvariantCultureIgnoreCase) _
-                OrElse tc.Substring(lc).StartsWith("<SchoolName", StringComparison.InvariantCultureIgnoreCase) _
-                OrElse tc.Substring(lc).StartsWith("<Grade", StringComparison.InvariantCultureIgnoreCase) _
-                OrElse tc.Substring(lc).StartsWith("<NurseName", StringComparison.InvariantCultureIgnoreCase) _
-                OrElse tc.Substring(lc).StartsWith("<TeacherName", StringComparison.InvariantCultureIgnoreCase) _
+        Do While tagPos >= 0
+            If bodyTxt.Substring(tagPos).StartsWith("<TodaysDate", StringComparison.InvariantCultureIgnoreCase) OrElse
+                bodyTxt.Substring(tagPos).StartsWith("<FullName", StringComparison.InvariantCultureIgnoreCase) _
+                OrElse bodyTxt.Substring(tagPos).StartsWith("<DOB", StringComparison.InvariantCultureIgnoreCase) _
+                OrElse bodyTxt.Substring(tagPos).StartsWith("<StudentAddress", StringComparison.InvariantCultureIgnoreCase) _
+                OrElse bodyTxt.Substring(tagPos).StartsWith("<Student_ID>", StringComparison.InvariantCultureIgnoreCase) _
+                OrElse bodyTxt.Substring(tagPos).StartsWith("<ParentPhones", StringComparison.InvariantCultureIgnoreCase) _
+                OrElse bodyTxt.Substring(tagPos).StartsWith("<SchoolName", StringComparison.InvariantCultureIgnoreCase) _
+                OrElse bodyTxt.Substring(tagPos).StartsWith("<Grade", StringComparison.InvariantCultureIgnoreCase) _
+                OrElse bodyTxt.Substring(tagPos).StartsWith("<NurseName", StringComparison.InvariantCultureIgnoreCase) _
+                OrElse bodyTxt.Substring(tagPos).StartsWith("<TeacherName", StringComparison.InvariantCultureIgnoreCase) _
                 Then
                 hasReps = True
                 studs = New Students
                 Exit Do
             End If
-            lc = tc.IndexOf("<", lc + 1, StringComparison.InvariantCultureIgnoreCase)
+            tagPos = bodyTxt.IndexOf("<", tagPos + 1, StringComparison.InvariantCultureIgnoreCase)
         Loop
     End Sub
 #End Region
 #Region "Fill it"
-    Private cg, ch As Integer
+    Private lastStudKey, fmtCnt As Integer
     Private Sub Detail_Format(sender As Object, e As EventArgs) Handles Detail.Format
         Try
             If dr Is Nothing Then Return
 
-            ch += 1
+            fmtCnt += 1
 
             ' A repeated Student_Key adds no new letter: the heading and letter text are not
             ' refilled and no page break is forced.
-            If cg = drInt(dr, "Student_Key") Then
+            If lastStudKey = drInt(dr, "Student_Key") Then
                 'another one
                 LayoutAction = ActiveReports.LayoutAction.NextRecord
                 Detail.NewPage = ActiveReports.SectionReportModel.NewPage.None
             Else
                 LayoutAction = ActiveReports.LayoutAction.MoveLayout Or ActiveReports.LayoutAction.NextRecord Or ActiveReports.LayoutAction.PrintSection
-                cg = drInt(dr, "Student_Key")
-                ' ch counts formatted rows, so only the first student's letter skips the page
+                lastStudKey = drInt(dr, "Student_Key")
+                ' fmtCnt counts formatted rows, so only the first student's letter skips the page
                 ' break.
-                If ch > 1 Then Detail.NewPage = ActiveReports.SectionReportModel.NewPage.Before
+                If fmtCnt > 1 Then Detail.NewPage = ActiveReports.SectionReportModel.NewPage.Before
 
-                Dim tc As String
+                Dim txt As String
 
                 'stud id
                 If drStr(dr, "Student_ID").Trim.Length > 0 _
-                    Then tc = $" {drStr(dr, "Student_ID").Trim} " _
-                    Else tc = New String(" "c, 20)
+                    Then txt = $" {drStr(dr, "Student_ID").Trim} " _
+                    Else txt = New String(" "c, 20)
                 ' A blank ID becomes 20 spaces, so the underlined label still shows a line.
-                lbl_StudID.Text = tc
+                lbl_StudID.Text = txt
 
                 'name
-                Dim lc, mc, fc As String
-                lc = drStr(dr, "Last_Name").Trim
-                fc = drStr(dr, "First_Name").Trim
-                mc = drStr(dr, "Middle_Initial").Trim
-                tc = Bld_Name(lc, fc, mc)
-                lbl_StudName.Text = $" {tc} "
+                Dim lastName, midInit, firstName As String
+                lastName = drStr(dr, "Last_Name").Trim
+                firstName = drStr(dr, "First_Name").Trim
+                midInit = drStr(dr, "Middle_Initial").Trim
+                txt = Bld_Name(lastName, firstName, midInit)
+                lbl_StudName.Text = $" {txt} "
 
                 'grade
                 lbl_Grade.Text = $" {Convert_Grade(Calc_Grade(drShrt(dr, "Yr_Started_K")))} "
 
                 'teacher
-                lc = drStr(dr, "TLast_Name").Trim
-                fc = drStr(dr, "TFirst_Name").Trim
-                mc = drStr(dr, "TMiddle_Initial").Trim
-                tc = Bld_Name(lc, fc, mc)
-                lbl_Teacher.Text = $" {tc} "
+                lastName = drStr(dr, "TLast_Name").Trim
+                firstName = drStr(dr, "TFirst_Name").Trim
+                midInit = drStr(dr, "TMiddle_Initial").Trim
+                txt = Bld_Name(lastName, firstName, midInit)
+                lbl_Teacher.Text = $" {txt} "
 
                 'dob
                 Dim ldob As Date = drDat(dr, "Date_of_Birth")
                 ' Dates on or before 1/3/1900 print as blank; others print like 7/4/12.
                 If ldob > #1/3/1900# _
-                    Then tc = ldob.ToString("M/d/yy") _
-                    Else tc = ""
-                lbl_DOB.Text = tc
+                    Then txt = ldob.ToString("M/d/yy") _
+                    Else txt = ""
+                lbl_DOB.Text = txt
 
-                tc = ReportData.BodyText
+                txt = ReportData.BodyText
                 If hasReps Then
                     ' With no matching student an empty Student is used, so the placeholders still
                     ' go through ReplaceBookmarks.
-                    If studs.Get_Students(cg) > 0 _
-                        Then tc = ReplaceBookmarks(tc, studs(0)) _
-                        Else tc = ReplaceBookmarks(tc, New Student)
+                    If studs.Get_Students(lastStudKey) > 0 _
+                        Then txt = ReplaceBookmarks(txt, studs(0)) _
+                        Else txt = ReplaceBookmarks(txt, New Student)
                 End If
                 Try
                     ' The body text may be plain text; if it is not valid RTF it is shown as text.
-                    rtb_Letter.RTF = tc
+                    rtb_Letter.RTF = txt
                 Catch ex As Exception
-                    rtb_Letter.Text = tc
+                    rtb_Letter.Text = txt
                 End Try
                 Do_Events()
             End If
