@@ -34,7 +34,7 @@ Partial Public Class RptImmunzDtl
     Private Sub RptImmunzDtl_ReportStart(sender As Object, e As EventArgs) Handles Me.ReportStart
         Dim ix As Integer
         Dim cSel As String
-        Dim cVst As String
+        Dim vacFltr As String
         Dim chk_for_Not As Boolean = False
 
         Try
@@ -53,20 +53,20 @@ Partial Public Class RptImmunzDtl
             ' or no match, means no vaccine filter.
             ix = cSel.IndexOf("Student_Key =")
             If ix > 0 Then
-                cVst = cSel.Substring(0, ix)
+                vacFltr = cSel.Substring(0, ix)
                 cSel = cSel.Substring(ix)
             Else
-                cVst = ""
+                vacFltr = ""
             End If
 
-            If cVst.Length > 0 Then
-                cVst = cVst.Replace("(", ", ").Replace(")", ",")
+            If vacFltr.Length > 0 Then
+                vacFltr = vacFltr.Replace("(", ", ").Replace(")", ",")
                 For ix = tImmunz_All.Count - 1 To 0 Step -1
                     ' A vaccine is kept when its code's presence in the list matches the filter.
                     ' Without "(Not " only listed codes stay; with it, listed codes are dropped.
                     ' Codes must be separated by ", ": "(1001, 1004)" becomes ", 1001, 1004," and
                     ' each code is searched as ", code,".
-                    If chk_for_Not = cVst.Contains(Convert.ToString(Chr(44) & Chr(32) &
+                    If chk_for_Not = vacFltr.Contains(Convert.ToString(Chr(44) & Chr(32) &
                                            tImmunz_All(ix).Immuniz_Code.ToString & Chr(44))) Then
                         tImmunz_All.RemoveAt(ix)
                     End If
@@ -139,8 +139,8 @@ Partial Public Class RptImmunzDtl
             Dim hn As Integer
             Dim ix As Integer
             Dim io As Integer
-            Dim px As Integer
-            Dim dx As String
+            Dim maxTrtNo As Integer
+            Dim dateTxt As String
             Dim ln As String
             Dim lnx As String
             Dim Dash8 As String = New String("_"c, 8)
@@ -199,7 +199,7 @@ Partial Public Class RptImmunzDtl
             For ix = 0 To 17
                 immDates(ix) = ""
             Next
-            px = 0
+            maxTrtNo = 0
             ' One Format call takes every consecutive record with the same vaccine code, so
             ' records of each code must be adjacent in Immunz. CurrentIndex stops on the last
             ' record of the group, and NextRecord in LayoutAction moves past it.
@@ -237,30 +237,30 @@ Partial Public Class RptImmunzDtl
                     End If
                     If .Immunized_On < #1/3/1900# Then
                         ' Placeholder records from Fill_NoteRecs carry no dose. Setting
-                        ' Treatment_No to 1 makes px at least 1.
+                        ' Treatment_No to 1 makes maxTrtNo at least 1.
                         If String.Compare(.Exemption, "Dummy", StringComparison.InvariantCultureIgnoreCase) = 0 Then
-                            dx = ""
+                            dateTxt = ""
                             .Treatment_No = 1
                             immDates(0) = ""
                         Else
-                            dx = ""
+                            dateTxt = ""
                         End If
                     Else
-                        dx = " " & .Immunized_On.ToString("M/dd/yy") & " "
+                        dateTxt = " " & .Immunized_On.ToString("M/dd/yy") & " "
                         If .Immuniz_Code = 1004 Then
-                            dx = " " & dx.Trim & Share_Rpts.Set_Imm_Result(.Imm_Result, False) & " "
+                            dateTxt = " " & dateTxt.Trim & Share_Rpts.Set_Imm_Result(.Imm_Result, False) & " "
                             If .Imm_Result.Length >= 3 AndAlso .Imm_Result <> "neg" AndAlso
                                     .Imm_Result <> "pos" Then
                                 ' A result of three or more characters other than "neg" or "pos"
                                 ' goes on a second line under the date.
-                                dx &= CRLF & .Imm_Result & " "
+                                dateTxt &= CRLF & .Imm_Result & " "
                             End If
                         End If
                         If .Treatment_No > 0 AndAlso .Treatment_No < 19 Then
-                            immDates(.Treatment_No - 1) = dx
+                            immDates(.Treatment_No - 1) = dateTxt
                         End If
                     End If
-                    If px < .Treatment_No Then px = .Treatment_No
+                    If maxTrtNo < .Treatment_No Then maxTrtNo = .Treatment_No
                 End With
                 ' At the end of the list CurrentIndex steps to Count, which the checks at the top
                 ' of this method reject on the next call.
@@ -277,18 +277,18 @@ Partial Public Class RptImmunzDtl
 
                 If FrstRec Then
                     If mDate < #1/3/1900# Then
-                        dx = ""
+                        dateTxt = ""
                     Else
-                        dx = " " & mDate.ToString("M/dd/yy") & " "
+                        dateTxt = " " & mDate.ToString("M/dd/yy") & " "
                     End If
                     txt_Date7.Text = Exmpt
                     txt_Date7.Font = fnt_ul
-                    txt_Date8.Text = dx
+                    txt_Date8.Text = dateTxt
                     io = cSer.Series
                     If is_Oregon Then
                         '* Find the Most Last Year vaccination should be given:
-                        hn = State_ImmReqs.Det_OR_Imm_Category(Immunz, cSer.Immuniz_Code, dob, enrld, grd, age, asofDate, dx)
-                        txt_Date9.Text = dx
+                        hn = State_ImmReqs.Det_OR_Imm_Category(Immunz, cSer.Immuniz_Code, dob, enrld, grd, age, asofDate, dateTxt)
+                        txt_Date9.Text = dateTxt
 
                         ' Category 7 marks slots 0 through Series inclusive and replaces any dates
                         ' already there.
@@ -309,7 +309,7 @@ Partial Public Class RptImmunzDtl
                                 End If
                             Next ix
                         ElseIf hn = 3 OrElse hn = 4 OrElse hn = 5 Then
-                            If px >= io AndAlso io < 7 AndAlso hn <> 7 AndAlso
+                            If maxTrtNo >= io AndAlso io < 7 AndAlso hn <> 7 AndAlso
                             CurrentIndex < Immunz.Count AndAlso Immunz.Item(CurrentIndex).Immuniz_Code <> 1008 AndAlso
                             Immunz.Item(CurrentIndex).Immuniz_Code <> 1009 Then
                                 io += 1
@@ -346,8 +346,8 @@ Partial Public Class RptImmunzDtl
                         ' look-ahead inside the 18 slots. A result of zero or more leaves the
                         ' range empty, so nothing is marked.
                         For ix = io - 1 To hn - 1
-                            dx = immDates(ix)
-                            If dx.Length = 0 Then
+                            dateTxt = immDates(ix)
+                            If dateTxt.Length = 0 Then
                                 immDates(ix) = "-"
                             ElseIf ix < 17 AndAlso immDates(ix + 1).Length = 0 Then
                                 immDates(ix + 1) = "-"
@@ -362,8 +362,8 @@ Partial Public Class RptImmunzDtl
                     hn = -1
                     ix = immDates.GetUpperBound(0)
                     For io = 0 To ix
-                        dx = immDates(io)
-                        If dx.Length > 0 AndAlso dx = "-" Then
+                        dateTxt = immDates(io)
+                        If dateTxt.Length > 0 AndAlso dateTxt = "-" Then
                             hn = io
                             Exit For
                         End If
@@ -372,12 +372,12 @@ Partial Public Class RptImmunzDtl
                     ' Each of the six boxes stacks slots io, io+6 and io+12, so box 1 shows doses
                     ' 1, 7 and 13, matching the header labels.
                     For io = 0 To 5
-                        dx = immDates(io)
-                        If dx.Length > 0 AndAlso dx = "-" Then
+                        dateTxt = immDates(io)
+                        If dateTxt.Length > 0 AndAlso dateTxt = "-" Then
                             If hn = io Then
-                                dx = Dash8
+                                dateTxt = Dash8
                             Else
-                                dx = "        "
+                                dateTxt = "        "
                             End If
                         End If
                         ln = immDates(io + 6)
@@ -406,15 +406,15 @@ Partial Public Class RptImmunzDtl
                             ln = CRLF & ln
                         End If
                         If ln.Length > 0 Then
-                            dx = dx & ln
+                            dateTxt = dateTxt & ln
                         End If
                         Select Case io
-                            Case 0 : txt_Date1.Text = dx
-                            Case 1 : txt_Date2.Text = dx
-                            Case 2 : txt_Date3.Text = dx
-                            Case 3 : txt_Date4.Text = dx
-                            Case 4 : txt_Date5.Text = dx
-                            Case 5 : txt_Date6.Text = dx
+                            Case 0 : txt_Date1.Text = dateTxt
+                            Case 1 : txt_Date2.Text = dateTxt
+                            Case 2 : txt_Date3.Text = dateTxt
+                            Case 3 : txt_Date4.Text = dateTxt
+                            Case 4 : txt_Date5.Text = dateTxt
+                            Case 5 : txt_Date6.Text = dateTxt
                         End Select
                     Next io
                     Exit Do
@@ -437,20 +437,20 @@ Partial Public Class RptImmunzDtl
             If eDocs.Get_ExtDocs(tmp_immunz.Item(0).Student_Key, "Immunization Note") > 0 Then
                 Dim ix As Integer
                 Dim io As Integer
-                Dim px As Integer
+                Dim noteCode As Integer
                 Dim found As Boolean
                 For ix = 0 To eDocs.Count - 1
-                    px = eDocs.Item(ix).Seq_No
+                    noteCode = eDocs.Item(ix).Seq_No
                     found = False
                     For io = 0 To tmp_immunz.Count - 1
-                        If px = tmp_immunz.Item(io).Immuniz_Code Then
+                        If noteCode = tmp_immunz.Item(io).Immuniz_Code Then
                             found = True : Exit For
                         End If
                     Next io
                     If Not found Then
                         Dim rImm As New Immunization
                         rImm.Student_Key = tmp_immunz.Item(0).Student_Key
-                        rImm.Immuniz_Code = px
+                        rImm.Immuniz_Code = noteCode
                         rImm.Treatment_No = 0
                         rImm.Exemption = "Dummy"
                         rImm.Exemption_Date = Date.Today
