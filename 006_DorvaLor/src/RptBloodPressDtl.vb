@@ -184,7 +184,7 @@ Public Class RptBloodPressDtl
 
             'send Height & Weight info if it exists:
             If wt.Length > 0 Then
-                Dim md As String = ""
+                Dim sysStr As String = ""
                 Dim ht As Double = 0
                 Dim tstWt As Double = 0
                 Share_Rpts.HtWtParse(wt, ht, tstWt)       'get Ht & Wt info:
@@ -192,12 +192,12 @@ Public Class RptBloodPressDtl
                 If ht > 24 Then
                     ' Created once and then reused for every later row.
                     If RptStuf.BP_Assess Is Nothing Then RptStuf.BP_Assess = New NAV4_DBAcc.BloodPressures
-                    NAV4_DBAcc.SharedFns.BP_Parse(scrn.Screening_Value, md, nm)
+                    NAV4_DBAcc.SharedFns.BP_Parse(scrn.Screening_Value, sysStr, nm)
                     wt = "Height: " & ht.ToString("#0.##") & "  Weight: " & tstWt.ToString("##0.##")
 
                     ' Integer division gives whole years, e.g. 131 \ 12 = 10. The "0" prefix turns
                     ' an empty value into 0, and "120" still parses as 120.
-                    Dim pct As Integer = RptStuf.BP_Assess.Assessment_Percentiles(stdnts(0).Gender, CShort(NAV4_DBAcc.SharedFns.Calc_Age(stdnts(0).Date_of_Birth, scrn.Screening_Date) \ 12), ht, NAV4_DBAcc.SharedFns.ParseInt("0" & md, 0), NAV4_DBAcc.SharedFns.ParseInt("0" & nm, 0))
+                    Dim pct As Integer = RptStuf.BP_Assess.Assessment_Percentiles(stdnts(0).Gender, CShort(NAV4_DBAcc.SharedFns.Calc_Age(stdnts(0).Date_of_Birth, scrn.Screening_Date) \ 12), ht, NAV4_DBAcc.SharedFns.ParseInt("0" & sysStr, 0), NAV4_DBAcc.SharedFns.ParseInt("0" & nm, 0))
                     wt &= "  Assessment: " & RptStuf.BP_Assess.Assessment_Text(pct)
 
                 End If      'ht > 24 inches

@@ -19,14 +19,14 @@ Public Class RptContsAlrtz
     End Sub
 
     Private Sub Detail_Format(sender As Object, e As EventArgs) Handles Detail.Format
-        Dim dx As Boolean = False
+        Dim hasData As Boolean = False
         Dim ii As Integer = 0
         Dim jj As Integer
-        Dim kk As Integer
+        Dim alertCnt As Integer
         Dim lastName As String
         Dim tmp As String = Nothing
         Dim midInit As String
-        Dim yy As String
+        Dim wrkStr As String
 
         Try
             If dr Is Nothing Then Exit Sub
@@ -46,30 +46,30 @@ Public Class RptContsAlrtz
             CurrentRecord += 1
             '------- Name ------
             lastName = drStr(dr, "Last_Name").Trim
-            yy = drStr(dr, "First_Name").Trim
+            wrkStr = drStr(dr, "First_Name").Trim
             midInit = drStr(dr, "Middle_Initial").Trim
-            yy = SharedFns.Bld_Name(lastName, yy, midInit)
-            txt_Name.Text = yy
+            wrkStr = SharedFns.Bld_Name(lastName, wrkStr, midInit)
+            txt_Name.Text = wrkStr
 
             '------- Contacts -----
-            yy = "Source_Key = " & studKey.ToString
-            yy &= " And Source_Type = 'S'"
-            If DB_Access.RowsExist(NA_Globals.DBType, "Contact_Keys", yy) = True Then
+            wrkStr = "Source_Key = " & studKey.ToString
+            wrkStr &= " And Source_Type = 'S'"
+            If DB_Access.RowsExist(NA_Globals.DBType, "Contact_Keys", wrkStr) = True Then
                 Dim sr As New RptSubContactsAbbr()
-                sr.Tag = yy
+                sr.Tag = wrkStr
                 SubRptContacts.Report = sr
-                dx = True
+                hasData = True
             Else
                 SubRptContacts.Report = Nothing
             End If
 
             '------- Alerts -----
             genAlrtz.Clear()
-            yy = "Student_Key = " & studKey.ToString
-            yy &= " And Alert_Type IN('Alert', 'Allergy')"
-            kk = genAlrtz.Load_col(yy)
+            wrkStr = "Student_Key = " & studKey.ToString
+            wrkStr &= " And Alert_Type IN('Alert', 'Allergy')"
+            alertCnt = genAlrtz.Load_col(wrkStr)
 
-            If kk > 0 Then
+            If alertCnt > 0 Then
                 '[Allergy1] [Notes1], [SI Date]
                 'e.g., Seasonal allergies, no antihistamines: Notes blah blah blah [2/26/19]
 
@@ -77,8 +77,8 @@ Public Class RptContsAlrtz
                 lbl_Hdr4.Visible = True
                 txt_Alerts.Height = 0.188!
                 txt_Alerts.Visible = True
-                yy = ""
-                For ii = 0 To kk - 1
+                wrkStr = ""
+                For ii = 0 To alertCnt - 1
                     With genAlrtz.Item(ii)
                         For jj = 0 To .Notes.Count - 1
                             If .Notes.Item(jj).Confidential = False Then
@@ -104,14 +104,14 @@ Public Class RptContsAlrtz
                                         End If
                                     End If
                                 End If
-                                If yy.Length > 0 AndAlso tmp.Length > 0 Then yy &= CRLF
-                                yy &= tmp
+                                If wrkStr.Length > 0 AndAlso tmp.Length > 0 Then wrkStr &= CRLF
+                                wrkStr &= tmp
                             End If
                         Next
                     End With
                 Next
-                txt_Alerts.Text = yy
-                dx = True
+                txt_Alerts.Text = wrkStr
+                hasData = True
             Else
                 lbl_Hdr4.Height = 0.0!
                 lbl_Hdr4.Visible = False
@@ -120,7 +120,7 @@ Public Class RptContsAlrtz
             End If
 
 
-            If dx = True Then
+            If hasData = True Then
                 LayoutAction = LayoutAction.MoveLayout Or LayoutAction.NextRecord Or LayoutAction.PrintSection
             Else
                 LayoutAction = LayoutAction.PrintSection

@@ -48,11 +48,11 @@ Public Class RptHtWtDtl
     End Property
 
     Private Sub RptHtWtDtl_ReportStart(ByVal sender As Object, ByVal e As EventArgs) Handles Me.ReportStart
-        Dim hv As String
+        Dim selStr As String
         Dim txt As String
         Dim I As Integer
         '
-        hv = Tag.ToString
+        selStr = Tag.ToString
         '
         Share_Rpts.Table_Abbr("Screenings")
         Scrns = New Screenings
@@ -83,7 +83,7 @@ Public Class RptHtWtDtl
         ' Recounted because duplicates were removed after loading.
         RecordCount = Scrns.Count
         '
-        If naTrace Then Logit.LogMulti("RptHtWtDtl:Start - Selection='" & hv & "'; Count=" & RecordCount.ToString)
+        If naTrace Then Logit.LogMulti("RptHtWtDtl:Start - Selection='" & selStr & "'; Count=" & RecordCount.ToString)
         '
         If RecordCount > 0 Then
             stdnts = New Students
@@ -121,7 +121,7 @@ Public Class RptHtWtDtl
     End Sub
 
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As EventArgs) Handles Detail.Format
-        Dim by As String = ""
+        Dim largePct As String = ""
         Dim txt As String = ""
         Dim txt2 As String = ""
         '
@@ -129,7 +129,7 @@ Public Class RptHtWtDtl
         Dim ht As Double
         Dim wt As Double
         Dim bmi As Double
-        Dim sd As DateTime
+        Dim dob As DateTime
         '
         Try
 
@@ -191,15 +191,15 @@ Public Class RptHtWtDtl
                 '12/4/17
                 If ht > 24 OrElse wt > 24 Then
                     bmi = Share_Rpts.Calc_BMI(ht, wt)
-                    If stdnts.Count > 0 Then sd = stdnts(0).Date_of_Birth Else sd = Nothing
-                    If sd < #1/3/1900# Then
+                    If stdnts.Count > 0 Then dob = stdnts(0).Date_of_Birth Else dob = Nothing
+                    If dob < #1/3/1900# Then
                         Age = 0
                         txt = "[No d-o-b]"
                     ElseIf .Screening_Date < #1/3/1900# Then
                         Age = 0
                         txt = "[Cannot determine age]"
                     Else
-                        Age = Calc_Age(sd, .Screening_Date) 'Not rounding
+                        Age = Calc_Age(dob, .Screening_Date) 'Not rounding
                         '12/17/18
                         If Age > 216 Then
                             ' Age is in months. Anything past 216 (18 years) is held at 18 years
@@ -207,7 +207,7 @@ Public Class RptHtWtDtl
                             Age = 216 + (Age Mod 12)
                         End If
                         '12/17/15 - Move to State
-                        HWs.InterpolateStats(stdnts(0).Gender, Age \ 12, Age Mod 12, "B", bmi, by, txt, txt2)
+                        HWs.InterpolateStats(stdnts(0).Gender, Age \ 12, Age Mod 12, "B", bmi, largePct, txt, txt2)
                         ' The percent sign is dropped so the text can be parsed as a number and
                         ' then rewrapped below.
                         txt = txt.Replace("%", "")
