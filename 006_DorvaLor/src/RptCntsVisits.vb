@@ -37,12 +37,12 @@ Public Class RptCntsVisits
 		Dim sql As String
 		Dim schl As Int32
 		Dim prv As String
-		Dim dt As String
+		Dim rowKey As String
 		Dim prvstdnt As String
 		Dim cnt As Int32
 
 		Dim schlLst As List(Of Integer)
-		Dim fndSchl As Int32
+		Dim dateNum As Int32
 		Dim curPos As Int32
 		Dim curSumry As Int32
 		Dim stdnt_key As Integer
@@ -52,7 +52,7 @@ Public Class RptCntsVisits
 		Dim tin As Int32
 		Dim tout As Int32
 		Dim vis_tm As Int32
-		Dim parmtr As Int32
+		Dim loadCnt As Int32
 
 		Dim ix As Int32
         Dim rdr As SqlDataReader = Nothing
@@ -92,17 +92,17 @@ Public Class RptCntsVisits
 
 					sfxDate = GenDB.drDat(rdr, "Visit_Date")
 					sql = sfxDate.ToString("yyyyMMdd")
-					fndSchl = CInt(sql)
+					dateNum = CInt(sql)
 					' The key changes when either the school or the date changes, so each school
 					' and day gets exactly one row.
-					dt = schl.ToString("000") & sql
+					rowKey = schl.ToString("000") & sql
 
-					If prv <> dt Then
-						prv = dt
+					If prv <> rowKey Then
+						prv = rowKey
 						curSumry = SumryData.Count
 						SumryData.Add(schl)
 						SumryData.Add(0)
-						SumryData.Add(fndSchl)
+						SumryData.Add(dateNum)
 						SumryData.Add(0)
 						SumryData.Add(0)
 						SumryData.Add(0)
@@ -113,8 +113,8 @@ Public Class RptCntsVisits
 					visit_no = GenDB.drShrt(rdr, "Visit_No")
 					' A visit can span several reader rows, so it is counted only when the student
 					' and visit number differ from the previous row.
-					dt = stdnt_key.ToString & "-" & visit_no.ToString
-					If prvstdnt <> dt Then
+					rowKey = stdnt_key.ToString & "-" & visit_no.ToString
+					If prvstdnt <> rowKey Then
 						SumryData(curSumry + 3) += 1
 						tin = GenDB.drShrt(rdr, "Time_In")
 						tout = GenDB.drShrt(rdr, "Time_Out")
@@ -129,10 +129,10 @@ Public Class RptCntsVisits
 
                         med.Clear()
                         Do_Events()
-                        parmtr = med.Get_Meds(stdnt_key, visit_no)
+                        loadCnt = med.Get_Meds(stdnt_key, visit_no)
                         ' A visit counts once, however many doses it has, if any entry has a
                         ' Med_Key above zero.
-                        If parmtr > 0 Then
+                        If loadCnt > 0 Then
                             Dim dosing As Boolean = False
                             For ix = 0 To med.Count - 1
                                 If med(ix).Med_Key > 0 Then
@@ -147,8 +147,8 @@ Public Class RptCntsVisits
 
                         Proc.Clear()
                         Do_Events()
-                        parmtr = Proc.Get_Procs(stdnt_key, visit_no)
-                        If parmtr > 0 Then
+                        loadCnt = Proc.Get_Procs(stdnt_key, visit_no)
+                        If loadCnt > 0 Then
                             Dim anyProc As Boolean = False
                             For ix = 0 To Proc.Count - 1
                                 If Proc(ix).Proc_No > 0 Then
@@ -163,7 +163,7 @@ Public Class RptCntsVisits
 
 					End If
 
-					prvstdnt = dt
+					prvstdnt = rowKey
                     Do_Events()
 				Loop
 

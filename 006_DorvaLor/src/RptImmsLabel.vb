@@ -15,10 +15,10 @@ Public Class RptImmsLabel
 
   Private Sub Detail_Format(sender As Object, e As EventArgs) Handles Detail.Format
     Static tStuds As New List(Of Integer)
-    Dim ix, slc_ix, ret_ix, stu_key, dis_ix, lin_ix As Integer
-    Dim dat_ix As Date
+    Dim ix, slc_ix, ret_ix, stu_key, dis_ix, txtLen As Integer
+    Dim dueDate As Date
     Dim immcode As Short
-    Dim tStr, tImm, tDta As String
+    Dim tStr, tImm, rowTxt As String
 
     txt_DOB.Text = "DOB: " + txt_DOB.Text
     txt_Student_ID.Text = "ID: " + txt_Student_ID.Text
@@ -90,23 +90,23 @@ Public Class RptImmsLabel
             End If
           End If
           If ret_ix < lstImmuns.Count Then
-            tDta = lstImmuns(ret_ix)
+            rowTxt = lstImmuns(ret_ix)
             With Imms.Item(ix)
               '                                  1         2         3         4         5         6         7         8         9         0 
               '                        1234567890123456789012345678901234567890123456789012345678901234567890123456789012345678901234567890
               'Influenza        11/25/99 11/25/99 __/__/__ __________ __/__/__ __________ Sept 23,12 Religious Dec 10,12
               If .Treatment_No < 7 Then
                 If .Deferral_Date > #1/3/1900# Then
-                  dat_ix = .Deferral_Date
+                  dueDate = .Deferral_Date
                 Else
-                  dat_ix = #1/1/1900#
+                  dueDate = #1/1/1900#
                 End If
                 tImm = NAV4_DBAcc.ImmVaccine.Get_Exemption(Imms, .Immuniz_Code, Date.Today)
                 If tImm.Length > 0 AndAlso String.Compare(tImm, "Dummy", StringComparison.InvariantCultureIgnoreCase) <> 0 Then
                   tStr = tImm
                   ' When there is an exemption, the later of the deferral and exemption dates is
                   ' shown.
-                  If dat_ix < .Exemption_Date Then dat_ix = .Exemption_Date
+                  If dueDate < .Exemption_Date Then dueDate = .Exemption_Date
                 Else
                   tStr = ""
                 End If
@@ -123,31 +123,31 @@ Public Class RptImmsLabel
                 End If
 
                 If .Treatment_No > 0 Then
-                  lin_ix = tImm.Length
-                  If lin_ix > 0 Then
+                  txtLen = tImm.Length
+                  If txtLen > 0 Then
                     ' Dose slots are 10 wide. Dose 1 goes at 20, dose 2 at 30, and dose 6 at 70.
                     dis_ix = 20 + (.Treatment_No - 1) * 10
-                    tDta = tDta.Substring(0, dis_ix) + tImm + tDta.Substring(dis_ix + lin_ix)
+                    rowTxt = rowTxt.Substring(0, dis_ix) + tImm + rowTxt.Substring(dis_ix + txtLen)
                   End If
                 End If
-                If dat_ix > #1/3/1900# AndAlso tStr.Length > 0 Then
-                  tImm = dat_ix.ToString("MMM dd,yy")
+                If dueDate > #1/3/1900# AndAlso tStr.Length > 0 Then
+                  tImm = dueDate.ToString("MMM dd,yy")
                   If tStr.Length > 13 Then tStr = tStr.Substring(0, 13)
                   ' Characters 60 to 84 are shared by dose slots 5 and 6 and this due/exemption
                   ' area, so whichever is written last stands. 60+9+1+15 keeps the row at 85.
-                  tDta = tDta.Substring(0, 60) + tImm + " " + tStr.PadRight(15, " "c)
-                ElseIf dat_ix > #1/3/1900# Then
-                  tImm = dat_ix.ToString("MMM dd,yy")
+                  rowTxt = rowTxt.Substring(0, 60) + tImm + " " + tStr.PadRight(15, " "c)
+                ElseIf dueDate > #1/3/1900# Then
+                  tImm = dueDate.ToString("MMM dd,yy")
                   tStr = "Next Due"
-                  tDta = tDta.Substring(0, 60) + tImm + " " + tStr.PadRight(15, " "c)
+                  rowTxt = rowTxt.Substring(0, 60) + tImm + " " + tStr.PadRight(15, " "c)
                 ElseIf tStr.Length > 0 Then
                   If tStr.Length > 13 Then tStr = tStr.Substring(0, 13)
-                  tDta = tDta.Substring(0, 70) + tStr.PadRight(15, " "c)
+                  rowTxt = rowTxt.Substring(0, 70) + tStr.PadRight(15, " "c)
                 End If
               End If
 
             End With
-            lstImmuns(ret_ix) = tDta
+            lstImmuns(ret_ix) = rowTxt
           End If
         End If
       End If

@@ -222,10 +222,10 @@ Public Class RptImmunz
             strt = srtCols(i).Trim
             If strt.Length > 0 Then
                 'trim off sortname or Table name, if present
-                Dim sr As Integer = strt.IndexOf("."c)
+                Dim dotPos As Integer = strt.IndexOf("."c)
                 ' A table prefix is dropped, so "Students.Last_Name" becomes "LAST_NAME" and
                 ' matches the cases below.
-                If sr > -1 Then strt = strt.Substring(sr + 1)
+                If dotPos > -1 Then strt = strt.Substring(dotPos + 1)
                 srtCols(i) = strt.ToUpper
             End If
         Next
