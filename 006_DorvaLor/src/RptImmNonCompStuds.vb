@@ -434,7 +434,7 @@ Public Class RptImmNonCompStuds
             ReDim GrdsLst(numrecs), TchrLst(numrecs), StudLst(numrecs), KeyLst(numrecs)
             ReDim ImmsLst(numrecs), ImmDLst(numrecs), ImmNLst(numrecs)
             Dim Studs As New List(Of Integer), tchrData As Boolean, NotifDat As List(Of String)
-            Dim impn As New List(Of String), DOB As Date, gend As String, schyrs As Integer, checkDate As Date, startDate As Date
+            Dim flatStuds As New List(Of String), DOB As Date, gend As String, schyrs As Integer, checkDate As Date, startDate As Date
             Dim rsn As String = "", grade As Integer
 
             includeSchl = NA_Globals.IsAdministrator
@@ -854,8 +854,8 @@ Public Class RptImmNonCompStuds
                                 s1 &= Convert.ToChar(9) & drDat(dr, "Date_of_Birth").ToString("MM/dd/yy")
                             End If
                             ' The flat file is written once per distinct student text.
-                            If ReportData.createFlatFile AndAlso Not impn.Contains(s1) Then
-                                impn.Add(s1)
+                            If ReportData.createFlatFile AndAlso Not flatStuds.Contains(s1) Then
+                                flatStuds.Add(s1)
                                 WriteFlatFile()
                             End If
                             StudLst(j) = s1

@@ -224,7 +224,7 @@ Public Class RptImmNonCompSumry
         Dim stud_key As Integer
         Dim holdstd As Integer
 
-        Dim Req_Och As Boolean
+        Dim restrictImms As Boolean
         Dim reqstr As String
         Dim code As Integer
         Dim immun As St_Immun
@@ -242,14 +242,14 @@ Public Class RptImmNonCompSumry
 
             reqstr = ReportData.BodyText
             If reqstr.Length > 0 Then
-                Req_Och = True
+                restrictImms = True
                 ' Turning spaces and parentheses into commas lets the ",code," search below match
                 ' whole codes only, so code 1 does not match 12.
                 reqstr = reqstr.Replace(" ", ",")
                 reqstr = reqstr.Replace("(", ",")
                 reqstr = reqstr.Replace(")", ",")
             Else
-                Req_Och = False
+                restrictImms = False
             End If
 
             'Set up a table to hold which immunizations are to be tracked.
@@ -257,7 +257,7 @@ Public Class RptImmNonCompSumry
             immRequI = New List(Of Short)
             For idx = 0 To Immunz_All.Count - 1
                 If ImmReqs.IsRequired(Immunz_All.Item(idx).Immuniz_Code) Then
-                    If Req_Och Then
+                    If restrictImms Then
                         flagged = reqstr.Contains("," & Immunz_All.Item(idx).Immuniz_Code.ToString & ",")
                     Else
                         flagged = True
@@ -280,7 +280,7 @@ Public Class RptImmNonCompSumry
 
             '---------------------------------------------------------------
             '======= SET UP THE MAIN LOOP THROUGH STUDENT RECORDS =========== 
-            Req_Och = True
+            restrictImms = True
 
             Dim wkstr As String
 
@@ -400,8 +400,8 @@ Public Class RptImmNonCompSumry
                                 Me.Imms(row, idx) += 1
                             Next idx
 
-                        ElseIf (idx <> 0) OrElse Req_Och Then
-                            ' Because Req_Och is True here, this branch also runs when the load
+                        ElseIf (idx <> 0) OrElse restrictImms Then
+                            ' Because restrictImms is True here, this branch also runs when the load
                             ' found zero records, so such students are still checked against every
                             ' tracked immunization.
                             flagged = False
@@ -409,9 +409,9 @@ Public Class RptImmNonCompSumry
                             For idx = 0 To Immunz_All.Count - 1
 
                                 immun = Immunz_All.Item(idx)
-                                ' Req_Och is set True before the student loop, so only tracked
+                                ' restrictImms is set True before the student loop, so only tracked
                                 ' codes get through and immRequI.IndexOf below never returns -1.
-                                If Req_Och Then
+                                If restrictImms Then
                                     'Not all imms are currently required.
                                     inclImm = immRequI.Contains(immun.Immuniz_Code)
                                 Else
