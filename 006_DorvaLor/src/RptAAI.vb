@@ -474,18 +474,15 @@ Public Class RptAAI
         aSubReportNo = ReportData.SubReportNo
 
         ' Tag carries the filter built above. IsCommentRpt is passed only to the alerts subreport.
-        Dim subRpt As RptSubAlerts =
+        AlertDtl.Report =
                 New RptSubAlerts With {.Tag = lclLName, .UserData = aSubReportNo, .IsCommentRpt = lclIsCommentRpt}
-        AlertDtl.Report = subRpt
 
-        Dim subRpt1 As RptSubAllergy =
+        AllergyDtl.Report =
                 New RptSubAllergy With {.Tag = lclFName, .UserData = aSubReportNo}
-        AllergyDtl.Report = subRpt1
 
         ' With SubReportNo 5, no injury/illness report is attached.
         If aSubReportNo <> noInjIllSubRptNo Then ' Otherwise the injury/illness sub report stays empty
-          Dim subRpt2 As RptSubInjIll = New RptSubInjIll With {.Tag = "Student_Key = " & llngStudentKey.ToString}
-          IllnessDtl.Report = subRpt2
+          IllnessDtl.Report = New RptSubInjIll With {.Tag = "Student_Key = " & llngStudentKey.ToString}
         End If
 #End Region
 
