@@ -71,7 +71,7 @@ Public Class RptAcanthosisAntes
         Dim Data_Reader As SqlClient.SqlDataReader = Nothing
         Dim ReadStr As String
         Dim grp As Integer
-        Dim grpTbl, dateTbl, ReadQuery As String
+        Dim grpTbl, scrTbl, ReadQuery As String
 
         If Fields("Yr_Started_K").Value Is Nothing Then Exit Sub
         grp = CInt(Fields("Yr_Started_K").Value)
@@ -107,20 +107,20 @@ Public Class RptAcanthosisAntes
         ' The totals are underlined, so the padding stretches the underline past the digits.
         txt_TotalInGrade.Text = "   " & ReadStr & "   "
 
-        dateTbl = Table_Abbr("Screenings")
+        scrTbl = Table_Abbr("Screenings")
 
         'Count with abnormialities or comments
-        ReadQuery = "Select " & grpTbl & ".Student_Key, " & dateTbl & ".Result, " & dateTbl & ".Screening_Value"
+        ReadQuery = "Select " & grpTbl & ".Student_Key, " & scrTbl & ".Result, " & scrTbl & ".Screening_Value"
         ReadQuery &= " From " & Bld_JoinClause(ReportData.TableList)
         ReadQuery &= " " & SQLClause & " And Yr_Started_K = " & grp.ToString
         ReadQuery &= " And " & grpTbl & ".Student_Key IS NOT NULL"
         ' Rows come newest first per student, so only the first row of each student is tested
         ' below.
-        ReadQuery &= " Order by " & grpTbl & ".Student_Key, " & dateTbl & ".Screening_Date desc"
+        ReadQuery &= " Order by " & grpTbl & ".Student_Key, " & scrTbl & ".Screening_Date desc"
 
         Try
             Dim ReadInt, PrevStud, TotAN As Integer
-            Dim ReadComment As String
+            Dim ReadValue As String
 
             PrevStud = -999
             TotAN = 0
@@ -133,11 +133,11 @@ Public Class RptAcanthosisAntes
                     If ReadInt > 0 Then
                         If ReadInt <> PrevStud Then
                             ReadStr = CatchNullC(Data_Reader, 1).Trim.ToUpper
-                            ReadComment = CatchNullC(Data_Reader, 2).Trim
+                            ReadValue = CatchNullC(Data_Reader, 2).Trim
                             ' Screening_Value is compared as text. "" and "0" count as negative
                             ' and "1" counts as positive. This is the same rule Detail_Format
                             ' uses.
-                            If ReadStr = "FAIL" OrElse ReadComment > "0" Then TotAN += 1
+                            If ReadStr = "FAIL" OrElse ReadValue > "0" Then TotAN += 1
                         End If
                     End If
                     PrevStud = ReadInt

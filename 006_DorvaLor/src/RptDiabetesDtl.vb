@@ -51,7 +51,7 @@ Public Class RptDiabetesDtl
   'Write the VisitSpecial data to the report.
   Private Sub Detail_Format(sender As Object, e As EventArgs) Handles Detail.Format
     Static prevKey As String
-    Dim tmp As String, mnth As String, indx As Integer
+    Dim tmp As String, wrkStr As String, indx As Integer
     Dim stud_Key As Integer, vst_No As Short, rev_No As Short, schlNo As Short
     Dim dtVD As Date
 
@@ -78,16 +78,16 @@ Public Class RptDiabetesDtl
           ' The weekday is the text before the first comma. Skipping the comma and the space
           ' leaves "MMM d, yyyy".
           indx = tmp.IndexOf(","c)
-          mnth = tmp.Substring(0, indx)
+          wrkStr = tmp.Substring(0, indx)
           tmp = tmp.Substring(indx + 2)
         Else
           tmp = "(no date)"
-          mnth = "(no day)"
+          wrkStr = "(no day)"
         End If
 
         'Date & day-of-week...
         txt_Date.Text = tmp
-        txt_Day.Text = mnth
+        txt_Day.Text = wrkStr
 
         'Time In...
         indx = drShrt(drSub, "Time_In", 0)
@@ -101,11 +101,11 @@ Public Class RptDiabetesDtl
         txt_Ketones.Text = tmp
 
         tmp = RemoveStarredText(drStr(drSub, "Notes").Trim()).Trim
-        mnth = drStr(drSub, "MoreData").Trim ' Carbs are now/were stored in MoreData.
-        If mnth.Length > 0 Then ' We add carbs to Notes.
+        wrkStr = drStr(drSub, "MoreData").Trim ' Carbs are now/were stored in MoreData.
+        If wrkStr.Length > 0 Then ' We add carbs to Notes.
           ' Carbs that are not numeric show as 0.
-          mnth = FmtNumber(ParseDbl(mnth, 0), True)
-          tmp = "[Carbs: " & mnth & "] " & tmp
+          wrkStr = FmtNumber(ParseDbl(wrkStr, 0), True)
+          tmp = "[Carbs: " & wrkStr & "] " & tmp
           tmp = tmp.Trim ' If tmp has only Carbs, we need a Trim again.
         End If
 
@@ -113,12 +113,12 @@ Public Class RptDiabetesDtl
         stud_Key = drInt(drSub, "Student_Key", 0)
         vst_No = drShrt(drSub, "Visit_No", 0)
         rev_No = drShrt(drSub, "Revision_No", 0)
-        mnth = Get_Meds(stud_Key, vst_No, rev_No)
-        If tmp.Length > 0 AndAlso mnth.Length > 0 Then
-          tmp &= RptStuf.CRLF & mnth
+        wrkStr = Get_Meds(stud_Key, vst_No, rev_No)
+        If tmp.Length > 0 AndAlso wrkStr.Length > 0 Then
+          tmp &= RptStuf.CRLF & wrkStr
         Else
-          If mnth.Length > 0 Then
-            tmp = mnth
+          If wrkStr.Length > 0 Then
+            tmp = wrkStr
           End If
         End If
 
