@@ -32,7 +32,7 @@ Public Class RptGeneric
   Private Sub RptGeneric_ReportStart(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.ReportStart
 
     Dim cmd As String
-    Dim selWho As String
+    Dim selNo As String
     Dim tblAbbr As String
     Dim ordTrm As String
     Dim cmdIdx As Int32
@@ -123,9 +123,9 @@ Public Class RptGeneric
           If (ColHasIt = True) AndAlso (Stud_Key = selStud) Then
             colNum = Me.vstCol.Count - 1
             cmd = Me.vstCol(colNum)
-            If (ReportData.SubReportNo = 9) Then selWho = drShrt(flds_dr, "IHP_No").ToString Else selWho = drShrt(flds_dr, "Visit_No").ToString
-            If (cmd.Contains(selWho) = False) Then
-              cmd += ", " + selWho
+            If (ReportData.SubReportNo = 9) Then selNo = drShrt(flds_dr, "IHP_No").ToString Else selNo = drShrt(flds_dr, "Visit_No").ToString
+            If (cmd.Contains(selNo) = False) Then
+              cmd += ", " + selNo
               Me.vstCol(colNum) = cmd
             End If
           Else

@@ -238,7 +238,7 @@ Public Class RptIncompCnts
       Dim schls As List(Of Integer)    '   Schools counted
       Dim stdnts As List(Of Integer)   '   Students counted
       '
-      Dim rr As SqlClient.SqlDataReader = Nothing
+      Dim rdr As SqlClient.SqlDataReader = Nothing
       '
       Try
          ' Closes any reader the base report left open before new queries run.
@@ -248,20 +248,20 @@ Public Class RptIncompCnts
          schls = New List(Of Integer)
          stdnts = New List(Of Integer)
          sql = ReportData.GetSQLStatement(1)
-         rr = RptStuf.DB_Access.Run_SQL_Select(dbtyp, sql, CommandType.Text, 300)
-         If rr.HasRows Then
+         rdr = RptStuf.DB_Access.Run_SQL_Select(dbtyp, sql, CommandType.Text, 300)
+         If rdr.HasRows Then
             '
-            Do While rr.Read  '  ** Students **
+            Do While rdr.Read  '  ** Students **
                ' Keeps the form responsive and the progress display current during the long
                ' student loop.
                Do_Events()
                cnt += 1
                ReportData.callingForm.Progress = cnt
-               stdnt = GenDB.drInt(rr, "Student_Key")
+               stdnt = GenDB.drInt(rdr, "Student_Key")
                ' -- set summary data by school --
                If Not stdnts.Contains(stdnt) Then
                   stdnts.Add(stdnt)
-                  school = GenDB.drShrt(rr, "School_No")
+                  school = GenDB.drShrt(rdr, "School_No")
                   ' Counters always go to the newest block (schNdx), so the query must return each
                   ' school's students together. A school seen again later is not added again.
                   If Not schls.Contains(school) Then
@@ -310,7 +310,7 @@ Public Class RptIncompCnts
                         SumryData(schNdx * 88 + immsTtl) += 1   '  Total counter
                         If immsNonComp > 0 Then
                            ' school is reused here to hold Yr_Started_K.
-                           school = GenDB.drShrt(rr, "Yr_Started_K")
+                           school = GenDB.drShrt(rdr, "Yr_Started_K")
                            If school = 0 Then
                               indi = -9   '    Always Non-compliant
                            Else
@@ -318,9 +318,9 @@ Public Class RptIncompCnts
                               indi = SharedFns.Calc_Grade(school, asofDate)
                            End If
                            ' sch is reused to hold the gender value.
-                           sch = GenDB.drStr(rr, "Gender")
-                           Dim birth As Date = GenDB.drDat(rr, "Date_of_Birth")
-                           Dim enrol As Date = GenDB.drDat(rr, "Enrolled")
+                           sch = GenDB.drStr(rdr, "Gender")
+                           Dim birth As Date = GenDB.drDat(rdr, "Date_of_Birth")
+                           Dim enrol As Date = GenDB.drDat(rdr, "Enrolled")
                            sql = ChkImms(Imms, sch, birth, indi, enrol,
                                          asofDate, immRestrict)
                            ' Any non-empty result from ChkImms counts the student as
@@ -385,12 +385,12 @@ Public Class RptIncompCnts
          sql = sql.Substring(0, sql.IndexOf(" Order By ", System.StringComparison.InvariantCultureIgnoreCase))
          sql &= " Group By " & sch & "School_No"
          sql &= " Order By " & sch & "School_No"
-         RptStuf.DB_Access.CloseDataReader(rr)
-         rr = RptStuf.DB_Access.Run_SQL_Select(dbtyp, sql, CommandType.Text, 300)
-         If rr.HasRows Then
-            Do While rr.Read
-               school = GenDB.drShrt(rr, "School_No")
-               indi = GenDB.drInt(rr, "cnt")
+         RptStuf.DB_Access.CloseDataReader(rdr)
+         rdr = RptStuf.DB_Access.Run_SQL_Select(dbtyp, sql, CommandType.Text, 300)
+         If rdr.HasRows Then
+            Do While rdr.Read
+               school = GenDB.drShrt(rdr, "School_No")
+               indi = GenDB.drInt(rdr, "cnt")
                If indi > 0 Then
                   ' Maps the school number to its block. Schools with no student read in the first
                   ' pass are skipped.
@@ -443,7 +443,7 @@ Public Class RptIncompCnts
          sql = "(Counter=" & cnt.ToString & ")"
          Err_Hndler(ex, ReportData.UserCancelled, "RptIncompCnts:DataInitialize" & sql)
       Finally
-         RptStuf.DB_Access.CloseDataReader(rr)
+         RptStuf.DB_Access.CloseDataReader(rdr)
       End Try
       '
    End Sub

@@ -222,8 +222,8 @@ Partial Public Class RptIncompRecs
         gndr = GenDB.drStr(dr, "Gender")
         dob = GenDB.drDat(dr, "Date_of_Birth")
         enrldat = GenDB.drDat(dr, "Enrolled")
-        Dim im As String = CollectInfo(studkey, gndr, dob, grd, enrldat, asofDate)
-        If im.Length = 0 Then
+        Dim infoTxt As String = CollectInfo(studkey, gndr, dob, grd, enrldat, asofDate)
+        If infoTxt.Length = 0 Then
           LayoutAction = GrapeCity.ActiveReports.LayoutAction.PrintSection
           Return
         End If
@@ -232,7 +232,7 @@ Partial Public Class RptIncompRecs
         CurrentRecord += 1
         If ReportData.createFlatFile Then WriteFlatFile()
 
-        txt_Data.Text = im
+        txt_Data.Text = infoTxt
 
         Dim lstnm, fstnm, midini, nam As String
         lstnm = GenDB.drStr(dr, "Last_Name").Trim
