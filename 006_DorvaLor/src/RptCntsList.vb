@@ -294,11 +294,11 @@ Public Class RptCntsList
             Dim itmCnts As List(Of Integer)
 
             Dim schlCnts As New List(Of Integer)
-            Dim shclCtr As New List(Of Integer)
+            Dim schlItemCnts As New List(Of Integer)
             Me.schlItems = New List(Of String)
 
             Dim itmList As New List(Of String)
-            Dim shclItm As New List(Of String)
+            Dim seenKeys As New List(Of String)
             Dim prevItm As String
             Dim schlSortd() As String
             Dim sPtrArry() As Integer
@@ -358,8 +358,8 @@ Public Class RptCntsList
                     ' the whole result, so it counts under the first school it appears with.
                     ' Because Revision_No is sorted descending, that first row is the highest
                     ' revision.
-                    If Not shclItm.Contains(itm) Then
-                        shclItm.Add(itm)
+                    If Not seenKeys.Contains(itm) Then
+                        seenKeys.Add(itm)
                         Dim rev As Integer
                         If Me.rptNo = 0 Then
                             rev = GenDB.drShrt(dr, "Revision_No")
@@ -378,9 +378,9 @@ Public Class RptCntsList
                                 rev = schlItems.IndexOf(itm)
                                 If rev = -1 Then
                                     schlItems.Add(itm)
-                                    shclCtr.Add(1)
+                                    schlItemCnts.Add(1)
                                 Else
-                                    shclCtr(rev) += 1
+                                    schlItemCnts(rev) += 1
                                 End If
                                 Do_Events()
                             Next
@@ -403,7 +403,7 @@ Public Class RptCntsList
                     ' an ascending sort puts higher counts first within a school. Example: school
                     ' 5, item "Ice", found 12 times, gives "005-999988-Ice". The key stays six
                     ' digits wide only while a count is below 900000.
-                    schlSortd(idx) = schlItems(idx).Substring(0, 4) & (1000000 - shclCtr(idx)).ToString("#####0") & "-" & schlItems(idx).Substring(4)
+                    schlSortd(idx) = schlItems(idx).Substring(0, 4) & (1000000 - schlItemCnts(idx)).ToString("#####0") & "-" & schlItems(idx).Substring(4)
                 End If
                 itmList.Add(schlItems(idx))   'Save unsorted items here.
             Next
@@ -421,12 +421,12 @@ Public Class RptCntsList
             ' in SumryData refer to this new order.
             schlItems.Clear()
             For idx = 0 To prevSchl
-                ' sPtrArry maps each sorted position to the original index, so itmList and shclCtr
+                ' sPtrArry maps each sorted position to the original index, so itmList and schlItemCnts
                 ' are read through it.
                 itm = itmList(sPtrArry(idx))
                 Me.SumryData.Add(SharedFns.ParseInt(itm.Substring(0, 3), 0))     'SchoolNo
-                Me.SumryData.Add(shclCtr(sPtrArry(idx)))            '# Occurrences
-                itmCnts.Add(shclCtr(sPtrArry(idx)))
+                Me.SumryData.Add(schlItemCnts(sPtrArry(idx)))            '# Occurrences
+                itmCnts.Add(schlItemCnts(sPtrArry(idx)))
                 Me.SumryData.Add(0)                                 'Rank of List-Item - filled in below.
                 Me.SumryData.Add(schlItems.Count)                   'Pointer to schlItems list.
                 itm = itm.Substring(4)
