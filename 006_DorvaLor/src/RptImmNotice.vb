@@ -711,7 +711,7 @@ Public Class RptImmNotice
         Static stds As Students = Nothing
         Static tchrs As Teachers = Nothing
 
-        Dim as_of As String = ""
+        Dim baseName As String = ""
         Dim str1 As String = ""
         Dim ext As String = ""
 
@@ -820,11 +820,11 @@ Public Class RptImmNotice
                 Dim rpt2 As New RptImmunzDtl
                 rpt2.ReportData = ReportData
                 If rpt2.ReportData.Destination = INAReport.INADestination.File Then
-                    Split_FnExt(rpt2.ReportData.FileName, as_of, ext)
+                    Split_FnExt(rpt2.ReportData.FileName, baseName, ext)
                     ' The check keeps "_Imms" from being added twice. For example, a base name of
                     ' "notices" with ext "pdf" becomes "notices_Imms.pdf".
-                    If Not as_of.EndsWith("_Imms") Then
-                        rpt2.ReportData.FileName = as_of & "_Imms." & ext
+                    If Not baseName.EndsWith("_Imms") Then
+                        rpt2.ReportData.FileName = baseName & "_Imms." & ext
                     End If
                 End If
                 rpt2.As_of_Date = asofDate
