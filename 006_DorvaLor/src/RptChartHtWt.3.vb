@@ -31,7 +31,7 @@ Partial Public Class RptChartHtWt
         Dim NxtBMI As String
 
         Dim ageMos As Int32
-        Dim d As Double
+        Dim bmi As Double
         Dim ageX, htY, wtY As Single
         Dim isBoy As Boolean
 
@@ -145,10 +145,10 @@ Partial Public Class RptChartHtWt
                             ' BMI is kg / m², from pounds / 2.2046 and inches / 39.37. For
                             ' example, 100 lb at 60 in gives 45.36 / 1.524² = 19.5. Heights of 1
                             ' or less give 0.0 instead of dividing by a near-zero value.
-                            d = NxtWt1 / 2.2046 / ((NxtHt1 / 39.37) ^ 2)
-                        Else : d = 0.0#
+                            bmi = NxtWt1 / 2.2046 / ((NxtHt1 / 39.37) ^ 2)
+                        Else : bmi = 0.0#
                         End If
-                        NxtBMI = d.ToString("##0.0")
+                        NxtBMI = bmi.ToString("##0.0")
 
                         If isBoy Then
                             ' These constants are tuned to each chart picture; changing a picture
