@@ -14,8 +14,8 @@ Partial Public Class RptScreeningsEval
         ' Static keeps its value across Format events for the whole report run. It counts only
         ' records that pass the Nothing check.
         Static fmtCnt As Integer = 0  ' KEEP Static declarations at beginning 
-        Dim reg As String, fs As String, mi As String, gnd As String, dt As String, ag As String
-        Dim gradeNo As Integer, pct As Double, it As Integer, ix As Integer
+        Dim reg As String, fs As String, mi As String, gnd As String, dt As String, htWtTxt As String
+        Dim gradeNo As Integer, bmi As Double, it As Integer, ix As Integer
         Dim is_Abn As Integer, age_months As Integer, age_years As Integer
         Dim lft As Single
         Dim dofb As Date
@@ -366,25 +366,25 @@ Partial Public Class RptScreeningsEval
 
                 Dim ht As Double = 0
                 Dim wt As Double = 0
-                ag = "[Unknown]"
+                htWtTxt = "[Unknown]"
                 reg = "Health assessment cannot be determined"
                 ' With no value, ht and wt stay 0 and the block below is skipped.
                 If dr_HtWt.Screening_Value.Length > 0 Then dr_HtWt.HtWtParse(ht, wt)
 
                 'process height/weight and latest bmi values if sufficient data
                 If ht > 24 OrElse wt > 20 Then
-                    pct = Calc_BMI(ht, wt)
+                    bmi = Calc_BMI(ht, wt)
                     ' Math.Floor drops the fraction before the integer divide.
                     ' For example, 71.6 gives 71, then 5 feet with 11.6 inches remaining.
                     it = CInt(Math.Floor(ht)) \ 12
-                    ag = "Height: " & it.ToString & "' " & RoundNum(ht - (it * 12), 0.005).ToString & """ (" & RoundNum(ht, 0.005).ToString & """)"
-                    ag &= "    Weight: " & wt.ToString & " lbs."
-                    ag &= "    BMI: " & pct.ToString("#0.0")
+                    htWtTxt = "Height: " & it.ToString & "' " & RoundNum(ht - (it * 12), 0.005).ToString & """ (" & RoundNum(ht, 0.005).ToString & """)"
+                    htWtTxt &= "    Weight: " & wt.ToString & " lbs."
+                    htWtTxt &= "    BMI: " & bmi.ToString("#0.0")
 
                     reg = SumryMsg(dr_HtWt.Screening_Type, dr_HtWt.Referred, dr_HtWt.Completed,
                                                                          dr_HtWt.Under_Care, dr_HtWt.Screening_Measure, is_Abn > 0)
                 End If
-                lbl_HtWt_Measure.Text = "Values: " & ag
+                lbl_HtWt_Measure.Text = "Values: " & htWtTxt
                 lbl_HtWt_Concern.Text = reg
 
                 dr_HtWt = Nothing

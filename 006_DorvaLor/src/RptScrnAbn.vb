@@ -327,7 +327,7 @@ Public Class RptScrnAbn
         Dim scrdt As DateTime
         Dim shwit As Boolean
         Dim ht, wt As Double
-        Dim age, strva, riskcat As Integer
+        Dim age, bpPcts, riskcat As Integer
         Dim stuid As Integer
 
         Try
@@ -389,9 +389,9 @@ Public Class RptScrnAbn
                                     BP_Parse(scrs, fnm, lnm)
                                     ' Prefixing "0" keeps each BP part numeric: "85" becomes "085"
                                     ' and an empty part becomes "0".
-                                    strva = BP_Assess.Assessment_Percentiles(mnm, CShort(Calc_Age(drDat(dr, "Date_of_Birth"), scrdt) \ 12),
+                                    bpPcts = BP_Assess.Assessment_Percentiles(mnm, CShort(Calc_Age(drDat(dr, "Date_of_Birth"), scrdt) \ 12),
                                             ht, ParseInt("0" & fnm, 0), ParseInt("0" & lnm, 0))
-                                    bptxt = BP_Assess.Assessment_Text(strva)
+                                    bptxt = BP_Assess.Assessment_Text(bpPcts)
                                     ' Shortened to fit the Referred / Result column.
                                     bptxt = bptxt.Replace("hypertensive", "HT")
                                     bptxt = bptxt.Replace("PreHT", "Pre-HT")

@@ -1114,7 +1114,7 @@ Module RptStuf
         Static prvScrnDate As String = ""
         Static prvScrnMeas As String = ""
         Dim ht, wt As Double
-        Dim dia As Double
+        Dim wrkDbl As Double
         Static screenList As New NAV4_DBAcc.Screenings
         Dim retVal As Boolean = False
         Dim unMet As Boolean = False
@@ -1272,17 +1272,17 @@ Module RptStuf
                             Dim stdnts As New NAV4_DBAcc.Students
                             Dim wts As New NAV4_DBAcc.HtsWts
 
-                            dia = Calc_BMI(ht, wt)
+                            wrkDbl = Calc_BMI(ht, wt)
                             ' Feet come from integer division of the inches: 62 inches gives 5'
                             ' with 2" left.
                             Dim hts As Integer = CInt(Math.Floor(ht)) \ 12
 
                             outRes = "Height: " & hts.ToString & "' " & CStr(NAS.RoundNum(ht - (hts * 12), 0.005)) & """ (" & CStr(NAS.RoundNum(ht, 0.005)) & """)"
                             outRes &= "    Weight: " & wt.ToString & " lbs."
-                            outRes &= "    BMI: " & dia.ToString("#0.0")
+                            outRes &= "    BMI: " & wrkDbl.ToString("#0.0")
 
                             ' A BMI of 1.0 or less is shown but not looked up as a percentile.
-                            If dia > 1.0 AndAlso 0 < stdnts.Get_Students(scrn.Student_Key) Then
+                            If wrkDbl > 1.0 AndAlso 0 < stdnts.Get_Students(scrn.Student_Key) Then
                                 ageMos = NAS.Calc_Age(stdnts(0).Date_of_Birth, scrn.Screening_Date)
                                 ageYrs = ageMos \ 12
 
@@ -1290,13 +1290,13 @@ Module RptStuf
                                 wrkStr = ""
                                 status = stdnts(0).Gender
 
-                                wts.InterpolateStats(status, ageYrs, ageMos Mod 12, "B", dia, stTyp, tmpStr, wrkStr)
+                                wts.InterpolateStats(status, ageYrs, ageMos Mod 12, "B", wrkDbl, stTyp, tmpStr, wrkStr)
 
                                 ' A percentile that doesn't parse becomes -1, and then no
                                 ' percentile or weight status is added.
-                                dia = NAS.ParseDbl(tmpStr.Trim.Replace("%", ""), -1)
-                                If dia >= 0 Then
-                                    outRes &= " [" & dia.ToString("##0") & "%]"
+                                wrkDbl = NAS.ParseDbl(tmpStr.Trim.Replace("%", ""), -1)
+                                If wrkDbl >= 0 Then
+                                    outRes &= " [" & wrkDbl.ToString("##0") & "%]"
 
                                     wrkStr = DB_Access.Get_from_Lists(NA_Globals.DBType, "Global", "Wt_Text", "").Trim
 
@@ -1304,7 +1304,7 @@ Module RptStuf
                                     ' fall to the earlier case. Exactly 5 is Underweight, 95 gets
                                     ' the obese text and 85 is Overweight. A value above 100 is
                                     ' Unknown.
-                                    Select Case dia
+                                    Select Case wrkDbl
                                         Case 0.0 To 5.0
                                             status = "Underweight"
                                         Case 95.0 To 100.0
@@ -1394,7 +1394,7 @@ Module RptStuf
                         ' Unlike the Ht/Wt case, both a height over 24 and a weight over 20 are
                         ' needed here.
                         If ht > 24.0 AndAlso wt > 20.0 Then
-                            dia = Calc_BMI(ht, wt)
+                            wrkDbl = Calc_BMI(ht, wt)
                             Dim stdnts As New NAV4_DBAcc.Students
                             Dim wts As New NAV4_DBAcc.HtsWts
                             Dim hts As Integer
@@ -1404,7 +1404,7 @@ Module RptStuf
 
                             outRes = outRes & "Height: " & hts.ToString & "' " & CStr(NAS.RoundNum(ht - (hts * 12), 0.005)) & """ (" & CStr(NAS.RoundNum(ht, 0.005)) & """)"
                             outRes &= "    Weight: " & wt.ToString & " lbs."
-                            outRes &= "    BMI: " & dia.ToString("#0.0")
+                            outRes &= "    BMI: " & wrkDbl.ToString("#0.0")
                             If 0 < stdnts.Get_Students(.Student_Key) Then
                                 ageMos = NAS.Calc_Age(stdnts(0).Date_of_Birth, .Screening_Date)
                                 ageYrs = ageMos \ 12
@@ -1416,15 +1416,15 @@ Module RptStuf
                                 wrkStr = ""
                                 gndr = stdnts(0).Gender
 
-                                wts.InterpolateStats(gndr, ageYrs, ageMos Mod 12, "B", dia, stTyp, tmpStr, wrkStr)
+                                wts.InterpolateStats(gndr, ageYrs, ageMos Mod 12, "B", wrkDbl, stTyp, tmpStr, wrkStr)
 
-                                dia = NAS.ParseDbl(tmpStr.Trim.Replace("%", ""), -1)
-                                If dia >= 0 Then
-                                    outRes &= " [" & dia.ToString("##0") & "%]"
+                                wrkDbl = NAS.ParseDbl(tmpStr.Trim.Replace("%", ""), -1)
+                                If wrkDbl >= 0 Then
+                                    outRes &= " [" & wrkDbl.ToString("##0") & "%]"
 
                                     wrkStr = DB_Access.Get_from_Lists(NA_Globals.DBType, "Global", "Wt_Text", "").Trim
 
-                                    Select Case dia
+                                    Select Case wrkDbl
                                         Case 0.0 To 5.0
                                             tmpStr = "Underweight"
                                         Case 95.0 To 100.0
@@ -1558,7 +1558,7 @@ Module RptStuf
                                     ageYrs = ageMos \ 12
                                     gndr = stdnts(0).Gender
 
-                                    HtWtParse(wrkStr, ht, dia)
+                                    HtWtParse(wrkStr, ht, wrkDbl)
                                     If ht > 24.0 AndAlso ageYrs > 2 Then
                                         If BP_Assess Is Nothing Then BP_Assess = New NAV4_DBAcc.BloodPressures
 
