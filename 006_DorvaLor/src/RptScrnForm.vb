@@ -63,10 +63,10 @@ Public Class RptScrnForm
             End If
             txt_Grade.Text = zGrade
 
-            Dim z As Date, zs As String
-            z = GenDB.drDat(dr, "Date_of_Birth")
+            Dim dob As Date, zs As String
+            dob = GenDB.drDat(dr, "Date_of_Birth")
             ' Dates before 1/3/1900 print blank.
-            If z < #1/3/1900# Then
+            If dob < #1/3/1900# Then
                 zs = ""
             Else
                 zs = GenDB.drDat(dr, "Date_of_Birth").ToString("M/dd/yy")

@@ -413,7 +413,7 @@ Public Class RptScrnRefer
         Dim gradeNo, h3 As Integer
         Dim hgt, wgt As Double
         Dim note As String
-        Dim Vdt As Date
+        Dim dob As Date
 
         Try
             'V2.7.7 - Need to first check for EOF or BOF else winforms will choke on any dr calls
@@ -479,15 +479,15 @@ Public Class RptScrnRefer
                 NmD = drStr(dr, "Middle_Initial").Trim
                 Tst = Bld_Name(Grd, Tst, NmD)
                 NmD = drStr(dr, "Student_ID").Trim
-                Vdt = drDat(dr, "Date_of_Birth", #1/1/1900#)
+                dob = drDat(dr, "Date_of_Birth", #1/1/1900#)
                 ' drDat falls back to 1/1/1900, so any date up to 1/3/1900 counts as missing. For
                 ' example, ID S123 with a birth date of 4/5/12 adds the line "S123, 4/5/12".
-                If NmD.Length > 0 AndAlso Vdt > #1/3/1900# Then
-                    Tst &= CRLF & NmD & ", " & Vdt.ToString("M/d/yy")
+                If NmD.Length > 0 AndAlso dob > #1/3/1900# Then
+                    Tst &= CRLF & NmD & ", " & dob.ToString("M/d/yy")
                 ElseIf NmD.Length > 0 Then
                     Tst &= CRLF & NmD
-                ElseIf Vdt > #1/3/1900# Then
-                    Tst &= CRLF & Vdt.ToString("M/d/yy")    'V2.8.4 
+                ElseIf dob > #1/3/1900# Then
+                    Tst &= CRLF & dob.ToString("M/d/yy")    'V2.8.4 
                 End If
                 txt_StudentName.Text = Tst
                 txt_Gender.Text = drStr(dr, "Gender")
