@@ -811,9 +811,9 @@ Public Class RptVisit_Mid
     Private Sub Detail_Format(sender As Object, e As EventArgs) Handles Detail.Format
         Static hold_ent As Integer
         Dim x As Integer, obj As Visit_Log, name1 As String, indx As Integer
-        Dim admitted As String, enterd As String, re_date As String, re_lbl As String, dt As String, dur As String
+        Dim wrkStr As String, tchrName As String, re_date As String, re_lbl As String, dt As String, docDescrip As String
         Dim intrvs As String
-        Dim grade As String
+        Dim noteTxt As String
 
         Try
             ' hold_ent is the cursor into rpt_vsts and advances once per Detail pass. If the list
@@ -828,8 +828,8 @@ Public Class RptVisit_Mid
 
                 obj = rpt_vsts(hold_ent)
 
-                enterd = ""
-                admitted = ""
+                tchrName = ""
+                wrkStr = ""
 
                 stdnts.Clear()
                 x = stdnts.Load_col("Student_Key = " & obj.Student_Key.ToString, False)
@@ -846,13 +846,13 @@ Public Class RptVisit_Mid
                         End If
                         ' The grade is the one the student was in on the visit date, not the
                         ' current grade.
-                        admitted = SharedFns.Convert_Grade(SharedFns.Calc_Grade(.Yr_Started_K - GetGradeOffset(rpt_vsts(hold_ent).Visit_Date)))
+                        wrkStr = SharedFns.Convert_Grade(SharedFns.Calc_Grade(.Yr_Started_K - GetGradeOffset(rpt_vsts(hold_ent).Visit_Date)))
                     End With
                     ' Teacher_Key holds the student's current teacher, so it is shown only for
                     ' visits in this school year.
                     If obj.Visit_Date >= thisYrsStartDate Then
                         x = Teacherlst_All.Get_Index(stdnts(0).Teacher_Key)
-                        If x > -1 Then enterd = Teacherlst_All(x).FullName
+                        If x > -1 Then tchrName = Teacherlst_All(x).FullName
                     End If
                 Else
                     ' If no student matches, the key is tried as a staff key, then as the school
@@ -860,7 +860,7 @@ Public Class RptVisit_Mid
                     x = Teacherlst_All.Get_Index(obj.Student_Key)
                     If x > -1 Then
                         name1 = Teacherlst_All(x).FullName & " (staff)"
-                        admitted = SharedFns.Convert_Grade(Teacherlst_All(x).Grade)
+                        wrkStr = SharedFns.Convert_Grade(Teacherlst_All(x).Grade)
                     ElseIf obj.Student_Key = Lcl_School.School_No Then
                         name1 = "Administration"    'School administration
                     Else
@@ -869,7 +869,7 @@ Public Class RptVisit_Mid
                 End If
 
                 txt_StudName.Text = name1
-                txt_Teacher.Text = enterd
+                txt_Teacher.Text = tchrName
                 txt_Type.Text = obj.Visit_Type
                 re_date = obj.Visit_Date.ToString("M/dd/yy")
                 ' Revised visits get a second line with ">" and the date last changed.
@@ -914,28 +914,28 @@ Public Class RptVisit_Mid
 
                 lbl_ReleasedTo.Text = obj.ReleaseTo
 
-                lbl_Grade.Text = admitted
+                lbl_Grade.Text = wrkStr
 
                 dt = obj.ShortDescrip
                 ' Both "Template: " and "Template:" are removed so that template-based visits show
                 ' only their text.
                 dt = StrDeb(dt.Replace("Template: ", "").Replace("Template:", ""))
-                dur = Get_VisitDocDescrip(obj.Student_Key, obj.Visit_No, obj.Revision_No)
-                If dt.Length > 0 AndAlso dur.Length > 0 Then
-                    dt &= CRLF & dur
-                ElseIf dur.Length > 0 Then
-                    dt = dur
+                docDescrip = Get_VisitDocDescrip(obj.Student_Key, obj.Visit_No, obj.Revision_No)
+                If dt.Length > 0 AndAlso docDescrip.Length > 0 Then
+                    dt &= CRLF & docDescrip
+                ElseIf docDescrip.Length > 0 Then
+                    dt = docDescrip
                 End If
                 txt_Descrip.Text = dt
 
                 'Subjective
-                grade = SplitSelectionList(RemoveStarredText(StripPgmText(obj.Student_Explanation)).Trim)
-                txt_Subjective.Text = grade
+                noteTxt = SplitSelectionList(RemoveStarredText(StripPgmText(obj.Student_Explanation)).Trim)
+                txt_Subjective.Text = noteTxt
 
                 'Objective
                 lbl_Hdr9.Text = "Objective(" & obj.Admitted_By.Trim & "):"
-                grade = SplitSelectionList(RemoveStarredText(obj.Notes).Trim)
-                txt_Objective.Text = grade
+                noteTxt = SplitSelectionList(RemoveStarredText(obj.Notes).Trim)
+                txt_Objective.Text = noteTxt
 
                 'Get visit's meds
                 vst_meds.Clear()
@@ -962,19 +962,19 @@ Public Class RptVisit_Mid
                             ' out-of-range time are skipped, along with their notes.
                             If .Med_Time > 0 AndAlso .Med_Time < 2360 Then
                                 'Display each medication
-                                admitted = MedsLst_All.Get_Code(.Med_Key)
+                                wrkStr = MedsLst_All.Get_Code(.Med_Key)
                                 ' A medication whose code already appears in the intervention text
                                 ' is not listed again.
-                                If Not re_lbl.Contains(admitted) Then
-                                    If .Strength.Trim.Length > 0 Then admitted &= ", " & .Strength
+                                If Not re_lbl.Contains(wrkStr) Then
+                                    If .Strength.Trim.Length > 0 Then wrkStr &= ", " & .Strength
 
-                                    admitted &= " ["
-                                    If .Dosage.Trim.Length > 0 Then admitted &= .Dosage
-                                    admitted &= " @ " & SharedFns.FmtTime(.Med_Time)
-                                    admitted &= "]"
+                                    wrkStr &= " ["
+                                    If .Dosage.Trim.Length > 0 Then wrkStr &= .Dosage
+                                    wrkStr &= " @ " & SharedFns.FmtTime(.Med_Time)
+                                    wrkStr &= "]"
 
                                     If intrvs.Length > 0 Then intrvs &= CRLF
-                                    intrvs &= admitted
+                                    intrvs &= wrkStr
                                     ' Once a medication line exists, the generic placeholder is no
                                     ' longer needed.
                                     re_lbl = re_lbl.Replace("[Medication administration]", "").Trim
@@ -1011,13 +1011,13 @@ Public Class RptVisit_Mid
                             ' Procedures with no start time are not printed.
                             If .Proc_Start > 0 Then
                                 'Display each procedure
-                                admitted = SharedFns.Get_Proc_Name(.Proc_No)
-                                If admitted.Length > 0 Then
-                                    admitted &= " performed from " & SharedFns.FmtTime(.Proc_Start)
-                                    admitted &= " to " & SharedFns.FmtTime(.Proc_End) & "."
+                                wrkStr = SharedFns.Get_Proc_Name(.Proc_No)
+                                If wrkStr.Length > 0 Then
+                                    wrkStr &= " performed from " & SharedFns.FmtTime(.Proc_Start)
+                                    wrkStr &= " to " & SharedFns.FmtTime(.Proc_End) & "."
 
                                     If intrvs.Length > 0 Then intrvs &= CRLF
-                                    intrvs &= admitted
+                                    intrvs &= wrkStr
                                     ' The placeholder is stripped from the whole accumulated text,
                                     ' including the medication lines.
                                     intrvs = intrvs.Replace("[Procedure administration]", "")
