@@ -209,7 +209,7 @@ Partial Public Class RptSubMedsLstSumry
 
     Private Sub Detail_Format(sender As Object, e As EventArgs) Handles Detail.Format
         Dim idx, i, Presc As Integer
-        Dim t_str2, t_Take, t_brght, t_exp, t_rte, t_tag, DoseMed, DoseFrq, DoseItem As String
+        Dim t_str2, t_Take, t_brght, t_exp, t_ends, t_tag, DoseMed, DoseFrq, DoseItem As String
         Dim Show_Flag As Boolean
         Dim tmp() As String
         Try
@@ -219,7 +219,7 @@ Partial Public Class RptSubMedsLstSumry
             DoseMed = ""
             DoseFrq = ""
             t_str2 = ""
-            t_rte = ""
+            t_ends = ""
             t_Take = ""
             Show_Flag = True             'init to display 
 
@@ -248,7 +248,7 @@ Partial Public Class RptSubMedsLstSumry
                     For i = 0 To meds.Tracking.Count - 1
                         If i > 0 AndAlso t_str2.Length > 0 Then
                             t_str2 &= CRLF
-                            t_rte &= CRLF
+                            t_ends &= CRLF
                         End If
                         With meds.Tracking.Item(i)
                             ' Dates before 1900 count as no date.
@@ -312,7 +312,7 @@ Partial Public Class RptSubMedsLstSumry
                             If t_brght.Length > 0 Then
                                 If Show_Flag Then       'ok to display 
                                     t_str2 &= t_brght
-                                    t_rte &= t_exp
+                                    t_ends &= t_exp
                                 End If
                             End If
                         End With
@@ -329,10 +329,10 @@ Partial Public Class RptSubMedsLstSumry
                     idx = rpt_meds.GetCurrentSeq_No(meds.Med_Key, meds.Med_No)
                 End If
                 ' The date strings built in the tracking loop are discarded here; only Show_Flag
-                ' from that loop affects output. From here on, t_str2 feeds the Start box, t_rte
+                ' from that loop affects output. From here on, t_str2 feeds the Start box, t_ends
                 ' the Stop box and t_Take the Route box.
                 t_str2 = ""
-                t_rte = ""
+                t_ends = ""
                 DoseItem = ""
                 'entry needs to be dose
                 For i = 0 To meds.Doses.Count - 1
@@ -342,7 +342,7 @@ Partial Public Class RptSubMedsLstSumry
                             If DoseMed.Length > 0 Then
                                 ' All columns get a line break together so each dose stays on the
                                 ' same row across the boxes, even where a value is empty.
-                                DoseMed &= CRLF : DoseFrq &= CRLF : t_str2 &= CRLF : t_rte &= CRLF : t_Take &= CRLF
+                                DoseMed &= CRLF : DoseFrq &= CRLF : t_str2 &= CRLF : t_ends &= CRLF : t_Take &= CRLF
                             End If
                             ' Only the first word goes through FmtNumber and the rest is rejoined
                             ' unchanged; the appended space leaves a trailing space in the result.
@@ -363,9 +363,9 @@ Partial Public Class RptSubMedsLstSumry
                             End If
 
                             If .EndDate > #1/1/1900# Then
-                                t_rte &= .EndDate.ToString("MM/dd/yy")
+                                t_ends &= .EndDate.ToString("MM/dd/yy")
                             Else
-                                t_rte &= ""
+                                t_ends &= ""
                             End If
                             If .Route.Trim.Length > 0 Then
                                 t_Take &= .Route
@@ -417,7 +417,7 @@ Partial Public Class RptSubMedsLstSumry
                 txt_Dosage.Text = DoseMed
                 txt_AdminTime.Text = DoseFrq
                 txt_BroughtDate.Text = t_str2
-                txt_ExpDate.Text = t_rte
+                txt_ExpDate.Text = t_ends
                 txt_Route.Text = t_Take
             Else
                 ' Without MoveLayout the next section is laid out in the same place, so a hidden

@@ -1968,7 +1968,7 @@ Public Class RptVisit_Dtl
     ''' several revisions. Example: rows at revisions 0, 1 and 1 with rptNo 0 use only the two
     ''' revision-1 rows.
     ''' </summary>
-    Public Function FmtInvtervText(ByRef vsts As NAV4_DBAcc.Visit_Meds, ByVal rptNo As Integer) As String
+    Public Function FmtInvtervText(ByRef vMeds As NAV4_DBAcc.Visit_Meds, ByVal rptNo As Integer) As String
         Dim i1 As Integer
         Dim t_info As String
         Dim tNums As New Generic.List(Of NAV4_DBAcc.TxtNum)
@@ -1976,14 +1976,14 @@ Public Class RptVisit_Dtl
 
         If rptNo = 0 Then
             'detemine the most recent revision
-            For i1 = 0 To vsts.Count - 1
-                If med_rev < vsts(i1).Revision_No Then _
-                    med_rev = vsts(i1).Revision_No
+            For i1 = 0 To vMeds.Count - 1
+                If med_rev < vMeds(i1).Revision_No Then _
+                    med_rev = vMeds(i1).Revision_No
             Next
         End If
 
-        For i1 = 0 To vsts.Count - 1
-            With vsts(i1)
+        For i1 = 0 To vMeds.Count - 1
+            With vMeds(i1)
                 t_info = ""
                 ' med_rev stays -1 when every revision is wanted or when the list is empty. In
                 ' both cases every row passes this test.
