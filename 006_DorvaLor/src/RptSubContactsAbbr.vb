@@ -176,10 +176,7 @@ Public Class RptSubContactsAbbr
             If infoHt = 0 Then infoHt = Me.txt_Info.Height
             ' Have the BaseRev tbl be a single ID
             If cnt > 0 Then
-                Dim studID As Integer = rpt_clinks(0).Source_Key
-                Dim sbID As Integer = -81
-                Dim grID As Integer = -1
-                Share_Rpts.Update_RevTbl(studID, sbID, CShort(grID), Me.ReportData)
+                Share_Rpts.Update_RevTbl(rpt_clinks(0).Source_Key, -81, -1, Me.ReportData)
             Else
                 ' With no links the sub-report is cancelled, and Return skips the sort and count.
                 Me.Cancel()
