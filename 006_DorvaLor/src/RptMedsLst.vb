@@ -51,29 +51,29 @@ Public Class RptMedsLst
             '****  NORMAL DETAIL PROCESSING **************************************************
 
             Dim s As String
-            Dim i As String
+            Dim txt As String
 
-            i = drStr(dr, "Student_ID").Trim
+            txt = drStr(dr, "Student_ID").Trim
             ' A blank ID prints as 20 spaces, so the underline still leaves a field to fill in by
             ' hand.
-            If i.Length > 0 Then i = " " & i & " " Else i = New String(" "c, 20)
-            lbl_StudID.Text = i
+            If txt.Length > 0 Then txt = " " & txt & " " Else txt = New String(" "c, 20)
+            lbl_StudID.Text = txt
 
             s = drStr(dr, "Last_Name").Trim
-            i = drStr(dr, "First_Name").Trim
+            txt = drStr(dr, "First_Name").Trim
             Dim m As String = drStr(dr, "Middle_Initial").Trim
-            i = Bld_Name(s, i, m)
-            lbl_StudName.Text = i
+            txt = Bld_Name(s, txt, m)
+            lbl_StudName.Text = txt
 
 
             Dim dt As DateTime = drDat(dr, "Date_of_Birth")
             ' Dates before 1/3/1900 are treated as missing and print as a blank underlined field.
             If dt < #1/3/1900# Then
-                i = New String(" "c, 12)
+                txt = New String(" "c, 12)
             Else
-                i = " " & dt.ToString("M/dd/yy") & " "
+                txt = " " & dt.ToString("M/dd/yy") & " "
             End If
-            lbl_DOB.Text = i
+            lbl_DOB.Text = txt
 
             If rptNo = 10 Then
 
@@ -91,13 +91,13 @@ Public Class RptMedsLst
 
                 Select Case drStr(dr, "Gender").Trim.ToUpper
                     Case "M"
-                        i = " Male "
+                        txt = " Male "
                     Case "F"
-                        i = " Female "
+                        txt = " Female "
                     Case Else
-                        i = New String(" "c, 12)
+                        txt = New String(" "c, 12)
                 End Select
-                lbl_Gender.Text = i
+                lbl_Gender.Text = txt
 
 
                 'notice that MedGenerals REQUIRE Student_Key <> 0

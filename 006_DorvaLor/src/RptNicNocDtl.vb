@@ -64,7 +64,7 @@ Public Class RptNicNocDtl
     Dim sb As New StringBuilder("")
     Dim fnt As Drawing.Font = Txt_NicNoc.Font
     Dim txtWid As Single = Txt_NicNoc.Width
-    Static caret As Integer
+    Static dpi As Integer
     Dim liVar As Integer, scaleVals As System.Collections.ObjectModel.Collection(Of String)
     Static LastDgnsNo As Integer
     Static LastOtcmNo As Integer
@@ -104,7 +104,7 @@ Public Class RptNicNocDtl
           LastOtcmNo = -1
           LastIndNo = -1
           LastIntrvntnNo = -1
-          caret = 96  '48 + 48    '1/2"
+          dpi = 96  '48 + 48    '1/2"
         End If
 
         SeqNo += 1
@@ -126,7 +126,7 @@ Public Class RptNicNocDtl
           '>0 should always be true
           strVal = NAV4_DBAcc.NNLinks.GetText(NAV4_DBAcc.Acc_DB.NN_Type.DiagnosisType, dgnsNo)
           If showCodes Then strVal = dgnsNo.ToString & " - " & strVal
-          strVal = Rptstuf.IndentText("Diagnosis: " & strVal, fnt, caret, txtWid, "", New String(" "c, 20))
+          strVal = Rptstuf.IndentText("Diagnosis: " & strVal, fnt, dpi, txtWid, "", New String(" "c, 20))
           sb.Append(strVal & Rptstuf.CRLF)
           ' Clearing the lower levels makes an outcome or item repeat under a new diagnosis even
           ' when its number is unchanged.
@@ -140,7 +140,7 @@ Public Class RptNicNocDtl
           strVal = NAV4_DBAcc.NNLinks.GetText(NAV4_DBAcc.Acc_DB.NN_Type.OutcomeType, otcmNo)
           strVal = strVal.Replace(Rptstuf.CRLF, ": ")
           If showCodes Then strVal = otcmNo.ToString & " - " & strVal
-          strVal = Rptstuf.IndentText("Outcome: " & strVal, fnt, caret, txtWid, oneSpace, New String(" "c, 16))
+          strVal = Rptstuf.IndentText("Outcome: " & strVal, fnt, dpi, txtWid, oneSpace, New String(" "c, 16))
           sb.Append(strVal & Rptstuf.CRLF)
           LastOtcmNo = otcmNo
           LastIndNo = -1
@@ -153,7 +153,7 @@ Public Class RptNicNocDtl
             strVal = NAV4_DBAcc.NNLinks.GetText(NAV4_DBAcc.Acc_DB.NN_Type.IndicatorType, otcmNo, indctrNo)
             strVal = strVal.Replace(Rptstuf.CRLF, ": ")
             If showCodes Then strVal = indctrNo.ToString & " - " & strVal
-            strVal = Rptstuf.IndentText("Indicator: " & strVal, fnt, caret, txtWid, oneSpace & oneSpace, New String(" "c, 12))
+            strVal = Rptstuf.IndentText("Indicator: " & strVal, fnt, dpi, txtWid, oneSpace & oneSpace, New String(" "c, 12))
             sb.Append(strVal & Rptstuf.CRLF)
 
             'Now put in the Current Status information
@@ -170,7 +170,7 @@ Public Class RptNicNocDtl
             Else
               strVal &= "Not Specified"
             End If
-            strVal = Rptstuf.IndentText(strVal, fnt, caret, txtWid, oneSpace & oneSpace & oneSpace, New String(" "c, 20))
+            strVal = Rptstuf.IndentText(strVal, fnt, dpi, txtWid, oneSpace & oneSpace & oneSpace, New String(" "c, 20))
             sb.Append(strVal & Rptstuf.CRLF)
 
             strVal = Convert.ToChar(&HBB) & " Maintain at: "
@@ -180,7 +180,7 @@ Public Class RptNicNocDtl
             Else
               strVal &= "Not Specified"
             End If
-            strVal = Rptstuf.IndentText(strVal, fnt, caret, txtWid, oneSpace & oneSpace & oneSpace, New String(" "c, 20))
+            strVal = Rptstuf.IndentText(strVal, fnt, dpi, txtWid, oneSpace & oneSpace & oneSpace, New String(" "c, 20))
             sb.Append(strVal & Rptstuf.CRLF)
 
             strVal = Convert.ToChar(&HBB) & " Increase to: "
@@ -190,7 +190,7 @@ Public Class RptNicNocDtl
             Else
               strVal &= "Not Specified"
             End If
-            strVal = Rptstuf.IndentText(strVal, fnt, caret, txtWid, oneSpace & oneSpace & oneSpace, New String(" "c, 20))
+            strVal = Rptstuf.IndentText(strVal, fnt, dpi, txtWid, oneSpace & oneSpace & oneSpace, New String(" "c, 20))
             sb.Append(strVal & Rptstuf.CRLF)
 
             LastIndNo = indctrNo
@@ -200,14 +200,14 @@ Public Class RptNicNocDtl
             strVal = NAV4_DBAcc.NNLinks.GetText(NAV4_DBAcc.Acc_DB.NN_Type.InterventionType, intrvntnNo)
             strVal = strVal.Replace(Rptstuf.CRLF, ": ")
             If showCodes Then strVal = intrvntnNo.ToString & " - " & strVal
-            strVal = Rptstuf.IndentText("Intervention: " & strVal, fnt, caret, txtWid, oneSpace & oneSpace, New String(" "c, 20))
+            strVal = Rptstuf.IndentText("Intervention: " & strVal, fnt, dpi, txtWid, oneSpace & oneSpace, New String(" "c, 20))
             sb.Append(strVal & Rptstuf.CRLF)
           End If
           'Don't use LastActvtyNo here because there can be two activites per intervention no without a change in the intervention no
           strVal = NAV4_DBAcc.NNLinks.GetText(NAV4_DBAcc.Acc_DB.NN_Type.ActivityType, intrvntnNo, actvtyNo)
           strVal = strVal.Replace(Rptstuf.CRLF, ": ")
           If showCodes Then strVal = actvtyNo.ToString & " - " & strVal
-          strVal = Rptstuf.IndentText("Activity: " & strVal, fnt, caret, txtWid, oneSpace & oneSpace & oneSpace, New String(" "c, 14))
+          strVal = Rptstuf.IndentText("Activity: " & strVal, fnt, dpi, txtWid, oneSpace & oneSpace & oneSpace, New String(" "c, 14))
           ' No CRLF is added here. The trailing CRLF trim below covers the other branches.
           sb.Append(strVal)
           LastIntrvntnNo = intrvntnNo

@@ -32,33 +32,33 @@ Public Class RptNurseStats : Inherits NABaseRpt
             Next
 
             ky = Table_Abbr("Visit_Log")
-            Dim msg As String = "Select " & ky & ".Student_Key, " & ky & ".Visit_Type, " & ky & ".Visit_Date, "
-            msg &= ky & ".Time_In, " & ky & ".Time_Out"
-            msg &= " From " & Bld_JoinClause(tbls)
+            Dim sqlStr As String = "Select " & ky & ".Student_Key, " & ky & ".Visit_Type, " & ky & ".Visit_Date, "
+            sqlStr &= ky & ".Time_In, " & ky & ".Time_Out"
+            sqlStr &= " From " & Bld_JoinClause(tbls)
             ' A non-empty filter must already carry its own Where clause, since only " And " is
             ' appended after it.
             If SQL_stmt.Length > 0 Then
-                msg &= " " & SQL_stmt & " And "
+                sqlStr &= " " & SQL_stmt & " And "
             Else
-                msg &= " Where "
+                sqlStr &= " Where "
             End If
             ' Visits whose Time_Out is not above zero are left out, so every counted row has an
             ' end time.
-            msg &= ky & ".Time_Out > 0 And "
+            sqlStr &= ky & ".Time_Out > 0 And "
 
-            msg &= ky & ".Visit_Date Between "
-            msg &= GenDB.Prep_Fld(startdat)
-            msg &= " And " & GenDB.Prep_Fld(endDat)
+            sqlStr &= ky & ".Visit_Date Between "
+            sqlStr &= GenDB.Prep_Fld(startdat)
+            sqlStr &= " And " & GenDB.Prep_Fld(endDat)
             ' Each visit counts only for the revision matching vwHighest_Revno.
-            msg &= " And " & ky & ".Revision_No = " & Table_Abbr("vwHighest_Revno") & ".Rev_No"
+            sqlStr &= " And " & ky & ".Revision_No = " & Table_Abbr("vwHighest_Revno") & ".Rev_No"
             ' The overlap check below relies on this ordering. Rows must arrive by date and then
             ' by start time, or overlapping visits would be counted twice.
-            msg &= " Order By " & ky & ".Visit_Date, " & ky & ".Time_In"
+            sqlStr &= " Order By " & ky & ".Visit_Date, " & ky & ".Time_In"
 
             Try
                 ' Keeps the calling form responsive while the query runs.
                 Do_Events()
-                dr = DB_Access.Run_SQL_Select(NA_Globals.DBType, msg)
+                dr = DB_Access.Run_SQL_Select(NA_Globals.DBType, sqlStr)
             Catch ex As Exception
                 errhdlr.ErrorData(-1, "Error retrieving Visit data.", ex.Message, "", "RptNurseStats:Get_Data")
                 errhdlr.Display()
