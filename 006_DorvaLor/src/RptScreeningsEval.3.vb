@@ -16,7 +16,7 @@ Partial Public Class RptScreeningsEval
         Static fmtCnt As Integer = 0  ' KEEP Static declarations at beginning 
         Dim reg As String, fs As String, mi As String, gnd As String, dt As String, htWtTxt As String
         Dim gradeNo As Integer, bmi As Double, it As Integer, ix As Integer
-        Dim is_Abn As Integer, age_months As Integer, age_years As Integer
+        Dim abnLevel As Integer, age_months As Integer, age_years As Integer
         Dim lft As Single
         Dim dofb As Date
 
@@ -113,7 +113,7 @@ Partial Public Class RptScreeningsEval
                         age_years = 18
                     End If
                 End If
-                is_Abn = Is_Abnormal_Screening(drVisN.Screening_Type, drVisN.Screening_Value, gnd, age_years)
+                abnLevel = Is_Abnormal_Screening(drVisN.Screening_Type, drVisN.Screening_Value, gnd, age_years)
 
                 If drVisN.Referred = True Then
                     lbl_VisN_Referred.Text = "(referral sent)"
@@ -147,7 +147,7 @@ Partial Public Class RptScreeningsEval
                 End If
 
                 lbl_VisN_Concern.Text = SumryMsg(drVisN.Screening_Type, drVisN.Referred, drVisN.Completed,
-                                                 drVisN.Under_Care, drVisN.Screening_Measure, is_Abn > 0)
+                                                 drVisN.Under_Care, drVisN.Screening_Measure, abnLevel > 0)
                 drVisN = Nothing
 
                 ' Each shown section adds 0.85 to lft. Later sections sit at the Vision-Near label
@@ -184,7 +184,7 @@ Partial Public Class RptScreeningsEval
                         age_years = 18
                     End If
                 End If
-                is_Abn = Is_Abnormal_Screening(drVisF.Screening_Type, drVisF.Screening_Value, gnd, age_years)
+                abnLevel = Is_Abnormal_Screening(drVisF.Screening_Type, drVisF.Screening_Value, gnd, age_years)
 
                 If drVisF.Referred = True Then
                     lbl_VisF_Referred.Text = "(referral sent)"
@@ -215,7 +215,7 @@ Partial Public Class RptScreeningsEval
                 End If
 
                 lbl_VisF_Concern.Text = SumryMsg(drVisF.Screening_Type, drVisF.Referred, drVisF.Completed,
-                                                 drVisF.Under_Care, drVisF.Screening_Measure, is_Abn > 0)
+                                                 drVisF.Under_Care, drVisF.Screening_Measure, abnLevel > 0)
                 drVisF = Nothing
                 lft += 0.85F
             End If
@@ -272,7 +272,7 @@ Partial Public Class RptScreeningsEval
                 drHear = MostRecentScrn(scrns, "Hearing", "")
                 ' Hearing computes no age of its own. age_years is whatever the last age-computing
                 ' section set for this record, or 0 from the reset at the top when none ran.
-                is_Abn = Is_Abnormal_Screening(drHear.Screening_Type, drHear.Screening_Value, gnd, age_years)
+                abnLevel = Is_Abnormal_Screening(drHear.Screening_Type, drHear.Screening_Value, gnd, age_years)
 
                 If drHear.Referred = True Then
                     lbl_Hear_Referred.Text = "(referral sent)"
@@ -285,7 +285,7 @@ Partial Public Class RptScreeningsEval
 
                 'Summary message portion
                 lbl_Hear_Concern.Text = SumryMsg(drHear.Screening_Type, drHear.Referred, drHear.Completed,
-                                                 drHear.Under_Care, drHear.Screening_Measure, is_Abn > 0)
+                                                 drHear.Under_Care, drHear.Screening_Measure, abnLevel > 0)
 
                 dt = ""
                 fs = drHear.Screening_Value.Trim
@@ -352,7 +352,7 @@ Partial Public Class RptScreeningsEval
                 End If
                 ' Ht/Wt passes age in months, not the clamped years. The clamp above only affects
                 ' age_years for the sections after this one.
-                is_Abn = Is_Abnormal_Screening(dr_HtWt.Screening_Type, dr_HtWt.Screening_Value, gnd, age_months)
+                abnLevel = Is_Abnormal_Screening(dr_HtWt.Screening_Type, dr_HtWt.Screening_Value, gnd, age_months)
 
                 If dr_HtWt.Referred = True Then
                     lbl_HtWt_Referred.Text = "(referral sent)"
@@ -382,7 +382,7 @@ Partial Public Class RptScreeningsEval
                     htWtTxt &= "    BMI: " & bmi.ToString("#0.0")
 
                     reg = SumryMsg(dr_HtWt.Screening_Type, dr_HtWt.Referred, dr_HtWt.Completed,
-                                                                         dr_HtWt.Under_Care, dr_HtWt.Screening_Measure, is_Abn > 0)
+                                                                         dr_HtWt.Under_Care, dr_HtWt.Screening_Measure, abnLevel > 0)
                 End If
                 lbl_HtWt_Measure.Text = "Values: " & htWtTxt
                 lbl_HtWt_Concern.Text = reg
@@ -407,7 +407,7 @@ Partial Public Class RptScreeningsEval
 
                 drSp = MostRecentScrn(scrns, "Spinal", "")
                 ' As for hearing, age_years comes from an earlier section or is 0.
-                is_Abn = Is_Abnormal_Screening(drSp.Screening_Type, drSp.Screening_Value, gnd, age_years)
+                abnLevel = Is_Abnormal_Screening(drSp.Screening_Type, drSp.Screening_Value, gnd, age_years)
 
                 If drSp.Referred = True Then
                     lbl_Spinal_Referred.Text = "(referral sent)"
@@ -447,7 +447,7 @@ Partial Public Class RptScreeningsEval
                 lbl_Spinal_Notes.Text = dt & CleanNotes(drSp.Notes)
 
                 lbl_Spinal_Concern.Text = SumryMsg(drSp.Screening_Type, drSp.Referred, drSp.Completed,
-                                                 drSp.Under_Care, drSp.Screening_Measure, is_Abn > 0)
+                                                 drSp.Under_Care, drSp.Screening_Measure, abnLevel > 0)
                 drSp = Nothing
                 lft += 0.85F
             End If
@@ -469,7 +469,7 @@ Partial Public Class RptScreeningsEval
 
                 drAk = MostRecentScrn(scrns, "Acanthosis", "")
                 ' As for hearing, age_years comes from an earlier section or is 0.
-                is_Abn = Is_Abnormal_Screening(drAk.Screening_Type, drAk.Screening_Value, gnd, age_years)
+                abnLevel = Is_Abnormal_Screening(drAk.Screening_Type, drAk.Screening_Value, gnd, age_years)
 
                 If drAk.Referred = True Then
                     lbl_Acanth_Referred.Text = "(referral sent)"
@@ -491,7 +491,7 @@ Partial Public Class RptScreeningsEval
                 lbl_Acanth_Measure.Text = "Degree: " & dt
 
                 lbl_Acanth_Concern.Text = SumryMsg(drAk.Screening_Type, drAk.Referred, drAk.Completed,
-                                                 drAk.Under_Care, drAk.Screening_Measure, is_Abn > 0)
+                                                 drAk.Under_Care, drAk.Screening_Measure, abnLevel > 0)
                 drAk = Nothing
                 lft += 0.85F
             End If
@@ -594,11 +594,11 @@ Partial Public Class RptScreeningsEval
                     End If
                 End If
 
-                is_Abn = Is_Abnormal_Screening(dr_BP.Screening_Type, dr_BP.Screening_Value, gnd, age_years, addnl_dbl)
+                abnLevel = Is_Abnormal_Screening(dr_BP.Screening_Type, dr_BP.Screening_Value, gnd, age_years, addnl_dbl)
                 ' For blood pressure a result of 1 is cleared, so only results above 1 reach
                 ' SumryMsg as a concern.
-                If is_Abn = 1 Then
-                    is_Abn = 0
+                If abnLevel = 1 Then
+                    abnLevel = 0
                 End If
                 If dr_BP.Referred = True Then
                     lbl_BP_Referred.Text = "(referral sent)"
@@ -611,7 +611,7 @@ Partial Public Class RptScreeningsEval
                 dt = dr_BP.Screening_Value
                 lbl_BP_Measure.Text = "Values: " & dt
                 lbl_BP_Concern.Text = SumryMsg(dr_BP.Screening_Type, dr_BP.Referred, dr_BP.Completed,
-                                                 dr_BP.Under_Care, dr_BP.Screening_Measure, is_Abn > 0)
+                                                 dr_BP.Under_Care, dr_BP.Screening_Measure, abnLevel > 0)
                 dr_BP = Nothing
                 lft += 0.85F
             End If

@@ -26,14 +26,14 @@ Partial Public Class RptrptCrit
                     Me.txt_Criteria.Text = ""
                 End If
             ElseIf ix <= ReportData.ReportCriteria.Count Then
-                Dim dt As sqlItem = ReportData.ReportCriteria(ix)
-                Dim tstr As String = dt.DisplayText
-                If dt.Restrict Then tstr &= CRLF & "      [Report on Selected]"
-                If dt.SortOrder > 0 Then
-                    tstr &= CRLF & "      [Sort: " & numberth(dt.SortOrder).ToLower
+                Dim crit As sqlItem = ReportData.ReportCriteria(ix)
+                Dim tstr As String = crit.DisplayText
+                If crit.Restrict Then tstr &= CRLF & "      [Report on Selected]"
+                If crit.SortOrder > 0 Then
+                    tstr &= CRLF & "      [Sort: " & numberth(crit.SortOrder).ToLower
                     ' StartsWith is case-sensitive here, so only a lowercase "d" gives descending;
                     ' any other value reads as ascending.
-                    If dt.SortDirection.StartsWith("d") Then
+                    If crit.SortDirection.StartsWith("d") Then
                         tstr &= ", descending]"
                     Else
                         tstr &= ", ascending]"
@@ -42,26 +42,26 @@ Partial Public Class RptrptCrit
                 Me.txt_Field.Text = tstr
 
 
-                tstr = dt.DataSelected
+                tstr = crit.DataSelected
                 ' These markers carry no value to show, so only the operation text is printed.
                 If tstr.ToUpper() = "SORT ONLY" OrElse tstr.ToUpper = "EXISTS" Then
                     tstr = ""
                 End If
-                If dt.AdditionalClause.Length > 0 Then
+                If crit.AdditionalClause.Length > 0 Then
                     ' The clause is a template: [MainClause] takes the value text and [Table]
                     ' takes the table abbreviation.
-                    tstr = dt.AdditionalClause.Replace("[MainClause]", tstr)
-                    tstr = tstr.Replace("[Table]", Table_Abbr(dt.TableName))
+                    tstr = crit.AdditionalClause.Replace("[MainClause]", tstr)
+                    tstr = tstr.Replace("[Table]", Table_Abbr(crit.TableName))
                 End If
                 ' The appended space keeps Substring safe when Comparators is empty. Only the
                 ' first character picks the operation, so "<=" maps to "<", and an empty value
                 ' gives " ", which matches no case and yields no operation text.
-                Dim tstr2 As String = (dt.Comparators & " ").Substring(0, 1)
-                tstr = Get_FldOperationText(tstr2, dt.DataType) & ": " & tstr
+                Dim tstr2 As String = (crit.Comparators & " ").Substring(0, 1)
+                tstr = Get_FldOperationText(tstr2, crit.DataType) & ": " & tstr
                 ' Sort-only criteria never get the [Not] prefix, even when Reverse is set.
-                If dt.Reverse AndAlso tstr2 <> "^" Then tstr = "[Not] " & tstr
+                If crit.Reverse AndAlso tstr2 <> "^" Then tstr = "[Not] " & tstr
                 Me.txt_Criteria.Text = tstr
-                dt = Nothing
+                crit = Nothing
             End If
 
         Catch ex As Exception
