@@ -14,7 +14,7 @@ Public Class RptMedicaidLstVeltazo
 	Private Sub RptMedicaidLstVeltazo_ReportStart(sender As Object, e As EventArgs) Handles Me.ReportStart
 		Dim curSQL As String
 		Dim FmtDate As String, DateClause As String
-		Dim ctrSQL As String, curVisits As String = ""
+		Dim tblVM As String, curVisits As String = ""
 		Dim curDate As Date
 		Dim DoneDates As List(Of Date)
 		Dim DateTypes() As String
@@ -69,12 +69,12 @@ Public Class RptMedicaidLstVeltazo
 			curSQL &= DateClause & ".Visit_No"
 			curSQL &= " From " & Bld_JoinClause(ReportData.TableList)
 			curSQL &= " Where " & FmtDate
-			ctrSQL = Table_Abbr("Visit_Meds")
-			curSQL &= " And " & ctrSQL & ".Med_Key > 0"
-			curSQL &= " And " & ctrSQL & ".Med_Time > 0"
+			tblVM = Table_Abbr("Visit_Meds")
+			curSQL &= " And " & tblVM & ".Med_Key > 0"
+			curSQL &= " And " & tblVM & ".Med_Time > 0"
 
 			If NA_Globals.IsAdministrator = False Then
-				curSQL = curSQL & " And " & ctrSQL & ".Administer_By = " & GenDB.Prep_Fld(NA_Globals.NursesInitials)
+				curSQL = curSQL & " And " & tblVM & ".Administer_By = " & GenDB.Prep_Fld(NA_Globals.NursesInitials)
 			End If
 			curSQL &= " Order By " & DateClause & ".Visit_Date"
 

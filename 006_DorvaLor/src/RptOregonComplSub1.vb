@@ -77,7 +77,7 @@ Partial Public Class RptOregonComplSub1
     End Sub
 
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
-        Dim sglLevel As Integer
+        Dim blockOfs As Integer
 
         Try
             If Me.CurrentIndex < Me.RecordCount Then
@@ -96,19 +96,19 @@ Partial Public Class RptOregonComplSub1
                 Dim ToTProv As Integer = 0
                 ' Seventeen blocks of 110 (offsets 0 to 1760); entries 100 to 107 of each block
                 ' are summed, so lcl_Data needs at least 1868 elements.
-                For sglLevel = 0 To 1760 Step 110   'acct for gr code in bucket #s
-                    MedTemp = MedTemp + lcl_Data(100 + sglLevel)
-                    ttlNoCount = ttlNoCount + lcl_Data(102 + sglLevel) + lcl_Data(103 + sglLevel)
-                    HealInComp = HealInComp + lcl_Data(104 + sglLevel)
-                    HealCompl = HealCompl + lcl_Data(105 + sglLevel)
-                    HealRecvd = HealRecvd + lcl_Data(106 + sglLevel)
-                    HealGrace = HealGrace + lcl_Data(107 + sglLevel)
-                Next sglLevel
+                For blockOfs = 0 To 1760 Step 110   'acct for gr code in bucket #s
+                    MedTemp = MedTemp + lcl_Data(100 + blockOfs)
+                    ttlNoCount = ttlNoCount + lcl_Data(102 + blockOfs) + lcl_Data(103 + blockOfs)
+                    HealInComp = HealInComp + lcl_Data(104 + blockOfs)
+                    HealCompl = HealCompl + lcl_Data(105 + blockOfs)
+                    HealRecvd = HealRecvd + lcl_Data(106 + blockOfs)
+                    HealGrace = HealGrace + lcl_Data(107 + blockOfs)
+                Next blockOfs
                 ' Seventeen blocks of 7; index 3 of the last block is 115, inside the 119 copied
                 ' entries.
-                For sglLevel = 0 To 112 Step 7
-                    ToTProv = ToTProv + lcl_DataByStud(3 + sglLevel)
-                Next sglLevel
+                For blockOfs = 0 To 112 Step 7
+                    ToTProv = ToTProv + lcl_DataByStud(3 + blockOfs)
+                Next blockOfs
 
                 Me.txt_Complete.Text = (HealInComp + HealCompl).ToString("###,##0")
                 Me.txt_Relig.Text = ToTProv.ToString("###,##0")
