@@ -1781,10 +1781,10 @@ Module RptStuf
                 Return 0
             End If
 
-            Dim dumId As NAIniDat
-            For Each dumId In INIList
-                txt = dumId.Key_Value
-                If twoflds Then txt = dumId.Key_Name & " - " & txt
+            Dim iniItem As NAIniDat
+            For Each iniItem In INIList
+                txt = iniItem.Key_Value
+                If twoflds Then txt = iniItem.Key_Name & " - " & txt
                 Add_lst_Item(cntrl, txt)
             Next
             cntrl.EndInit()
