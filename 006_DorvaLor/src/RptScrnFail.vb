@@ -20,7 +20,7 @@ Public Class RptScrnFail
             Dim stuname As String
             Dim lname As String, fname As String, minit As String
             Dim StuNum As String, birthdate As DateTime, tstdate As DateTime, prelim As String
-            Dim yst As Integer, Value As String, M As Double, F As Double
+            Dim yst As Integer, Value As String, ht As Double, wt As Double
             Dim age As Integer, iLevel As Integer, tstScreen As Boolean
             Dim s As String, s1 As String, s2 As String, srch As String, key As Integer
             ' On the first call Static_yr is 0. It becomes the year the current cycle started:
@@ -165,8 +165,8 @@ Public Class RptScrnFail
                             ' "[Hearing|...db]".
                             s = "[" & srch & "db] " & s
                         Case "HT/WT"
-                            M = 0 : F = 0
-                            HtWtParse(Value, M, F)
+                            ht = 0 : wt = 0
+                            HtWtParse(Value, ht, wt)
                             s1 = drStr(dr, "Screening_Value").Trim
                             s2 = drStr(dr, "Gender")
                             ' A missing birth date gives age 0. A missing screening date measures
@@ -188,7 +188,7 @@ Public Class RptScrnFail
                             If Value.EndsWith(".") Then Value = Value.Substring(0, Value.Length - 1)
                             ' A zero height or weight prints as 0 with no flag. The trailing "."
                             ' is removed first so the colon split stays intact.
-                            If M = 0 Then
+                            If ht = 0 Then
                                 Value = Value.Replace(":", "0"", ")
                             ElseIf iLevel >= 6 Then
                                 Value = Value.Replace(":", """+, ")
@@ -197,7 +197,7 @@ Public Class RptScrnFail
                             Else
                                 Value = Value.Replace(":", """, ")
                             End If
-                            If F = 0 Then
+                            If wt = 0 Then
                                 Value &= "0"   'add after ")]"
                             ElseIf (iLevel Mod 3) = 1 Then
                                 Value &= "-"   'add before ")]"
@@ -273,8 +273,8 @@ Public Class RptScrnFail
                 Case "HEARING"
                     s = "[" & srch & "db] " & s
                 Case "HT/WT"
-                    M = 0 : F = 0
-                    HtWtParse(Value, M, F)
+                    ht = 0 : wt = 0
+                    HtWtParse(Value, ht, wt)
                     s1 = drStr(dr, "Screening_Value").Trim
                     s2 = drStr(dr, "Gender")
                     If drDat(dr, "Date_of_Birth") < #1/3/1900# Then
@@ -289,7 +289,7 @@ Public Class RptScrnFail
                     End If
                     iLevel = Is_Abnormal_Screening("Ht/Wt", s1, s2, age)
                     If Value.EndsWith(".") Then Value = Value.Substring(0, Value.Length - 1)
-                    If M = 0 Then
+                    If ht = 0 Then
                         Value = Value.Replace(":", "0"", ")
                     ElseIf iLevel >= 6 Then
                         Value = Value.Replace(":", """+, ")
@@ -298,7 +298,7 @@ Public Class RptScrnFail
                     Else
                         Value = Value.Replace(":", """, ")
                     End If
-                    If F = 0 Then
+                    If wt = 0 Then
                         Value &= "0"   'add after ")]"
                     ElseIf (iLevel Mod 3) = 1 Then
                         Value &= "-"   'add before ")]"

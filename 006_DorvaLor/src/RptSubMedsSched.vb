@@ -75,7 +75,7 @@ Partial Public Class RptSubMedsSched
     Private Sub Detail_Format(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Detail.Format
         Dim SchedMed As clsSchedMed
         Dim sVal As String
-        Dim iVal As Double
+        Dim curLevel As Double
 
         Try
             ' If DataInitialize failed before loading, there is nothing to print.
@@ -173,20 +173,20 @@ Partial Public Class RptSubMedsSched
             '  marked completed.
             'Therefore, if the patient missed a dosage, it should
             '  lower their current level below the review level.
-            iVal = Convert.ToDouble(SchedMed.Current_Level)
+            curLevel = Convert.ToDouble(SchedMed.Current_Level)
             ' This must match the value set above exactly. A row flagged NextRecord and PrintSection only never
             ' updates the review table.
             If (Me.LayoutAction = (GrapeCity.ActiveReports.LayoutAction.NextRecord Or GrapeCity.ActiveReports.LayoutAction.PrintSection)) Then
                 'No Change: This value never positively given and negatively recorded
-                iVal = 0.0
+                curLevel = 0.0
             Else
                 ' A zero or negative level is left blank rather than printed.
-                If (iVal <= 0.0) Then
+                If (curLevel <= 0.0) Then
                     txt_CurLvl.Text = ""
                 Else
-                    txt_CurLvl.Text = SharedFns.BTZ(iVal.ToString())
+                    txt_CurLvl.Text = SharedFns.BTZ(curLevel.ToString())
                 End If
-                iVal = 0.0
+                curLevel = 0.0
                 'Updating the Review Type here rather than the caller 
                 '  because of the Student_Key
                 '  Note: Med reviews are always ASC, no 1/2/3 types

@@ -57,7 +57,7 @@ Public Class RptTchrCmplnt
             Dim cnt As Integer = 0
             Me.colData = New List(Of clsTchrCmplnt)
             Dim i As Integer
-            Dim ht As Short
+            Dim schlNo As Short
             Dim gr As Short
             Dim tcrs As New List(Of String)
             Dim schools As New List(Of Short)
@@ -70,24 +70,24 @@ Public Class RptTchrCmplnt
                 Do While dr.Read()
                     fr = GenDB.drStr(dr, "SentFrom").Trim
                     If fr.Length = 0 Then fr = "(Not specified)"
-                    ht = GenDB.drShrt(dr, "School_No")
+                    schlNo = GenDB.drShrt(dr, "School_No")
                     gr = GenDB.drShrt(dr, "Yr_Started_K")
                     gr = NAV4_DBAcc.SharedFns.Calc_Grade(gr)
                     ' Groups by school, grade and sender; school 7, grade 3, "Smith" gives
                     ' "00703Smith", so the padding keeps keys unambiguous.
-                    key = ht.ToString.PadLeft(3, "0"c) & gr.ToString.PadLeft(2, "0"c) & fr
+                    key = schlNo.ToString.PadLeft(3, "0"c) & gr.ToString.PadLeft(2, "0"c) & fr
                     i = tcrs.IndexOf(key)
 
                     If i = -1 Then
                         tcrs.Add(key)
                         i = tcrs.Count - 1
                         tc = New clsTchrCmplnt
-                        tc.School_No = ht
+                        tc.School_No = schlNo
                         tc.Grade = gr
                         tc.Teacher_Name = fr
                         colData.Add(tc)
                         tc = Nothing
-                        If schools.Contains(ht) = False Then schools.Add(ht)
+                        If schools.Contains(schlNo) = False Then schools.Add(schlNo)
                     End If
                     ' tcrs and colData are appended together, so an index into tcrs is also the
                     ' index of the matching row in colData.

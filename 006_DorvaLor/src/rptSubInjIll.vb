@@ -14,7 +14,7 @@ Public Class RptSubInjIll
         Dim reselect As String = Me.Tag.ToString
 
         rpt_genAlrtz = New NAV4_DBAcc.AlertGenerals
-        Dim dr As NAV4_DBAcc.AlertGeneral
+        Dim genAlrt As NAV4_DBAcc.AlertGeneral
         Dim k As Integer, mvCntr As Integer = 0
 
         k = rpt_genAlrtz.Load_col(reselect)
@@ -24,13 +24,13 @@ Public Class RptSubInjIll
         ' Walk backwards so RemoveAt(k) shifts only categories already visited.
         For k = rpt_genAlrtz.Count - 1 To 0 Step -1
 
-            dr = rpt_genAlrtz.Item(k)
+            genAlrt = rpt_genAlrtz.Item(k)
 
-            If dr.isHealthHist Then
+            If genAlrt.isHealthHist Then
                 ' Backwards for the same reason, since notes are removed while looping.
-                For x As Integer = dr.Notes.Count - 1 To 0 Step -1
-                    If dr.Notes(x).Confidential Then
-                        dr.Notes.RemoveAt(x)
+                For x As Integer = genAlrt.Notes.Count - 1 To 0 Step -1
+                    If genAlrt.Notes(x).Confidential Then
+                        genAlrt.Notes.RemoveAt(x)
                         ' The asterisk on the heading marks that at least one confidential note
                         ' was hidden.
                         Label1.Text = "Health History*"
@@ -43,7 +43,7 @@ Public Class RptSubInjIll
 
                 Next
                 'if we removed all of the notes then we arent going to print the category level either
-                If dr.Notes.Count = 0 Then
+                If genAlrt.Notes.Count = 0 Then
                     rpt_genAlrtz.RemoveAt(k)
                 End If
             Else
@@ -51,7 +51,7 @@ Public Class RptSubInjIll
                 rpt_genAlrtz.RemoveAt(k)
             End If
 
-            dr = Nothing
+            genAlrt = Nothing
         Next
 
 
