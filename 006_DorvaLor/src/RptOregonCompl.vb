@@ -296,7 +296,7 @@ Partial Public Class RptOregonCompl
         Dim pro() As String = Nothing
         Dim i As Integer
         Dim i1 As Integer
-        Dim i2 As Integer
+        Dim immPolio As Integer
         Dim i3 As Integer
         Dim grds As Integer
         Dim i6 As Integer
@@ -353,15 +353,15 @@ Partial Public Class RptOregonCompl
                 Next
             End If
 
-            'Is DTAP/Tdap  required?
-            i2 = 1014
-            ' The DTaP slot uses the first required code among 1002, 1013 and 1014, and defaults
+            'Is Polio required?
+            immPolio = 1014
+            ' The polio slot uses the first required code among 1002, 1013 and 1014, and defaults
             ' to 1014 when none is required.
             For i = 0 To Immunz_All.Count - 1
                 If Immunz_All(i).Required Then
                     Select Case Immunz_All(i).Immuniz_Code
                         Case 1002, 1013, 1014
-                            i2 = Immunz_All(i).Immuniz_Code
+                            immPolio = Immunz_All(i).Immuniz_Code
                             Exit For
                     End Select
                 End If
@@ -441,7 +441,7 @@ Partial Public Class RptOregonCompl
                             Case 0
                                 ' Slot 0 checks 1019 above grade 6 and 1001 otherwise.
                                 If igrade > 6 Then vacCode = 1019 Else vacCode = 1001
-                            Case 1 : vacCode = i2
+                            Case 1 : vacCode = immPolio
                             Case 2 : vacCode = 1006
                             Case 3 : vacCode = 1007
                             Case 4 : vacCode = 1008

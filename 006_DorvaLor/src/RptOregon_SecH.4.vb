@@ -14,21 +14,21 @@ Partial Public Class RptOregon_SecH
         exempt As String = "", adjGrade As Short,
         catCode As Integer,
         mmd As Short, k4 As Short,
-        covidVaxCat As Short,
+        immPolio As Short,
         rCodes As List(Of Integer), adjDate As Date
       ' Slots 0-20 hold counts and 21-40 hold the per-thousand rates built from them.
       ReDim RptData(40)
       Dim i As Integer, exempt2 As String, immunz As New Immunizations
       ' With no rows, every RptData slot stays zero, and Finally still closes the reader.
       If dr.HasRows = False Then Exit Sub
-      covidVaxCat = 1014
+      immPolio = 1014
       ' The first required code among 1002, 1013 and 1014 is used; if none is required, 1014
       ' stays.
       For Each st In RptStuf.Immunz_All
         If st.Required = True Then
           Select Case st.Immuniz_Code
             Case 1002, 1013, 1014
-              covidVaxCat = st.Immuniz_Code
+              immPolio = st.Immuniz_Code
               Exit For
           End Select
         End If
@@ -68,7 +68,7 @@ Partial Public Class RptOregon_SecH
             Case 0
               rCode = 1001 : mmd = 7 : k4 = 13
             Case 1
-              rCode = covidVaxCat
+              rCode = immPolio
               mmd = 8 : k4 = 14
             Case 2
               rCode = 1010 : mmd = 9 : k4 = 15
@@ -99,8 +99,8 @@ Partial Public Class RptOregon_SecH
               catCode = State_ImmReqs.Det_OR_Imm_Category(immunz, 1009, genDate, adjDate,
                   adjGrade, age, asofDate, exempt)
             End If
-          ElseIf rCode = covidVaxCat AndAlso age >= 216 Then
-            ' At ages of 216 and up, the COVID category is worked out as if the age were 215.
+          ElseIf rCode = immPolio AndAlso age >= 216 Then
+            ' At ages of 216 and up, the polio category is worked out as if the age were 215.
             catCode = State_ImmReqs.Det_OR_Imm_Category(immunz, rCode, genDate,
              adjDate, adjGrade, 215, asofDate, exempt)
           End If

@@ -208,12 +208,12 @@ Public Class RptTexasCompl
 
             ' Vaccine index 4 uses the first required code among 1002, 1013 and 1014 in Immunz_All
             ' order, or 1014 when none of them is required.
-            Dim f10Imm As Short = 1014
+            Dim immPolio As Short = 1014
             For i = 0 To Immunz_All.Count - 1
                 If Immunz_All(i).Required Then
                     Select Case Immunz_All(i).Immuniz_Code
                         Case 1002, 1013, 1014
-                            f10Imm = Immunz_All(i).Immuniz_Code
+                            immPolio = Immunz_All(i).Immuniz_Code
                             Exit For
                     End Select
                 End If
@@ -266,7 +266,7 @@ Public Class RptTexasCompl
                         Case 3
                             immNo = 1006
                         Case 4
-                            immNo = f10Imm
+                            immNo = immPolio
                         Case 5
                             immNo = 1010
                         Case 6
