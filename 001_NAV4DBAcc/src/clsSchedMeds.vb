@@ -1051,7 +1051,7 @@ SkipOut:
         'All values will be converted to a string format to allow for easy conversion
         ' and mixed sorting
         Dim strngArr(Count - 1) As String, sortIndx(Count - 1) As Integer
-        Dim SM As clsSchedMed, redo2 As clsSchedMeds
+        Dim SM As clsSchedMed, sortedMeds As clsSchedMeds
         Count = -1
         For Each SM In Me
             currVal = ""
@@ -1102,15 +1102,15 @@ SkipOut:
         Call Sort_strs(strngArr, sortIndx)
 
         'rebuild the collection to reflect the changes in order.
-        redo2 = New clsSchedMeds
+        sortedMeds = New clsSchedMeds
         Count = 0
         For indx = 0 To Me.Count - 1
             SM = Me.Item(sortIndx(indx))
-            redo2.Add(SM)
+            sortedMeds.Add(SM)
             SM = Nothing
         Next indx
         Me.Clear()
-        Me.AddRange(redo2)
+        Me.AddRange(sortedMeds)
         If reverse Then Me.Reverse()
     End Sub
 
