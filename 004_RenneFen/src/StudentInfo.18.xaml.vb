@@ -91,7 +91,7 @@ Partial Public Class StudentInfo
 
         End Select
 
-        mTrk = CType(Me.disp_MedTracks.Item(irec), dispMedTrack)
+        mTrk = Me.disp_MedTracks.Item(irec)
         e.Handled = True
 
         ' The pending cell edit is committed before LocationSet moves the current cell.

@@ -291,7 +291,7 @@ Partial Public Class StudentInfo
                         ' Contacts with no ContactData, or with a type already seen, are dropped,
                         ' so the highest-indexed contact of each type is kept.
                         For i = .Contax.Count - 1 To 0 Step -1
-                            With CType(.Contax(i), ContLink)
+                            With .Contax(i)
                                 If .ContactData Is Nothing OrElse seenTypes.Contains(.Contact_Type.ToUpper) Then
                                     stdnt.Contax.RemoveAt(i)
                                 Else

@@ -335,7 +335,7 @@ Partial Public Class StudentInfo
         ' filled without one.
         Dim IX As Integer = Me.Get_IHPIndex()
         If IX > -1 Then
-            Me.Fill_IHPslv(CType(cur_stud.IHPz(IX), NAV4_DBAcc.IHP).IHP_No, cur_stud.IHPz(IX).Seq_No)
+            Me.Fill_IHPslv(cur_stud.IHPz(IX).IHP_No, cur_stud.IHPz(IX).Seq_No)
         Else
             Me.Fill_IHPslv()
         End If
