@@ -202,7 +202,7 @@ Partial Public Class StudentInfo
     If Me.dg_MedTrack_LocationGet(sender, mTrk, iCol) = False Then Return
     If iCol > 4 Then Return
 
-    Dim cLevel As String = ""
+    Dim cellTxt As String = ""
 
     Dim mLoc As Integer = 0
     Dim iRtn As Integer = 0
@@ -231,40 +231,40 @@ Partial Public Class StudentInfo
         Return
       End If
 
-      iRtn = CntrlHelpers.Chk_KeyPress(e, "Date", cLevel)
+      iRtn = CntrlHelpers.Chk_KeyPress(e, "Date", cellTxt)
       If iRtn = -1 Then Return
 
-      mLoc = GenTools.MismatchLocation(mTrk.Brought_Date, cLevel)
-      mTrk.Brought_Date = cLevel
+      mLoc = GenTools.MismatchLocation(mTrk.Brought_Date, cellTxt)
+      mTrk.Brought_Date = cellTxt
       mgm = Nothing
 
     Case 1
-      iRtn = CntrlHelpers.Chk_KeyPress(e, "Date", cLevel)
+      iRtn = CntrlHelpers.Chk_KeyPress(e, "Date", cellTxt)
       If iRtn = -1 Then Return
 
-      mLoc = GenTools.MismatchLocation(mTrk.Expiration_Date, cLevel)
-      mTrk.Expiration_Date = cLevel
+      mLoc = GenTools.MismatchLocation(mTrk.Expiration_Date, cellTxt)
+      mTrk.Expiration_Date = cellTxt
 
     Case 2
-      iRtn = CntrlHelpers.Chk_KeyPress(e, "Real", cLevel)
+      iRtn = CntrlHelpers.Chk_KeyPress(e, "Real", cellTxt)
       If iRtn = -1 Then Return
 
-      mLoc = GenTools.MismatchLocation(mTrk.AmtReceived, cLevel)
-      mTrk.AmtReceived = cLevel
+      mLoc = GenTools.MismatchLocation(mTrk.AmtReceived, cellTxt)
+      mTrk.AmtReceived = cellTxt
 
     Case 3
-      iRtn = CntrlHelpers.Chk_KeyPress(e, "Real", cLevel)
+      iRtn = CntrlHelpers.Chk_KeyPress(e, "Real", cellTxt)
       If iRtn = -1 Then Return
 
-      mLoc = GenTools.MismatchLocation(mTrk.AmtRemaining, cLevel)
-      mTrk.AmtRemaining = cLevel
+      mLoc = GenTools.MismatchLocation(mTrk.AmtRemaining, cellTxt)
+      mTrk.AmtRemaining = cellTxt
 
     Case 4
-      iRtn = CntrlHelpers.Chk_KeyPress(e, "Real", cLevel)
+      iRtn = CntrlHelpers.Chk_KeyPress(e, "Real", cellTxt)
       If iRtn = -1 Then Return
 
-      mLoc = GenTools.MismatchLocation(mTrk.AmtWithdrawn, cLevel)
-      mTrk.AmtWithdrawn = cLevel
+      mLoc = GenTools.MismatchLocation(mTrk.AmtWithdrawn, cellTxt)
+      mTrk.AmtWithdrawn = cellTxt
 
     Case Else
       Return
@@ -274,7 +274,7 @@ Partial Public Class StudentInfo
     e.Handled = True
     ' For example, with mLoc -1 and the text "5", the caret goes to 1. With empty text it goes
     ' to 0.
-    If mLoc = -1 AndAlso cLevel.Length > 0 Then
+    If mLoc = -1 AndAlso cellTxt.Length > 0 Then
       mLoc = 0
     End If
     CntrlHelpers.dg_SetCursorPosn(Me.dg_MedTrack, Me.disp_MedTracks.IndexOf(mTrk), iCol, mLoc + 1)

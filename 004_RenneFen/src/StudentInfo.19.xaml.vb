@@ -239,9 +239,9 @@ Partial Class StudentInfo
                 End If
 
                 '------------ Time, From_Date, or To_Date selected for input -------------------
-                Dim gColr As Integer
+                Dim mismatchAt As Integer
                 Dim sTxt As String
-                gColr = 0
+                mismatchAt = 0
 
                 ' Columns past To Date are left to the grid's default key handling.
                 If col <= 2 Then                                'TIME, FROM_DATE, TO_DATE:    'Otherwise take the needed steps
@@ -250,20 +250,20 @@ Partial Class StudentInfo
                         Case 0
                             ' The position where old and new text first differ is used to put the
                             ' caret back at the edit point.
-                            gColr = GenTools.MismatchLocation(dItem.Time_of_Day, sTxt)
+                            mismatchAt = GenTools.MismatchLocation(dItem.Time_of_Day, sTxt)
                             dItem.Time_of_Day = sTxt
                         Case 1
-                            gColr = GenTools.MismatchLocation(dItem.FromDate, sTxt)
+                            mismatchAt = GenTools.MismatchLocation(dItem.FromDate, sTxt)
                             dItem.FromDate = sTxt
                         Case 2
-                            gColr = GenTools.MismatchLocation(dItem.ToDate, sTxt)
+                            mismatchAt = GenTools.MismatchLocation(dItem.ToDate, sTxt)
                             dItem.ToDate = sTxt
                         Case Else : Exit Sub
                     End Select
 
                     'Post the updated content of the changed cell.
                     e.Handled = True
-                    dg_SetCursorPosn(dg_Procs, disp_ProcDtls.IndexOf(dItem), col, gColr)
+                    dg_SetCursorPosn(dg_Procs, disp_ProcDtls.IndexOf(dItem), col, mismatchAt)
                     Me("Procs") = True          'Show changes up to this point
                     Exit Sub
                 End If

@@ -731,29 +731,29 @@ Partial Public Class StudentInfo
             If Update_Student_Rec(cur_stud) Then
 
                 '---------------------------------------------------
-                Dim ign_notice As New ImmNotc
+                Dim scrnNotice As New ImmNotc
 
-                ign_notice.StudentKey = cur_stud.Student_Key
+                scrnNotice.StudentKey = cur_stud.Student_Key
                 Dim si As Integer = Get_ScreenTypeNum()
 
                 ' A notice is shown only when a screening type is selected, its name is non-empty,
                 ' and the date field holds a valid date. Otherwise the user is asked to pick a
                 ' screening.
                 If si > -1 Then
-                    ign_notice.ScreeningType = Get_ScreenTypeName(si)
-                    If ign_notice.ScreeningType.Length > 0 Then
-                        ign_notice.ScreeningMeasure = Get_CurrentScreening.Screening_Measure
+                    scrnNotice.ScreeningType = Get_ScreenTypeName(si)
+                    If scrnNotice.ScreeningType.Length > 0 Then
+                        scrnNotice.ScreeningMeasure = Get_CurrentScreening.Screening_Measure
 
                         If txt_ScrnDate.Text.Length > 0 AndAlso IsDate(txt_ScrnDate.Text) Then
-                            ign_notice.ScreeningDate = CType(txt_ScrnDate.Text, DateTime)
+                            scrnNotice.ScreeningDate = CType(txt_ScrnDate.Text, DateTime)
                             present = True
                         End If
                     End If
                 End If
 
                 If present Then
-                    ign_notice.Notice_Type = "Scr"
-                    ign_notice.Show()
+                    scrnNotice.Notice_Type = "Scr"
+                    scrnNotice.Show()
                 Else
                     SharedFns.ShowMsg("Please select a Screening to be used in the Screening Notice.",
                         "No Screening Selected")
