@@ -449,7 +449,7 @@ Partial Public Class Visits
     Private Sub cmd_Visit_LU_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.RoutedEventArgs) _
         Handles cmd_Visit_LU_0.Click, cmd_Visit_LU_1.Click
         Dim Str, Str2, From_Clause, Where_Clause As String, startWAdmitDate, endWAdmitDate As String
-        Dim Law_Lst As List(Of String), Join_Stmt As String
+        Dim tbl_Lst As List(Of String), Join_Stmt As String
         Dim medkey, compindx, admitDt_grd, yrstarted_k As Integer
         Dim vLogs As Visit_Logs
         Dim vlog As Visit_Log, id As Integer, UseHasBeenScheduled_Clause As Boolean
@@ -486,10 +486,10 @@ Partial Public Class Visits
             Else
                 Me.Cursor = Cursors.Wait
 
-                Law_Lst = New List(Of String)
-                Law_Lst.Add("vwHighest_RevNo")
-                Law_Lst.Add("Visit_Log")
-                Law_Lst.Add("Students")
+                tbl_Lst = New List(Of String)
+                tbl_Lst.Add("vwHighest_RevNo")
+                tbl_Lst.Add("Visit_Log")
+                tbl_Lst.Add("Students")
                 '
                 ' Students Clause
                 Dim Studs_needed As Boolean = False
@@ -556,7 +556,7 @@ Partial Public Class Visits
                     Str = Table_Abbr("Visit_Meds") & ".Med_Key = " & medkey.ToString
                     Where_Clause &= Str
                     If joinedMedNo_Clause.Length > 0 Then joinedMedNo_Clause &= " And " & Str
-                    If Not Law_Lst.Contains("Visit_Meds") Then Law_Lst.Add("Visit_Meds")
+                    If Not tbl_Lst.Contains("Visit_Meds") Then tbl_Lst.Add("Visit_Meds")
                 End If
                 '
                 ' Complaint Clause
@@ -732,21 +732,21 @@ Partial Public Class Visits
                 '
                 ' Now to complete the select statement
                 If joinedMedNo_Clause.Length > 0 Then Where_Clause = "(" & Where_Clause & joinedMedNo_Clause & ")"
-                ' Law_Lst always starts with three tables here, so the join branch is the one
-                ' used. Each join is from Law_Lst(0), and each earlier join is wrapped in
+                ' tbl_Lst always starts with three tables here, so the join branch is the one
+                ' used. Each join is from tbl_Lst(0), and each earlier join is wrapped in
                 ' parentheses before the next is added.
                 If Not UseHasBeenScheduled_Clause Then
                     Str = "Select Top " & Me.maxRecs.ToString & " " & Table_Abbr("Visit_Log") & ".* "
-                    If Law_Lst.Count > 1 Then
+                    If tbl_Lst.Count > 1 Then
                         From_Clause = ""
-                        For admitDt_grd = 1 To Law_Lst.Count - 1
-                            Join_Stmt = Share_Rpts.Join_Tables(Law_Lst(0), Law_Lst(admitDt_grd), (admitDt_grd > 1))
+                        For admitDt_grd = 1 To tbl_Lst.Count - 1
+                            Join_Stmt = Share_Rpts.Join_Tables(tbl_Lst(0), tbl_Lst(admitDt_grd), (admitDt_grd > 1))
                             If admitDt_grd > 1 Then From_Clause = "(" & From_Clause & ")"
                             From_Clause &= Join_Stmt
                         Next
                         Str &= "From " & From_Clause
                     Else
-                        Str &= "From " & Law_Lst(0) & " as " & Share_Rpts.Table_Abbr(Law_Lst(0)) & " (Nolock)"
+                        Str &= "From " & tbl_Lst(0) & " as " & Share_Rpts.Table_Abbr(tbl_Lst(0)) & " (Nolock)"
                     End If
                     Where_Clause = Str & " Where " & Where_Clause
                     ' The statement is saved without Order By because cmd_Print_Click adds its
@@ -892,13 +892,13 @@ Partial Public Class Visits
     '-----------------------------------------------------
     Private Sub txt_AdmitDates_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.RoutedEventArgs) _
         Handles txt_AdmitDates_0.GotFocus, txt_AdmitDates_1.GotFocus
-        Dim txtbx As TextBox = Nothing, XLt As Integer
-        XLt = Share_Rpts.ResolveControlIndex(eventSender, txtbx)
-        If XLt = -1 Then Exit Sub
+        Dim txtbx As TextBox = Nothing, idx As Integer
+        idx = Share_Rpts.ResolveControlIndex(eventSender, txtbx)
+        If idx = -1 Then Exit Sub
 
         ' Insert code required on GotFocus event for txt_AdmitDates_0/1 below here ...
         GotFocusTasks(txtbx)
-        If XLt = 0 Then
+        If idx = 0 Then
             DisplayInfo.Text = "Select all visits to the clinic after this date."
         Else
             DisplayInfo.Text = "Select all visits to the clinic before this date."
@@ -1601,12 +1601,12 @@ Partial Public Class Visits
 
     Private Sub lv_Visits_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.RoutedEventArgs) _
         Handles lv_Visits_0.GotFocus, lv_Visits_1.GotFocus
-        Dim lv As ListView = Nothing, xLt As Integer
-        xLt = Share_Rpts.ResolveControlIndex(eventSender, lv)
-        If xLt = -1 Then Exit Sub
+        Dim lv As ListView = Nothing, idx As Integer
+        idx = Share_Rpts.ResolveControlIndex(eventSender, lv)
+        If idx = -1 Then Exit Sub
 
         ' Insert code required on GotFocus event for lv_Visits_0/1 below here ...
-        If xLt = 0 Then
+        If idx = 0 Then
             DisplayInfo.Text = "Lists visits and phone calls recorded in the clinic so far today."
         Else
             DisplayInfo.Text = "Lists visits and phone calls recorded in the clinic that match the selection criteria."
@@ -1615,13 +1615,13 @@ Partial Public Class Visits
 
     Private Sub lv_Visits_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) _
     Handles lv_Visits_0.MouseDoubleClick, lv_Visits_1.MouseDoubleClick
-        Dim ui_Item As Object, lv As ListView = Nothing, xLt As Integer
-        xLt = Share_Rpts.ResolveControlIndex(sender, lv)
-        If xLt = -1 Then Exit Sub
+        Dim ui_Item As Object, lv As ListView = Nothing, idx As Integer
+        idx = Share_Rpts.ResolveControlIndex(sender, lv)
+        If idx = -1 Then Exit Sub
 
         ui_Item = GetElementFromPoint(lv, e.GetPosition(lv))
         If ui_Item Is Nothing Then Exit Sub
-        SetSingleCheck(xLt, CType(ui_Item, dispVisit).Text)
+        SetSingleCheck(idx, CType(ui_Item, dispVisit).Text)
         cmd_VisitInfo_Click()
     End Sub
 
@@ -1675,13 +1675,13 @@ Partial Public Class Visits
         If processing_now Then Exit Sub
         processing_now = True
         Try
-            Dim ctrl As CheckBox = Nothing, xLt As Integer
-            xLt = Share_Rpts.ResolveControlIndex(eventSender, ctrl)
-            If xLt = -1 Then Exit Sub
+            Dim ctrl As CheckBox = Nothing, idx As Integer
+            idx = Share_Rpts.ResolveControlIndex(eventSender, ctrl)
+            If idx = -1 Then Exit Sub
 
             ' The two Daily options exclude each other: checking one clears the other.
             If chk_DailyVisits_0.IsChecked AndAlso chk_DailyVisits_1.IsChecked Then
-                If xLt = 0 Then
+                If idx = 0 Then
                     chk_DailyVisits_1.IsChecked = False
                 Else
                     chk_DailyVisits_0.IsChecked = False
@@ -1700,12 +1700,12 @@ Partial Public Class Visits
 
     Private Sub chk_DailyVisits_GotFocus(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.RoutedEventArgs) _
         Handles chk_DailyVisits_0.GotFocus, chk_DailyVisits_1.GotFocus
-        Dim chk As CheckBox = Nothing, xLt As Integer
-        xLt = Share_Rpts.ResolveControlIndex(eventSender, chk)
-        If xLt = -1 Then Exit Sub
+        Dim chk As CheckBox = Nothing, idx As Integer
+        idx = Share_Rpts.ResolveControlIndex(eventSender, chk)
+        If idx = -1 Then Exit Sub
 
         ' Insert code required on GotFocus event for chk_DailyVisits_0/1 below here ...
-        If xLt = 0 Then
+        If idx = 0 Then
             DisplayInfo.Text = "Selects dates when a single student missed a daily visit."
         Else
             DisplayInfo.Text = "Just selects daily visits to the clinic."
