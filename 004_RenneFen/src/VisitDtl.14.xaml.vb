@@ -234,20 +234,20 @@ Partial Public Class VisitDtl
         Dim rtn As String = ""
         descripTxt = descripTxt.Trim
         If descripTxt.Length > 0 Then
-            Dim endStr As Integer = descripTxt.IndexOf("[Template:")
-            If endStr > -1 Then
+            Dim pos As Integer = descripTxt.IndexOf("[Template:")
+            If pos > -1 Then
                 ' 10 is the length of "[Template:", so the substring starts just after the marker.
                 ' For "Checkup [Template: Fever (a,b)] x" the marker is at 8, the cut at 18 leaves
                 ' " Fever (a,b)] x ", the "]" cut leaves "Fever (a,b)", and the last "(" cut
                 ' returns "Fever".
-                rtn = (descripTxt & " ").Substring(endStr + 10)
+                rtn = (descripTxt & " ").Substring(pos + 10)
                 If rtn.Length > 0 Then
-                    endStr = rtn.IndexOf("]")
-                    If endStr > -1 Then
-                        rtn = rtn.Substring(0, endStr).Trim
-                        endStr = rtn.LastIndexOf("(")
-                        If endStr > -1 Then ' We have an argument list!
-                            rtn = rtn.Substring(0, endStr).Trim
+                    pos = rtn.IndexOf("]")
+                    If pos > -1 Then
+                        rtn = rtn.Substring(0, pos).Trim
+                        pos = rtn.LastIndexOf("(")
+                        If pos > -1 Then ' We have an argument list!
+                            rtn = rtn.Substring(0, pos).Trim
                         End If
                     Else
                         ' A marker with no closing "]" yields an empty name, not the rest of the

@@ -543,7 +543,7 @@ Partial Class VisitDtl
    ''' result and intervention content.
    ''' </summary>
    Private Function TemplateCreate(ByVal tmpNam As String) As String
-      Dim prX, vml As Integer
+      Dim prX, brktNdx As Integer
       Dim tbyt, rbyt As String
 
       Dim TmpVisit As Visit_Log
@@ -578,8 +578,8 @@ Partial Class VisitDtl
          ' Removes an earlier prefix so that saving again does not stack prefixes. For example,
          ' "[Template: Flu(AB)]Fever" becomes "Fever", then gets the new prefix.
          If .ShortDescrip.StartsWith("[Template:") Then  'If starting with a "Template" item, remove it
-            vml = .ShortDescrip.IndexOf("]"c)
-            If vml > -1 Then .ShortDescrip = (.ShortDescrip & " ").Substring(vml + 1).Trim
+            brktNdx = .ShortDescrip.IndexOf("]"c)
+            If brktNdx > -1 Then .ShortDescrip = (.ShortDescrip & " ").Substring(brktNdx + 1).Trim
          End If
          ' Names starting with "999" get no nurse initials in the prefix.
          If tmpNam.StartsWith("999") Then                 'A general template (not specific to a nurse)

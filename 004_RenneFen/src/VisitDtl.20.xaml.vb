@@ -24,7 +24,7 @@ Partial Public Class VisitDtl
 		Try
 			If uiTrace Then Logit.LogMulti("VisitDtl:Fill_MedsList-Entering")
 			Dim selIndx, medRvs, currVstIndx As Integer, prevKey As Long = -1, recStat As Integer
-			Dim doseNo As Int16, doseTime As Date, dispItem As String, procDtl As Boolean
+			Dim doseNo As Int16, doseTime As Date, dispItem As String, listProtocolMeds As Boolean
 			Dim currItmIndx, doseIndx, doseTags, lvIndx As Integer
 			Dim curDose As dispMedDose
 			Dim checkedTags As New List(Of Long)
@@ -236,17 +236,17 @@ Partial Public Class VisitDtl
 						' The first letter is tested after upper-casing, so "T", "Y", "true" and
 						' "yes" all read as true. The appended "T" keeps Substring from failing on
 						' an empty value, which then reads as true.
-						procDtl = Not ("TY".Contains((dispItem & "T").Substring(0, 1).ToUpper))
+						listProtocolMeds = Not ("TY".Contains((dispItem & "T").Substring(0, 1).ToUpper))
 						' Protocol medications are listed unless NeedParentOK and ListOnlyIfOK
 						' both read as true. They are never listed when the visit is not editable.
-						If Not procDtl Then
+						If Not listProtocolMeds Then
 							dispItem = DB_Access.Get_from_Lists(INILists.GetSource("ProtocolMeds:ListOnlyIfOK"), "ProtocolMeds", "ListOnlyIfOK", "False")
-							procDtl = Not ("TY".Contains((dispItem & "T").Substring(0, 1).ToUpper))
+							listProtocolMeds = Not ("TY".Contains((dispItem & "T").Substring(0, 1).ToUpper))
 						End If
 					Else
-						procDtl = False
+						listProtocolMeds = False
 					End If
-					If procDtl Then
+					If listProtocolMeds Then
 						'Deal with approved, Protocol-Based meds
 						For currItmIndx = 0 To MedsLst_All.Count - 1
 							If (2 = MedsLst_All(currItmIndx).Prescription) AndAlso (-1 = disp_MedDoses.FindIndex(MedsLst_All(currItmIndx).Med_Key, 0)) Then
@@ -336,7 +336,7 @@ Partial Public Class VisitDtl
 				' For visitor type 1 the procedure list is only cleared.
 				Case 1
 				Case Else
-					Dim atedProcs As New List(Of Integer)()
+					Dim addedProcs As New List(Of Integer)()
 					'Find out when the most-recent visit occurred
 					Dim priorTime As Date = Get_RecentStartDate(visDate)
 					If cur_visit.Visit_Date < priorTime Then priorTime = #1/1/1980#
@@ -360,7 +360,7 @@ Partial Public Class VisitDtl
 							' Duplicates are found by Proc_No and Seq_No together.
 							If -1 = selIndx Then
 								disp_ProcDtls.Add(New dispProcDtl(cur_stud.Procs(currItmIndx)))
-								atedProcs.Add(thisRecID)
+								addedProcs.Add(thisRecID)
 							Else
 								If uiTrace Then Logit.LogMulti("VisitDtl:Fill_ProcsList-Procedure '" & disp_ProcDtls(selIndx).Text & "' already in listview")
 								dispDtl = disp_ProcDtls(selIndx)
@@ -391,7 +391,7 @@ Partial Public Class VisitDtl
 							' and it is not already listed.
 							If -1 <> selIndx AndAlso -1 = disp_ProcDtls.FindIndex(procs_lst(currItmIndx).Proc_No, procs_lst(currItmIndx).Seq_No) Then
 								disp_ProcDtls.Add(New dispProcDtl(cur_stud.Procs(selIndx)))
-								atedProcs.Add(thisRecID)
+								addedProcs.Add(thisRecID)
 							End If
 						End If
 					Next currItmIndx

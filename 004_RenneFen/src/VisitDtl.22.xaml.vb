@@ -525,12 +525,12 @@ Partial Public Class VisitDtl
     ''' </summary>
     Private Sub Fill_IHPsList(ByVal ihpNo As Short, ByVal seqNo As Integer)
         '
-        Dim ckdflag As Boolean = prog_ctrl
+        Dim saveProgCtrl As Boolean = prog_ctrl
         Try
             ' The IHP list uses prog_ctrl, a flag separate from progctrl, while it is cleared.
             prog_ctrl = True
             disp_IHPs.Clear()
-            prog_ctrl = ckdflag
+            prog_ctrl = saveProgCtrl
             '
             Dim i As Integer ' <- for storing current index...
             Dim j As Integer ' <- Staging location to index closest to ihpNo...
@@ -639,7 +639,7 @@ Partial Public Class VisitDtl
                 Logit.LogMulti("VisitDtl.Fill_IHPsList: Error(0) - " & ex.Message)
             End If
         Finally
-            prog_ctrl = ckdflag
+            prog_ctrl = saveProgCtrl
         End Try
     End Sub
 

@@ -334,7 +334,7 @@ End Sub
 		' The criteria object is kept between calls and cleared each time. The lock flag prevents
 		' overlapping print requests.
 		Static crit As RptCriteria = Nothing
-		Dim rIndx As GenericReport = Nothing, item As sqlItem
+		Dim rpt As GenericReport = Nothing, item As sqlItem
 		'cmd_Print_Click:
 		' This process is called to initiate the printing of Reports
 
@@ -352,12 +352,12 @@ End Sub
 				Exit Sub
 
 			Else
-				rIndx = clsRptList.Get_RptByName(RptName)
+				rpt = clsRptList.Get_RptByName(RptName)
 				' For vstr_typ 1, the blood pressure report is pointed at Visit_Log using
 				' sub-report 12.
 				If vstr_typ = 1 AndAlso RptName = "BloodPress" Then
-					rIndx.MainTable = "Visit_Log"
-					rIndx.SubReportNo = 12
+					rpt.MainTable = "Visit_Log"
+					rpt.SubReportNo = 12
 				End If
 
 				If crit Is Nothing Then crit = New RptCriteria
@@ -486,11 +486,11 @@ End Sub
 
 					RptName = "Privacy Review"
 				End If
-				rIndx.Title = RptName
+				rpt.Title = RptName
 
-				If PrepareReport(rIndx, crit) Then
-					Open_IRpts.Add(rIndx)
-					clsRptList.Submit(rIndx.KeyName, cur_stud.Student_Key)
+				If PrepareReport(rpt, crit) Then
+					Open_IRpts.Add(rpt)
+					clsRptList.Submit(rpt.KeyName, cur_stud.Student_Key)
 				End If
 			End If
 
@@ -501,7 +501,7 @@ End Sub
 			If rethrow Then Throw
 
 		Finally
-			rIndx = Nothing
+			rpt = Nothing
 			locked = False
 		End Try
 	End Sub

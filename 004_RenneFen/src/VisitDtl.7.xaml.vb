@@ -50,8 +50,8 @@ Partial Public Class VisitDtl
             Dim newTime As Integer
             Dim cProc As Visit_Proc
             Dim wrkStr As String
-            Dim bf_pfx As Integer = 0
-            Dim af_pfx As Integer = 0
+            Dim startTime As Integer = 0
+            Dim endTime As Integer = 0
             cProc = Get_CurrentProc(True)
 
             wrkStr = txt.Text.Trim
@@ -109,9 +109,9 @@ Partial Public Class VisitDtl
                 If cProc.Proc_Start = newTime Then Exit Try
                 wrkStr = txt_ProcEnd.Text
                 If wrkStr.Length > 0 Then
-                    af_pfx = NAV4_DBAcc.SharedFns.FmtTime(wrkStr)
+                    endTime = NAV4_DBAcc.SharedFns.FmtTime(wrkStr)
                     ' This is only a warning; the out-of-order time is still stored.
-                    If newTime > af_pfx Then
+                    If newTime > endTime Then
                         wrkStr = "This 'Start Time' is after the 'End Time'." & _
                                                       CRLF & CRLF
                         wrkStr += " Please correct this before exiting this record."
@@ -126,8 +126,8 @@ Partial Public Class VisitDtl
                 If cProc.Proc_End = newTime Then Exit Try
                 wrkStr = txt_ProcStart.Text
                 If wrkStr.Length > 0 Then
-                    bf_pfx = NAV4_DBAcc.SharedFns.FmtTime(wrkStr)
-                    If newTime < bf_pfx Then
+                    startTime = NAV4_DBAcc.SharedFns.FmtTime(wrkStr)
+                    If newTime < startTime Then
                         wrkStr = "This 'End Time' is before the 'Start Time'." & _
                                                       CRLF & CRLF
                         wrkStr += " Please correct this before exiting this record."

@@ -16,7 +16,7 @@ Partial Public Class VisitDtl
     ''' row means nothing is selected, and nothing happens.
     ''' </summary>
     Private Sub cmd_Med_Ass_Click(sender As Object, e As RoutedEventArgs) Handles cmd_Med_Ass.Click
-        Dim new_id8 As New NAV4_DBAcc.ExtDocuments
+        Dim ext_doc As New NAV4_DBAcc.ExtDocuments
         Dim Selected_Row As Integer
         Dim test_sel As String
 
@@ -29,8 +29,8 @@ Partial Public Class VisitDtl
                 test_sel &= " Order By Doc_Seq_No desc"
 
                 If sel_med.Load_col(test_sel) > 0 Then
-                    Selected_Row = new_id8.Get_ExtDocs(cur_stud.Student_Key, "External Docus", sel_med(0).Doc_Seq_No)
-                    If new_id8.Count > 0 Then test_sel = Generic.PrepareDoc(new_id8(0), True)
+                    Selected_Row = ext_doc.Get_ExtDocs(cur_stud.Student_Key, "External Docus", sel_med(0).Doc_Seq_No)
+                    If ext_doc.Count > 0 Then test_sel = Generic.PrepareDoc(ext_doc(0), True)
                 End If
             End If
         Catch ex As Exception
@@ -48,7 +48,7 @@ Partial Public Class VisitDtl
     ''' 235568.
     ''' </summary>
     Private Sub cmd_Proc_Ass_Click(sender As Object, e As RoutedEventArgs) Handles cmd_Proc_Ass.Click
-        Dim new_id8 As New NAV4_DBAcc.ExtDocuments
+        Dim ext_doc As New NAV4_DBAcc.ExtDocuments
         Dim Selected_Row As Integer
         Dim test_sel As String
 
@@ -61,8 +61,8 @@ Partial Public Class VisitDtl
                 test_sel &= " Order By Doc_Seq_No desc"
 
                 If sel_proc.Load_col(test_sel) > 0 Then
-                    Selected_Row = new_id8.Get_ExtDocs(cur_stud.Student_Key, "External Docus", sel_proc(0).Doc_Seq_No)
-                    If new_id8.Count > 0 Then test_sel = Generic.PrepareDoc(new_id8(0), True)
+                    Selected_Row = ext_doc.Get_ExtDocs(cur_stud.Student_Key, "External Docus", sel_proc(0).Doc_Seq_No)
+                    If ext_doc.Count > 0 Then test_sel = Generic.PrepareDoc(ext_doc(0), True)
                 End If
             End If
         Catch ex As Exception
