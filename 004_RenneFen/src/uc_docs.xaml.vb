@@ -906,7 +906,7 @@ Public Class uc_Docs
 
    Private Sub AssureExtDocAdditions(ByRef edoc As ExtDocument)
       Dim atVisitNo As Integer
-      Dim syncFound As Integer
+      Dim lastSeq As Integer
       Dim i As Integer
 
       ' A Seq_No below 1 marks a record not yet in eDocs. Such a record gets a key, a sequence
@@ -925,20 +925,20 @@ Public Class uc_Docs
             If Me.DocTypeisVisit Then
                ' Visit documents use the ten slots lclSeq_No+0 to lclSeq_No+9, told apart by
                ' Seq_No Mod 10. For example, with lclSeq_No 120 and existing rows 120 and 121,
-               ' syncFound is 1 and the new row gets 122. With no rows, syncFound is -1 and the
+               ' lastSeq is 1 and the new row gets 122. With no rows, lastSeq is -1 and the
                ' new row gets 120.
-               syncFound = -1
+               lastSeq = -1
                For i = 0 To Me.eDocs.Count - 1
                   If Me.eDocs(i).Student_Key = .Student_Key Then
-                     If syncFound < Me.eDocs(i).Seq_No Mod 10 Then
-                        syncFound = Me.eDocs(i).Seq_No Mod 10
+                     If lastSeq < Me.eDocs(i).Seq_No Mod 10 Then
+                        lastSeq = Me.eDocs(i).Seq_No Mod 10
                      End If
                   End If
                Next i
                ' When slot 9 is taken, this returns without adding anything, and edoc keeps its
                ' Seq_No below 1.
-               If syncFound < 9 Then
-                  .Seq_No = Me.lclSeq_No + syncFound + 1
+               If lastSeq < 9 Then
+                  .Seq_No = Me.lclSeq_No + lastSeq + 1
                Else
                   SoundBeep()
                   fileId = "A maximum of 10 documents can be added to a Visit."
@@ -950,14 +950,14 @@ Public Class uc_Docs
             Else
                ' Other types take one above the highest Seq_No in eDocs. For example, 3 and 7 give
                ' 8, and an empty list gives 1.
-               syncFound = 0
+               lastSeq = 0
                For i = 0 To Me.eDocs.Count - 1
-                  If syncFound < Me.eDocs(i).Seq_No Then
-                     syncFound = Me.eDocs(i).Seq_No
+                  If lastSeq < Me.eDocs(i).Seq_No Then
+                     lastSeq = Me.eDocs(i).Seq_No
                   End If
                Next i
 
-               .Seq_No = syncFound + 1
+               .Seq_No = lastSeq + 1
             End If
             .Document_Type = Me.lclDocType
             '
@@ -1014,20 +1014,20 @@ Public Class uc_Docs
    ''' </summary>
    Private Function chk4DocumentFile(ByVal openIfPossible As Boolean) As String
       chk4DocumentFile = ""
-      Dim dbSaveType As String = ""
+      Dim localPath As String = ""
       Dim msg As String
       '
       If Me.opt_docFN0.IsChecked Then
-         dbSaveType = Me.txt_DocFileName.Text.Trim
+         localPath = Me.txt_DocFileName.Text.Trim
          '
-         If dbSaveType.Length = 0 Then
+         If localPath.Length = 0 Then
             msg = "The 'Original file' input area is blank." & CRLF
             msg &= "There is no file to be saved to the database."
             ShowMsg(msg, "File not Specified")
             Exit Function
          End If
          '
-         If Not IO.File.Exists(dbSaveType) Then
+         If Not IO.File.Exists(localPath) Then
             msg = "The 'Original file' no longer exists." & CRLF
             msg &= "It cannot be saved to the database."
             ShowMsg(msg, "File not Found")
@@ -1035,8 +1035,8 @@ Public Class uc_Docs
          End If
       ElseIf Me.opt_docFN1.IsChecked Then
          Do
-            dbSaveType = Me.txt_DocDBName.Text.Trim
-            If dbSaveType.Length = 0 Then
+            localPath = Me.txt_DocDBName.Text.Trim
+            If localPath.Length = 0 Then
                ' The database-file box is blank. With openIfPossible, the stored blob is first
                ' written locally, which fills txt_DocDBName, and the loop retries once.
                ' openIfPossible is cleared so a second blank result ends with a message.
@@ -1053,7 +1053,7 @@ Public Class uc_Docs
                   Exit Function
                End If
             Else
-               If Not IO.File.Exists(dbSaveType) Then
+               If Not IO.File.Exists(localPath) Then
                   msg = "The 'Database file' cannot be found." & CRLF
                   msg &= "It cannot be re-saved to the database."
                   ShowMsg(msg, "File not Found")
@@ -1070,7 +1070,7 @@ Public Class uc_Docs
          Exit Function
       End If
 
-      Return dbSaveType
+      Return localPath
    End Function
 
    Private Sub Clear_Tab_ExtDocs()
