@@ -2254,7 +2254,7 @@ CheckEarlyExit:
       '  out_CurLvl is both a pass and return variable
       Dim tmp As String
       Dim newVal As String = ""
-      Dim CreatFile As Visit_Logs = Nothing
+      Dim Vis_DB As Visit_Logs = Nothing
       Dim ndb As Integer
       Dim pntr As Integer = 0
 
@@ -2334,11 +2334,11 @@ CheckEarlyExit:
                If uiTrace = True Then Logit.LogMulti("DaysMedsProcs:Update_Visit_Rec-Creating a new visit record")
                '* Need to create a Visit_Log record because this is the first time this
                '   student/med/procedure combo was given today.
-               CreatFile = New Visit_Logs
+               Vis_DB = New Visit_Logs
                tmp_Vis_Rec = New Visit_Log
                With tmp_Vis_Rec
                   .Student_Key = sched.Student_Key
-                  .Visit_No = CreatFile.Get_Next_Key(sched.Student_Key)
+                  .Visit_No = Vis_DB.Get_Next_Key(sched.Student_Key)
                   .Revision_No = 0
                   .Visit_Type = "Daily"
                   .On_Going = 0
@@ -2490,7 +2490,7 @@ CheckEarlyExit:
                DB_Access.Transaction("Begin")
                pntr = 12
                If uiTrace = True Then Logit.LogMulti("DaysMedsProcs:Update_Visit_Rec-Add in visit record")
-               CreatFile.DB_AddRec(tmp_Vis_Rec)
+               Vis_DB.DB_AddRec(tmp_Vis_Rec)
                TblsUpdated.DB_AddRec(TblsUpdated.Cre8Rec(tmp_Vis_Rec.Student_Key, "Visit_Log", "Added in Day's Meds/Procs"))
                pntr = 13
                If uiTrace = True Then Logit.LogMulti("DaysMedsProcs:Update_Visit_Rec-Add in medication record")

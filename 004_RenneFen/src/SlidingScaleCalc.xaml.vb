@@ -395,35 +395,35 @@ Public Class SlidingScaleCalc
     ''' amount add neither an item nor a triple, so items and triples stay in step.
     ''' </summary>
     Private Sub CboPopulate(ss As NAV4_DBAcc.SlidingScale)
-        Dim tmp_rerule As String, tmpStr As String, hyphenIndex As Integer, gtIndex As Integer
+        Dim rangeTxt As String, tmpStr As String, hyphenIndex As Integer, gtIndex As Integer
         Dim lowRange As Integer, upperRange As Integer, insulinAmt As Double, rangeAmts() As String
         Dim x As Integer
 
         rangeAmts = ss.Range_Amts.Split(CChar("~"))
         Call Add_cbo_Item(Me.cbo_Scale, "")
         For x = 0 To rangeAmts.Length - 1
-            tmp_rerule = rangeAmts(x)
-            hyphenIndex = tmp_rerule.IndexOf("-")
+            rangeTxt = rangeAmts(x)
+            hyphenIndex = rangeTxt.IndexOf("-")
             If hyphenIndex > -1 Then
                 If hyphenIndex > 0 Then
-                    lowRange = ParseInt(tmp_rerule.Substring(0, hyphenIndex), 0)
+                    lowRange = ParseInt(rangeTxt.Substring(0, hyphenIndex), 0)
                     tmpStr = "From " & lowRange.ToString
                 Else
                     tmpStr = "From 1" : lowRange = 0
                 End If
-                tmp_rerule = (tmp_rerule & " ").Substring(hyphenIndex + 1).Trim
-                gtIndex = tmp_rerule.IndexOf(">")
+                rangeTxt = (rangeTxt & " ").Substring(hyphenIndex + 1).Trim
+                gtIndex = rangeTxt.IndexOf(">")
                 If gtIndex > -1 Then
                     If gtIndex > 0 Then
-                        upperRange = ParseInt(tmp_rerule.Substring(0, gtIndex), 0)
+                        upperRange = ParseInt(rangeTxt.Substring(0, gtIndex), 0)
                         tmpStr &= "   To " & upperRange.ToString
                     Else
                         tmpStr &= "   To 999" : upperRange = 999
                     End If
 
-                    tmp_rerule = (tmp_rerule & " ").Substring(gtIndex + 1).Trim
-                    If tmp_rerule.Length > 0 Then
-                        insulinAmt = ParseDbl(tmp_rerule, 0)
+                    rangeTxt = (rangeTxt & " ").Substring(gtIndex + 1).Trim
+                    If rangeTxt.Length > 0 Then
+                        insulinAmt = ParseDbl(rangeTxt, 0)
                         tmpStr &= " >> " & insulinAmt.ToString & " units"
                         Call Add_cbo_Item(Me.cbo_Scale, tmpStr)
                         scaleRanges.Add(lowRange) : scaleRanges.Add(upperRange) : scaleRanges.Add(insulinAmt)

@@ -173,7 +173,7 @@ Partial Public Class StudentInfo
         Dim dy As Integer
         Dim itmCode As Short
         Dim newDate As String = ""
-        Dim prev_DiD As DateTime
+        Dim dob As DateTime
         Dim i As Integer
         Dim k As Boolean = prog_ctrl
         Dim einfo As NAV4_DBAcc.Immunization = Nothing
@@ -318,9 +318,9 @@ Partial Public Class StudentInfo
             End If
             If tempdate > #1/3/1900# Then
                 With cur_stud
-                    prev_DiD = .Date_of_Birth
+                    dob = .Date_of_Birth
                     ' Checked only when both the birth date and the entry are real dates.
-                    If prev_DiD > #1/3/1900# AndAlso prev_DiD > tempdate Then
+                    If dob > #1/3/1900# AndAlso dob > tempdate Then
                         SoundBeep()
                         newDate = "You may not enter a date prior to the student's date-of-birth." & CRLF
                         newDate &= "Please enter another date."
