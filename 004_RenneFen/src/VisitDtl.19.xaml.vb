@@ -505,9 +505,8 @@ Partial Public Class VisitDtl
         sql &= " And m.Visit_No <> " & vstNo.ToString
         sql &= " And m.Med_Key = " & mKey.ToString
         sql &= " And m.Dose_No = " & mDosNo.ToString
-        Dim cnt As String = DB_Access.ScalarResult(NA_Globals.DBType, sql)
 
-        Return ParseInt(cnt, 0) > 0
+        Return ParseInt(DB_Access.ScalarResult(NA_Globals.DBType, sql), 0) > 0
     End Function
 #End Region
 #Region "Chk_MedTimes"
