@@ -74,9 +74,9 @@ Partial Public Class Admin
                     Case 10, 11, 12, 13 ' custom labels
                         ' Each custom label takes every second customs entry: 10 reads customs(9),
                         ' 11 reads customs(11), 12 reads customs(13) and 13 reads customs(15).
-                        Dim objctr As String = customs(9 + (ndx - 10) * 2)
-                        Dim src As Int16 = INILists.GetSource(objctr)
-                        ndx = cbo_Load_from_INI(src, cbo_Assign_Value, objctr)
+                        Dim listName As String = customs(9 + (ndx - 10) * 2)
+                        Dim src As Int16 = INILists.GetSource(listName)
+                        ndx = cbo_Load_from_INI(src, cbo_Assign_Value, listName)
                         Insert_cbo_Item(cbo_Assign_Value, 0, " ")
                         Exit Select
                 End Select

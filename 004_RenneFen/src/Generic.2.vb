@@ -167,7 +167,7 @@ Partial Module Generic
         ' assigned key is the med_key value (integer)
         ctrl.Items.Clear()
         ctrl.BeginInit()
-        Dim mKey As String
+        Dim itemTxt As String
         Dim ok_to_use As Boolean
         Dim by_presc As Boolean = (prescrip <> -999)
         For j = 0 To MedsLst_All.Count() - 1
@@ -189,11 +189,11 @@ Partial Module Generic
                 If ok_to_use Then
                     ' The entry is shown as "CODE [Description]", or as CODE alone when the
                     ' description is blank. Med_Key is stored as the key.
-                    mKey = med.Med_Code
+                    itemTxt = med.Med_Code
                     If med.Description.Trim.Length > 0 Then
-                        mKey = mKey & " [" & med.Description & "]"
+                        itemTxt = itemTxt & " [" & med.Description & "]"
                     End If
-                    Call Add_cbo_Item(ctrl, mKey, med.Med_Key)
+                    Call Add_cbo_Item(ctrl, itemTxt, med.Med_Key)
                 End If
             End If
             med = Nothing

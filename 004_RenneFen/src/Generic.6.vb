@@ -143,17 +143,17 @@ Partial Module Generic
 
     Function Set_BMI_Clr(ByRef pctile As String) As SolidColorBrush
         ' "%" is stripped so "85%" and "85" read the same.
-        Dim lft As Decimal = CDec(SharedFns.ParseDbl(pctile.Trim.Replace("%", ""), 0))
+        Dim pctVal As Decimal = CDec(SharedFns.ParseDbl(pctile.Trim.Replace("%", ""), 0))
 
         ' AndAlso binds tighter than OrElse, so this reads (0..5) or (95..100). Because the first
         ' test wins, the shared edges 5 and 95 land here, and 85 lands in the Required band below.
-        If lft >= 0 AndAlso lft <= 5 _
-                OrElse lft >= 95 AndAlso lft <= 100 Then
+        If pctVal >= 0 AndAlso pctVal <= 5 _
+                OrElse pctVal >= 95 AndAlso pctVal <= 100 Then
             Return brush_Error
-        ElseIf lft >= 85 AndAlso lft <= 95 Then
+        ElseIf pctVal >= 85 AndAlso pctVal <= 95 Then
             ' Example: 85 through 94.9 gives Required, and 4.9 gives Error.
             Return brush_Required
-        ElseIf lft >= 5 AndAlso lft <= 85 Then
+        ElseIf pctVal >= 5 AndAlso pctVal <= 85 Then
             Return brush_Acceptable
         End If
 
@@ -165,14 +165,14 @@ Partial Module Generic
     ''' These are the same bands as Set_BMI_Clr with stock brushes, so change both together.
     ''' </summary>
     Function Set_BMI_BrushClr(ByRef pctile As String) As Brush
-        Dim lft As Decimal = CDec(SharedFns.ParseDbl(pctile.Trim.Replace("%", ""), 0))
+        Dim pctVal As Decimal = CDec(SharedFns.ParseDbl(pctile.Trim.Replace("%", ""), 0))
 
-        If lft >= 0 AndAlso lft <= 5 _
-                OrElse lft >= 95 AndAlso lft <= 100 Then
+        If pctVal >= 0 AndAlso pctVal <= 5 _
+                OrElse pctVal >= 95 AndAlso pctVal <= 100 Then
             Return Brushes.LightCoral
-        ElseIf lft >= 85 AndAlso lft <= 95 Then
+        ElseIf pctVal >= 85 AndAlso pctVal <= 95 Then
             Return Brushes.Khaki
-        ElseIf lft >= 5 AndAlso lft <= 85 Then
+        ElseIf pctVal >= 5 AndAlso pctVal <= 85 Then
             Return Brushes.LightGreen
         End If
 
@@ -189,19 +189,19 @@ Partial Module Generic
         '** 06/16/10 Changed color definition.
         '*******************************************************************************
         '** changed to LightSalmon instead of Peru.
-        Dim lft As Decimal = CDec(SharedFns.ParseDbl(pctile.Trim.Replace("%", ""), 0))
+        Dim pctVal As Decimal = CDec(SharedFns.ParseDbl(pctile.Trim.Replace("%", ""), 0))
 
-        If lft >= 0 AndAlso lft <= 5 _
-                OrElse lft >= 95 AndAlso lft <= 100 Then
+        If pctVal >= 0 AndAlso pctVal <= 5 _
+                OrElse pctVal >= 95 AndAlso pctVal <= 100 Then
             Return brush_Error
 
-        ElseIf lft >= 5 AndAlso lft <= 10 OrElse lft >= 90 AndAlso lft <= 95 Then
+        ElseIf pctVal >= 5 AndAlso pctVal <= 10 OrElse pctVal >= 90 AndAlso pctVal <= 95 Then
             Return clsRGB.ConvertHex2Brush("#FFFFA07A")
 
-        ElseIf lft >= 10 AndAlso lft <= 25 OrElse lft >= 75 AndAlso lft <= 90 Then
+        ElseIf pctVal >= 10 AndAlso pctVal <= 25 OrElse pctVal >= 75 AndAlso pctVal <= 90 Then
             Return brush_Required
 
-        ElseIf lft >= 25 AndAlso lft <= 75 Then
+        ElseIf pctVal >= 25 AndAlso pctVal <= 75 Then
             Return brush_Acceptable
 
         End If
@@ -218,19 +218,19 @@ Partial Module Generic
         '** 06/16/10 Changed color definition.
         '*******************************************************************************
         '** Returns a Brush rather than a SolidColorBrush.
-        Dim lft As Decimal = CDec(SharedFns.ParseDbl(pctile.Trim.Replace("%", ""), 0))
+        Dim pctVal As Decimal = CDec(SharedFns.ParseDbl(pctile.Trim.Replace("%", ""), 0))
 
-        If lft >= 0 AndAlso lft <= 5 _
-                OrElse lft >= 95 AndAlso lft <= 100 Then
+        If pctVal >= 0 AndAlso pctVal <= 5 _
+                OrElse pctVal >= 95 AndAlso pctVal <= 100 Then
             Return Brushes.LightCoral
 
-        ElseIf lft >= 5 AndAlso lft <= 10 OrElse lft >= 90 AndAlso lft <= 95 Then
+        ElseIf pctVal >= 5 AndAlso pctVal <= 10 OrElse pctVal >= 90 AndAlso pctVal <= 95 Then
             Return Brushes.LightSalmon
 
-        ElseIf lft >= 10 AndAlso lft <= 25 OrElse lft >= 75 AndAlso lft <= 90 Then
+        ElseIf pctVal >= 10 AndAlso pctVal <= 25 OrElse pctVal >= 75 AndAlso pctVal <= 90 Then
             Return Brushes.Khaki
 
-        ElseIf lft >= 25 AndAlso lft <= 75 Then
+        ElseIf pctVal >= 25 AndAlso pctVal <= 75 Then
             Return Brushes.LightGreen
 
         End If

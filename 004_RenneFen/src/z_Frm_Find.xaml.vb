@@ -20,15 +20,15 @@ Partial Public Class Admin
         ' Static, so it keeps the last key across calls and across all windows of this class. The
         ' starting text has no "|", so it never equals a real key, and the first call always
         ' rebuilds.
-        Static StackDummy As String = "In initial state!"
+        Static lastListKey As String = "In initial state!"
 
         ' Key example: Index 3 with DataSelected "Male" gives "3|Male". Changing either part
         ' forces a rebuild.
-        Dim stackDesc As String = sqlitm.Index.ToString & "|" & sqlitm.DataSelected
+        Dim listKey As String = sqlitm.Index.ToString & "|" & sqlitm.DataSelected
         ' The empty-list test means a column with no values here, or whose source loaded nothing,
         ' is looked up again on every call.
-        If stackDesc <> StackDummy OrElse disp_SL_fldValues.Count = 0 Then
-            StackDummy = stackDesc
+        If listKey <> lastListKey OrElse disp_SL_fldValues.Count = 0 Then
+            lastListKey = listKey
 
             ' Every branch below only appends, so clearing first keeps values from the previous
             ' column out of the list.
