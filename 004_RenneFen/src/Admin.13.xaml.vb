@@ -395,8 +395,7 @@ Partial Public Class Admin
 			' The Archived pseudo-school is added only once. It starts checked when the current
 			' view includes archived students.
 			If disp_SL_Schools.Get_IndexByKey(999) = -1 Then
-				Dim l_Item = "Archived"
-				Dim dsi = New dispSimpleItem(999, "999 - " + l_Item)
+				Dim dsi = New dispSimpleItem(999, "999 - Archived")
 				If NA_Globals.WhichSchool = "Both" OrElse
 						NA_Globals.WhichSchool = "Archived" Then
 					dsi.IsChecked = True

@@ -266,8 +266,7 @@ Partial Public Class Admin
                 Dim noPermission As Boolean = selsch = 999
                 If Not noPermission Then
                     Dim selSchls As New Schools
-                    Dim schCnt As Integer = selSchls.Get_Schools(CShort(selsch))
-                    If schCnt = 0 OrElse selSchls(0).Nurse_Initials <> ProjStuf.NA_Globals.NursesInitials Then noPermission = True
+                    If selSchls.Get_Schools(CShort(selsch)) = 0 OrElse selSchls(0).Nurse_Initials <> ProjStuf.NA_Globals.NursesInitials Then noPermission = True
                 End If
                 If noPermission Then
                     selitem = "You are not allowed to delete this letter."

@@ -227,8 +227,7 @@ Public Module AdminDB
         If TypeOf v Is Date Then Return CDate(v).ToString(ExportDateFormat, Globalization.CultureInfo.InvariantCulture)
         If TypeOf v Is Boolean Then Return If(CBool(v), "1", "0")
         If TypeOf v Is Byte() Then Return "\B" & Convert.ToBase64String(CType(v, Byte()))
-        Dim s As String = Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)
-        Return s.Replace("\", "\\").Replace(vbTab, "\t").Replace(vbCr, "\r").Replace(vbLf, "\n")
+        Return Convert.ToString(v, Globalization.CultureInfo.InvariantCulture).Replace("\", "\\").Replace(vbTab, "\t").Replace(vbCr, "\r").Replace(vbLf, "\n")
     End Function
 
     ''' <summary>The value ExportValue wrote, back as a parameter value.</summary>

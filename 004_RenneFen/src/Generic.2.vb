@@ -585,8 +585,7 @@ Partial Module Generic
 
     Public Function Get_Stud_School_No(studKey As Integer) As Short
         Dim retVal As Short = -1
-        Dim sqlStmt As String = "Select School_No From Students Where Student_Key = " & studKey.ToString
-        Dim tstStr As String = DB_Access.ScalarResult(NA_Globals.DBType, sqlStmt)
+        Dim tstStr As String = DB_Access.ScalarResult(NA_Globals.DBType, "Select School_No From Students Where Student_Key = " & studKey.ToString)
         ' Returns -1 unless the result parses to a positive number.
         If 0 < ParseInt(tstStr, -1) Then
             retVal = CShort(tstStr)

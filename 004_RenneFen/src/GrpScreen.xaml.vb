@@ -330,8 +330,7 @@ Public Class GrpScreen
         DisplayInfo.Text = "Select or de-select the students that you want to be processed."
     End Sub
     Private Sub lv_Students_SelectionChanged()
-        Dim numStuds As Integer = CountStuds()
-        txt_ScrnData.Text = dispText.Replace("###", numStuds.ToString("##,###"))
+        txt_ScrnData.Text = dispText.Replace("###", CountStuds().ToString("##,###"))
     End Sub
 
     Private Sub chk_DeleteOnly_Checked(sender As Object, e As RoutedEventArgs) Handles chk_DeleteOnly.Checked

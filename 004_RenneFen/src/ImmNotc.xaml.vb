@@ -193,8 +193,7 @@ Public Class ImmNotc
             Me.dg_NotcRecs.ItemsSource = disp_Notcs
             ' Mirror of the filter above: only "*" (screening) notices are kept.
             For i As Int32 = ImmNotices.Count - 1 To 0 Step -1
-                Dim temp1 As String = (ImmNotices(i).Immunizations & " ").Substring(0, 1)
-                If temp1 <> "*" Then
+                If (ImmNotices(i).Immunizations & " ").Substring(0, 1) <> "*" Then
                     ImmNotices.RemoveAt(i)
                 End If
             Next
