@@ -1419,7 +1419,7 @@ Public Class ImmNotc
                 Case 1
                     Return True
                 Case 2
-                    tmp_rec = CType(itm, dispImm)
+                    tmp_rec = itm
                     tmpData = tmp_rec.DeferralDate.Trim
                     If Date_Chk(tmpData, Val_Types.isDate_or_NoDate, "M/dd/yyyy") Then
                         deferralDate = tmpData

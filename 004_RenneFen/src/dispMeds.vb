@@ -299,15 +299,15 @@ Public Class dispMeds
                 ' non-negative values. Med_Key 42 becomes "0042" and sorts before 120 as "0120".
                 Case "STUDENT_KEY"
                     For i = 0 To cnt
-                        Sort_Me(i) = CType(Me(i).Student_Key, Integer).ToString("000000000")
+                        Sort_Me(i) = Me(i).Student_Key.ToString("000000000")
                     Next
                 Case "MED_KEY"
                     For i = 0 To cnt
-                        Sort_Me(i) = CType(Me(i).Med_Key, Short).ToString("0000")
+                        Sort_Me(i) = Me(i).Med_Key.ToString("0000")
                     Next
                 Case "MED_NO"
                     For i = 0 To cnt
-                        Sort_Me(i) = CType(Me(i).Med_No, Integer).ToString("000")
+                        Sort_Me(i) = Me(i).Med_No.ToString("000")
                     Next
                 Case "MED_CODE"
                     For i = 0 To cnt
