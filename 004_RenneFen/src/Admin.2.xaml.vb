@@ -302,7 +302,7 @@ Partial Public Class Admin
             If ProjStuf.NA_Globals.IsAdministrator Then
                 Call ProjStuf.DB_Access.Run_SQL_Cmd(ProjStuf.NA_Globals.DBType, sSql)
             Else
-                Call ProjStuf.DB_Access.Run_SQL_Cmd(1, sSql)
+                Call ProjStuf.DB_Access.Run_SQL_Cmd(DBTypes.MSAccess, sSql)
             End If
             ' The list is edited in place rather than reloaded. After a letter is deleted, the
             ' previous entry (or the first) is selected. After a care plan is deleted, nothing is

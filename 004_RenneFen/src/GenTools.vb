@@ -646,7 +646,7 @@ Module GenTools
             End Select
 
             stmt = "Delete from Lists Where"
-            If dbtyp = 1 Then
+            If dbtyp = DBTypes.MSAccess Then
                 stmt &= " School_No = " & DB_Access.School_No.ToString
             Else
                 ' Any dbtyp other than 1 stores the list under School_No 999.
@@ -673,7 +673,7 @@ Module GenTools
             DB_Access.Transaction("RollBack")
             rethrow = errhdlr.HandleError(Error_Handler.ErrActions.Log_Notify, 235429, "Problem encountered trying to Update the list '" & section_name & "'.", ex, "No remedy is available.", "GenTools:Put_List_to_INI")
             ' Only dbtyp 2 can rethrow. The function returns True whether or not the save worked.
-            If dbtyp = 2 AndAlso rethrow Then Throw
+            If dbtyp = DBTypes.SQLServer AndAlso rethrow Then Throw
         End Try
         Return True
     End Function

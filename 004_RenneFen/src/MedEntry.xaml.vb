@@ -126,7 +126,7 @@ Partial Public Class MedEntry
 			Dim txt = Me.Txt_Med.Text.Trim
 			If txt.Length > 0 Then
 				UpdateINI = True
-				txt = DB_Access.Get_from_Lists(1, "ProtocolStrength", txt, "")
+				txt = DB_Access.Get_from_Lists(DBTypes.MSAccess, "ProtocolStrength", txt, "")
 				If txt.Length > 0 Then
 					Call Put_Strength(0, txt)
 					Me.txt_MedNum_1.Focus()
@@ -335,7 +335,7 @@ Partial Public Class MedEntry
 			' Unit~2". Only the strength part is saved to ProtocolStrength, and Loaded feeds it
 			' back through Put_Strength(0, ...).
 			Pass_Data = Me.txt_MedNum_0.Text & " " & NAV4_DBAcc.CntrlHelpers.Get_cbo_SelectedText(Me.cbo_MedMeasure_0) & " " & NAV4_DBAcc.CntrlHelpers.Get_cbo_SelectedText(Me.cbo_MedRelease)
-			If UpdateINI Then DB_Access.Put_to_Lists(1, "ProtocolStrength", Me.Txt_Med.Text, Pass_Data)
+			If UpdateINI Then DB_Access.Put_to_Lists(DBTypes.MSAccess, "ProtocolStrength", Me.Txt_Med.Text, Pass_Data)
 			Pass_Data &= "~" & Me.txt_MedNum_1.Text.Trim & " " & NAV4_DBAcc.CntrlHelpers.Get_cbo_SelectedText(Me.cbo_MedMeasure_1)
 			Pass_Data &= "~" & Me.txt_Duration.Text.Trim
 			Pass_Data = StrDeb(Pass_Data)
