@@ -731,7 +731,7 @@ Public Class RptSpinalSumryTX
          Dim screen_type As String
          Dim condition_type As String
          Dim grade_num As Integer
-         Dim measure As Integer = 0
+         Dim rowCnt As Integer = 0
          Dim prev_grade As Integer = -99
          Dim prev_gender As String = "#"
          Dim prev_key As Integer
@@ -786,9 +786,9 @@ Public Class RptSpinalSumryTX
                If grade_num > 19 Then grade_num = 19          'limit oldest age to 19
             End If
 
-            measure += 1
+            rowCnt += 1
             ' Progress counts rows read, not students.
-            ReportData.callingForm.Progress = measure
+            ReportData.callingForm.Progress = rowCnt
 
             ' Any gender other than "M" lands in the female block. screen_type is reused further
             ' down for the screening type once prev_gender has been saved.

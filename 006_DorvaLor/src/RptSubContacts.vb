@@ -266,7 +266,7 @@ Public Class RptSubContacts
 
     Private Sub Detail_Format(sender As Object, e As System.EventArgs) Handles Detail.Format
         Dim A_Type, A_Text, B_Text As String
-        Dim IsKid As Boolean
+        Dim IsTch As Boolean
         Dim IsFam As Boolean
         Dim TchRec As Teacher = Nothing 'added June 2008
         Try
@@ -289,12 +289,12 @@ Public Class RptSubContacts
                 With rpt_clinks(CurrentIndex)
                     'set the fields in DetailFormat
                     A_Type = .Contact_Type
-                    IsKid = False
-                    ' A Teacher contact shows a blank type and sets IsKid. The name is then left
+                    IsTch = False
+                    ' A Teacher contact shows a blank type and sets IsTch. The name is then left
                     ' out, and the teacher's own notes can stand in for empty contact notes.
                     If String.Compare(A_Type, "Teacher", True) = 0 Then
                         A_Type = ""
-                        IsKid = True
+                        IsTch = True
                         IsFam = False
                         TchRec = Teacherlst_All.Get_Teacher_Rec(.Source_Key) 'added June 2008
                     Else
@@ -310,20 +310,20 @@ Public Class RptSubContacts
                     Dim p As Contact = .ContactData
                     B_Text = p.FullName
                     'If the contact contact lives with the child...then flag it
-                    If p.LivesWith AndAlso Not IsKid _
+                    If p.LivesWith AndAlso Not IsTch _
                        Then
 
                         If IsFam Then
                             B_Text = "*" & B_Text
                         End If
                     End If
-                    If IsKid AndAlso B_Text.Length = 0 Then
+                    If IsTch AndAlso B_Text.Length = 0 Then
                         'if no 'lives with' contact is specified
                         'then use the 'Primary Contact' if specified.
                         B_Text = TchRec.FullName
                     End If
 
-                    If IsKid Then
+                    If IsTch Then
                         'No Contact Name based on Contacht Links if the Source is a Teacher (June 2008)
                         txt_Name.Text = ""
                     Else
@@ -350,7 +350,7 @@ Public Class RptSubContacts
                     A_Text = ""
                     ' Home and cell numbers appear only for family or teacher contacts. Office,
                     ' pager and fax numbers always appear when present.
-                    If IsFam OrElse IsKid Then
+                    If IsFam OrElse IsTch Then
                         B_Text = p.Home_Phone.Trim
                         If B_Text.Length > 0 Then
                             A_Text = B_Text & " (H)"
@@ -373,7 +373,7 @@ Public Class RptSubContacts
                         A_Text = A_Text & " (W)"
                     End If
 
-                    If IsFam OrElse IsKid Then
+                    If IsFam OrElse IsTch Then
                         B_Text = p.Cell_Phone.Trim
                         If B_Text.Length > 0 Then
                             If A_Text.Length > 0 Then
@@ -410,7 +410,7 @@ Public Class RptSubContacts
                     A_Text = RemoveStarredText(p.Notes.Trim).Trim
                     ' For teachers, the contact's notes win and the teacher record's notes are
                     ' used only when those are empty. No "Notes:" prefix is added.
-                    If IsKid Then
+                    If IsTch Then
                         'for Teacher Type add final 'general' comments (In addition to 'specific' Notes set above)
                         If A_Text.Length = 0 Then A_Text = RemoveStarredText(TchRec.Notes.Trim).Trim 'final general comments (added June 2008)
                         If B_Text.Length > 0 AndAlso A_Text.Length > 0 Then

@@ -50,15 +50,15 @@ Partial Public Class RptSubMedsSched
                 ' raised to 1.
                 If lvl1 < 1 Then lvl1 = 1
 
-                Dim aSQL As String = ReportData.NameAddr
-                Dim ndx As Integer = aSQL.IndexOf("."c)
+                Dim sortSpec As String = ReportData.NameAddr
+                Dim ndx As Integer = sortSpec.IndexOf("."c)
                 Dim lvl2 As Integer = -1
                 Dim AscDesc As Boolean
                 ' NameAddr holds "level.direction". For example, "2.1" gives lvl2 = 2 and AscDesc
                 ' True. Without a dot, or with the dot first, there is no second level.
                 If ndx > 0 Then
-                    lvl2 = SharedFns.ParseInt(aSQL.Substring(0, ndx), -1)
-                    AscDesc = (((aSQL & " ").Substring(ndx)).Contains("1"))
+                    lvl2 = SharedFns.ParseInt(sortSpec.Substring(0, ndx), -1)
+                    AscDesc = (((sortSpec & " ").Substring(ndx)).Contains("1"))
                     If lvl2 < 1 Then lvl2 = -1
                 Else
                     lvl2 = -1
