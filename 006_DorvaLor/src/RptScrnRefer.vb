@@ -410,7 +410,7 @@ Public Class RptScrnRefer
         Static last_student As Integer
         Static last_screen_type As String
         Dim Grd, Tst, NmD As String
-        Dim gradeNo, h3 As Integer
+        Dim gradeNo, iLevel As Integer
         Dim hgt, wgt As Double
         Dim note As String
         Dim dob As Date
@@ -532,18 +532,18 @@ Public Class RptScrnRefer
                         If Tst.EndsWith(".") Then Tst = Tst.Substring(0, Tst.Length - 1)
                         If hgt = 0 Then 'no height info
                             Tst = Tst.Replace(":", "0"", ")
-                        ElseIf h3 >= 6 Then
+                        ElseIf iLevel >= 6 Then
                             Tst = Tst.Replace(":", """+, ")
-                        ElseIf h3 >= 3 Then
+                        ElseIf iLevel >= 3 Then
                             Tst = Tst.Replace(":", """-, ")
                         Else
                             Tst = Tst.Replace(":", """, ")
                         End If
                         If wgt = 0 Then  'no weight info
                             Tst &= "0"
-                        ElseIf h3 Mod 3 = 1 Then
+                        ElseIf iLevel Mod 3 = 1 Then
                             Tst &= "-"
-                        ElseIf h3 Mod 3 = 2 Then
+                        ElseIf iLevel Mod 3 = 2 Then
                             Tst &= "+"
                         End If
                         Tst &= " lbs."
