@@ -134,8 +134,7 @@ Public Class RptScreenings : Inherits NABaseRpt
         ' These assignments only cover report start. Detail_Format replaces each subreport per
         ' student, or clears it when the student has no rows.
         If scrn_type = 0 OrElse scrn_type = 1 Then
-            Dim rpt As New RptVisionDtl
-            VisionDtl.Report = rpt
+            VisionDtl.Report = New RptVisionDtl
         Else
             VisionDtl.Report = Nothing
         End If

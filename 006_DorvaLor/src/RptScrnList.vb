@@ -207,9 +207,8 @@ Imports System.Windows.Forms
             End If
 
             currIndex += 1
-            Dim srpt As String = scrns.Item(currIndex)
 
-            Select Case srpt
+            Select Case scrns.Item(currIndex)
                 Case "Vision"
                     Me.subRpt = New RptVisionDtl()
                     CType(subRpt, RptVisionDtl).UseStudentName = True

@@ -320,8 +320,7 @@ Public Class RptStudLst
 
         If rptNo = 5 Then    'screening notices
             If unqStuds.Count > 0 Then
-                Dim fLts As New FormLetters
-                Dim lttr As String = fLts.Fetch(Lcl_School.School_No, _
+                Dim lttr As String = New FormLetters().Fetch(Lcl_School.School_No, _
                         "", "Screening Notice", NA_Globals.DBType, True)
                 ' When no "Screening Notice" letter text is found, no notices are saved or
                 ' printed.
@@ -420,8 +419,7 @@ Public Class RptStudLst
                         If Not tmpRpt.TableList.Contains("ImmunNotice") Then
                             tmpRpt.TableList.Add("ImmunNotice")
                         End If
-                        Dim sqlObj As New sqlItems
-                        tmpRpt.sqlClause_From = sqlObj.SQL_From(tmpRpt.TableList)
+                        tmpRpt.sqlClause_From = New sqlItems().SQL_From(tmpRpt.TableList)
 
                         tmpRpt.NameAddr = Date.Today.ToString("MM/dd/yyyy")
                         Call RunReport(tmpRpt, rptDat.callingForm, Cancelled, "")

@@ -242,10 +242,8 @@ Public Class RptSubContacts
             If n > 0 Then
                 ' The key comes from the first record as loaded, before the sort below can reorder
                 ' the list.
-                Dim SKey As Integer = rpt_clinks(0).Source_Key
-
                 'lets mark the rpt_set to remember we were here...
-                Update_RevTbl(SKey, -81, -1, ReportData)
+                Update_RevTbl(rpt_clinks(0).Source_Key, -81, -1, ReportData)
 
             Else
                 ' With no linked contacts the sub-report is cancelled, so it prints nothing. Exit
