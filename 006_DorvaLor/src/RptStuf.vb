@@ -1551,7 +1551,6 @@ Module RptStuf
                             End If
                             If wrkStr.Length > 0 Then
                                 Dim stdnts As New NAV4_DBAcc.Students
-                                Dim wts As New NAV4_DBAcc.HtsWts
 
                                 If 0 < stdnts.Get_Students(.Student_Key) Then
                                     ageMos = NAS.Calc_Age(stdnts(0).Date_of_Birth, .Screening_Date)

@@ -73,7 +73,6 @@ Partial Public Class RptSubMedsLstSumry
                 End If
                 t_tag = ""
                 For d As Integer = meds.Doses.Count - 1 To 0 Step -1
-                    Dim dose As MedDose = meds.Doses.Item(d)
                     t_tag = s
                     ' t_tag here is only a keep/drop marker, and any non-empty value keeps the
                     ' entry. Period keeps status 2, Active keeps any non-zero status, Ended keeps
