@@ -291,24 +291,24 @@ Partial Public Class RptOregonCompl
         Dim i5 As Integer
         Dim exemp As String = ""
         Dim vacExemp As String
-        Dim grds2 As String
+        Dim statCode As String
         Dim required() As String = Nothing
         Dim pro() As String = Nothing
         Dim i As Integer
         Dim i1 As Integer
         Dim immPolio As Integer
         Dim i3 As Integer
-        Dim grds As Integer
+        Dim studKey As Integer
         Dim i6 As Integer
         Dim i8 As Integer
-        Dim MMR As Integer
+        Dim dotPos As Integer
         Dim GrdIndx As Integer
 
         Dim i9 As Integer
         Dim dob As Date
         Dim enrolled As Date
         Dim d12 As Date
-        Dim A1 As Integer
+        Dim ageMos As Integer
         Dim igrade As Integer
         Dim k As Integer
         Dim hasAll As Boolean
@@ -344,9 +344,9 @@ Partial Public Class RptOregonCompl
                 For i6 = 0 To required.GetUpperBound(0)
                     exemp = required(i6).Trim
                     If exemp.Length > 0 Then
-                        MMR = exemp.IndexOf("."c)
-                        If MMR > -1 Then
-                            exemp = exemp.Substring(MMR + 1)
+                        dotPos = exemp.IndexOf("."c)
+                        If dotPos > -1 Then
+                            exemp = exemp.Substring(dotPos + 1)
                         End If
                         required(i6) = exemp.ToUpper
                     End If
@@ -377,7 +377,7 @@ Partial Public Class RptOregonCompl
                 ' Students not yet enrolled on the as-of date appear in no count.
                 If enrolled <= asofDate Then
                     dob = drDat(dr, "Date_of_Birth")
-                    A1 = Calc_Age(dob, asofDate)
+                    ageMos = Calc_Age(dob, asofDate)
                     igrade = Calc_Grade(drShrt(dr, "Yr_Started_K"), asofDate)
                     ' If the kindergarten start year gives a grade outside -3 to 12, fall back to
                     ' a grade derived from birth date. Below -3 clamps to -3. Above 12, or a birth
@@ -395,8 +395,8 @@ Partial Public Class RptOregonCompl
                         End If
                     End If
 
-                    grds = drInt(dr, "Student_Key")
-                    i3 = immunObj.Get_Immuns(grds)
+                    studKey = drInt(dr, "Student_Key")
+                    i3 = immunObj.Get_Immuns(studKey)
 
                     'Remove Tdap/Td if after 20th unless Exemption then skip one year rule
                     'Moved the immuns from immunObj to ImmunsBelow20 here instead of in the loop
@@ -410,10 +410,10 @@ Partial Public Class RptOregonCompl
                         Select Case imObj.Immuniz_Code
                             Case 1006, 1007, 1008, 1009, 1011, 1010
                                 ' For codes 1006 to 1011, a dose given before the cutoff is
-                                ' dropped unless it carries an exemption date or A1 is under 20.
+                                ' dropped unless it carries an exemption date or ageMos is under 20.
                                 If d12 <= imObj.Immunized_On OrElse
                                    imObj.Exemption_Date > #1/3/1900# OrElse
-                                   A1 < 20 Then
+                                   ageMos < 20 Then
                                     'Allow to pass on to Req status
                                     ImmunsBelow20.Add(imObj)
                                 End If
@@ -423,12 +423,12 @@ Partial Public Class RptOregonCompl
                         End Select
                     Next
 
-                    ' No records at an A1 of 2 or more forces category 7 later, overriding the
+                    ' No records at an age of 2 months or more forces category 7 later, overriding the
                     ' computed category.
-                    If i3 = 0 AndAlso A1 >= 2 Then
-                        grds2 = "7"
+                    If i3 = 0 AndAlso ageMos >= 2 Then
+                        statCode = "7"
                     Else
-                        grds2 = "0"
+                        statCode = "0"
                     End If
                     hasAll = True
 
@@ -473,7 +473,7 @@ Partial Public Class RptOregonCompl
 
                         ' Below 19, CDC status 10 marks the slot as unchecked, which also keeps
                         ' the student out of the all-valid count.
-                        If A1 < 19 Then
+                        If ageMos < 19 Then
                             imVacReqStatusCDC = 10
                         Else
                             'Check for Hepatitis requirests.
@@ -530,21 +530,21 @@ Partial Public Class RptOregonCompl
 BypassReqCheck:
                         ' The state status is computed for every slot, including those that jumped
                         ' here.
-                        imVacReqStatus = State_ImmReqs.Det_OR_Imm_Category(immunObj, vacCode, dob, enrolled, igrade, A1, asofDate, exemp)
+                        imVacReqStatus = State_ImmReqs.Det_OR_Imm_Category(immunObj, vacCode, dob, enrolled, igrade, ageMos, asofDate, exemp)
                         ' For 1006, a state status other than 7 or 8 is replaced by the 1008
                         ' result, and by the 1009 result when 1008 gives 6.
                         If vacCode = 1006 AndAlso imVacReqStatus <> 7 AndAlso imVacReqStatus <> 8 Then  'load MMR
                             'Per CDC a valid MMR2 (8/1) or one age-appropriate Hep A (2/6) after 1st bday is acceptable as being complete.
-                            imVacReqStatus = State_ImmReqs.Det_OR_Imm_Category(immunObj, 1008, dob, enrolled, igrade, A1, asofDate, exemp)
+                            imVacReqStatus = State_ImmReqs.Det_OR_Imm_Category(immunObj, 1008, dob, enrolled, igrade, ageMos, asofDate, exemp)
                             If imVacReqStatus = 6 Then
-                                imVacReqStatus = State_ImmReqs.Det_OR_Imm_Category(immunObj, 1009, dob, enrolled, igrade, A1, asofDate, exemp)
+                                imVacReqStatus = State_ImmReqs.Det_OR_Imm_Category(immunObj, 1009, dob, enrolled, igrade, ageMos, asofDate, exemp)
                             End If
                         End If
                         imStats.Add(imVacReqStatus)
 
                         '! - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - 
-                        If A1 > 18 Then
-                            ' Per-vaccine state tallies are kept only when A1 is above 18.
+                        If ageMos > 18 Then
+                            ' Per-vaccine state tallies are kept only when ageMos is above 18.
                             ' Statuses 3 to 7 map to offset status-1, and 9 maps to offset 7.
                             ' Status 2 maps to 9 for HCP or 8 for MODULE exemptions, except in
                             ' slot 9.
@@ -635,27 +635,27 @@ BypassReqCheck:
 
                     If hasAll Then 'has All
                         RptDataCDC(i5 + 10) += 1
-                        Share_Rpts.Put2LogFile("RptOregonCompl.CollectData: Has All vaccines: " & grds.ToString & "; grade=" & igrade.ToString & "; count=" & RptDataCDC(i5 + 10).ToString)
+                        Share_Rpts.Put2LogFile("RptOregonCompl.CollectData: Has All vaccines: " & studKey.ToString & "; grade=" & igrade.ToString & "; count=" & RptDataCDC(i5 + 10).ToString)
                     End If
                     ' Offset 0 counts every student reaching here, and offset 1 counts those with
-                    ' A1 below 19.
+                    ' ageMos below 19.
                     RptDataByStud(i10) += 1
                     'For Immuns Summary
                     i1 = State_ImmReqs.OR_Category_Primary(imStats, exemp)
 
                     ' From here i1 holds the student's primary category from all ten state
                     ' statuses, not a slot index.
-                    If A1 < 19 Then RptDataByStud(i10 + 1) += 1
-                    If grds2 = "7" Then i1 = 7
+                    If ageMos < 19 Then RptDataByStud(i10 + 1) += 1
+                    If statCode = "7" Then i1 = 7
 
                     Select Case i1
                         Case 1
-                            If A1 > 18 Then RptDataByStud(i10 + 4) += 1
+                            If ageMos > 18 Then RptDataByStud(i10 + 4) += 1
 
                             RptData(i5 * 10 + 100 + 0) += 1
 
                         Case 2
-                            If A1 > 18 Then RptDataByStud(i10 + 3) += 1
+                            If ageMos > 18 Then RptDataByStud(i10 + 3) += 1
                             ' The medical counters are bumped here for category 2, and below for
                             ' every other category, so each student is counted once.
                             If med OrElse medModule Then
@@ -669,7 +669,7 @@ BypassReqCheck:
                                 If imStats(k) <> 2 AndAlso imStats(k) <> 8 _
                                 Then le20 = False : Exit For
                             Next
-                            If le20 AndAlso A1 > 18 Then
+                            If le20 AndAlso ageMos > 18 Then
                                 RptDataByStud(i10 + 6) += 1
                             End If
 
@@ -680,15 +680,15 @@ BypassReqCheck:
                         Case 5
                             RptData(i5 * 10 + 100 + 4) += 1 'employed by RptOregonComplSub1.vb
                         Case 6
-                            If A1 > 18 Then RptDataByStud(i10 + 5) += 1
+                            If ageMos > 18 Then RptDataByStud(i10 + 5) += 1
                             RptData(i5 * 10 + 100 + 5) += 1 'employed by RptOregonComplSub1.vb
                         Case 7
-                            If A1 > 18 Then RptDataByStud(i10 + 2) += 1
+                            If ageMos > 18 Then RptDataByStud(i10 + 2) += 1
 
                             RptData(i5 * 10 + 100 + 6) += 1 'employed by RptOregonComplSub1.vb
 
                         Case 9
-                            If A1 > 18 Then RptDataByStud(i10 + 4) += 1
+                            If ageMos > 18 Then RptDataByStud(i10 + 4) += 1
                             RptData(i5 * 10 + 100 + 7) += 1 'employed by RptOregonComplSub1.vb
 
                     End Select
@@ -707,15 +707,15 @@ BypassReqCheck:
                         ProbStuds.Add(Convert_Grade(igrade) & CRLF & dob.ToString("MM/dd/yy"))
                         ' The stored status is 7 for no records, 9 for category 1, and otherwise
                         ' the category number.
-                        If grds2 <> "7" Then
-                            If i1 = 1 Then grds2 = "9" Else grds2 = i1.ToString
+                        If statCode <> "7" Then
+                            If i1 = 1 Then statCode = "9" Else statCode = i1.ToString
                         End If
-                        ProbStuds.Add(grds2)
+                        ProbStuds.Add(statCode)
                         If sortByLstName Then
                             ' The sort key starts with the status code, so the list groups by
                             ' status and then by name. pro stays parallel to ProbStuds, one entry
                             ' per four.
-                            exemp = grds2 & drStr(dr, "Last_Name").Trim & drStr(dr, "First_Name").Trim & drStr(dr, "Middle_Initial").Trim
+                            exemp = statCode & drStr(dr, "Last_Name").Trim & drStr(dr, "First_Name").Trim & drStr(dr, "Middle_Initial").Trim
                             ReDim Preserve pro(probCt)
                             pro(probCt) = exemp
                         End If
@@ -730,7 +730,7 @@ BypassReqCheck:
                         If igrade = -9 Then igrade = 13
                         i6 = (igrade + 3) * 110 + 100 + i1
                         totStuds(igrade + 3) += 1
-                        If A1 < 19 Then youngStuds(igrade + 3) += 1
+                        If ageMos < 19 Then youngStuds(igrade + 3) += 1
                     End If
                 End If
             End While
