@@ -291,7 +291,7 @@ Public Class RptImmNonCompStuds
                     Dim NotcDB As New ImmuNots, stuN As String = "XXX", frm() As String
                     Dim notcTab As String = Table_Abbr("ImmunNotice") & ".", sql As String = ""
 
-                    Dim ImmLst As String = "", dt As String = "", nme, sqlitem As String
+                    Dim ImmLst As String = "", dt As String = "", maxNoSql, maxNoTxt As String
                     Dim noNots As New List(Of String)
                     ' Sentinel entry with a key no student has. A notice is written only when the
                     ' key changes, so without this the last student's notice would never be
@@ -316,20 +316,20 @@ Public Class RptImmNonCompStuds
                                         Dim notic As New ImmuNotc()
                                         NotcDB.Clear()
                                         'Get the new notice number
-                                        nme = "Select max(Notice_No) From ImmunNotice" 'to get cnt
-                                        nme &= " Where Student_Key = " & Prep_Fld(CInt(stuN))
-                                        nme &= "And Notice_Date = " & Prep_Fld(Date.Today)
-                                        nme &= "And Immunizations Not Like '*%'"
-                                        sqlitem = DB_Access.ScalarResult(NA_Globals.DBType, nme)
+                                        maxNoSql = "Select max(Notice_No) From ImmunNotice" 'to get cnt
+                                        maxNoSql &= " Where Student_Key = " & Prep_Fld(CInt(stuN))
+                                        maxNoSql &= "And Notice_Date = " & Prep_Fld(Date.Today)
+                                        maxNoSql &= "And Immunizations Not Like '*%'"
+                                        maxNoTxt = DB_Access.ScalarResult(NA_Globals.DBType, maxNoSql)
                                         ' An empty result means no such notice exists today, so a
                                         ' new key is taken. Otherwise the existing number is used,
                                         ' and it must fit in a Short.
-                                        Dim newRec As Boolean = sqlitem.Trim.Length = 0, cnt As Short
+                                        Dim newRec As Boolean = maxNoTxt.Trim.Length = 0, cnt As Short
                                         If newRec Then 'generate a new notice and get number
                                             NotcDB.Get_Notices(CInt(stuN))
                                             cnt = NotcDB.Get_Next_Key
                                         Else
-                                            cnt = CShort(sqlitem)
+                                            cnt = CShort(maxNoTxt)
                                         End If
                                         NotcDB.Add(notic) 'add another notice and set the fields
                                         With notic
