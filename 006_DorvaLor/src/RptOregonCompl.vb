@@ -158,7 +158,7 @@ Partial Public Class RptOregonCompl
     ''' </summary>
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
         Static EC As String = ""
-        Dim start As Integer, IsTyp As Integer
+        Dim start As Integer
         Dim grds2 As Integer
 
         Try
@@ -199,7 +199,6 @@ Partial Public Class RptOregonCompl
                     grds2 = 13
                 End If
                 start = (grds2 + 3) * 110
-                IsTyp = totStuds(grds2 + 3)
 
                 Dim headr As String
                 Select Case grds2

@@ -8,7 +8,7 @@ Partial Public Class RptOregon_SecH
 #Region "Data Collection"
   Private Sub CollectData()
     Try
-      Dim aForm As Date, age As Integer, first As Integer,
+      Dim age As Integer, first As Integer,
         rCode As Short,
         stuKey As Integer, genDate As Date,
         exempt As String = "", adjGrade As Short,
@@ -57,8 +57,6 @@ Partial Public Class RptOregon_SecH
           Else : immunz(ndx).Deferral_Date = #1/1/1900#
           End If
         Next
-
-        aForm = genDate.AddYears(1) : aForm.AddDays(-4)
 
         rCodes = New List(Of Integer) : first = 0
         ' Nine required vaccines are checked. mmd is the RptData slot for the overdue count (7-12)
