@@ -156,7 +156,7 @@ Public Class RptAcanthosisAntes
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As EventArgs) Handles Detail.Format
         ' Holds the last student handled, so older screenings of that student are not printed.
         Static prevRecord As Integer = -999
-        Dim ReadStr, firstChar As String
+        Dim ReadStr, wrkStr As String
         Dim ReadInt, rtnCode As Integer
         Dim ReadDate As DateTime
 
@@ -269,15 +269,15 @@ Public Class RptAcanthosisAntes
                 txt_Physician.Text = ReadStr
                 ReadStr = .Under_Care.Trim
                 If .Screening_Measure = "Prior Treatment" Then
-                    firstChar = "Under care"
+                    wrkStr = "Under care"
                 ElseIf ReadStr.Length = 0 Then
-                    firstChar = "No response"
+                    wrkStr = "No response"
                 ElseIf ReadStr.ToLower.Contains("treatment") Then
-                    firstChar = "Seen by H.P."
+                    wrkStr = "Seen by H.P."
                 ElseIf ReadStr.ToLower.Contains("ref. not exa") Then
-                    firstChar = "No response"
+                    wrkStr = "No response"
                 ElseIf ReadStr.ToLower.Contains("no problem") Then
-                    firstChar = "Seen by H.P."
+                    wrkStr = "Seen by H.P."
                 Else
                     If ReadStr.ToUpper = "YES" Then
                         ' Treatment is right-aligned, so trailing spaces shift short answers away
@@ -288,18 +288,18 @@ Public Class RptAcanthosisAntes
                     ElseIf ReadStr.Length < 10 Then
                         ReadStr &= "     "
                     End If
-                    firstChar = ReadStr
+                    wrkStr = ReadStr
                 End If
-                txt_Treatment.Text = firstChar  'Treatment
+                txt_Treatment.Text = wrkStr  'Treatment
 
                 ReadStr = .ExtraInfo.Trim
                 ' ExtraInfo holds "BP2|height/weight". The text after the pipe goes to HtWtParse.
                 rtnCode = ReadStr.IndexOf("|"c)
                 If rtnCode > -1 Then
-                    firstChar = (ReadStr & " ").Substring(rtnCode + 1).Trim
+                    wrkStr = (ReadStr & " ").Substring(rtnCode + 1).Trim
                     ReadStr = ReadStr.Substring(0, rtnCode)
                 Else
-                    firstChar = ""
+                    wrkStr = ""
                 End If
                 txt_BP2.Text = ReadStr
             End With
@@ -308,7 +308,7 @@ Public Class RptAcanthosisAntes
             Dim htVal As Double = 0
             ' With no inline height/weight, the Ht/Wt screening closest to the Acanthosis date is
             ' used. GetClosestScreening returns -1 when none qualifies.
-            If firstChar.Length = 0 Then    'Get ht/wt - intentionally finding closest screening
+            If wrkStr.Length = 0 Then    'Get ht/wt - intentionally finding closest screening
                 ReadStr = "Select * from Screenings (Nolock)"
                 ReadStr &= " Where Student_Key = " & ReadInt.ToString
                 ReadStr &= " And Screening_Type = 'Ht/Wt'"
@@ -324,7 +324,7 @@ Public Class RptAcanthosisAntes
                     End If
                 End If
             Else
-                HtWtParse(firstChar, htVal, wtVal)
+                HtWtParse(wrkStr, htVal, wtVal)
             End If
 
             ' A value below 1, including one that failed to parse, is left blank. 72.5 prints as
