@@ -811,7 +811,7 @@ Public Class RptVisit_Mid
     Private Sub Detail_Format(sender As Object, e As EventArgs) Handles Detail.Format
         Static hold_ent As Integer
         Dim x As Integer, obj As Visit_Log, name1 As String, indx As Integer
-        Dim wrkStr As String, tchrName As String, re_date As String, re_lbl As String, dt As String, docDescrip As String
+        Dim wrkStr As String, tchrName As String, re_date As String, intrvTxt As String, vstDescrip As String, docDescrip As String
         Dim intrvs As String
         Dim noteTxt As String
 
@@ -916,17 +916,17 @@ Public Class RptVisit_Mid
 
                 lbl_Grade.Text = wrkStr
 
-                dt = obj.ShortDescrip
+                vstDescrip = obj.ShortDescrip
                 ' Both "Template: " and "Template:" are removed so that template-based visits show
                 ' only their text.
-                dt = StrDeb(dt.Replace("Template: ", "").Replace("Template:", ""))
+                vstDescrip = StrDeb(vstDescrip.Replace("Template: ", "").Replace("Template:", ""))
                 docDescrip = Get_VisitDocDescrip(obj.Student_Key, obj.Visit_No, obj.Revision_No)
-                If dt.Length > 0 AndAlso docDescrip.Length > 0 Then
-                    dt &= CRLF & docDescrip
+                If vstDescrip.Length > 0 AndAlso docDescrip.Length > 0 Then
+                    vstDescrip &= CRLF & docDescrip
                 ElseIf docDescrip.Length > 0 Then
-                    dt = docDescrip
+                    vstDescrip = docDescrip
                 End If
-                txt_Descrip.Text = dt
+                txt_Descrip.Text = vstDescrip
 
                 'Subjective
                 noteTxt = SplitSelectionList(RemoveStarredText(StripPgmText(obj.Student_Explanation)).Trim)
@@ -942,19 +942,19 @@ Public Class RptVisit_Mid
                 x = vst_meds.Get_Meds(obj.Student_Key, obj.Visit_No, obj.Revision_No)
                 intrvs = ""
 
-                dt = ""
-                re_lbl = ""
+                vstDescrip = ""
+                intrvTxt = ""
                 'Get medications.
                 If x > 0 Then
                     For indx = 0 To x - 1
                         With vst_meds(indx)
                             ' Intervention text is taken from the first medication that has any.
                             ' It is removed from the Objective so it is not printed twice.
-                            If re_lbl.Length = 0 Then
-                                re_lbl = SplitSelectionList(RemoveStarredText(.Interventions.Trim).Trim)
-                                If re_lbl.Length > 0 Then
-                                    If txt_Objective.Text.Contains(re_lbl) Then
-                                        txt_Objective.Text = txt_Objective.Text.Replace(re_lbl, "").Trim
+                            If intrvTxt.Length = 0 Then
+                                intrvTxt = SplitSelectionList(RemoveStarredText(.Interventions.Trim).Trim)
+                                If intrvTxt.Length > 0 Then
+                                    If txt_Objective.Text.Contains(intrvTxt) Then
+                                        txt_Objective.Text = txt_Objective.Text.Replace(intrvTxt, "").Trim
                                     End If
                                 End If
                             End If
@@ -965,7 +965,7 @@ Public Class RptVisit_Mid
                                 wrkStr = MedsLst_All.Get_Code(.Med_Key)
                                 ' A medication whose code already appears in the intervention text
                                 ' is not listed again.
-                                If Not re_lbl.Contains(wrkStr) Then
+                                If Not intrvTxt.Contains(wrkStr) Then
                                     If .Strength.Trim.Length > 0 Then wrkStr &= ", " & .Strength
 
                                     wrkStr &= " ["
@@ -977,34 +977,34 @@ Public Class RptVisit_Mid
                                     intrvs &= wrkStr
                                     ' Once a medication line exists, the generic placeholder is no
                                     ' longer needed.
-                                    re_lbl = re_lbl.Replace("[Medication administration]", "").Trim
+                                    intrvTxt = intrvTxt.Replace("[Medication administration]", "").Trim
                                 End If
                                 If .Notes.Trim.Length > 0 Then
-                                    re_lbl = re_lbl & " " & RemoveStarredText(.Notes).Trim
-                                    re_lbl = re_lbl.Trim
+                                    intrvTxt = intrvTxt & " " & RemoveStarredText(.Notes).Trim
+                                    intrvTxt = intrvTxt.Trim
                                 End If
                             End If
                         End With
                     Next indx
                 End If
 
-                If re_lbl.Length > 0 Then
+                If intrvTxt.Length > 0 Then
                     ' A fully parenthesised list becomes one item per line, e.g. "(Ice)(Rest)"
                     ' becomes "Ice" and "Rest" on separate lines.
-                    If re_lbl.StartsWith("(") AndAlso re_lbl.EndsWith(")") Then
-                        re_lbl = re_lbl.Substring(1, re_lbl.Length - 2).Trim
-                        re_lbl = re_lbl.Replace(")(", CRLF)
+                    If intrvTxt.StartsWith("(") AndAlso intrvTxt.EndsWith(")") Then
+                        intrvTxt = intrvTxt.Substring(1, intrvTxt.Length - 2).Trim
+                        intrvTxt = intrvTxt.Replace(")(", CRLF)
                     End If
-                    If intrvs.Length > 0 Then re_lbl &= CRLF
+                    If intrvs.Length > 0 Then intrvTxt &= CRLF
                     ' Intervention text is printed above the medication lines.
-                    intrvs = re_lbl & intrvs
+                    intrvs = intrvTxt & intrvs
                 End If
 
                 'Get procedures.
                 vst_procs.Clear()
                 x = vst_procs.Get_Procs(obj.Student_Key, obj.Visit_No, obj.Revision_No)
-                re_lbl = ""
-                dt = ""
+                intrvTxt = ""
+                vstDescrip = ""
                 If x > 0 Then
                     For indx = 0 To x - 1
                         With vst_procs(indx)
