@@ -61,8 +61,6 @@ Public Class RptCntsVisits
 			schlLst = New List(Of Integer)
 			Dim med As New Visit_Meds
 			Dim Proc As New Visit_Procs
-			Dim vMds As New MedDoses
-			Dim Prcs As New Procedures
 
 			' These start values match no real key, so the first record always opens a new row and
 			' no totals are written before it.

@@ -217,7 +217,6 @@ Public Class RptFormLetterFillin
                 ' The sentinel value marks a valid date. An empty or non-date NameAddr cancels the
                 ' report and exits before studs is created.
                 If fn.Length > 0 AndAlso IsDate(fn) Then
-                    Dim dtScreen As Date = CDate(fn)
                     fn = "OK|to|Process"
                 End If
                 If fn <> "OK|to|Process" Then

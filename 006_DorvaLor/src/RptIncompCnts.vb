@@ -25,7 +25,6 @@ Public Class RptIncompCnts
    Dim fromDate As Date          '     Start of no screening check
    Dim toDate As Date            '     End of no screening check
    '
-   Dim ttlSelected As Integer = 0   '  Possible no. checks for
    ''' <summary>
    ''' Each counter variable holds its slot within a school block; 0 means that count is off.
    ''' </summary>
