@@ -373,8 +373,7 @@ Public Class ImmReq
                         If tmpdate <> dob Then
                             If dates_col(i) < tmpdate Then
                                 dueDate = tmpdate
-                                Dim tmpstr = get_Age_Descrip(Dose_from_yr, Dose_from_mo, pos)
-                                reasonFailed = "Dose " & (i + 1).ToString & " is not valid since it must be after " & tmpstr & "."
+                                reasonFailed = "Dose " & (i + 1).ToString & " is not valid since it must be after " & get_Age_Descrip(Dose_from_yr, Dose_from_mo, pos) & "."
                                 retval = -10		'DoseBeforePos
                             End If
                         End If
@@ -718,8 +717,7 @@ Public Class ImmReq
                                 ' also before that date.
                                 If booster_col(i) < tmpdate AndAlso AssessDate < tmpdate Then
                                     dueDate = tmpdate
-                                    Dim tmpstr = get_Age_Descrip(Dose_from_yr, Dose_from_mo, pos)
-                                    reasonFailed = "Booster dose is not valid since it must be after " & tmpstr & "."
+                                    reasonFailed = "Booster dose is not valid since it must be after " & get_Age_Descrip(Dose_from_yr, Dose_from_mo, pos) & "."
                                     retval = -10		'DoseBeforePos
                                 Else
                                     retval = 0

@@ -537,27 +537,18 @@ Public Class St_Immunz
     End Function
     Public Function Copy(ByVal Index As Integer) As St_Immun
         Dim x As St_Immun = Nothing
-        Dim cod As Short
-        Dim nam As String
-        Dim rq As Boolean
         Try
             x = New St_Immun
             ' An out-of-range index returns a fresh St_Immun with default values rather than
             ' Nothing.
             If Index >= 0 And Index < Count() Then
                 With Item(Index)
-                    cod = .Immuniz_Code
-                    x.Immuniz_Code = cod
-                    nam = .Immuniz_Name
-                    x.Immuniz_Name = nam
-                    rq = .Required
-                    x.Required = rq
-                    cod = .Series
-                    x.Series = cod
-                    cod = .By_Age
-                    x.By_Age = cod
-                    cod = .Presentation_Order
-                    x.Presentation_Order = cod
+                    x.Immuniz_Code = .Immuniz_Code
+                    x.Immuniz_Name = .Immuniz_Name
+                    x.Required = .Required
+                    x.Series = .Series
+                    x.By_Age = .By_Age
+                    x.Presentation_Order = .Presentation_Order
                 End With
             End If
         Catch ex As Exception
