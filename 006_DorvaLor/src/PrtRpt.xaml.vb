@@ -945,8 +945,7 @@ Public Class PrtRpt
         ' Space toggles the selected entry. Disabled entries are left unchanged.
         If e.Key = Key.Space Then
             e.Handled = True
-            Dim typ As String = CType(sender, ListView).Name
-            Select Case typ
+            Select Case CType(sender, ListView).Name
                 Case "lv_PrivDoc_0"
                     If lv_PrivDoc_0.SelectedIndex > -1 Then
                         With CType(lv_PrivDoc_0.SelectedItem, dispSimpleItem)

@@ -24,8 +24,7 @@ Partial Public Module Share_Rpts
       '--------------------------------------------------------------------------------------------
       Get_SlidingScaleTbl = ""
       Dim sclz = New SlidingScales
-      Dim sclx = sclz.Get_Scales(studKey, refKey, refNo, refSeqNo)
-      If 0 < sclx Then
+      If 0 < sclz.Get_Scales(studKey, refKey, refNo, refSeqNo) Then
          ' Only the first scale returned is used, and an empty result gives an empty string.
          With sclz.Item(0)
             If .AutoCalc Then
