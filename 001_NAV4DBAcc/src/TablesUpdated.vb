@@ -160,10 +160,10 @@ Public Class TablesUpdated
                                       As TableUpdated
         'Create a new object with local values identical to the
         'current one.
-        Dim MRSAclass As New TableUpdated
+        Dim newRec As New TableUpdated
 
         'Copy the values to the new class.
-        With MRSAclass
+        With newRec
             .Student_Key = md.Student_Key
             .TableName = md.TableName
             .UpdatedOn = md.UpdatedOn
@@ -174,7 +174,7 @@ Public Class TablesUpdated
 
         End With
 
-        Return MRSAclass
+        Return newRec
 
     End Function
 
