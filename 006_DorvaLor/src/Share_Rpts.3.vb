@@ -520,17 +520,17 @@ Partial Public Module Share_Rpts
          Return ""
       End If
 
-      Dim negt As String
+      Dim numTxt As String
       ' A leading minus is kept and any spaces after it are dropped, so "- 5" gives "-5".
       If sm.StartsWith("-") Then
-         negt = "-"
+         numTxt = "-"
          If sm.Length = 1 Then
             sm = ""
          Else
             sm = sm.Substring(1).Trim
          End If
       Else
-         negt = ""
+         numTxt = ""
       End If
       Dim ln = sm.Length
       Dim c As String
@@ -539,26 +539,26 @@ Partial Public Module Share_Rpts
       For indx = 0 To ln - 1
          c = sm.Substring(indx, 1)
          Select Case c
-            Case "0", "1", "2", "3", "4", "5", "6", "7", "8", "9" : negt &= sm.Substring(indx, 1)
+            Case "0", "1", "2", "3", "4", "5", "6", "7", "8", "9" : numTxt &= sm.Substring(indx, 1)
             Case "."
                ' A second decimal point ends the number, so "1.2.3" gives "1.2".
                If fndDecmal Then Exit For
                fndDecmal = True
-               negt &= "."
+               numTxt &= "."
             ' Without removeCommas the first comma ends the number, so "14,132" gives "14".
             Case "," : If Not removeCommas Then Exit For
             Case Else : Exit For
          End Select
       Next
       ' A bare "-" or "." with no digits returns an empty string.
-      Select Case negt
+      Select Case numTxt
          Case "-"
             'don't think you exited before getting to a number...
-            negt = ""
+            numTxt = ""
          Case "."
-            negt = ""
+            numTxt = ""
       End Select
-      Return negt
+      Return numTxt
 
    End Function
 
