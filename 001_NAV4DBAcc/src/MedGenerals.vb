@@ -399,20 +399,20 @@ Public Class MedGenerals : Inherits GenericDBTable(Of MedGeneral)
         Next
     End Function
     Public Overloads Function Get_Index(ky As Short, strngTxt As String) As Integer
-        Dim i, maxDt As Integer
+        Dim i, maxMedNo As Integer
         Get_Index = -1
 
 
         ' Among records with this key and strength (case-insensitive), the one with the highest
         ' Med_No wins; -1 when none match.
-        maxDt = -1
+        maxMedNo = -1
         For i = 0 To Me.Count - 1
             With Me(i)
                 If ky = .Med_Key Then
                     If String.Compare(.Strength, strngTxt, StringComparison.InvariantCultureIgnoreCase) = 0 _
                     Then
-                        If maxDt < .Med_No Then
-                            maxDt = .Med_No
+                        If maxMedNo < .Med_No Then
+                            maxMedNo = .Med_No
                             Get_Index = i
                         End If
                     End If
