@@ -400,7 +400,7 @@ Public Class NNLinks
                             Else
                                 levls.Add(nn_locations(i - 1))
                             End If
-                            levls.Add(nn_locations(i + 1) - 1)
+                            levls.Add(nn_locations(i + 1))
                         End If
                     Next i
                     SafeNativeMethods.Do_Events()

@@ -113,6 +113,9 @@ Public Class DataJobsHealthTests
         Assert.Equal("Risk of suffocation", NNLinks.GetText(Acc_DB.NN_Type.nn_Diagnosis, 10))
         NNLinks.Update_Usage(Acc_DB.NN_Type.nn_Outcome, 10, 20, True)
         Assert.Equal("True", db.ScalarResult(1, "Select Use_It From Diag2Outc Where Diagnosis_No = 10 And Outcome_No = 20"))
+        ' The outcomes of a chosen diagnosis are all listed, the last one too.
+        db.Run_SQL_Cmd(1, "Insert Into Diag2Outc Values (10, 21, 1)")
+        Assert.Equal({20, 21}, New NNLinks().GetNumList(Acc_DB.NN_Type.nn_Outcome, New ObjectModel.Collection(Of Integer) From {10}))
 
         read.DB_Delete(key)
         back.DB_Delete(1, key)
