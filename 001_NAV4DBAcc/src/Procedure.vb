@@ -926,11 +926,9 @@ Public Class Procedure
         If FromDate <= asOfDate AndAlso _
            (ToDate < #1/3/1900# OrElse ToDate >= asOfDate) Then Return 2
 
-        ' Unlike Status(), the threshold here comes from the date one year after asOfDate. The
-        ' check tests FromDate on or after that threshold, with ToDate open or before it, so
-        ' the two overloads can disagree for the same record.
-        If FromDate >= SharedFns.Get_RecentStartDate(asOfDate.AddYears(1)) AndAlso _
-           (ToDate < #1/3/1900# OrElse ToDate < SharedFns.Get_RecentStartDate(asOfDate.AddYears(1))) Then Return 1
+        ' As in Status(), an order not active is discontinued when it is open-ended or ended on
+        ' or after the start of the school year holding asOfDate.
+        If ToDate < #1/3/1900# OrElse ToDate >= SharedFns.Get_RecentStartDate(asOfDate) Then Return 1
 
         Return 0
 

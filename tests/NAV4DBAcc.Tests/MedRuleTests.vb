@@ -25,6 +25,16 @@ Public Class MedRuleTests
     End Sub
 
     <Fact>
+    Public Sub A_procedure_order_is_active_discontinued_or_inactive_as_of_a_date()
+        ' As Status() does for today: ended since the school year began (8/15) is discontinued.
+        Dim asOf As Date = #10/1/2024#
+        Assert.Equal(2, New Procedure With {.FromDate = #9/1/2024#}.Status(asOf))
+        Assert.Equal(1, New Procedure With {.FromDate = #9/1/2024#, .ToDate = #9/20/2024#}.Status(asOf))
+        Assert.Equal(1, New Procedure With {.FromDate = #11/1/2024#}.Status(asOf))
+        Assert.Equal(0, New Procedure With {.FromDate = #9/1/2023#, .ToDate = #6/1/2024#}.Status(asOf))
+    End Sub
+
+    <Fact>
     Public Sub What_remains_counts_current_supplies_and_their_adjustments()
         Dim med As New MedGeneral
         med.Tracking.Add(New MedTrack With {.Brought_Date = Today.AddDays(-10), .Seq_No = 1, .Start_Level = 30, .Current_Level = 10,
