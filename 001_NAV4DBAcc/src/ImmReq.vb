@@ -411,8 +411,8 @@ Public Class ImmReq
                     Case 4  'AfterDosePos
                         Dim have_prev_dose As Boolean
                         ' The interval is measured from the dose just before the first unused one
-                        ' (last_i - 1) for every i. For boosters it is measured from dose i
-                        ' itself.
+                        ' (last_i - 1) for every i, or from dose i - 1 when none was used before.
+                        ' For boosters it is measured from dose i itself.
                         If i <= 0 Then
                             have_prev_dose = False
                         Else
@@ -422,7 +422,7 @@ Public Class ImmReq
                             ElseIf last_i - 1 >= 0 Then
                                 tmpdate = dates_col(last_i - 1)
                             Else
-                                have_prev_dose = False
+                                tmpdate = dates_col(i - 1)
                             End If
                         End If
                         If have_prev_dose Then
@@ -537,7 +537,8 @@ Public Class ImmReq
                     Case 8  'boosters/Between_2_doses
                         Dim have_prev_dose_2 As Boolean
                         ' Needs two doses before dose i. The reference is dates_col(last_i - 2)
-                        ' for every i, or dose i itself for boosters.
+                        ' for every i, dose i - 2 when fewer than two were used before, or dose i
+                        ' itself for boosters.
                         If i <= 1 Then
                             have_prev_dose_2 = False
                         Else
@@ -547,7 +548,7 @@ Public Class ImmReq
                             ElseIf last_i - 2 >= 0 Then
                                 tmpdate = dates_col(last_i - 2)
                             Else
-                                have_prev_dose_2 = False
+                                tmpdate = dates_col(i - 2)
                             End If
                         End If
                         If have_prev_dose_2 Then

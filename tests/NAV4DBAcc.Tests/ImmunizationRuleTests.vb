@@ -66,6 +66,25 @@ Public Class ImmunizationRuleTests
     End Sub
 
     <Fact>
+    Public Sub A_later_dose_is_timed_from_the_doses_on_record_when_fewer_were_used()
+        Dim used As Integer, rv As Integer, why As String = "", due As Date
+        Dim check = Function(req As ImmReq, usedBefore As Integer, doses As Date())
+                        used = usedBefore
+                        req.CheckReq(Nothing, New ObjectModel.Collection(Of Date)(doses), New ObjectModel.Collection(Of Date),
+                                     "F", dob, 4S, #9/1/2024#, used, rv, why, due, New List(Of String))
+                        Return rv
+                    End Function
+        ' Dose 2 came 9 days after dose 1; dose 3 is 7 months after dose 1, two doses back.
+        Assert.Equal(0, check(New ImmReq With {.Flags = "....X...X", .After_dose_day = 28, .Between2_dose_mo = 6}, 1,
+                              {#3/1/2016#, #3/10/2016#, #10/1/2016#}))
+        Assert.Equal(3, used)
+        ' Dose 1 came before age 1; dose 2 is 2 months after it.
+        Assert.Equal(0, check(New ImmReq With {.Flags = "..X.X....", .Dose_from_yr = 1, .After_dose_day = 28}, 0,
+                              {#12/1/2015#, #2/1/2016#}))
+        Assert.Equal(2, used)
+    End Sub
+
+    <Fact>
     Public Sub Exemptions_and_set_due_dates_take_over_when_doses_are_missing()
         Dim r = Check(New Immunization With {.Exemption = "Medical"})
         Assert.Equal(7, r.Result)
