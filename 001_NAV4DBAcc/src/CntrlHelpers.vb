@@ -1867,7 +1867,8 @@ Public Module CntrlHelpers
     ''' <summary>
     ''' For PreviewKeyDown, before the key changes the text. With nothing selected in "abcd" and the
     ''' caret at 2, Backspace gives "acd" and Delete gives "abd". With the caret at the end,
-    ''' Backspace gives "abc" and Delete leaves "abcd". A selection covering the whole text gives
+    ''' Backspace gives "abc" and Delete leaves "abcd"; with the caret at 0, Backspace leaves
+    ''' "abcd". With "bc" selected, either key gives "ad". A selection covering the whole text gives
     ''' "". Returns "" when the source is not a TextBox.
     ''' </summary>
     Public Function Get_Text_AfterDelete(ByVal e As System.Windows.Input.KeyEventArgs) As String
@@ -1886,11 +1887,13 @@ Public Module CntrlHelpers
                 selStart = .SelectionStart  '...starting point of selected text...
                 selLen = .SelectionLength   '...count of selected chars...
                 allTxt = .Text
-                ' Backspace at the start is then computed as a Delete would be.
+                ' Backspace at the start removes nothing before the caret, and a selection is
+                ' removed alone, whichever key.
                 If selStart <= 0 AndAlso bkSpc = 1 Then
                     selStart = 0
                     bkSpc = 0
                 End If
+                If selLen > 0 Then bkSpc = 0
             End With
             If selLen >= allTxt.Length Then
                 '...deleted char IS in selected text...
@@ -1899,7 +1902,7 @@ Public Module CntrlHelpers
                 allTxt = allTxt.Substring(0, selStart - bkSpc)
             Else    '...backspace or DELETE key has been pressed...
                 allTxt = allTxt.Substring(0, selStart - bkSpc) _
-                       & allTxt.Substring(selStart + selLen + (1 - bkSpc))
+                       & allTxt.Substring(selStart + selLen + If(selLen = 0 AndAlso e.Key = Key.Delete, 1, 0))
             End If
         Catch ex As Exception
             StartDB.Put2LogFile("CntrlHelpers.Get_Text_AfterDelete: Error - " & ex.Message)
