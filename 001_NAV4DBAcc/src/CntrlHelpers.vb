@@ -645,12 +645,11 @@ Public Module CntrlHelpers
                 Select Case fltrType
                     Case "Integer", "Real"
                         ' A minus sign is accepted for numbers only on empty text or with the
-                        ' caret at 0. Any minus signs already present are removed before one is
-                        ' put in front.
+                        ' caret at 0. Any minus signs already present are removed here, and the
+                        ' insertion step below puts the typed one in front.
                         If allTxt.Length = 0 OrElse selStart = 0 Then
                             '...for numeric, typing in a negative num...
                             allTxt = allTxt.Trim.Replace("-", "")
-                            allTxt = "-" & allTxt
                         Else
                             val_rslt = Res.NoEntry
                         End If
