@@ -88,43 +88,41 @@ Public Class IHP_NicNocs
             If Not RecordIsValid(nn) Then Exit Sub
 
             sql = "Insert into IHP_NicNocV4 Values ("
-            ' Rows are written only when dbtyp is -1. For any other value the record is validated
-            ' and nothing is inserted.
-            If dbtyp = -1 Then
-                txt = nn.Text
-                ' Each ';'-separated part of Text is one VALUES list and becomes its own insert.
-                ' The appended ';' keeps a single part from being dropped, and empty parts are
-                ' skipped.
-                For Each txt In (txt & ";").Split(";"c)
-                    If txt.Length = 0 Then Continue For
-                    txt = sql & txt & ")"
-                    Try
-                        Dim a As Long = 0
-                        DB_Access.Run_SQL_Cmd(NA_Globals.DBType, txt, rc, a, 0)
-                        If DB_Access.ConnectionDropped Then
-                        End If
+            ' dbtyp -1 stands for NA_Globals.DBType; any other type is used as given.
+            If dbtyp = -1 Then dbtyp = NA_Globals.DBType
+            txt = nn.Text
+            ' Each ';'-separated part of Text is one VALUES list and becomes its own insert.
+            ' The appended ';' keeps a single part from being dropped, and empty parts are
+            ' skipped.
+            For Each txt In (txt & ";").Split(";"c)
+                If txt.Length = 0 Then Continue For
+                txt = sql & txt & ")"
+                Try
+                    Dim a As Long = 0
+                    DB_Access.Run_SQL_Cmd(dbtyp, txt, rc, a, 0)
+                    If DB_Access.ConnectionDropped Then
+                    End If
 
-                    Catch ex As Exception
-                        ' A duplicate-key failure clears the error and moves on to the next part,
-                        ' so parts already in the table do not stop the rest.
-                        If Is_DupKey_Err(rc) Then
-                            DB_Access.Error_Hndlr.Clear()
-                            Continue For
-                        End If
-                        Dim msg As String = "Error when attempting to insert IHP_NicNoc data into database."
-                        If txt.Length = 0 Then
-                            msg &= CRLF & "Possible SQL Injection attack."
-                        End If
+                Catch ex As Exception
+                    ' A duplicate-key failure clears the error and moves on to the next part,
+                    ' so parts already in the table do not stop the rest.
+                    If Is_DupKey_Err(rc) Then
+                        DB_Access.Error_Hndlr.Clear()
+                        Continue For
+                    End If
+                    Dim msg As String = "Error when attempting to insert IHP_NicNoc data into database."
+                    If txt.Length = 0 Then
+                        msg &= CRLF & "Possible SQL Injection attack."
+                    End If
 
-                        msg &= CRLF & "IHP_NicNoc data not Added!"
+                    msg &= CRLF & "IHP_NicNoc data not Added!"
 
-                        rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.DisplayAndThrow, 235002, _
-                                                                    msg, ex, _
-                                                                    "No remedy is available.", "IHP_NicNocs:DB_AddRec")
-                        If rethrow Then Throw ' moves to outer handler
-                    End Try
-                Next
-            End If
+                    rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.DisplayAndThrow, 235002, _
+                                                                msg, ex, _
+                                                                "No remedy is available.", "IHP_NicNocs:DB_AddRec")
+                    If rethrow Then Throw ' moves to outer handler
+                End Try
+            Next
 
         Catch ex As Exception
             rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.DisplayAndThrow, 235004, _
@@ -245,8 +243,7 @@ Public Class IHP_NicNocs
                 If Not in_trans Then DB_Access.Transaction("Begin")
                 DB_Access.Run_SQL_Cmd(upd_db, sql, rc, a, 0)
                 SafeNativeMethods.Do_Events()
-                ' dbtyp is passed on unchanged rather than upd_db, and DB_AddRec inserts only when
-                ' it is -1.
+                ' dbtyp is passed on as given; DB_AddRec reads -1 as NA_Globals.DBType.
                 DB_Add(dbtyp)
 
                 If Not in_trans Then DB_Access.Transaction("Commit")

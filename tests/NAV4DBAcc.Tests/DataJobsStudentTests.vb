@@ -39,4 +39,17 @@ Public Class DataJobsStudentTests
         Assert.Equal(0, New AlertGenerals().Get_Alerts(kid.Student_Key))
     End Sub
 
+    <Fact>
+    Public Sub A_care_plans_nic_noc_links_are_saved_with_an_explicit_database_type()
+        Dim db As Acc_DB = DataJobsDb.Join()
+        Dim key As Integer = DataJobsDb.NewKey()
+        Dim links As New IHP_NicNocs
+        links.Add(New IHP_NicNoc With {.Student_Key = key, .IHP_No = 1, .Seq_No = 1, .Diagnosis_No = 10})
+        links.DB_Add(1)
+        Assert.Equal(1, DataJobsDb.Rows(db, "IHP_NicNocV4", "Student_Key = " & key))
+        links(0).Diagnosis_No = 11
+        links.DB_Update(1, key)
+        Assert.Equal(1, DataJobsDb.Rows(db, "IHP_NicNocV4", "Student_Key = " & key & " And Diagnosis_No = 11"))
+    End Sub
+
 End Class
