@@ -139,7 +139,7 @@ Public Class EmailUI
         Dim rejectStg As String = ""
 
         'First read the content into Attachments
-        DelimList_Get(Attachments, txt_Attachments)
+        DelimList_Get(Attachments, txt_Attachments, False)
 
         ' Walk backwards so that RemoveAt does not shift the entries still to be checked.
         For cnt = Attachments.Count - 1 To 0 Step -1
@@ -285,10 +285,11 @@ Public Class EmailUI
 #End Region
 
 #Region "Helpers"
-    Private Shared Sub DelimList_Get(ByRef col As List(Of String), ByRef cntrl As TextBox)
+    Private Shared Sub DelimList_Get(ByRef col As List(Of String), ByRef cntrl As TextBox, Optional ByVal commaSplits As Boolean = True)
         '***************************************************************************
         ' Purpose: Fill a collection from the delimited list in the control.
-        '       Accepts as delimiters both "; " and ", "
+        '       Accepts as delimiters both "; " and ", ", or only "; " when commaSplits
+        '       is False (file names may hold commas).
         '
         '   Pramters: col -- the collection you want to retrieve via a call from a parameter
         '             cntrl -- The control you want to extract the strings listed from.
@@ -312,7 +313,7 @@ Public Class EmailUI
         For idx As Integer = 0 To content.Length - 1
             entry = content.Substring(idx, 1)
             Select Case entry
-                Case ";", ","
+                Case ";", If(commaSplits, ",", ";")
                     ' Consecutive delimiters add no empty entries; e.g. "a;;b" gives "a" and "b".
                     val = val.Trim()
                     If val.Length > 0 Then
