@@ -362,8 +362,11 @@ Public Class RecordBackup
 	Public Function GetFileList(studKy As Integer) As String()
 		Dim flnm As String = "RcdBU_" & studKy.ToString & "*.txt"
 
-		Return Directory.GetFiles(lclBackupFolder, flnm,
-						   IO.SearchOption.TopDirectoryOnly)
+		' The key must end at "_" (SI) or "-" (visit pieces), so student 12 does not get
+		' the files of student 123.
+		Return Array.FindAll(Directory.GetFiles(lclBackupFolder, flnm,
+						   IO.SearchOption.TopDirectoryOnly),
+						   Function(f) Path.GetFileName(f) Like "RcdBU_" & studKy.ToString & "[_-]*")
 	End Function
 
 	Public Function Restore(fn As String, ByRef studRec As Student) As Boolean

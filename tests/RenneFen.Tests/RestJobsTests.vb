@@ -63,6 +63,19 @@ Public Class RecordBackupTests
         Assert.Empty(procs)
     End Sub
 
+    <Fact>
+    Public Sub GetFileList_ForAStudent_LeavesOutStudentsWhoseKeyStartsWithIt()
+        StartOnDb("RenneFen_BU")
+        Dim bu As New RecordBackup With {.BackupFolder = NewFolder()}
+        For Each fn As String In {"RcdBU_12_SI_250101_080000.txt", "RcdBU_12-3_VL_250101_080000.txt",
+                                  "RcdBU_123_SI_250101_080000.txt", "RcdBU_123-4_VL_250101_080000.txt"}
+            File.WriteAllText(Path.Combine(bu.BackupFolder, fn), "x")
+        Next
+        Dim names() As String = Array.ConvertAll(bu.GetFileList(12), Function(f) Path.GetFileName(f))
+        Array.Sort(names, StringComparer.Ordinal)
+        Assert.Equal({"RcdBU_12-3_VL_250101_080000.txt", "RcdBU_12_SI_250101_080000.txt"}, names)
+    End Sub
+
     Private Shared Function NewFolder() As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), "RenneFenBU_" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(folder)
