@@ -281,8 +281,8 @@ Partial Public Class VisitDtl
                         sent_notice.Student_Key = vstr_key
                         sent_notice.Notice_Date = Date.Now
                         notice_no = NoticesSent.Get_Next_Key(vstr_key)
+                        If notice_no < 1 Then notice_no = 1
                         sent_notice.Notice_No = notice_no
-                        If sent_notice.Notice_No < 1 Then sent_notice.Notice_No = 1
                         ' The in-memory list is updated before the database insert, and its new
                         ' count numbers the entry added to the combo below.
                         NoticesSent.Add(sent_notice)
