@@ -552,6 +552,7 @@ Public Class StartUp
 
                         Case "<"
                             loc = 13
+                            msg = msg.Substring(1).Trim
 
                         Case ">"
                             loc = 14
