@@ -527,6 +527,9 @@ Public Class RptScrnRefer
                     Case "HT/WT"
                         hgt = 0 : wgt = 0
                         Share_Rpts.HtWtParse(Tst, hgt, wgt)
+                        ' The height flag is iLevel \ 3 and the weight flag iLevel Mod 3; a missing
+                        ' birth date gives age 0.
+                        iLevel = Share_Rpts.Is_Abnormal_Screening("Ht/Wt", Tst, drStr(dr, "Gender"), If(dob > #1/3/1900#, Calc_Age(dob, drDat(dr, "Screening_Date")), 0))
                         ' The trailing period is dropped so " lbs." is not printed after another
                         ' period.
                         If Tst.EndsWith(".") Then Tst = Tst.Substring(0, Tst.Length - 1)

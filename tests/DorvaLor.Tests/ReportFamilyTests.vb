@@ -88,6 +88,19 @@ Public Class ReportFamilyTests
         html = fx.Run(rpt)
         Assert.Contains("Roe, Rick", html)
         Assert.DoesNotContain("Doe, Jane", html)
+        ' A pending height/weight referral marks a tall height "+" and a light weight "-"
+        ' (girls' charts of 120/140/160 cm and 25/35/50 kg at the 5th/50th/95th percentiles).
+        For age As Integer = 2 To 20
+            For Each p As Object() In {New Object() {5, 120, 25}, New Object() {50, 140, 35}, New Object() {95, 160, 50}}
+                fx.Exec("INSERT INTO HeightWeight (Gender, Age, Measure_Type, Percentile, Value) VALUES ('F', @p0, 'H', @p1, @p2)", age, p(0), p(1))
+                fx.Exec("INSERT INTO HeightWeight (Gender, Age, Measure_Type, Percentile, Value) VALUES ('F', @p0, 'W', @p1, @p2)", age, p(0), p(2))
+            Next
+        Next
+        fx.Exec("INSERT INTO Screenings (Student_Key, Screening_Type, Screening_Date, Screening_Measure, Screening_Value, Referred, Under_Care, Completed, Administered_By, Notes, Result, School_No, ReScreen) VALUES (103, 'Ht/Wt', @p0, 'Ht/Wt', '70:40', 1, '', 0, 'NN', '', 'Fail', 1, 0)",
+                Date.Today.AddMonths(-1))
+        rpt = clsRptList.Get_RptByName("ScrnRefer")
+        rpt.BodyText = "Ht/Wt"
+        Assert.Contains("70&quot;+, 40- lbs.", fx.Run(rpt))
     End Sub
 
     <Fact>
