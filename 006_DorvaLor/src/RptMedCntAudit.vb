@@ -101,7 +101,7 @@ Partial Public Class RptMedCntAudit
         ' 1st select is for the given med : with med given adjustments or date adjustment in Visit_Log
         ' 2nd select is for the med brought in (positive start_level) or expired (negative start_level) <> start_level
         sSql = "Select Distinct log.Visit_No, log.Revision_No,"
-        sSql &= " log.Visit_Date, log.Time_In, Vmd.Dosage, Vmd.Med_Time, Vmd.Notes, log.Last_Changed"
+        sSql &= " log.Visit_Date, log.Time_In, Vmd.Dosage, Vmd.Med_Time, Vmd.Notes, log.Last_Changed, Vmd.Student_Key, log.School_No"
         sSql &= " FROM Visit_Meds as Vmd (Nolock)"
         sSql &= " Left Join Visit_Log as log (Nolock)"
         sSql &= " On Vmd.Student_Key = log.Student_Key"
@@ -118,7 +118,7 @@ Partial Public Class RptMedCntAudit
         sSql &= " Case  WHEN Start_Level >= 0 THEN Brought_Date"
         sSql &= " WHEN Start_Level < 0 THEN Expiration_Date"
         sSql &= " End, "
-        sSql &= " 600, CONVERT(varchar(10),Start_Level), 600, Disposition, Brought_Date"
+        sSql &= " 600, CONVERT(varchar(10),Start_Level), 600, Disposition, Brought_Date, Student_Key, -1"
         sSql &= " From MedTrack(Nolock)"
         sSql &= " Where Student_Key = " & studKy.ToString
         sSql &= " And Med_Key = " & medKy.ToString

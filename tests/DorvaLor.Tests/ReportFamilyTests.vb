@@ -47,6 +47,8 @@ Public Class ReportFamilyTests
         html = fx.Run("MedCntAudit")
         Assert.Contains("med brought in", html)
         Assert.Contains("Inhaler given", html)
+        ' Each audited row is logged for its student: the stock row under visit number -1.
+        Assert.Equal("1", fx.Db.ScalarResult(RptStuf.NA_Globals.DBType, "Select count(*) From Visit_Review Where Student_Key = 102 And Visit_No = -1"))
     End Sub
 
     <Fact>
