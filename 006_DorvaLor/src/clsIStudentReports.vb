@@ -955,7 +955,7 @@ Public Class clsIVisit_Mid : Inherits GenericReport
                         cmdStr = cmdStr.Substring(0, dx)
                     End If
                     'Otherwise, we are altering the code for the count stmt - now we get all rows & cnt them.
-                    cmdStr = "Select count(Distinct Student_Key) From (" & cmdStr & ") as tmp (Nolock)"
+                    cmdStr = "Select count(Distinct Student_Key) From (" & cmdStr & ") as tmp"
                 End If
                 Return cmdStr
             End If
@@ -1180,7 +1180,7 @@ Public Class clsIVisit_TchrSumry : Inherits GenericReport
                         cmdStr = cmdStr.Substring(0, dx)
                     End If
                     'Otherwise, we are altering the code for the count stmt - now we get all rows & cnt them.
-                    cmdStr = "Select count(Distinct Student_Key) From (" & cmdStr & ") as tmp (Nolock)"
+                    cmdStr = "Select count(Distinct Student_Key) From (" & cmdStr & ") as tmp"
                 End If
                 ' A sub-select from another report returns here without the teacher filter
                 ' below.

@@ -59,6 +59,16 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub GetSQLStatement_counts_a_handed_over_sub_select_with_no_column_list()
+        ' SQL Server reads a parenthesized word after the derived table's name as its column list.
+        For Each name As String In {"Visit_Mid", "Visit_TchrSumry"}
+            Dim rpt As GenericReport = clsRptList.Get_RptByName(name)
+            RptStuf.SQL_Stmt_Set(rpt, "Select VL.Student_Key, VL.Visit_No From Visit_Log As VL Order By VL.Visit_No")
+            Assert.EndsWith("From Visit_Log As VL ) as tmp", rpt.GetSQLStatement(0))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub State_rules_rank_the_immunization_categories()
         Dim why As String = ""
         ' A permanent medical exemption outranks an incomplete series, which outranks up to date.
