@@ -319,7 +319,7 @@ Public Class NNLinks
                             SQLStr = SQLStr & " From Activities (Nolock)"
                             SQLStr = SQLStr & " Where Use_It <> 0"
                             If tmpStr.Length > 0 Then
-                                SQLStr = SQLStr & " AND Outcome_No IN (" & tmpStr & ")"
+                                SQLStr = SQLStr & " AND Intervention_No IN (" & tmpStr & ")"
                             End If
                             SQLStr = SQLStr & " Order By cod1, cod2"
                         Else
@@ -327,7 +327,7 @@ Public Class NNLinks
                             SQLStr = SQLStr & " From Indicators (Nolock)"
                             SQLStr = SQLStr & " Where Use_It <> 0"
                             If cods.Count > 0 Then
-                                SQLStr = SQLStr & " AND Intervention_No IN (" & tmpStr & ")"
+                                SQLStr = SQLStr & " AND Outcome_No IN (" & tmpStr & ")"
                             End If
                             SQLStr = SQLStr & " Order By cod1, cod2"
                         End If

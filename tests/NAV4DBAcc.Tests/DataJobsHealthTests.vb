@@ -116,6 +116,11 @@ Public Class DataJobsHealthTests
         ' The outcomes of a chosen diagnosis are all listed, the last one too.
         db.Run_SQL_Cmd(1, "Insert Into Diag2Outc Values (10, 21, 1)")
         Assert.Equal({20, 21}, New NNLinks().GetNumList(Acc_DB.NN_Type.nn_Outcome, New ObjectModel.Collection(Of Integer) From {10}))
+        ' Activities are listed for the chosen interventions and indicators for the chosen outcomes.
+        db.Run_SQL_Cmd(1, "Insert Into Activities Values (40, 41, 'Use spacer', 1)")
+        db.Run_SQL_Cmd(1, "Insert Into Indicators Values (20, 30, 'Peak flow', '', 1)")
+        Assert.Equal({40, 41}, New NNLinks().GetNumList(Acc_DB.NN_Type.nn_Activity, New ObjectModel.Collection(Of Integer) From {40, 0}))
+        Assert.Equal({20, 30}, New NNLinks().GetNumList(Acc_DB.NN_Type.nn_Indicator, New ObjectModel.Collection(Of Integer) From {20, 0}))
 
         read.DB_Delete(key)
         back.DB_Delete(1, key)
