@@ -384,6 +384,9 @@ Public Class IHP_NicNocs
                                         intv = New Intervention
                                         rec.Outcomes.Add(outc)
                                     End If
+                                    ' The entry's first row may have had no outcome (0), so its
+                                    ' fresh outcome is attached here, with its first number.
+                                    If outc.Outcome_No = -1 AndAlso Not rec.Outcomes.Contains(outc) Then rec.Outcomes.Add(outc)
                                     outc.Outcome_No = outcNo
                                     rec.iiFlag = CatchNullS(dr, 5)
                                     i = CatchNullI(dr, 6)

@@ -122,6 +122,13 @@ Public Class DataJobsHealthTests
         Assert.Equal({40, 41}, New NNLinks().GetNumList(Acc_DB.NN_Type.nn_Activity, New ObjectModel.Collection(Of Integer) From {40, 0}))
         Assert.Equal({20, 30}, New NNLinks().GetNumList(Acc_DB.NN_Type.nn_Indicator, New ObjectModel.Collection(Of Integer) From {20, 0}))
 
+        ' An outcome that follows a row with no outcome (number 0) is kept with its indicator.
+        db.Run_SQL_Cmd(1, "Insert Into IHP_NicNocV4 Values (" & key & ", 1, 1, 11, 0, 0, 0, 0)")
+        db.Run_SQL_Cmd(1, "Insert Into IHP_NicNocV4 Values (" & key & ", 1, 1, 11, 22, 0, 30, 20304)")
+        Assert.Equal(2, read.Get_NicNocs(key, 1S, 1))
+        Assert.Equal(22, read(1).Outcomes.Single().Outcome_No)
+        Assert.Equal(30, read(1).Outcomes(0).Indicators.Single().Indicator_No)
+
         read.DB_Delete(key)
         back.DB_Delete(1, key)
         Assert.Equal(0, read.Get_NicNocs(key, 1S, 1))
