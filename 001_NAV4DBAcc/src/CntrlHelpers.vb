@@ -2464,10 +2464,10 @@ Public Module CntrlHelpers
                                     lastVisibleColIndx = ii
                                 End If
                             Next
-                            ' Each visible column's declared Width.Value, not its ActualWidth, is
-                            ' scaled by this ratio. For a presenter of 402 with three visible
-                            ' columns of 100, 100 and 200, the available width is 400 - 6 = 394
-                            ' and the ratio is 394 / 400 = 0.985.
+                            ' Each visible column's ActualWidth is scaled by this ratio (an auto
+                            ' column's declared Width.Value is only 1). For a presenter of 402
+                            ' with three visible columns of 100, 100 and 200, the available width
+                            ' is 400 - 6 = 394 and the ratio is 394 / 400 = 0.985.
                             adjustment = totWidth / totColWidth
 
                             '...resize the columns based on difference in grid size...
@@ -2482,7 +2482,7 @@ Public Module CntrlHelpers
                                         '   allowing for one less margin...
                                         dgGrd.Columns(ii).Width = totWidth - totColWidth - margin
                                     Else
-                                        clmWidth = (dgGrd.Columns(ii).Width.Value * adjustment)
+                                        clmWidth = (dgGrd.Columns(ii).ActualWidth * adjustment)
                                         ' A column never shrinks below its MinWidth. The width
                                         ' taken by that floor comes out of the last column.
                                         If clmWidth < dgGrd.Columns(ii).MinWidth Then
