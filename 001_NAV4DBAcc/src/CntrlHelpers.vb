@@ -2721,6 +2721,7 @@ Public Module CntrlHelpers
         Dim do_fld2 As Boolean
         Dim do_fmt As Boolean
         Dim da_rd As SqlDataReader = Nothing
+        Dim items As New List(Of String)
 
         Try
             ctrl.Items.Clear()
@@ -2747,7 +2748,9 @@ Public Module CntrlHelpers
                     If do_fld2 Then
                         msgTxt &= " - " & GenDB.CatchNullToString(da_rd, 1)
                     End If
-                    If ctrl.Items.Contains(msgTxt) Then Continue While  '...already added...
+                    ' The list holds ListBoxItems, so the texts added are kept apart for the check.
+                    If items.Contains(msgTxt) Then Continue While  '...already added...
+                    items.Add(msgTxt)
                     Add_lst_Item(ctrl, msgTxt)
                 End While
                 ctrl.EndInit()
