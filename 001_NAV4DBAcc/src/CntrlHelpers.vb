@@ -345,6 +345,7 @@ Public Module CntrlHelpers
         Dim do_fmt As Boolean
         Dim da_rd As SqlDataReader = Nothing
         Dim items As List(Of String)
+        Dim inInit As Boolean = False
 
         Try
             ' The items are cleared before the query runs, so a failed query leaves the control
@@ -372,10 +373,12 @@ Public Module CntrlHelpers
             ' With no rows, the control stays empty and BeginInit is not called.
             If da_rd.HasRows Then
                 ctrl.BeginInit()
+                inInit = True
                 While da_rd.Read
                     msgTxt = GenDB.CatchNullToString(da_rd, 0)
                     ' FmtStr treats the first column as a number. Text that CDbl cannot convert
-                    ' throws, which ends the load in the Catch and keeps the items added so far.
+                    ' throws, which ends the load in the Catch (and ends the control's init there)
+                    ' and keeps the items added so far.
                     If do_fmt Then msgTxt = SharedFns.BLZ(CDbl(msgTxt).ToString(FmtStr))
                     If do_fld2 Then
                         msgTxt &= " - " & GenDB.CatchNullToString(da_rd, 1)
@@ -386,10 +389,14 @@ Public Module CntrlHelpers
                     items.Add(msgTxt) '...add the item to the collection...
                     Add_cbo_Item(ctrl, msgTxt)
                 End While
+                inInit = False
                 ctrl.EndInit()
             End If
             Return
         Catch ex As Exception
+            ' A row that failed part way leaves the control in BeginInit; the next load's
+            ' BeginInit would throw.
+            If inInit Then ctrl.EndInit()
             '...put up an error message...
             With StartDB.DB_Access.Error_Hndlr
                 ' Error_Hndlr decides through StartDB.rethrow whether the error is thrown on to
@@ -2722,6 +2729,7 @@ Public Module CntrlHelpers
         Dim do_fmt As Boolean
         Dim da_rd As SqlDataReader = Nothing
         Dim items As New List(Of String)
+        Dim inInit As Boolean = False
 
         Try
             ctrl.Items.Clear()
@@ -2742,6 +2750,7 @@ Public Module CntrlHelpers
             If da_rd.HasRows Then
                 ' With no rows, the control stays empty and BeginInit is not called.
                 ctrl.BeginInit()
+                inInit = True
                 While da_rd.Read
                     msgTxt = GenDB.CatchNullToString(da_rd, 0)
                     If do_fmt Then msgTxt = SharedFns.BLZ(CDbl(msgTxt).ToString(FmtStr))
@@ -2753,10 +2762,14 @@ Public Module CntrlHelpers
                     items.Add(msgTxt)
                     Add_lst_Item(ctrl, msgTxt)
                 End While
+                inInit = False
                 ctrl.EndInit()
             End If
             Return
         Catch ex As Exception
+            ' A row that failed part way leaves the control in BeginInit; the next load's
+            ' BeginInit would throw.
+            If inInit Then ctrl.EndInit()
             '...put up an error message...
             With StartDB.DB_Access.Error_Hndlr
                 StartDB.rethrow = .HandleError(Error_Handler.ErrActions.ErrMsg, 235425, "Error retrieving list items from database.", ex, "No remedy is available.", "CntrlHelpers:lst_Load_from_Tbl")
