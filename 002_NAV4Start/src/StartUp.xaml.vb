@@ -145,6 +145,12 @@ Public Class StartUp
     End Sub
 
     Private Sub cmd_Cancel_Click(sender As Object, e As RoutedEventArgs) Handles cmd_Cancel.Click
+        ' During a download the worker stops after the file in hand and closes the window itself,
+        '   with nothing moved into the installation directory.
+        If bgWorker.IsBusy Then
+            bgWorker.CancelAsync()
+            Return
+        End If
         Me.Close()
     End Sub
 
@@ -621,6 +627,12 @@ Public Class StartUp
                 fname = lclLocalPath + msg
                 loc = 26
                 UpdFromNet.Put2LogFile("StartUp.Doit: Transfer " + fname)
+
+                If worker.CancellationPending Then
+                    UpdFromNet.Put2LogFile("StartUp.Doit: Cancelled by the user")
+                    lclLocalPath = ""
+                    Exit For
+                End If
 
                 worker.ReportProgress(4001)
                 worker.ReportProgress(1000 + CInt((pnum + 1) * 100 / num))
