@@ -590,6 +590,7 @@ Public Class StartUp
                         loc = 19
                         If num = -1 Then
                             UpdFromNet.Put2LogFile("StartUp.Doit: File '" + msg + "' not found in '" + lclRemotePath + "'.")
+                            If pstr = "!" Then UpdFromNet.RunPgms.RemoveAt(UpdFromNet.RunPgms.Count - 1) ' runs only when downloaded
                             loc = 20
                         Else
                             fname = lclLocalPath + msg
@@ -602,6 +603,7 @@ Public Class StartUp
                                     updFiles.Add(msg)
                                 Else
                                     UpdFromNet.Put2LogFile("StartUp.Doit: File '" + msg + "' is up-to-date")
+                                    If pstr = "!" Then UpdFromNet.RunPgms.RemoveAt(UpdFromNet.RunPgms.Count - 1) ' runs only when newer
                                 End If
                             End If
                         End If
