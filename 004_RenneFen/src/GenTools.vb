@@ -819,9 +819,9 @@ Module GenTools
 
                 Try
                     svc.Start()
-                    ' WaitForStatus has no timeout here, so this blocks until the service reports
-                    ' Running.
-                    svc.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running)
+                    ' A service that falls back to Stopped never reports Running, so the wait ends
+                    ' after a minute with a timeout error.
+                    svc.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running, TimeSpan.FromMinutes(1))
                 Catch ex2 As Exception
                     rtn = "Error in starting the SQL Express service: " & CRLF & "Error: " & ex2.Message
                 End Try
