@@ -112,12 +112,13 @@ Partial Public Class Admin
                 tableX2 = Nothing
             Catch ex As Exception
                 ' With ErrActions.Abort the handler decides. If it does not ask for a rethrow, the
-                ' copy carries on with the next table.
+                ' copy stops here and returns False, as every table step does.
                 rethrow = DB_Access.Error_Hndlr.HandleError(Error_Handler.ErrActions.Abort, 235254,
                     "Error loading Schools table.", ex, "No remedy is available.", "Admin:Copy_DB")
                 If rethrow Then
                     Throw
                 End If
+                Return False
             End Try
             '
             '----------------------------------------------------------------------------------------------------
@@ -169,6 +170,7 @@ Partial Public Class Admin
                 If rethrow Then
                     Throw
                 End If
+                Return False
             End Try
             '
             '----------------------------------------------------------------------------------------------------
@@ -217,6 +219,7 @@ Partial Public Class Admin
                 If rethrow Then
                     Throw
                 End If
+                Return False
             End Try
             '
             '----------------------------------------------------------------------------------------------------
@@ -293,6 +296,7 @@ Partial Public Class Admin
                 If rethrow Then
                     Throw
                 End If
+                Return False
             End Try
             '
             '----------------------------------------------------------------------------------------------------
@@ -355,6 +359,7 @@ Partial Public Class Admin
                 If rethrow Then
                     Throw
                 End If
+                Return False
             End Try
             '
             '----------------------------------------------------------------------------------------------------
@@ -408,6 +413,7 @@ Partial Public Class Admin
                 If rethrow Then
                     Throw
                 End If
+                Return False
             End Try
             '
             '----------------------------------------------------------------------------------------------------
@@ -466,6 +472,7 @@ Partial Public Class Admin
                 If rethrow Then
                     Throw
                 End If
+                Return False
             End Try
             '
             '----------------------------------------------------------------------------------------------------
@@ -522,6 +529,7 @@ Partial Public Class Admin
                 If rethrow Then
                     Throw
                 End If
+                Return False
             End Try
             '
             '----------------------------------------------------------------------------------------------------
@@ -578,6 +586,7 @@ Partial Public Class Admin
                 If rethrow Then
                     Throw
                 End If
+                Return False
             End Try
             '
             '----------------------------------------------------------------------------------------------------
@@ -639,6 +648,7 @@ Partial Public Class Admin
                 If rethrow Then
                     Throw
                 End If
+                Return False
             End Try
             '
             '----------------------------------------------------------------------------------------------------
@@ -695,6 +705,7 @@ Partial Public Class Admin
                 If rethrow Then
                     Throw
                 End If
+                Return False
             End Try
             '
             '----------------------------------------------------------------------------------------------------
@@ -756,6 +767,7 @@ Partial Public Class Admin
                 If rethrow Then
                     Throw
                 End If
+                Return False
             End Try
             '
             '----------------------------------------------------------------------------------------------------
@@ -815,6 +827,7 @@ Partial Public Class Admin
                 If rethrow Then
                     Throw
                 End If
+                Return False
             End Try
             '
             '----------------------------------------------------------------------------------------------------
@@ -874,6 +887,7 @@ Partial Public Class Admin
                 If rethrow Then
                     Throw
                 End If
+                Return False
             End Try
             '
             '----------------------------------------------------------------------------------------------------
@@ -942,6 +956,7 @@ Partial Public Class Admin
                 If rethrow Then
                     Throw
                 End If
+                Return False
             End Try
             '
             '----------------------------------------------------------------------------------------------------
@@ -973,6 +988,7 @@ Partial Public Class Admin
                 If rethrow Then
                     Throw
                 End If
+                Return False
             End Try
             '
             '----------------------------------------------------------------------------------------------------
@@ -1006,6 +1022,7 @@ Partial Public Class Admin
                 If rethrow Then
                     Throw
                 End If
+                Return False
             End Try
             '
             ShowMsg("Database copy completed successfully", "Data Copied")
