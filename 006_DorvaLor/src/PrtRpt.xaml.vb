@@ -298,10 +298,11 @@ Public Class PrtRpt
 
                 ' This walks up to the nearest existing folder. For example, "C:\Data\Reports\Old"
                 ' that is missing becomes "C:\Data\Reports". If no ancestor exists, the path is
-                ' dropped and only the key remains as the file name.
+                ' dropped and only the key remains as the file name, as it does for a name with no
+                ' folder.
                 SharedFns.Split_PthFn(RptIParms.FileName, rptFN, rptKey) 'Separate out path and key
                 'Check to see that the path exists; see if parent directory exists, etc (resolve "..\..")
-                While Not Directory.Exists(rptFN)
+                While rptFN.Length > 0 AndAlso Not Directory.Exists(rptFN)
                     If Directory.GetParent(rptFN) Is Nothing Then
                         rptFN = ""
                         Exit While
